@@ -1,0 +1,5 @@
+Namespace App.Text
+Partial Friend NotInheritable Class Lexicon
+
+End Class
+End Namespace

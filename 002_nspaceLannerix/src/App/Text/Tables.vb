@@ -1,0 +1,10 @@
+Namespace App.Text
+    Partial Friend NotInheritable Class Tables
+        ''' <summary>
+        ''' Shared ReadOnly arrays are assignable only in a Shared constructor; elements stay
+        ''' writable.
+        ''' </summary>
+        Private Shared ReadOnly charTable As Char()
+        Private Shared ReadOnly stringTable As String()
+    End Class
+End Namespace

@@ -1,0 +1,62 @@
+Imports CrystalDecisions.ReportSource
+Imports CrystalDecisions.CrystalReports.Engine
+
+Namespace nspaceLannerix
+''' <summary>
+''' Cache wrapper for the listadoCatalogo report. Every property returns a fixed value and ignores
+''' any assignment.
+''' </summary>
+<ToolboxBitmap(GetType(CrystalDecisions.Shared.ExportOptions), "report.bmp")> _
+Public Class CachedlistadoCatalogo
+    Inherits System.ComponentModel.Component
+    Implements CrystalDecisions.ReportSource.ICachedReport
+
+    Public Sub New()
+    End Sub
+
+    ''' <summary>
+    ''' Each call builds a fresh report and gives it this component's Site, so the report sits in
+    ''' the same container as its wrapper.
+    ''' </summary>
+    Public Overridable Function CreateReport() As ReportDocument Implements ICachedReport.CreateReport
+        Dim rpt As New listadoCatalogo()
+        rpt.Site = Me.Site
+        Return rpt
+    End Function
+
+    ''' <summary>
+    ''' Returns Nothing, so no customised cache key is supplied for any request.
+    ''' </summary>
+    Public Overridable Function GetCustomizedCacheKey(ByVal request As CrystalDecisions.Shared.RequestContext) As String Implements ICachedReport.GetCustomizedCacheKey
+        Dim key As String = Nothing
+        Return key
+    End Function
+
+    Public Overridable Property IsCacheable() As Boolean Implements ICachedReport.IsCacheable
+        Set(ByVal Value As Boolean)
+        End Set
+
+        Get
+            Return True
+        End Get
+    End Property
+
+    Public Overridable Property ShareDBLogonInfo() As Boolean Implements ICachedReport.ShareDBLogonInfo
+        Get
+            Return False
+        End Get
+
+        Set(ByVal Value As Boolean)
+        End Set
+    End Property
+
+    Public Overridable Property CacheTimeOut() As System.TimeSpan Implements ICachedReport.CacheTimeOut
+        Get
+            Return CachedReportConstants.DEFAULT_TIMEOUT
+        End Get
+
+        Set(ByVal Value As System.TimeSpan)
+        End Set
+    End Property
+End Class
+End Namespace

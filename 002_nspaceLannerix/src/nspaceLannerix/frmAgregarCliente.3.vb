@@ -1,0 +1,6 @@
+Namespace nspaceLannerix
+Partial Public Class frmAgregarCliente
+    Inherits System.Windows.Forms.Form
+
+End Class
+End Namespace

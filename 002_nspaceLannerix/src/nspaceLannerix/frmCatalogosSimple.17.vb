@@ -1,0 +1,941 @@
+Imports nspaceLannerix.DataLayer
+
+Namespace nspaceLannerix
+Partial Public Class frmCatalogosSimple
+    Inherits Form
+
+    ''' <summary>
+    ''' Merges the rows of tablaOrig into tablaAux, numbers items and references and their
+    ''' sub-lines, then rewrites the catalogue's stored lines from tablaAux. Everything up to the
+    ''' two statements keyed on _catalogId works only on in-memory tables. An exception anywhere
+    ''' before them ends the method in the catch with the database untouched.
+    ''' </summary>
+    Public Sub Agrupar(ByVal tablaOrig As DataTable)
+        ' numPaginas, importe and numColoresB are never assigned, so 0 goes into these columns for
+        ' every row.
+        Dim numPaginas, importe, numColoresB As Integer
+        Dim clase, del As String
+        Dim col As Integer
+        Dim item, codigoId, formato, grupo, refinterna, medida As String
+        Dim ok As Boolean
+        Dim montada As Boolean = False
+        Dim rematado As Boolean
+        Dim soloDentro As Boolean = False
+        rematado = False
+        Dim soloFuera As Boolean = False
+        Dim ancho, adicional, montaje, repeticion As String
+        Dim idLinea, cantidad As Integer
+        Dim calado As String
+        Dim orden As Integer
+        Dim marcado As Boolean = False
+        ok = False
+        Dim pliegosTexto, tarifa, importeTexto, unidad, refOtra, troquel, modoCalculo, al, importeOriginal As String
+        Dim ignorarColor As Boolean
+        Dim cara2 As String
+        Dim activo As Boolean
+        Dim nombreij As String
+        Dim seleccionado As Boolean = False
+        montaje = App.Text.LookupTables3.GetString(741581135)
+        repeticion = App.Text.SymbolTable.GetString(741581149)
+        Dim anchocara1, cara1, gramaje, area, numcolores, largo, codigo As String
+        Dim imagen As Byte()
+        Dim acabado, largocara1, papel, descripcion, notas, observaciones As String
+        Dim prodref, dimensionRef, tipoimp, anchoplano, largoplano, paginas, tipodecoracion, posdecoracion, acabadoExtra, detalleExtra As String
+        Dim valorAux As String = App.Text.Lexicon.GetString(741581126)
+        descripcion = Lookup.Delimiters.GetString(741581167)
+        observaciones = App.Text.LookupTables2.GetString(741581166)
+        notas = App.Text.LookupTables.GetString(741581133)
+        importeTexto = Lookup.DelimiterTable.GetString(741581164)
+        dimensionRef = App.Text.LookupTables3.GetString(741581146)
+        acabado = App.Text.SymbolTable.GetString(741581141)
+        importeOriginal = App.Text.Lexicon.GetString(741581137)
+        pliegosTexto = App.Text.Tables.GetString(741581156)
+        tarifa = App.Text.TextTables.GetString(741581166)
+        modoCalculo = Lookup.Delimiters.GetString(741581167)
+        unidad = App.Text.LookupTables2.GetString(741581166)
+        clase = App.Text.LookupTables.GetString(741581147)
+        formato = Lookup.Delimiters.GetString(741581135)
+        codigo = App.Text.LookupTables2.GetString(741581151)
+        adicional = App.Text.LookupTables.GetString(741581147)
+        prodref = Lookup.DelimiterTable.GetString(741581164)
+        refOtra = App.Text.LookupTables3.GetString(741581146)
+        troquel = App.Text.SymbolTable.GetString(741581141)
+        cara1 = App.Text.Lexicon.GetString(741581126)
+        cara2 = Lookup.LookupTables.GetString(741581125)
+        anchocara1 = App.Text.Tables.GetString(741581156)
+        largocara1 = App.Text.TextTables.GetString(741581166)
+        ignorarColor = False
+        papel = App.Text.TextTables.GetString(741581123)
+        gramaje = Lookup.Delimiters.GetString(741581135)
+        activo = True
+        Dim opcionExtra As Boolean = False
+        codigoId = App.Text.TextTables.GetString(741581123)
+        calado = Lookup.Delimiters.GetString(741581135)
+
+        Dim tipoLinea As Integer
+        Dim idAcabado As String
+        Dim cantRef As Integer
+        Dim rowsRef, rowsPendientes As DataRow()
+        Dim cont As Integer
+        Dim acabadoRef As String
+        Dim rowITEM, rowitemssuma, rowHechas, rowIguales As DataRow()
+        Dim encontrado As Boolean
+        Dim asignados As String()
+        Dim refTexto, tipoimpRef As String
+        Dim tablaAux, tablaItem, tablaREF As DataTable
+        Dim bCian, bMagenta, bNegro As Boolean
+        Dim sColor As String
+        Dim nuevaCantidad As Integer
+        Dim pliegosPrev, importePrev, importeOrigPrev As Double
+        Dim rowsGrupo As DataRow()
+        Dim contSub As Integer
+        Dim itemRef As String
+        Dim sumaArray As DataRow()
+        Dim repeticiones As Integer
+        Dim rowsIgualesRef As DataRow()
+        Dim sufijo As String
+        Dim canti As Integer
+        Dim rowitems As DataRow()
+        Dim encontrado4, encontrado3, superado2, encontrado2 As Boolean
+        Dim importeclase, parametricos As String
+        Dim ordenSuma As Integer
+        Dim rows_o As DataRow()
+        Dim itemActual, claveItem As String
+        Dim itemOrden, claveOrden As String
+        Dim anadir As Boolean
+        Dim rowsDetalle As DataRow()
+        Dim indice As Integer
+
+        Try
+
+            rowHechas = tablaOrig.Select(App.Text.LookupTables3.GetString(741581352))
+            ' Clone copies the schema without rows, so the first row of each key always takes the
+            ' no-match branch.
+            tablaAux = tablaOrig.Clone
+            For Each row As DataRow In rowHechas
+                item = row(App.Text.LookupTables2.GetString(741581154)).ToString()
+                cantidad = row(App.Text.Tables.GetString(741581267))
+                tipoimp = row(App.Text.SymbolTable.GetString(741581248)).ToString()
+                anchoplano = row(App.Text.LookupTables.GetString(741581204)).ToString()
+                largoplano = row(App.Text.TextTables.GetString(741581183)).ToString()
+                paginas = row(App.Text.Lexicon.GetString(741581655)).ToString()
+                posdecoracion = row(Lookup.DelimiterTable.GetString(741581169)).ToString()
+                tipodecoracion = row(Lookup.Delimiters.GetString(741581391)).ToString()
+                refinterna = row(Lookup.LookupTables.GetString(741581179)).ToString()
+                nombreij = row(App.Text.LookupTables3.GetString(741580990)).ToString
+
+                ' Unlike the ToString reads above, these direct assignments throw on DBNull and
+                ' end the method in the catch.
+                del = row(App.Text.LookupTables2.GetString(741581178))
+                al = row(App.Text.Tables.GetString(741581056))
+                ancho = row(App.Text.SymbolTable.GetString(741581182))
+                area = row(App.Text.LookupTables.GetString(741581171))
+                largo = row(App.Text.TextTables.GetString(741581068))
+                numcolores = row(App.Text.Lexicon.GetString(741581065))
+                col = row(Lookup.DelimiterTable.GetString(741581272))
+                orden = row(Lookup.Delimiters.GetString(741581290))
+                grupo = row(Lookup.LookupTables.GetString(741581174))
+                tipoLinea = row(App.Text.LookupTables3.GetString(741581165))
+
+                montada = row(App.Text.LookupTables2.GetString(741581171))
+                rematado = row(App.Text.Tables.GetString(741580879))
+                soloDentro = row(App.Text.SymbolTable.GetString(741581065))
+                soloFuera = row(App.Text.LookupTables.GetString(741581292))
+                marcado = row(App.Text.TextTables.GetString(741581283))
+                ok = row(App.Text.Lexicon.GetString(741580981))
+                seleccionado = row(Lookup.DelimiterTable.GetString(741581645))
+                ' IIf evaluates both arguments, but only the chosen one is converted. A DBNull
+                ' column therefore yields the default instead of throwing.
+                montaje = IIf(row(Lookup.Delimiters.GetString(741581287)) Is DBNull.Value, App.Text.LookupTables2.GetString(741581151), row(App.Text.LookupTables.GetString(741581341)))
+                repeticion = IIf(row(App.Text.TextTables.GetString(741581280)) Is DBNull.Value, Lookup.Delimiters.GetString(741581135), row(App.Text.LookupTables2.GetString(741581240)))
+                valorAux = row(App.Text.Tables.GetString(741581085))
+                acabadoExtra = row(App.Text.SymbolTable.GetString(741581276))
+                detalleExtra = row(App.Text.LookupTables.GetString(741581277))
+                ' CDbl throws on DBNull here, because this read has no IIf fallback.
+                importeOriginal = DL_General.redondeo(CDbl(row(App.Text.TextTables.GetString(741581102))), -1)
+                pliegosTexto = row(App.Text.LookupTables3.GetString(741581156))
+                tarifa = IIf(row(App.Text.LookupTables2.GetString(741581066)) Is DBNull.Value, App.Text.LookupTables.GetString(741581133), row(Lookup.DelimiterTable.GetString(741581075)))
+                modoCalculo = IIf(row(Lookup.Delimiters.GetString(741581059)) Is DBNull.Value, App.Text.LookupTables2.GetString(741581166), row(App.Text.LookupTables.GetString(741581066)))
+                unidad = IIf(row(App.Text.TextTables.GetString(741581072)) Is DBNull.Value, Lookup.Delimiters.GetString(741581167), row(App.Text.LookupTables2.GetString(741581168)))
+                importeTexto = row(App.Text.Tables.GetString(741581272))
+                descripcion = row(App.Text.SymbolTable.GetString(741581171))
+                observaciones = row(App.Text.LookupTables.GetString(741581332))
+                notas = row(App.Text.TextTables.GetString(741581056))
+                medida = row(App.Text.Lexicon.GetString(741581083))
+                imagen = IIf(row(Lookup.DelimiterTable.GetString(741581098)) Is DBNull.Value, Nothing, row(Lookup.DelimiterTable.GetString(741581098)))
+                dimensionRef = IIf(row(Lookup.Delimiters.GetString(741581310)) Is DBNull.Value, App.Text.LookupTables2.GetString(741581151), row(App.Text.LookupTables.GetString(741581208)))
+                acabado = IIf(row(App.Text.TextTables.GetString(741581076)) Is DBNull.Value, Lookup.Delimiters.GetString(741581135), row(App.Text.LookupTables2.GetString(741581202)))
+                idAcabado = IIf(row(App.Text.Tables.GetString(741580915)) Is DBNull.Value, App.Text.TextTables.GetString(741581123), row(Lookup.Delimiters.GetString(741581326)))
+                clase = row(Lookup.LookupTables.GetString(741581075))
+                codigo = row(App.Text.LookupTables2.GetString(741581074))
+                adicional = row(App.Text.Tables.GetString(741581416))
+
+                prodref = row(App.Text.SymbolTable.GetString(741581098))
+                refOtra = row(App.Text.LookupTables.GetString(741581080))
+                troquel = row(App.Text.TextTables.GetString(741581096))
+                cara1 = row(App.Text.Lexicon.GetString(741581102))
+                cara2 = row(Lookup.DelimiterTable.GetString(741581267))
+                anchocara1 = row(Lookup.Delimiters.GetString(741581273))
+                largocara1 = IIf(row(Lookup.LookupTables.GetString(741581252)) Is DBNull.Value, App.Text.Tables.GetString(741581156), row(App.Text.TextTables.GetString(741581239)))
+                formato = IIf(row(App.Text.Lexicon.GetString(741581103)) Is DBNull.Value, Lookup.LookupTables.GetString(741581125), row(App.Text.Tables.GetString(741581113)))
+                papel = IIf(row(App.Text.SymbolTable.GetString(741581091)) Is DBNull.Value, App.Text.Lexicon.GetString(741581126), row(Lookup.LookupTables.GetString(741581101)))
+                gramaje = IIf(row(App.Text.LookupTables3.GetString(741581200)) Is DBNull.Value, App.Text.SymbolTable.GetString(741581149), row(App.Text.Lexicon.GetString(741581248)))
+
+                activo = row(Lookup.DelimiterTable.GetString(741581402))
+                seleccionado = row(Lookup.Delimiters.GetString(741581111))
+                opcionExtra = IIf(row(Lookup.LookupTables.GetString(741581433)) Is DBNull.Value, False, row(App.Text.LookupTables.GetString(741581648)))
+                ignorarColor = IIf(row(App.Text.TextTables.GetString(741581395)) Is DBNull.Value, False, row(App.Text.LookupTables3.GetString(741581371)))
+                codigoId = IIf(row(App.Text.LookupTables2.GetString(741581119)) Is DBNull.Value, App.Text.LookupTables.GetString(741581147), row(Lookup.DelimiterTable.GetString(741581259)))
+                calado = IIf(row(Lookup.Delimiters.GetString(741581277)) Is DBNull.Value, App.Text.LookupTables2.GetString(741581151), row(App.Text.LookupTables.GetString(741581262)))
+
+
+                ' Rows with tipoLinea 0 get a fixed description regardless of the stored one.
+                If tipoLinea = 0 Then
+                    descripcion = App.Text.Tables.GetString(741581362)
+                End If
+
+                bMagenta = False
+                bCian = False
+                bNegro = False
+                If formato.Trim.Length > 0 And Not formato.Trim = App.Text.LookupTables.GetString(741581133) Then
+                    ' Only formato is upper-cased, so the searched texts match only if they are
+                    ' upper case themselves. bMagenta wins over bCian, and bNegro combines with
+                    ' either or stands alone.
+                    If formato.ToUpper.IndexOf(Lookup.DelimiterTable.GetString(741581115)) >= 0 Then
+                        bMagenta = True
+                    ElseIf formato.ToUpper.IndexOf(App.Text.Tables.GetString(741581310)) >= 0 Then
+                        bCian = True
+                    End If
+
+                    If formato.ToUpper.IndexOf(Lookup.LookupTables.GetString(741581088)) >= 0 Then
+                        bNegro = True
+                    End If
+                End If
+
+                sColor = App.Text.SymbolTable.GetString(741581149)
+                If bMagenta Then
+                    sColor = App.Text.Tables.GetString(741581360)
+                    If bNegro Then
+                        sColor = App.Text.LookupTables2.GetString(741581404)
+                    End If
+                ElseIf bCian Then
+                    sColor = Lookup.Delimiters.GetString(741581343)
+                    If bNegro Then
+                        sColor = Lookup.DelimiterTable.GetString(741581420)
+                    End If
+                ElseIf bNegro Then
+                    sColor = App.Text.LookupTables.GetString(741581357)
+                End If
+
+                ' The tag is appended and committed on the tablaOrig row. largoplano is then read
+                ' again, so the key and the values written back below use the row as it now
+                ' stands.
+                If Not ignorarColor AndAlso sColor.Trim.Length > 0 Then
+                    row(App.Text.Lexicon.GetString(741581086)) = row(Lookup.LookupTables.GetString(741581082)) & sColor
+                    row.AcceptChanges()
+                    largoplano = row(Lookup.Delimiters.GetString(741581268))
+                End If
+
+                ' Only rows without a colour tag are merged. Tagged rows always become separate
+                ' lines in the Else branch, even when ignorarColor kept the tag off the row.
+                If sColor.Trim.Length = 0 Then
+                    ' A non-empty codigo joins the match key, so rows that differ only in codigo
+                    ' stay separate.
+                    If codigo.Length > 0 Then
+                        rowIguales = tablaAux.Select(App.Text.Lexicon.GetString(741581439) & item & App.Text.LookupTables2.GetString(741581403) & tipoimp &
+                                                     App.Text.Lexicon.GetString(741581318) & largoplano & App.Text.LookupTables2.GetString(741581401) & del &
+                                                     App.Text.Lexicon.GetString(741581319) & al & Lookup.LookupTables.GetString(741581424) & ancho &
+                                                     App.Text.Tables.GetString(741581216) & valorAux & App.Text.TextTables.GetString(741581256) & acabadoExtra &
+                                                     Lookup.Delimiters.GetString(741581339) & detalleExtra & App.Text.LookupTables2.GetString(741581398) & paginas &
+                                                     App.Text.LookupTables.GetString(741581350) & montada & App.Text.Tables.GetString(741581517) & rematado &
+                                                     App.Text.LookupTables3.GetString(741581519) & soloDentro & Lookup.Delimiters.GetString(741581334) & soloFuera &
+                                                     App.Text.Lexicon.GetString(741581315) & codigo & Lookup.LookupTables.GetString(741581176))
+                    Else
+                        rowIguales = tablaAux.Select(App.Text.LookupTables3.GetString(741581516) & item & App.Text.TextTables.GetString(741581433) & tipoimp &
+                                                     App.Text.LookupTables3.GetString(741581376) & largoplano & App.Text.TextTables.GetString(741581431) & del &
+                                                     App.Text.LookupTables3.GetString(741581099) & al & App.Text.SymbolTable.GetString(741581431) & ancho &
+                                                     App.Text.Lexicon.GetString(741581108) & valorAux & Lookup.LookupTables.GetString(741581322) & acabadoExtra &
+                                                     App.Text.Tables.GetString(741581515) & detalleExtra & App.Text.TextTables.GetString(741581429) & paginas &
+                                                     Lookup.Delimiters.GetString(741581330) & montada & App.Text.Lexicon.GetString(741581341) & rematado &
+                                                     App.Text.LookupTables.GetString(741581348) & soloDentro & App.Text.Tables.GetString(741581513) & soloFuera)
+                    End If
+
+
+                    ' With no match, the current values are written back to the row and ImportRow
+                    ' copies it into tablaAux. These include the defaults chosen for nulls and the
+                    ' tipoLinea 0 description.
+                    If rowIguales.Length = 0 Then
+
+
+                        row(Lookup.Delimiters.GetString(741581247)) = cantidad
+                        row(Lookup.LookupTables.GetString(741581180)) = item
+                        row(App.Text.TextTables.GetString(741581178)) = tipoimp
+                        row(App.Text.LookupTables2.GetString(741581203)) = anchoplano
+                        row(Lookup.DelimiterTable.GetString(741581077)) = largoplano
+                        row(App.Text.SymbolTable.GetString(741581159)) = paginas
+                        row(Lookup.LookupTables.GetString(741581170)) = posdecoracion
+                        row(App.Text.TextTables.GetString(741581670)) = tipodecoracion
+                        row(App.Text.LookupTables2.GetString(741581256)) = refinterna
+                        row(Lookup.DelimiterTable.GetString(741581171)) = nombreij
+                        row(App.Text.SymbolTable.GetString(741581152)) = del
+                        row(Lookup.LookupTables.GetString(741581279)) = al
+                        row(App.Text.TextTables.GetString(741581070)) = ancho
+                        row(App.Text.LookupTables2.GetString(741581186)) = area
+                        row(Lookup.DelimiterTable.GetString(741581291)) = largo
+                        row(App.Text.SymbolTable.GetString(741581192)) = numcolores
+                        row(Lookup.LookupTables.GetString(741581288)) = col
+
+                        row(App.Text.LookupTables3.GetString(741581229)) = orden
+                        row(App.Text.LookupTables2.GetString(741581711)) = numColoresB
+                        row(App.Text.SymbolTable.GetString(741581070)) = numPaginas
+                        row(App.Text.TextTables.GetString(741581061)) = importe
+                        row(Lookup.DelimiterTable.GetString(741581141)) = grupo
+                        row(App.Text.SymbolTable.GetString(741581259)) = tipoLinea
+
+                        row(App.Text.LookupTables.GetString(741581254)) = montada
+                        row(App.Text.TextTables.GetString(741581082)) = soloDentro
+                        row(App.Text.Lexicon.GetString(741580817)) = rematado
+                        row(Lookup.DelimiterTable.GetString(741581192)) = soloFuera
+                        row(Lookup.Delimiters.GetString(741581061)) = marcado
+                        row(Lookup.LookupTables.GetString(741581090)) = ok
+
+                        row(App.Text.LookupTables3.GetString(741581190)) = seleccionado
+                        row(App.Text.LookupTables2.GetString(741581116)) = montaje
+                        row(Lookup.DelimiterTable.GetString(741581184)) = repeticion
+                        row(App.Text.SymbolTable.GetString(741581058)) = valorAux
+
+                        row(Lookup.LookupTables.GetString(741581080)) = descripcion
+
+
+                        row(App.Text.TextTables.GetString(741581163)) = pliegosTexto
+                        row(App.Text.LookupTables2.GetString(741581066)) = tarifa
+                        row(Lookup.DelimiterTable.GetString(741581059)) = modoCalculo
+                        row(App.Text.SymbolTable.GetString(741581256)) = unidad
+                        row(Lookup.LookupTables.GetString(741581163)) = importeTexto
+
+                        row(App.Text.TextTables.GetString(741581101)) = dimensionRef
+                        row(App.Text.LookupTables2.GetString(741581202)) = acabado
+
+                        row(Lookup.DelimiterTable.GetString(741581066)) = importeOriginal
+
+                        row(App.Text.SymbolTable.GetString(741581276)) = acabadoExtra
+                        row(Lookup.LookupTables.GetString(741581076)) = detalleExtra
+                        row(App.Text.TextTables.GetString(741581058)) = medida
+                        row(App.Text.LookupTables2.GetString(741581206)) = idAcabado
+                        row(Lookup.DelimiterTable.GetString(741581308)) = clase
+                        row(App.Text.LookupTables.GetString(741581060)) = codigo
+                        row(App.Text.LookupTables3.GetString(741581223)) = adicional
+                        row(App.Text.Lexicon.GetString(741581290)) = prodref
+                        row(App.Text.Tables.GetString(741581274)) = refOtra
+                        row(Lookup.Delimiters.GetString(741581202)) = troquel
+                        row(App.Text.LookupTables.GetString(741581332)) = observaciones
+                        row(App.Text.LookupTables3.GetString(741581269)) = notas
+
+                        row(App.Text.Lexicon.GetString(741581102)) = cara1
+                        row(App.Text.Tables.GetString(741581507)) = cara2
+                        row(Lookup.Delimiters.GetString(741581273)) = anchocara1
+                        row(App.Text.LookupTables.GetString(741581247)) = largocara1
+                        row(App.Text.LookupTables3.GetString(741581260)) = formato
+                        row(App.Text.Lexicon.GetString(741581428)) = papel
+
+                        row(App.Text.Tables.GetString(741581116)) = gramaje
+                        row(Lookup.Delimiters.GetString(741581113)) = activo
+                        row(Lookup.LookupTables.GetString(741581402)) = seleccionado
+                        row(App.Text.LookupTables3.GetString(741581508)) = opcionExtra
+
+                        row(App.Text.LookupTables2.GetString(741581119)) = codigoId
+                        row(Lookup.DelimiterTable.GetString(741581232)) = calado
+
+                        tablaAux.ImportRow(row)
+                    Else
+                        rowIguales(0).BeginEdit()
+                        ' The kept row's quantity grows by col, and pliegos and both amounts grow
+                        ' by this row's figures. For example, 3 + 2 gives 5, and 1.5 + 2 gives
+                        ' 3.5. tarifa, modoCalculo and unidad take this row's values, so the last
+                        ' merged row wins.
+                        nuevaCantidad = col + CInt(rowIguales(0)(App.Text.Lexicon.GetString(741581282)))
+                        pliegosPrev = rowIguales(0)(App.Text.LookupTables.GetString(741581263))
+                        importePrev = rowIguales(0)(App.Text.SymbolTable.GetString(741581063))
+                        importeOrigPrev = rowIguales(0)(App.Text.Tables.GetString(741581302))
+                        rowIguales(0)(App.Text.LookupTables2.GetString(741581183)) = nuevaCantidad
+                        ' CDbl parses text with the current culture, and text it cannot parse
+                        ' throws.
+                        rowIguales(0)(App.Text.LookupTables3.GetString(741581156)) = pliegosPrev + CDbl(pliegosTexto)
+                        rowIguales(0)(App.Text.LookupTables2.GetString(741581066)) = tarifa
+                        rowIguales(0)(App.Text.TextTables.GetString(741581074)) = modoCalculo
+                        rowIguales(0)(Lookup.LookupTables.GetString(741581113)) = unidad
+                        rowIguales(0)(App.Text.SymbolTable.GetString(741581063)) = importePrev + CDbl(importeTexto)
+                        rowIguales(0)(App.Text.LookupTables.GetString(741581058)) = importeOrigPrev + CDbl(importeOriginal)
+                        ' Each merge appends the separator and the merged row's grupo, so the kept
+                        ' row lists every grupo folded into it.
+                        rowIguales(0)(Lookup.DelimiterTable.GetString(741581232)) &= App.Text.Lexicon.GetString(741580932) & grupo
+
+                        ' AcceptChanges also ends the edit begun at 326.
+                        rowIguales(0).AcceptChanges()
+                    End If
+                Else
+                    ' This branch sets a shorter column list than the one above. Columns not set
+                    ' here keep what the row already holds when it is copied.
+                    row(Lookup.Delimiters.GetString(741581247)) = cantidad
+                    row(Lookup.LookupTables.GetString(741581180)) = item
+                    row(App.Text.TextTables.GetString(741581178)) = tipoimp
+                    row(App.Text.LookupTables2.GetString(741581203)) = anchoplano
+                    row(Lookup.DelimiterTable.GetString(741581077)) = largoplano
+                    row(App.Text.SymbolTable.GetString(741581159)) = paginas
+                    row(Lookup.LookupTables.GetString(741581170)) = posdecoracion
+                    row(App.Text.TextTables.GetString(741581670)) = tipodecoracion
+                    row(App.Text.LookupTables2.GetString(741581256)) = refinterna
+                    row(Lookup.DelimiterTable.GetString(741581171)) = nombreij
+                    row(App.Text.SymbolTable.GetString(741581152)) = del
+                    row(Lookup.LookupTables.GetString(741581279)) = al
+                    row(App.Text.TextTables.GetString(741581070)) = ancho
+                    row(App.Text.LookupTables2.GetString(741581186)) = area
+                    row(Lookup.DelimiterTable.GetString(741581291)) = largo
+                    row(App.Text.SymbolTable.GetString(741581192)) = numcolores
+                    row(Lookup.LookupTables.GetString(741581288)) = col
+
+                    row(App.Text.LookupTables3.GetString(741581229)) = orden
+                    row(App.Text.LookupTables2.GetString(741581711)) = numColoresB
+                    row(App.Text.SymbolTable.GetString(741581070)) = numPaginas
+                    row(App.Text.TextTables.GetString(741581061)) = importe
+                    row(Lookup.DelimiterTable.GetString(741581141)) = grupo
+                    row(App.Text.SymbolTable.GetString(741581259)) = tipoLinea
+
+                    row(App.Text.LookupTables.GetString(741581254)) = montada
+                    row(App.Text.TextTables.GetString(741581082)) = soloDentro
+                    row(App.Text.Lexicon.GetString(741580817)) = rematado
+                    row(Lookup.DelimiterTable.GetString(741581192)) = soloFuera
+                    row(Lookup.Delimiters.GetString(741581061)) = marcado
+                    row(Lookup.LookupTables.GetString(741581090)) = ok
+
+                    row(App.Text.LookupTables3.GetString(741581190)) = seleccionado
+                    row(App.Text.LookupTables2.GetString(741581116)) = montaje
+                    row(Lookup.DelimiterTable.GetString(741581184)) = repeticion
+                    row(App.Text.SymbolTable.GetString(741581058)) = valorAux
+
+                    row(Lookup.LookupTables.GetString(741581080)) = descripcion
+
+
+                    row(App.Text.TextTables.GetString(741581163)) = pliegosTexto
+                    row(App.Text.LookupTables2.GetString(741581066)) = tarifa
+                    row(Lookup.DelimiterTable.GetString(741581059)) = modoCalculo
+                    row(App.Text.SymbolTable.GetString(741581256)) = unidad
+                    row(Lookup.LookupTables.GetString(741581163)) = importeTexto
+
+                    row(App.Text.TextTables.GetString(741581101)) = dimensionRef
+                    row(App.Text.LookupTables2.GetString(741581202)) = acabado
+
+                    row(Lookup.DelimiterTable.GetString(741581066)) = importeOriginal
+
+                    row(App.Text.SymbolTable.GetString(741581276)) = acabadoExtra
+                    row(Lookup.LookupTables.GetString(741581076)) = detalleExtra
+                    row(App.Text.TextTables.GetString(741581058)) = medida
+                    row(App.Text.LookupTables2.GetString(741581206)) = idAcabado
+                    row(Lookup.DelimiterTable.GetString(741581308)) = clase
+                    row(App.Text.LookupTables.GetString(741581060)) = codigo
+                    row(App.Text.LookupTables3.GetString(741581223)) = adicional
+                    row(App.Text.Lexicon.GetString(741581290)) = prodref
+                    row(App.Text.Tables.GetString(741581274)) = refOtra
+                    row(Lookup.Delimiters.GetString(741581202)) = troquel
+                    row(App.Text.LookupTables.GetString(741581332)) = observaciones
+                    row(App.Text.LookupTables3.GetString(741581269)) = notas
+
+                    row(App.Text.Lexicon.GetString(741581102)) = cara1
+                    row(App.Text.Tables.GetString(741581507)) = cara2
+                    row(Lookup.Delimiters.GetString(741581273)) = anchocara1
+                    row(App.Text.LookupTables.GetString(741581247)) = largocara1
+                    row(App.Text.LookupTables3.GetString(741581260)) = formato
+                    row(App.Text.Lexicon.GetString(741581428)) = papel
+
+                    row(App.Text.Tables.GetString(741581116)) = gramaje
+                    row(Lookup.Delimiters.GetString(741581113)) = activo
+
+                    row(Lookup.LookupTables.GetString(741581212)) = codigoId
+                    row(App.Text.TextTables.GetString(741581088)) = grupo
+
+                    tablaAux.ImportRow(row)
+                End If
+
+            Next
+
+            ' Rows matched by this second filter are copied unchanged, with no merging and no
+            ' colour tag.
+            rowHechas = tablaOrig.Select(App.Text.Lexicon.GetString(741581348))
+
+            For Each rowResto As DataRow In rowHechas
+                tablaAux.ImportRow(rowResto)
+            Next
+
+            encontrado = False
+            tipoimpRef = App.Text.Tables.GetString(741581146)
+            acabadoRef = App.Text.TextTables.GetString(741581123)
+
+            tablaREF = tablaAux.Clone
+            tablaItem = tablaAux.Clone
+
+            ' Item rows are numbered in tablaOrig from 001 in Select order, and tablaItem receives
+            ' copies.
+            rowITEM = tablaOrig.Select(Lookup.LookupTables.GetString(741581338))
+            cont = 1
+            ' cont is not reset before the reference loop, so references carry on from the item
+            ' numbers. With four items numbered 001 to 004, the first reference gets 005.
+            For Each rowREF As DataRow In rowITEM
+                ' PadLeft only pads and never truncates: 7 becomes 007, while 1000 stays 1000.
+                rowREF(App.Text.Lexicon.GetString(741581102)) = rowREF(Lookup.LookupTables.GetString(741581153)) & Lookup.LookupTables.GetString(741581196) & CStr(cont).PadLeft(3, "0"c)
+                cont += 1
+                tablaItem.ImportRow(rowREF)
+            Next
+
+            rowsRef = tablaOrig.Select(App.Text.LookupTables.GetString(741581361))
+            refTexto = App.Text.Tables.GetString(741581146)
+            For Each rowGrupo As DataRow In rowsRef
+                itemRef = rowGrupo(App.Text.LookupTables.GetString(741581246))
+                refTexto = Lookup.DelimiterTable.GetString(741581131)
+                cantRef = rowGrupo(Lookup.Delimiters.GetString(741581254))
+                ' The header's suffix uses cont, which is incremented only at 517. A group and all
+                ' its sub-lines therefore carry the same three-digit number.
+                rowGrupo(Lookup.LookupTables.GetString(741581110)) = rowGrupo(App.Text.Tables.GetString(741581036)) & App.Text.Tables.GetString(741581141) & CStr(cont).PadLeft(3, "0"c)
+                tablaREF.ImportRow(rowGrupo)
+                contSub = 1
+                ' The second argument sets the sort order. That order decides which sub-line gets
+                ' which suffix and which duplicate is kept first.
+                sumaArray = tablaOrig.Select(App.Text.LookupTables.GetString(741581283) & rowGrupo(Lookup.DelimiterTable.GetString(741581141)) & App.Text.Tables.GetString(741581544), Lookup.DelimiterTable.GetString(741581424))
+
+                For Each rowsuma As DataRow In sumaArray
+                    item = rowsuma(App.Text.LookupTables.GetString(741581295)).ToString
+                    cantidad = rowsuma(App.Text.TextTables.GetString(741580835))
+                    tipoimp = rowsuma(App.Text.Lexicon.GetString(741581278)).ToString
+                    anchoplano = rowsuma(Lookup.DelimiterTable.GetString(741581181)).ToString
+                    largoplano = rowsuma(Lookup.Delimiters.GetString(741581268)).ToString
+                    paginas = rowsuma(Lookup.LookupTables.GetString(741581173)).ToString
+                    posdecoracion = rowsuma(App.Text.LookupTables3.GetString(741581081)).ToString
+                    tipodecoracion = rowsuma(App.Text.LookupTables2.GetString(741581270)).ToString
+                    refinterna = rowsuma(App.Text.Tables.GetString(741581293)).ToString
+                    nombreij = rowsuma(App.Text.SymbolTable.GetString(741581153)).ToString
+                    del = rowsuma(App.Text.LookupTables.GetString(741581256))
+                    al = rowsuma(App.Text.TextTables.GetString(741581274))
+                    ancho = rowsuma(App.Text.Lexicon.GetString(741581256))
+                    area = rowsuma(Lookup.DelimiterTable.GetString(741581293))
+                    largo = rowsuma(Lookup.Delimiters.GetString(741581429))
+                    numcolores = rowsuma(Lookup.LookupTables.GetString(741581192))
+                    col = rowsuma(App.Text.LookupTables3.GetString(741581119))
+                    orden = rowsuma(App.Text.LookupTables2.GetString(741581172))
+                    grupo = rowsuma(App.Text.Tables.GetString(741581118))
+                    tipoLinea = rowsuma(App.Text.SymbolTable.GetString(741581259))
+                    montada = rowsuma(App.Text.LookupTables.GetString(741581254))
+
+                    valorAux = rowsuma(App.Text.TextTables.GetString(741581255))
+
+                    papel = IIf(rowsuma(App.Text.Lexicon.GetString(741581428)) Is DBNull.Value, Lookup.LookupTables.GetString(741581125), rowsuma(App.Text.Tables.GetString(741581418)))
+                    ' This is floating division followed by CInt, which rounds halves to even. For
+                    ' example, col 6 and cantRef 4 give 1.5, so 2; col 5 and cantRef 2 give 2.5,
+                    ' so 2. A cantRef of 0 gives infinity or NaN, and CInt then throws
+                    ' OverflowException, ending the method before the database is touched.
+                    repeticiones = CInt(1 * col / cantRef)
+
+
+                    ' The sub-line's text and separator are appended once per repetition, for
+                    ' example twice for 2. A value of 0 or less appends nothing.
+                    For x As Integer = 0 To repeticiones - 1
+                        refTexto &= rowsuma(App.Text.LookupTables3.GetString(741581670)) & App.Text.LookupTables3.GetString(741581278)
+                    Next
+
+                    ' A null is replaced in place in tablaOrig, so the copy made at 505 carries
+                    ' the default.
+                    If rowsuma(App.Text.LookupTables.GetString(741581291)) Is DBNull.Value Then
+
+                        rowsuma(App.Text.LookupTables.GetString(741581291)) = Lookup.LookupTables.GetString(741581125)
+                    Else
+                        formato = rowsuma(App.Text.TextTables.GetString(741581110))
+                    End If
+
+
+                    rowsIgualesRef = tablaREF.Select(App.Text.TextTables.GetString(741581175) & orden & App.Text.TextTables.GetString(741581343) & item &
+                                                     App.Text.LookupTables3.GetString(741581092) & tipoimp & App.Text.TextTables.GetString(741581717) & largoplano &
+                                                     App.Text.LookupTables3.GetString(741581546) & papel & App.Text.SymbolTable.GetString(741581127))
+                    If rowsIgualesRef.Length = 0 Then
+                        sufijo = CStr(contSub).PadLeft(3, "0"c)
+                        ' A sub-line name joins the group value, the group number and a per-group
+                        ' counter, each padded to three digits. For example, the second distinct
+                        ' sub-line of the fifth numbered group ends in 005 and then 002, each
+                        ' after the separator.
+                        rowsuma(App.Text.LookupTables2.GetString(741581745)) = rowGrupo(App.Text.LookupTables.GetString(741581251)) & App.Text.LookupTables.GetString(741580903) & CStr(cont).PadLeft(3, "0"c) & App.Text.LookupTables.GetString(741580903) & sufijo
+                        contSub += 1
+                        tablaREF.ImportRow(rowsuma)
+                    Else
+                        ' A sub-line matching on orden, item, tipoimp, largoplano and papel is not
+                        ' added again. Its quantity grows by cantRef, and two totals are
+                        ' recomputed as unit value times the new quantity. For example, 4 + 2
+                        ' gives 6, and 1.5 × 6 gives 9.
+                        canti = rowsIgualesRef(0)(Lookup.Delimiters.GetString(741581254)) + cantRef
+                        rowsIgualesRef(0)(App.Text.TextTables.GetString(741581064)) = canti
+                        rowsIgualesRef(0)(App.Text.LookupTables.GetString(741581263)) = rowsIgualesRef(0)(App.Text.TextTables.GetString(741581163)) * canti
+                        rowsIgualesRef(0)(App.Text.LookupTables.GetString(741581157)) = rowsIgualesRef(0)(App.Text.TextTables.GetString(741581272)) * canti
+                        tablaREF.AcceptChanges()
+                    End If
+
+                Next
+
+                ' cont moves on once per group, after all its sub-lines have been named.
+                cantRef = 0
+                cont += 1
+                ' refTexto is kept only when this filter finds exactly one row. With none or
+                ' several, the text built for this group is dropped.
+                rowsGrupo = tablaREF.Select(App.Text.SymbolTable.GetString(741581337) & itemRef)
+
+                If rowsGrupo.Length = 1 Then
+                    rowsGrupo(0)(App.Text.SymbolTable.GetString(741581091)) = refTexto.Trim
+                End If
+
+            Next
+
+            rowsPendientes = tablaREF.Select(Lookup.DelimiterTable.GetString(741581266))
+
+            For Each row3 As DataRow In rowsPendientes
+                grupo = row3(App.Text.LookupTables.GetString(741581246))
+                tipoimpRef = row3(App.Text.TextTables.GetString(741581178))
+                If row3(App.Text.Lexicon.GetString(741581103)) Is DBNull.Value Then
+                    row3(App.Text.Lexicon.GetString(741581103)) = App.Text.LookupTables2.GetString(741581151)
+                Else
+                    acabadoRef = row3(Lookup.DelimiterTable.GetString(741581081))
+                End If
+
+                refTexto = row3(Lookup.LookupTables.GetString(741581101))
+                marcado = row3(App.Text.LookupTables3.GetString(741581203))
+                rowitemssuma = tablaREF.Select(App.Text.LookupTables2.GetString(741581212) & grupo)
+                ' This search decides between two outcomes: adding the reference as a new line, or
+                ' adding one unit to an existing line. It looks for an existing line in tablaAux
+                ' with the same tipoimpRef, refTexto and further columns of the header.
+                rowitems = tablaAux.Select(App.Text.LookupTables3.GetString(741581543) & tipoimpRef & Lookup.Delimiters.GetString(741581434) & refTexto &
+                                           App.Text.LookupTables2.GetString(741581257) & App.Text.LookupTables2.GetString(741581398) & row3(Lookup.LookupTables.GetString(741581173)) &
+                                           App.Text.LookupTables.GetString(741581350) & row3(App.Text.Tables.GetString(741581260)) &
+                                           Lookup.DelimiterTable.GetString(741581342) & row3(App.Text.TextTables.GetString(741581085)) &
+                                           App.Text.LookupTables3.GetString(741581519) & row3(Lookup.Delimiters.GetString(741581512)) &
+                                           App.Text.SymbolTable.GetString(741581330) & row3(App.Text.LookupTables2.GetString(741581062)))
+
+                If rowitems.Length = 0 Then
+                    ' No such line exists, so the header's amount columns are recomputed from its
+                    ' own values before it is added.
+                    row3(App.Text.Tables.GetString(741581198)) = row3(App.Text.TextTables.GetString(741581064))
+                    row3(App.Text.SymbolTable.GetString(741581064)) = row3(App.Text.Lexicon.GetString(741580891)) * row3(App.Text.LookupTables.GetString(741581113))
+                    row3(App.Text.Tables.GetString(741581211)) = row3(App.Text.TextTables.GetString(741581065))
+                    row3(App.Text.SymbolTable.GetString(741581063)) = row3(App.Text.Lexicon.GetString(741581112))
+                    row3(App.Text.LookupTables.GetString(741581210)) = row3(Lookup.DelimiterTable.GetString(741581103))
+                    row3(App.Text.TextTables.GetString(741581094)) = row3(Lookup.Delimiters.GetString(741581258))
+                    row3(App.Text.Lexicon.GetString(741581288)) = row3(Lookup.LookupTables.GetString(741581072))
+
+                    encontrado2 = False
+                    encontrado3 = False
+                    encontrado4 = False
+                    superado2 = False
+                    parametricos = Lookup.DelimiterTable.GetString(741581131)
+                    ' Each sub-line is copied into tablaAux before it is examined. The change made
+                    ' at 586 therefore reaches only the row in tablaREF, not the copy.
+                    For Each rowii As DataRow In rowitemssuma
+                        tablaAux.ImportRow(rowii)
+                        If Not encontrado2 Then
+                            If rowii(App.Text.SymbolTable.GetString(741581056)) IsNot DBNull.Value Then
+                                ' These are two chained late-bound property reads, and the result
+                                ' must compare numerically with 0. Only the first sub-line that
+                                ' passes supplies parametricos.
+                                If CallByName(CallByName(rowii(App.Text.LookupTables2.GetString(741581074)), App.Text.LookupTables3.GetString(741581567), CallType.Get), App.Text.LookupTables3.GetString(741581564), CallType.Get) > 0 Then
+                                    parametricos = DL_General.sacarParametricos(rowii(App.Text.TextTables.GetString(741581294)), rowii(Lookup.Delimiters.GetString(741581512)), rowii(App.Text.LookupTables2.GetString(741581058)), rowii(App.Text.LookupTables.GetString(741581292)))
+                                    encontrado2 = True
+                                End If
+                            End If
+                        End If
+
+                        If rowii(Lookup.DelimiterTable.GetString(741581081)) IsNot DBNull.Value Then
+
+                            ' And evaluates both sides, so the second late-bound read runs even
+                            ' when the first comparison is false. Either read throwing ends the
+                            ' method.
+                            If CallByName(CallByName(rowii(App.Text.TextTables.GetString(741581110)), App.Text.LookupTables.GetString(741581011), CallType.Get), App.Text.LookupTables.GetString(741581008), CallType.Get) > 0 And CallByName(rowii(App.Text.LookupTables2.GetString(741581310)), App.Text.LookupTables3.GetString(741581567), CallType.Get) <> App.Text.LookupTables2.GetString(741581166) Then
+                                ' The ElseIf means one sub-line sets at most one of encontrado3
+                                ' and encontrado4. superado2 is tested separately.
+                                If CStr(rowii(App.Text.SymbolTable.GetString(741581270))).Trim.ToUpper.IndexOf(Lookup.Delimiters.GetString(741581307)) >= 0 Then
+                                    encontrado3 = True
+                                ElseIf CStr(rowii(Lookup.Delimiters.GetString(741581119))).Trim.ToUpper.IndexOf(App.Text.SymbolTable.GetString(741581264)) >= 0 Then
+                                    encontrado4 = True
+                                End If
+
+                                If CStr(rowii(App.Text.TextTables.GetString(741581110))).Trim.ToUpper.IndexOf(App.Text.LookupTables3.GetString(741581251)) >= 0 Then
+                                    superado2 = True
+                                End If
+                            End If
+                        Else
+                            rowii(App.Text.LookupTables3.GetString(741581260)) = App.Text.TextTables.GetString(741581123)
+                        End If
+                    Next
+                    ' parametricos is appended only when a sub-line supplied one.
+                    If encontrado2 Then
+                        row3(Lookup.Delimiters.GetString(741581245)) &= App.Text.LookupTables3.GetString(741581232) & parametricos
+                    End If
+
+
+                    importeclase = Lookup.Delimiters.GetString(741581135)
+
+                    ' encontrado3 outranks encontrado4, and superado2 combines with either or
+                    ' stands alone. This gives five outcomes plus the default.
+                    If encontrado3 Then
+                        importeclase = Lookup.DelimiterTable.GetString(741581339)
+                        If superado2 Then
+                            importeclase = App.Text.Lexicon.GetString(741581534)
+                        End If
+                    ElseIf encontrado4 Then
+                        importeclase = App.Text.SymbolTable.GetString(741581357)
+                        If superado2 Then
+                            importeclase = App.Text.Tables.GetString(741581449)
+                        End If
+
+                    ElseIf superado2 Then
+                        importeclase = Lookup.LookupTables.GetString(741581372)
+                    End If
+
+                    ' encontrado4 on its own picks a value for importeclase, but that value is
+                    ' written to the row only when encontrado3 or superado2 is set.
+                    If encontrado3 Or superado2 Then
+                        row3(Lookup.LookupTables.GetString(741581071)) &= importeclase
+                        row3(Lookup.DelimiterTable.GetString(741581081)) = importeclase
+                    End If
+
+                    ' In this branch the header goes in after its sub-lines, while the branch at
+                    ' 691 adds it before them. tablaAux order is the insert order at 719, and so
+                    ' also the order in which ids are fetched.
+                    tablaAux.ImportRow(row3)
+                Else
+                    ' Lines with the same key already exist in tablaAux. For each candidate, every
+                    ' sub-line of this reference is paired with a distinct original row that has
+                    ' the same order value. The first candidate whose asignados holds no slot
+                    ' equal to the marker tested at 655 gets one more unit, and the search stops
+                    ' there.
+                    ReDim asignados(rowitemssuma.Length - 1)
+                    For x As Integer = 0 To rowitems.Length - 1
+                        ordenSuma = rowitems(x)(App.Text.TextTables.GetString(741581305))
+
+                        rows_o = tablaOrig.Select(Lookup.DelimiterTable.GetString(741581296) & ordenSuma)
+                        ' asignados is reset for every candidate, so claims never carry over
+                        ' between candidates.
+                        For y As Integer = 0 To asignados.Length - 1
+                            asignados(y) = App.Text.Lexicon.GetString(741581208)
+                        Next
+                        For y As Integer = 0 To rowitemssuma.Length - 1
+                            ' The key is compared trimmed and upper-cased, while the item value is
+                            ' compared exactly as stored.
+                            claveItem = rowitemssuma(y)(Lookup.DelimiterTable.GetString(741581177)).ToString.Trim.ToUpper
+                            itemActual = rowitemssuma(y)(App.Text.TextTables.GetString(741581207)).ToString
+
+                            For r As Integer = 0 To rows_o.Length - 1
+                                claveOrden = rows_o(r)(Lookup.DelimiterTable.GetString(741581177)).ToString.Trim.ToUpper
+                                itemOrden = rows_o(r)(App.Text.TextTables.GetString(741581207)).ToString
+                                If claveItem = claveOrden And itemActual = itemOrden Then
+                                    anadir = False
+                                    ' anadir becomes True when index r is already held by another
+                                    ' slot. Each original row is therefore claimed by at most one
+                                    ' sub-line.
+                                    For i3 As Integer = 0 To asignados.Length - 1
+                                        If asignados(i3) = CStr(r) Then
+                                            anadir = True
+                                        End If
+                                    Next
+
+                                    If anadir = False Then
+                                        asignados(y) = CStr(r)
+                                        Exit For
+                                    End If
+                                End If
+                                If r = rowitemssuma.Length - 1 Then
+                                    asignados(y) = App.Text.TextTables.GetString(741581302)
+                                End If
+
+                            Next
+
+
+                        Next
+                        For y As Integer = 0 To asignados.Length - 1
+                            If asignados(y) = App.Text.LookupTables2.GetString(741581338) Then
+                                encontrado = True
+                                Exit For
+                            End If
+                            encontrado = False
+                        Next
+                        If Not encontrado Then
+                            ' The candidate absorbs this reference as one more unit, and its
+                            ' totals are then recomputed from the new quantity.
+                            rowitems(x)(App.Text.TextTables.GetString(741581064)) = rowitems(x)(App.Text.TextTables.GetString(741581064)) + 1
+                            rowitems(x)(App.Text.LookupTables.GetString(741581263)) = rowitems(x)(App.Text.LookupTables.GetString(741581257)) * rowitems(x)(Lookup.LookupTables.GetString(741581288))
+                            rowitems(x)(App.Text.LookupTables.GetString(741581157)) = rowitems(x)(App.Text.LookupTables.GetString(741581263))
+                            rowsDetalle = tablaAux.Select(App.Text.Tables.GetString(741581299) & rowitems(x)(App.Text.Tables.GetString(741581118)))
+                            rowitems(x)(App.Text.Tables.GetString(741581327)) &= App.Text.LookupTables2.GetString(741581141) & grupo
+                            indice = 0
+                            For Each rowbuscado As DataRow In rowsDetalle
+                                rowbuscado(App.Text.TextTables.GetString(741581064)) = rowitems(x)(App.Text.TextTables.GetString(741581064)) * rowbuscado(App.Text.SymbolTable.GetString(741581173)) / (rowitems(x)(App.Text.SymbolTable.GetString(741581173)) - 1)
+                                rowbuscado(App.Text.LookupTables3.GetString(741581156)) = rowbuscado(App.Text.SymbolTable.GetString(741581171)) * rowbuscado(App.Text.LookupTables2.GetString(741581183))
+                                rowbuscado(Lookup.LookupTables.GetString(741581163)) = rowbuscado(App.Text.Tables.GetString(741581057))
+                                ' Detail rows are paired with sub-lines by position. More detail
+                                ' rows than sub-lines makes rowitemssuma(indice) throw and ends
+                                ' the method in the catch.
+                                rowbuscado(App.Text.Lexicon.GetString(741581285)) &= Lookup.Delimiters.GetString(741581173) & rowitemssuma(indice)(Lookup.Delimiters.GetString(741581089))
+                                indice += 1
+                            Next
+
+                            ' Only the first candidate that passes is incremented.
+                            Exit For
+                        End If
+                    Next
+
+                    ' encontrado holds the result for the last candidate examined. The loop above
+                    ' only runs to its end when every candidate set it, so the reference becomes a
+                    ' new line only then. With no sub-lines, asignados is empty and the inner
+                    ' check never runs. encontrado then keeps the False set at 706, and the first
+                    ' candidate is incremented instead.
+                    If encontrado Then
+                        ' The new line counts as one unit, and its totals below are derived from
+                        ' that.
+                        row3(App.Text.LookupTables.GetString(741581113)) = 1
+                        row3(App.Text.Lexicon.GetString(741580868)) = 0
+                        row3(Lookup.Delimiters.GetString(741581258)) = row3(App.Text.LookupTables2.GetString(741581086)) * row3(Lookup.LookupTables.GetString(741581288))
+                        row3(Lookup.DelimiterTable.GetString(741581060)) = row3(App.Text.LookupTables3.GetString(741581156))
+                        row3(Lookup.Delimiters.GetString(741580876)) = row3(App.Text.LookupTables2.GetString(741581086))
+                        row3(Lookup.LookupTables.GetString(741581290)) = row3(App.Text.Tables.GetString(741581057))
+                        row3(App.Text.LookupTables3.GetString(741581268)) = row3(App.Text.SymbolTable.GetString(741581064))
+                        rowitemssuma = tablaREF.Select(App.Text.LookupTables2.GetString(741581212) & grupo)
+
+
+                        tablaAux.ImportRow(row3)
+
+                        For Each roww As DataRow In rowitemssuma
+
+                            roww(App.Text.Tables.GetString(741581198)) = roww(App.Text.TextTables.GetString(741581064))
+                            roww(App.Text.SymbolTable.GetString(741581258)) = 0
+                            roww(App.Text.TextTables.GetString(741581163)) = roww(Lookup.Delimiters.GetString(741581264)) * roww(App.Text.Lexicon.GetString(741581282))
+                            roww(App.Text.LookupTables.GetString(741581157)) = roww(Lookup.DelimiterTable.GetString(741581073))
+                            roww(App.Text.TextTables.GetString(741581271)) = row3(Lookup.Delimiters.GetString(741581252))
+                            tablaAux.ImportRow(roww)
+
+                        Next
+                    End If
+                End If
+
+                ' This reset makes each pending row start from False, and the empty sub-line case
+                ' above relies on it.
+                encontrado = False
+            Next
+
+            ' The connection is opened only when it is Closed and is left open afterwards.
+            If App.Text.SharedState.gg_cnLanneRix.State = ConnectionState.Closed Then
+
+                App.Text.SharedState.gg_cnLanneRix.Open()
+            End If
+
+            ' Both statements are keyed on _catalogId and run before any insert. Nothing in this
+            ' method reverses them, so a failure in the loop below leaves only the lines inserted
+            ' up to that point.
+            App.Text.SharedState.CurrentCommand = App.Text.SharedState.gg_cnLanneRix.CreateCommand
+            App.Text.SharedState.CurrentCommand.CommandText = Lookup.LookupTables.GetString(741581412) & _catalogId
+            App.Text.SharedState.CurrentCommand.ExecuteNonQuery()
+            App.Text.SharedState.CurrentCommand.CommandText = Lookup.DelimiterTable.GetString(741581407) & _catalogId
+            App.Text.SharedState.CurrentCommand.ExecuteNonQuery()
+            ' Rows are written in tablaAux order, which is the order they were imported.
+            For Each row2 As DataRow In tablaAux.Rows
+                item = row2(App.Text.TextTables.GetString(741581268)).ToString
+                cantidad = row2(App.Text.Lexicon.GetString(741581249))
+                tipoimp = row2(Lookup.DelimiterTable.GetString(741581177)).ToString
+                anchoplano = row2(Lookup.Delimiters.GetString(741581386)).ToString
+                largoplano = row2(Lookup.LookupTables.GetString(741581071)).ToString
+                paginas = row2(App.Text.LookupTables3.GetString(741581525)).ToString
+                posdecoracion = row2(App.Text.LookupTables2.GetString(741581153)).ToString
+                tipodecoracion = row2(App.Text.Tables.GetString(741581265)).ToString
+                refinterna = row2(App.Text.SymbolTable.GetString(741581161)).ToString
+                nombreij = row2(App.Text.LookupTables.GetString(741581182)).ToString
+                del = DL_General.cambioSeparadorDec(row2(App.Text.TextTables.GetString(741581181)))
+                al = DL_General.cambioSeparadorDec(row2(App.Text.Lexicon.GetString(741581070)))
+                ancho = DL_General.cambioSeparadorDec(row2(Lookup.DelimiterTable.GetString(741581175)))
+                area = DL_General.cambioSeparadorDec(row2(Lookup.Delimiters.GetString(741581070)))
+                largo = DL_General.cambioSeparadorDec(row2(Lookup.LookupTables.GetString(741581177)))
+                numcolores = DL_General.cambioSeparadorDec(row2(App.Text.LookupTables3.GetString(741581181)))
+                col = row2(App.Text.LookupTables2.GetString(741581183))
+                orden = row2(App.Text.Tables.GetString(741581168))
+                grupo = row2(App.Text.SymbolTable.GetString(741581155))
+                tipoLinea = row2(App.Text.LookupTables.GetString(741581176))
+                montada = row2(App.Text.TextTables.GetString(741581137))
+                rematado = IIf(row2(App.Text.Lexicon.GetString(741580817)) Is DBNull.Value, False, row2(App.Text.LookupTables2.GetString(741581058)))
+                rematado = IIf(row2(App.Text.Tables.GetString(741580876)) Is DBNull.Value, False, row2(Lookup.DelimiterTable.GetString(741581056)))
+                rematado = IIf(row2(Lookup.Delimiters.GetString(741581065)) Is DBNull.Value, False, row2(App.Text.SymbolTable.GetString(741581069)))
+                marcado = IIf(row2(App.Text.LookupTables.GetString(741581244)) Is DBNull.Value, False, row2(Lookup.LookupTables.GetString(741581168)))
+                ok = IIf(row2(App.Text.LookupTables3.GetString(741581172)) Is DBNull.Value, False, row2(App.Text.TextTables.GetString(741581104)))
+                seleccionado = IIf(row2(App.Text.Lexicon.GetString(741581209)) Is DBNull.Value, False, row2(App.Text.LookupTables2.GetString(741581179)))
+                montaje = IIf(row2(App.Text.Tables.GetString(741581061)) Is DBNull.Value, App.Text.TextTables.GetString(741581123), row2(Lookup.Delimiters.GetString(741581287)))
+                repeticion = IIf(row2(Lookup.LookupTables.GetString(741581119)) Is DBNull.Value, App.Text.Tables.GetString(741581146), row2(App.Text.TextTables.GetString(741581280)))
+                valorAux = row2(App.Text.Lexicon.GetString(741581105))
+                acabadoExtra = row2(Lookup.DelimiterTable.GetString(741581092))
+                detalleExtra = row2(Lookup.Delimiters.GetString(741581289))
+                pliegosTexto = DL_General.cambioSeparadorDec(row2(Lookup.LookupTables.GetString(741581072)))
+                tarifa = IIf(row2(App.Text.LookupTables3.GetString(741581106)) Is DBNull.Value, App.Text.SymbolTable.GetString(741581141), row2(App.Text.Lexicon.GetString(741580868)))
+                modoCalculo = IIf(row2(Lookup.DelimiterTable.GetString(741581059)) Is DBNull.Value, App.Text.LookupTables3.GetString(741581146), row2(App.Text.SymbolTable.GetString(741581076)))
+                unidad = IIf(row2(App.Text.LookupTables.GetString(741581169)) Is DBNull.Value, Lookup.DelimiterTable.GetString(741581164), row2(App.Text.LookupTables3.GetString(741581068)))
+                importeTexto = DL_General.cambioSeparadorDec(row2(App.Text.LookupTables2.GetString(741581082)))
+                descripcion = DL_General.cambioSeparadorDec(row2(App.Text.Tables.GetString(741581083)))
+                importeOriginal = row2(App.Text.SymbolTable.GetString(741581087))
+                medida = DL_General.cambioSeparadorDec(row2(App.Text.LookupTables.GetString(741580874)))
+                imagen = IIf(row2(App.Text.TextTables.GetString(741581230)) Is DBNull.Value, Nothing, row2(App.Text.TextTables.GetString(741581230)))
+                dimensionRef = DL_General.cambioSeparadorDec(row2(App.Text.Lexicon.GetString(741581057)))
+                ' A blank or whitespace-only value falls back to the default. Any other value goes
+                ' through cambioSeparadorDec.
+                If row2(Lookup.DelimiterTable.GetString(741581101)).ToString.Trim.Length = 0 Then
+                    acabado = Lookup.LookupTables.GetString(741581125)
+                Else
+                    acabado = DL_General.cambioSeparadorDec(row2(Lookup.Delimiters.GetString(741581255)))
+                End If
+                idAcabado = IIf(row2(Lookup.LookupTables.GetString(741581259)) Is DBNull.Value, App.Text.Tables.GetString(741581146), row2(App.Text.TextTables.GetString(741581087)))
+                clase = row2(App.Text.Lexicon.GetString(741581060))
+                codigo = row2(Lookup.Delimiters.GetString(741581083))
+                adicional = row2(Lookup.LookupTables.GetString(741581058))
+                prodref = row2(App.Text.LookupTables3.GetString(741581066))
+                refOtra = row2(App.Text.LookupTables2.GetString(741581065))
+                troquel = row2(App.Text.Tables.GetString(741581076))
+                observaciones = row2(App.Text.SymbolTable.GetString(741581286))
+                notas = row2(App.Text.LookupTables.GetString(741581308))
+                cara1 = row2(App.Text.TextTables.GetString(741581220))
+                cara2 = row2(App.Text.Lexicon.GetString(741580881))
+                anchocara1 = row2(Lookup.DelimiterTable.GetString(741581095))
+                largocara1 = IIf(row2(Lookup.Delimiters.GetString(741581219)) Is DBNull.Value, App.Text.LookupTables2.GetString(741581166), row2(App.Text.LookupTables.GetString(741581247)))
+                formato = IIf(row2(App.Text.TextTables.GetString(741581110)) Is DBNull.Value, Lookup.Delimiters.GetString(741581135), row2(App.Text.LookupTables2.GetString(741581310)))
+                papel = IIf(row2(App.Text.Tables.GetString(741581418)) Is DBNull.Value, App.Text.TextTables.GetString(741581123), row2(Lookup.Delimiters.GetString(741581078)))
+                opcionExtra = IIf(row2(Lookup.LookupTables.GetString(741581433)) Is DBNull.Value, False, row2(App.Text.LookupTables.GetString(741581648)))
+                gramaje = row2(App.Text.TextTables.GetString(741581271))
+                activo = IIf(row2(App.Text.Lexicon.GetString(741581397)) Is DBNull.Value, True, row2(App.Text.LookupTables2.GetString(741581308)))
+                ignorarColor = IIf(row2(App.Text.Tables.GetString(741581199)) Is DBNull.Value, False, row2(Lookup.DelimiterTable.GetString(741581359)))
+                codigoId = IIf(row2(Lookup.Delimiters.GetString(741581242)) Is DBNull.Value, App.Text.LookupTables2.GetString(741581151), row2(App.Text.LookupTables.GetString(741581030)))
+                calado = IIf(row2(App.Text.TextTables.GetString(741581088)) Is DBNull.Value, Lookup.Delimiters.GetString(741581135), row2(App.Text.LookupTables2.GetString(741581668)))
+
+
+                ' A fresh id is fetched before each insert and also passed to guardarAcabados. The
+                ' finishes saved for a tipoLinea 1 row therefore carry the id of the line inserted
+                ' right after them.
+                idLinea = DL_General.getMaxID(App.Text.LookupTables.GetString(741581092), Lookup.LookupTables.GetString(741581159), App.Text.SharedState.gg_cnLanneRix)
+                If tipoLinea = 1 Then
+                    ' Only tipoLinea 1 rows get finishes saved, and the clase returned replaces
+                    ' the row's own clase for this insert.
+                    clase = DL_General.guardarAcabados(idLinea, _catalogId, item.Trim, anchoplano, valorAux, acabadoExtra, detalleExtra, del, al, ancho, area, largo, numcolores, formato, True)
+                End If
+
+                DL_General.insertarLineasDetalle(_catalogId, idLinea, item, cantidad, tipoimp, anchoplano, largoplano, paginas, posdecoracion, refinterna, nombreij,
+                                                 del, al, ancho, area, largo, numcolores, CStr(col), orden, numColoresB, numPaginas, importe, grupo, tipoLinea,
+                                                 montada, soloDentro, rematado, soloFuera, marcado, ok, seleccionado, montaje, repeticion, valorAux, descripcion,
+                                                 pliegosTexto, tarifa, modoCalculo, importeTexto, dimensionRef, acabado, importeOriginal, acabadoExtra, detalleExtra,
+                                                 medida, idAcabado, clase, imagen, codigo, adicional, prodref, refOtra, troquel, observaciones, notas, cara1, cara2,
+                                                 anchocara1, largocara1, formato, papel, gramaje, opcionExtra, tipodecoracion, ignorarColor, codigoId, unidad, activo, calado)
+                clase = App.Text.TextTables.GetString(741581123)
+            Next
+        Catch ex As Exception
+            ' The exception is logged and not rethrown, so the caller sees a normal return either
+            ' way.
+            DL_General.escribirFicheroLog(App.Text.SymbolTable.GetString(741581121) & ex.TargetSite.Name & App.Text.Lexicon.GetString(741581142) & ex.ToString)
+        End Try
+
+
+    End Sub
+
+End Class
+End Namespace

@@ -1,0 +1,34 @@
+Namespace nspaceLannerix
+Public Class panelTarifasFabricantes
+    Dim mnuForma As Boolean = False
+    Private Sub dgFabricantes_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles dgFabricantes.EditingControlShowing
+
+        If dgFabricantes.CurrentCell.ColumnIndex = 3 And e.Control IsNot Nothing Then
+
+            ' The cast throws unless column 3 edits with a TextBox.
+            Dim Entero As TextBox = CType(e.Control, TextBox)
+            AddHandler Entero.KeyDown, AddressOf ComprobarForma
+            AddHandler Entero.KeyPress, AddressOf SoloForma
+        End If
+
+    End Sub
+
+
+    Private Sub ComprobarForma(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+
+        If e.KeyCode = Keys.Enter Then mnuForma = True
+
+    End Sub
+
+
+    Private Sub SoloForma(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+
+        ' KeyDown precedes KeyPress, so only the character right after Enter is swallowed, then
+        ' the flag resets.
+        e.Handled = mnuForma
+        mnuForma = False
+
+    End Sub
+
+End Class
+End Namespace
