@@ -11,7 +11,7 @@ namespace Microsoft.Office.Interop.Word
     /// container passed in. The connection point and the sink list are created together by Init and
     /// set back to null together, so both are either set or null at the same time.
     /// </summary>
-    internal sealed class DocumentEvents_EventProvider : Microsoft.Office.Interop.Word.DocumentEvents_Event, System.IDisposable
+    internal sealed partial class DocumentEvents_EventProvider : Microsoft.Office.Interop.Word.DocumentEvents_Event, System.IDisposable
     {
         public void add_New(Microsoft.Office.Interop.Word.DocumentEvents_NewEventHandler handler)
         {

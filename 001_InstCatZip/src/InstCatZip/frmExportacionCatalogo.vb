@@ -26,6 +26,19 @@ Public Class frmExportacionCatalogo
         AddHandler Me.Load, AddressOf frmExportacionCatalogo_Load
     End Sub
 
+    Private Sub frmExportacionCatalogo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Try
+            VersionLabel.Text = versionInstCatZip()
+            If GuardarValorRegistro() Then
+                thrdP = New Thread(AddressOf compactarCatalogos)
+                thrdP.Start()
+            End If
+        Catch ex As Exception
+            msg(g_mostrarError, "frmExportacionCatalogo_Load", ex.Message, ex)
+            Application.Exit()
+        End Try
+    End Sub
+
     ''' <summary>
     ''' Closing is refused while the thread held in thrdP is still running. When thrdP is Nothing,
     ''' the form closes normally.

@@ -111,7 +111,7 @@ Public Class frmRutas
     End Sub
 
     Private Sub btnCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelActionButton.Click
-
+        Me.Close()
     End Sub
 End Class
 End Namespace

@@ -8,8 +8,6 @@ Imports App.Text
 Namespace DataLayer
 Partial Public Class DL_General
 
-    Private Declare Auto Function SetProcessWorkingSetSize Lib "kernel32.dll" (ByVal hProcess As IntPtr, ByVal dwMinimumWorkingSetSize As Integer, ByVal dwMaximumWorkingSetSize As Integer) As Boolean
-
     Overloads Public Shared Function obtenerDescripcion_VigenteFabricanteCatalogo_mysql() As Boolean
         Dim sconex As String = "Conexión datos origen (My SQL) LANNERIX"
         Dim sconexde As String = "Conexión datos destino (Access) LANNERIX"

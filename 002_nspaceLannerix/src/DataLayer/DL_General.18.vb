@@ -5,7 +5,6 @@ Imports System.Drawing.Imaging
 
 Namespace DataLayer
 Partial Public Class DL_General
-    Private Declare Auto Function SetProcessWorkingSetSize Lib "kernel32.dll" (ByVal procHandle As IntPtr, ByVal min As Int32, ByVal max As Int32) As Boolean
     ''' <summary>
     ''' Replaces every stored drawing of budget p_id_presupuesto with the image files found now. Old
     ''' rows are deleted first, then files are collected in the fixed order below and inserted one

@@ -420,8 +420,5 @@ Partial Public Class DL_General
 
     End Function
 
-    Private Declare Auto Function SetProcessWorkingSetSize Lib "kernel32.dll" _
-      (ByVal Proc As IntPtr, ByVal Min As Int32, ByVal Max As Int32) As Boolean
-
 End Class
 End Namespace

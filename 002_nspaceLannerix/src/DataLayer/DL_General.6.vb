@@ -5,11 +5,6 @@ Namespace DataLayer
 Partial Public Class DL_General
 
 #Region "Declaraciones API Limpiar memoria"
-    ''' <summary>
-    ''' Passing -1 for both sizes asks Windows to trim the process working set.
-    ''' </summary>
-    Private Declare Auto Function SetProcessWorkingSetSize Lib "kernel32.dll" Alias "SetProcessWorkingSetSize" (ByVal Proc As IntPtr, ByVal Min As Integer, ByVal Max As Integer) As Boolean
-
 #End Region
 
     Public Shared Function getEsSolrilio(ByVal p_catalogo As String) As String

@@ -6,6 +6,7 @@ Imports AppGlobals.AppData
 
 Namespace DataLayer
 Partial Public Class DL_General
+    Inherits AppGlobals.AppData
 
 #Region "Variables"
 
@@ -17,6 +18,17 @@ Partial Public Class DL_General
        Private Shared Function SetProcessWorkingSetSize(ByVal process As System.IntPtr, _
            ByVal minimumWorkingSetSize As Integer, ByVal maximumWorkingSetSize As Integer) As Boolean
     End Function
+
+    Public Shared Sub liberaMemoria()
+        Try
+            'Forzamos la liberación de la memoria
+            Dim proceso As System.Diagnostics.Process = Process.GetCurrentProcess()
+            ' Passing -1 for both sizes asks Windows to trim the process's working set. Any
+            ' failure is ignored.
+            SetProcessWorkingSetSize(proceso.Handle, -1, -1)
+        Catch ex As Exception
+        End Try
+    End Sub
 
     ''' <summary>
     ''' Procedimiento para la escritura de datos en el fichero LOG

@@ -1,5 +1,5 @@
 Namespace Lookup
-	Partial Friend NotInheritable Class DelimiterTable
+	Partial Friend Class DelimiterTable
 		''' <summary>
 		''' ReadOnly fixes only the array reference; its elements stay writable.
 		''' </summary>

@@ -1,5 +1,5 @@
 Namespace Lookup
-Partial Friend NotInheritable Class Delimiters
+Partial Friend Class Delimiters
 
     ''' <summary>
     ''' ReadOnly fixes only the array reference; elements stay writable.

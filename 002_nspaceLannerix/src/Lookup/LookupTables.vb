@@ -1,5 +1,5 @@
 Namespace Lookup
-Partial Friend NotInheritable Class LookupTables
+Partial Friend Class LookupTables
 
     ''' <summary>
     ''' ReadOnly blocks replacing this array after type initialization, not changing its elements.

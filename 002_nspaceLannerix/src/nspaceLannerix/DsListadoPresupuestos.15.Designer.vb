@@ -42,14 +42,6 @@ Partial Public Class dsListadoPresupuestos
         
         Private importeTotalColumnField As Global.System.Data.DataColumn
         
-        Private _budgetRowChangingHandler As presupuestosRowChangeEventHandler
-        
-        Private _budgetRowChangedHandler As presupuestosRowChangeEventHandler
-        
-        Private _budgetRowDeletingHandler As presupuestosRowChangeEventHandler
-        
-        Private _budgetRowDeletedHandler As presupuestosRowChangeEventHandler
-        
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Public Overloads Function FindByid(ByVal id As Integer) As presupuestosRow
@@ -157,36 +149,28 @@ Partial Public Class dsListadoPresupuestos
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Protected Overrides Sub OnRowChanged(ByVal e As Global.System.Data.DataRowChangeEventArgs)
             MyBase.OnRowChanged(e)
-            If (Not (Me._budgetRowChangedHandler) Is Nothing) Then
-                Me._budgetRowChangedHandler.Invoke(Me, New presupuestosRowChangeEvent(CType(e.Row,presupuestosRow), e.Action))
-            End If
+            RaiseEvent presupuestosRowChanged(Me, New presupuestosRowChangeEvent(CType(e.Row,presupuestosRow), e.Action))
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Protected Overrides Sub OnRowChanging(ByVal e As Global.System.Data.DataRowChangeEventArgs)
             MyBase.OnRowChanging(e)
-            If (Not (Me._budgetRowChangingHandler) Is Nothing) Then
-                Me._budgetRowChangingHandler.Invoke(Me, New presupuestosRowChangeEvent(CType(e.Row,presupuestosRow), e.Action))
-            End If
+            RaiseEvent presupuestosRowChanging(Me, New presupuestosRowChangeEvent(CType(e.Row,presupuestosRow), e.Action))
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Protected Overrides Sub OnRowDeleted(ByVal e As Global.System.Data.DataRowChangeEventArgs)
             MyBase.OnRowDeleted(e)
-            If (Not (Me._budgetRowDeletedHandler) Is Nothing) Then
-                Me._budgetRowDeletedHandler.Invoke(Me, New presupuestosRowChangeEvent(CType(e.Row,presupuestosRow), e.Action))
-            End If
+            RaiseEvent presupuestosRowDeleted(Me, New presupuestosRowChangeEvent(CType(e.Row,presupuestosRow), e.Action))
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Protected Overrides Sub OnRowDeleting(ByVal e As Global.System.Data.DataRowChangeEventArgs)
             MyBase.OnRowDeleting(e)
-            If (Not (Me._budgetRowDeletingHandler) Is Nothing) Then
-                Me._budgetRowDeletingHandler.Invoke(Me, New presupuestosRowChangeEvent(CType(e.Row,presupuestosRow), e.Action))
-            End If
+            RaiseEvent presupuestosRowDeleting(Me, New presupuestosRowChangeEvent(CType(e.Row,presupuestosRow), e.Action))
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _

@@ -1,7 +1,7 @@
 #Region "Imports"
 
 Imports nspaceLannerix.AppGlobals.AppData
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer.DL_General
 
 #End Region
 

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports System.Data.OleDb
 Imports nspaceLannerix.AppGlobals.AppData
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer.DL_General
 
 Namespace nspaceLannerix
 ''' <summary>

@@ -38,14 +38,6 @@ Partial Public Class dsListadoPedidos
         
         Private provinciaColumn2 As Global.System.Data.DataColumn
         
-        Private _rowChangingHandler As fabricantesRowChangeEventHandler
-        
-        Private _rowChangedHandler As fabricantesRowChangeEventHandler
-        
-        Private _rowDeletingHandler As fabricantesRowChangeEventHandler
-        
-        Private _rowDeletedHandler As fabricantesRowChangeEventHandler
-        
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Protected Overrides Function CreateInstance() As Global.System.Data.DataTable
@@ -133,36 +125,28 @@ Partial Public Class dsListadoPedidos
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Protected Overrides Sub OnRowChanged(ByVal e As Global.System.Data.DataRowChangeEventArgs)
             MyBase.OnRowChanged(e)
-            If (Not (Me._rowChangedHandler) Is Nothing) Then
-                Me._rowChangedHandler.Invoke(Me, New fabricantesRowChangeEvent(CType(e.Row,fabricantesRow), e.Action))
-            End If
+            RaiseEvent fabricantesRowChanged(Me, New fabricantesRowChangeEvent(CType(e.Row,fabricantesRow), e.Action))
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Protected Overrides Sub OnRowChanging(ByVal e As Global.System.Data.DataRowChangeEventArgs)
             MyBase.OnRowChanging(e)
-            If (Not (Me._rowChangingHandler) Is Nothing) Then
-                Me._rowChangingHandler.Invoke(Me, New fabricantesRowChangeEvent(CType(e.Row,fabricantesRow), e.Action))
-            End If
+            RaiseEvent fabricantesRowChanging(Me, New fabricantesRowChangeEvent(CType(e.Row,fabricantesRow), e.Action))
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Protected Overrides Sub OnRowDeleted(ByVal e As Global.System.Data.DataRowChangeEventArgs)
             MyBase.OnRowDeleted(e)
-            If (Not (Me._rowDeletedHandler) Is Nothing) Then
-                Me._rowDeletedHandler.Invoke(Me, New fabricantesRowChangeEvent(CType(e.Row,fabricantesRow), e.Action))
-            End If
+            RaiseEvent fabricantesRowDeleted(Me, New fabricantesRowChangeEvent(CType(e.Row,fabricantesRow), e.Action))
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Protected Overrides Sub OnRowDeleting(ByVal e As Global.System.Data.DataRowChangeEventArgs)
             MyBase.OnRowDeleting(e)
-            If (Not (Me._rowDeletingHandler) Is Nothing) Then
-                Me._rowDeletingHandler.Invoke(Me, New fabricantesRowChangeEvent(CType(e.Row,fabricantesRow), e.Action))
-            End If
+            RaiseEvent fabricantesRowDeleting(Me, New fabricantesRowChangeEvent(CType(e.Row,fabricantesRow), e.Action))
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _

@@ -8,10 +8,6 @@ Partial Public Class dsListadoPresupuestos
     Partial Public Class empresaDataTable
         Inherits Global.System.Data.TypedTableBase(Of empresaRow)
         
-        Private cifDataColumn As Global.System.Data.DataColumn
-        
-        Private cpDataColumn As Global.System.Data.DataColumn
-        
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitClass()
@@ -19,8 +15,8 @@ Partial Public Class dsListadoPresupuestos
             MyBase.Columns.Add(Me.idColumn5)
             Me.nombreColumn4 = New Global.System.Data.DataColumn(AppStrings.ConfigTexts.GetString(741581681), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.nombreColumn4)
-            Me.cifDataColumn = New Global.System.Data.DataColumn(AppGlobals.MessageTexts.GetString(741581658), GetType(String), Nothing, Global.System.Data.MappingType.Element)
-            MyBase.Columns.Add(Me.cifDataColumn)
+            Me.cifColumnField = New Global.System.Data.DataColumn(AppGlobals.MessageTexts.GetString(741581658), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.cifColumnField)
             Me.direccionColumn3 = New Global.System.Data.DataColumn(AppStrings.ConfigTexts.GetString(741581583), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.direccionColumn3)
             Me.telefonoComercialColumn = New Global.System.Data.DataColumn(AppGlobals.MessageTexts.GetString(741581695), GetType(String), Nothing, Global.System.Data.MappingType.Element)
@@ -35,8 +31,8 @@ Partial Public Class dsListadoPresupuestos
             MyBase.Columns.Add(Me.valorPuntoColumn)
             Me.logoColumn3 = New Global.System.Data.DataColumn(AppStrings.ConfigTexts.GetString(741581581), GetType(Byte()), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.logoColumn3)
-            Me.cpDataColumn = New Global.System.Data.DataColumn(AppGlobals.MessageTexts.GetString(741581690), GetType(String), Nothing, Global.System.Data.MappingType.Element)
-            MyBase.Columns.Add(Me.cpDataColumn)
+            Me.cpColumnField = New Global.System.Data.DataColumn(AppGlobals.MessageTexts.GetString(741581690), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.cpColumnField)
             Me.localidadColumn3 = New Global.System.Data.DataColumn(AppStrings.ConfigTexts.GetString(741581578), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.localidadColumn3)
             Me.provinciaColumn3 = New Global.System.Data.DataColumn(AppGlobals.MessageTexts.GetString(741581660), GetType(String), Nothing, Global.System.Data.MappingType.Element)

@@ -1,4 +1,4 @@
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 Imports MySql.Data.MySqlClient
 Imports CrystalDecisions.Shared
 Imports CrystalDecisions.CrystalReports.Engine

@@ -1,5 +1,5 @@
 Imports Microsoft.Office.Interop
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 
 Namespace nspaceLannerix
 Partial Public Class frmAgregarCliente

@@ -1,5 +1,5 @@
 Imports System.Math
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer.DL_General
 Imports nspaceLannerix.AppStrings
 Imports nspaceLannerix.AppGlobals
 Imports nspaceLannerix.AppGlobals.AppData

@@ -1,5 +1,5 @@
 Imports System.data.oleDB
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer.DL_General
 
 Namespace nspaceLannerix
 Partial Public Class frmAgregarCliente

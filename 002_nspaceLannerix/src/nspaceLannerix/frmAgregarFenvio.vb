@@ -1,5 +1,5 @@
 Imports App.Text
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer.DL_General
 
 Namespace nspaceLannerix
 ''' <summary>

@@ -1,5 +1,5 @@
 Imports System.Data.OleDb
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 
 Namespace nspaceLannerix
 Public Class frmAgregarLocalidad

@@ -9,7 +9,7 @@ Imports CrystalDecisions.ReportSource
 Imports CrystalDecisions.Shared
 
 
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 Imports RichTextBoxLinks
 Namespace nspaceLannerix
 Partial Public Class frmCatalogos

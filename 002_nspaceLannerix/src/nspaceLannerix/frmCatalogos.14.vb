@@ -3,7 +3,7 @@ Imports System.Drawing.Printing
 Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.ReportSource
 Imports CrystalDecisions.Shared
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer.DL_General
 
 Namespace nspaceLannerix
 Partial Public Class frmCatalogos

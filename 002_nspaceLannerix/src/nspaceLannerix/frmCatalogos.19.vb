@@ -1,6 +1,6 @@
 Imports System.Data.OleDb
-Imports nspaceLannerix.DataLayer.DL_General
-Imports nspaceLannerix.DataLayer
+Imports DataLayer.DL_General
+Imports DataLayer
 
 Namespace nspaceLannerix
 Partial Public Class frmCatalogos

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Data.OleDb
-Imports nspaceLannerix.DataLayer.DL_General
-Imports nspaceLannerix.DataLayer
+Imports DataLayer.DL_General
+Imports DataLayer
 
 Namespace nspaceLannerix
 Partial Public Class frmCatalogos

@@ -1,7 +1,7 @@
 Imports System.Data.OleDb
 Imports System.Text
 Imports System.Drawing.Printing
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 Imports System.IO
 Imports System.Runtime.InteropServices
 Imports Microsoft.Office.Interop

@@ -1,6 +1,6 @@
 Imports Microsoft.Office.Interop
 Imports System.IO
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 Imports nspaceLannerix.AppGlobals.AppData
 
 

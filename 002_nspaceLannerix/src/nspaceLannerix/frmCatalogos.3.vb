@@ -3,7 +3,7 @@ Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Shared
 Imports Microsoft.VisualBasic.FileIO
 Imports System.Data.OleDb
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 Imports App.Text
 Imports System.Windows.Forms
 Imports System.Drawing

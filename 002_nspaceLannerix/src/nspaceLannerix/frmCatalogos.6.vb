@@ -1,10 +1,10 @@
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 Imports System.Data.OleDb
 Imports Microsoft.Office.Interop
 Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Shared
-Imports nspaceLannerix.DataLayer.DL_UtilBBDD
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer.DL_UtilBBDD
+Imports DataLayer.DL_General
 Imports System.Security.Cryptography
 Imports System.IO.Compression
 Imports System.IO

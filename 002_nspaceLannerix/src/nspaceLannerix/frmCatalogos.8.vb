@@ -1,7 +1,7 @@
 Option Strict Off
 
 Imports System.Data.OleDb
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 Imports System.IO
 Imports System.Runtime.InteropServices
 Imports RichTextBoxLinks

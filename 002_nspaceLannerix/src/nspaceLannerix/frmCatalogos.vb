@@ -5,9 +5,9 @@ Imports System.Drawing.Text
 Imports System.Threading
 Imports System.Drawing.Printing
 Imports System.Threading.Thread
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer.DL_General
 
 Namespace nspaceLannerix
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _

@@ -6,7 +6,7 @@ Imports System.Drawing.Printing
 Imports System.ComponentModel
 Imports System.Text
 Imports System.Data.OleDb
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 
 Namespace nspaceLannerix
 Partial Public Class frmCatalogosSimple

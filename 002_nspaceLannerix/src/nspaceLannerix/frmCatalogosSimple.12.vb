@@ -1,15 +1,12 @@
 Imports System.IO
 Imports System.Data.OleDb
 Imports System.Runtime.InteropServices
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 
 
 Namespace nspaceLannerix
 Partial Public Class frmCatalogosSimple
     Inherits Form
-
-    Private Declare Auto Function SetProcessWorkingSetSize Lib "kernel32.dll" Alias "SetProcessWorkingSetSize" _
-    (ByVal hProcess As IntPtr, ByVal minimumSize As Integer, ByVal maximumSize As Integer) As Boolean
 
 
     ''' <summary>

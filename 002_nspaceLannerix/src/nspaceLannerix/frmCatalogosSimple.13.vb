@@ -1,6 +1,6 @@
 Imports System.Drawing.Printing
 Imports System.ComponentModel
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 Imports CrystalDecisions.ReportSource
 Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Shared

@@ -12,10 +12,6 @@ Partial Public Class frmCatalogosSimple
 #End Region
 
 #Region "Métodos"
-    <DllImport("kernel32.dll", EntryPoint:="SetProcessWorkingSetSize", SetLastError:=True, CharSet:=CharSet.Auto)> _
-    Private Shared Function SetProcessWorkingSetSize(ByVal hProcess As IntPtr, ByVal minimumSize As Integer, ByVal maximumSize As Integer) As Boolean
-    End Function
-
     ''' <summary>
     ''' Turns the tree in SecondaryTree into budget lines for catalogue _catalogId: one parent line
     ''' for the root item, then one child line for each leaf. It then renumbers the line order and

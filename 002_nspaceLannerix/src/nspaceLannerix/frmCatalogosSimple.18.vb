@@ -1,5 +1,5 @@
 Imports System.Data.OleDb
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer.DL_General
 Imports App.Text
 Imports System.IO
 Imports System.Data.SqlClient

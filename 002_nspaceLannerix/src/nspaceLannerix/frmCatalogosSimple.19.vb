@@ -1,4 +1,4 @@
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer.DL_General
 Imports ICSharpCode.SharpZipLib.Core
 Imports ICSharpCode.SharpZipLib.Zip
 Imports System.IO
@@ -8,7 +8,7 @@ Imports System.Data.OleDb
 Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Shared
 Imports System.Drawing.Imaging
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 
 Namespace nspaceLannerix
 	Partial Public Class frmCatalogosSimple

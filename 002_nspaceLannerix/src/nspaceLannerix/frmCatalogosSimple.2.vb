@@ -1,11 +1,9 @@
 Imports System.Data.OleDb
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 
 Namespace nspaceLannerix
 Partial Public Class frmCatalogosSimple
     Inherits System.Windows.Forms.Form
-
-    Private Declare Auto Function SetProcessWorkingSetSize Lib "kernel32.dll" (ByVal process As IntPtr, ByVal minimumWorkingSetSize As Integer, ByVal maximumWorkingSetSize As Integer) As Boolean
 
     Friend WithEvents FolderImageBox As System.Windows.Forms.PictureBox
     Friend WithEvents RemoveFolderImageBox As System.Windows.Forms.PictureBox

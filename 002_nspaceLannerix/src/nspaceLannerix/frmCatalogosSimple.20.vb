@@ -4,7 +4,7 @@ Imports System.Drawing.Imaging
 Imports System.IO
 
 Imports RichTextBoxLinks
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer.DL_General
 Imports App.Text
 Imports System.Windows.Forms
 

@@ -1,6 +1,6 @@
 Imports System.IO
 Imports Microsoft.Office.Interop
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer.DL_General
 
 Namespace nspaceLannerix
     Partial Public Class frmCatalogosSimple

@@ -1,4 +1,4 @@
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer.DL_General
 Imports nspaceLannerix.AppGlobals.AppData
 
 Namespace nspaceLannerix

@@ -1,6 +1,6 @@
 Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Shared
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 Imports App.Text
 Imports System.Data.OleDb
 Imports System.Runtime

@@ -1,13 +1,9 @@
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 Imports System.Runtime.InteropServices
 
 Namespace nspaceLannerix
 Partial Public Class frmCatalogosSimple
     Inherits System.Windows.Forms.Form
-
-    <DllImport("kernel32.dll", EntryPoint:="SetProcessWorkingSetSize", SetLastError:=True, CharSet:=CharSet.Auto)> _
-    Private Shared Function SetProcessWorkingSetSize(ByVal process As IntPtr, ByVal minimumWorkingSetSize As Integer, ByVal maximumWorkingSetSize As Integer) As Boolean
-    End Function
 
 
 #Region "funciones panel info"

@@ -1,7 +1,7 @@
 Imports System.Drawing.Drawing2D
 Imports System.Data.OleDb
-Imports nspaceLannerix.DataLayer.DL_General
-Imports nspaceLannerix.DataLayer
+Imports DataLayer.DL_General
+Imports DataLayer
 Imports System.IO.File
 Imports System.Runtime.InteropServices
 Imports System.Threading.Thread
@@ -166,20 +166,6 @@ Partial Public Class frmCatalogosSimple
 
         Catch ex As System.Exception
             escribirFicheroLog("PopupTreeView_aTV " + ex.TargetSite.Name + vbNewLine + ex.ToString())
-        End Try
-    End Sub
-
-    Private Declare Auto Function SetProcessWorkingSetSize Lib "kernel32.dll" _
-    (ByVal Proc As IntPtr, ByVal Min As Integer, ByVal Max As Integer) As Boolean
-
-    Public Shared Sub liberaMemoria()
-        Try
-            'Forzamos la liberación de la memoria
-            Dim proceso As System.Diagnostics.Process = Process.GetCurrentProcess()
-            ' Passing -1 for both sizes asks Windows to trim the process's working set. Any
-            ' failure is ignored.
-            SetProcessWorkingSetSize(proceso.Handle, -1, -1)
-        Catch ex As Exception
         End Try
     End Sub
 

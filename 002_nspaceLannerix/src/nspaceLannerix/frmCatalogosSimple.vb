@@ -1,5 +1,5 @@
 Imports System.Runtime.InteropServices
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 Imports App.Text
 
 Namespace nspaceLannerix

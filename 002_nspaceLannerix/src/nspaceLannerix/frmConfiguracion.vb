@@ -1,6 +1,6 @@
 Imports System.IO
 Imports System.Threading
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer.DL_General
 Imports System.Data.OleDb
 
 Namespace nspaceLannerix

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Data.OleDb
-Imports nspaceLannerix.DataLayer.DL_General
-Imports nspaceLannerix.DataLayer.DL_UtilBBDD
+Imports DataLayer.DL_General
+Imports DataLayer.DL_UtilBBDD
 
 Namespace nspaceLannerix
 Partial Public Class frmElementoGrupoCatalogo

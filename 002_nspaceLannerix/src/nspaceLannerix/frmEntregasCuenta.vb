@@ -1,6 +1,6 @@
 Imports System.Data.OleDb
 Imports App.Text
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer.DL_General
 Namespace nspaceLannerix
 Public Class frmEntregasCuenta
     ''' <summary>

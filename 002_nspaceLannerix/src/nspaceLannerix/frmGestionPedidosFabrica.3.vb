@@ -1,4 +1,4 @@
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 Imports System.Data.OleDb
 Imports System.IO
 Imports nspaceLannerix.frmGestionProveedores

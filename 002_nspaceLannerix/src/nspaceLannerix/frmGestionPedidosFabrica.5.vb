@@ -1,7 +1,7 @@
 Option Explicit On
 Imports System.Data.OleDb
 
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer.DL_General
 Imports App.Text.SharedState
 
 Namespace nspaceLannerix

@@ -4,10 +4,10 @@ Imports MySql.Data.MySqlClient
 Imports System.Data.OleDb
 Imports RichTextBoxLinks
 Imports ICSharpCode.SharpZipLib.Zip
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer.DL_General
 Imports nspaceLannerix.AppGlobals.AppData
 
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 
 Namespace nspaceLannerix
 Partial Public Class frmGestionPedidosFabrica

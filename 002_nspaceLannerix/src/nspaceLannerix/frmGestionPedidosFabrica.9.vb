@@ -1,6 +1,6 @@
 Imports System.Drawing.Printing
 Imports MySql.Data.MySqlClient
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 Namespace nspaceLannerix
 Partial Public Class frmGestionPedidosFabrica
     Inherits Form

@@ -1,7 +1,7 @@
 Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Shared
 Imports System.Data.OleDb
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer.DL_General
 Imports App.Text
 
 Namespace nspaceLannerix

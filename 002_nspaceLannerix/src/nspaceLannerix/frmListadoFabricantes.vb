@@ -1,7 +1,7 @@
 Imports System
 Imports System.Data
 Imports System.Windows.Forms
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer.DL_General
 
 Namespace nspaceLannerix
 Public Class frmListadoFabricantes

@@ -1,5 +1,5 @@
 Imports nspaceLannerix.DataLayer.DL_GestorDocumental
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 Imports System.Drawing.Printing
 Imports CrystalDecisions.Shared
 Imports CrystalDecisions.CrystalReports.Engine

@@ -4,7 +4,7 @@ Imports System.Data.OleDb
 Imports nspaceLannerix.AppGlobals
 Imports nspaceLannerix.AppGlobals.AppData
 Imports nspaceLannerix.AppStrings
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer.DL_General
 
 Namespace nspaceLannerix
     Partial Public Class frmOpcionesImpresion

@@ -1,7 +1,7 @@
 Imports System.Data.OleDb
 Imports System.IO
 Imports App.Text
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer.DL_General
 
 Namespace nspaceLannerix
     Partial Public Class frmOpcionesImpresion

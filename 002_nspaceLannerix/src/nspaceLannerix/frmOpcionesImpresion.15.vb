@@ -3,7 +3,7 @@ Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.ReportSource
 Imports CrystalDecisions.Shared
 Imports System.Drawing.Printing
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer.DL_General
 Imports nspaceLannerix.Funciones
 Imports System.Data.Odbc
 Imports System.Data.OleDb

@@ -1,6 +1,6 @@
 Imports System.Data.OleDb
 Imports App.Text
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 
 Namespace nspaceLannerix
 Partial Public Class frmOpcionesImpresion

@@ -1,6 +1,6 @@
 Imports Microsoft.VisualBasic.CompilerServices
 Imports nspaceLannerix.CL_Aplicacion.ClasesImpresion
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 
 Namespace nspaceLannerix
 Partial Public Class frmOpcionesImpresion

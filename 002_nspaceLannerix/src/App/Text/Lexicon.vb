@@ -1,5 +1,5 @@
 Namespace App.Text
-Partial Friend NotInheritable Class Lexicon
+Partial Friend Class Lexicon
 
 End Class
 End Namespace

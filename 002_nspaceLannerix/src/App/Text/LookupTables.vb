@@ -1,5 +1,5 @@
 Namespace App.Text
-Partial Friend NotInheritable Class LookupTables
+Partial Friend Class LookupTables
     ''' <summary>
     ''' ReadOnly fixes only the array reference; elements remain writable for every caller.
     ''' </summary>

@@ -1,5 +1,5 @@
 Namespace App.Text
-    Partial Friend NotInheritable Class LookupTables3
+    Partial Friend Class LookupTables3
         ''' <summary>
         ''' ReadOnly fixes only the array reference; its elements stay writable.
         ''' </summary>

@@ -1,5 +1,5 @@
 Namespace App.Text
-    Partial Friend NotInheritable Class Tables
+    Partial Friend Class Tables
         ''' <summary>
         ''' Shared ReadOnly arrays are assignable only in a Shared constructor; elements stay
         ''' writable.

@@ -2,7 +2,7 @@ Option Strict Off
 Imports System.Data.SqlClient
 Imports Microsoft.VisualBasic.CallType
 Namespace App.Text
-Partial Friend NotInheritable Class TextTables
+Partial Friend Class TextTables
 
 #Region "Variables"
     ''' <summary>

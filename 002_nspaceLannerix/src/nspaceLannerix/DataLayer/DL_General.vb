@@ -6,7 +6,7 @@ Imports nspaceLannerix.DataLayer.DL_Productos
 Imports nspaceLannerix.DataLayer.DL_RolesPerfiles
 
 
-Namespace nspaceLannerix.DataLayer
+Namespace DataLayer
     Partial Public Class DL_General
 
 #Region "Funciones públicas"

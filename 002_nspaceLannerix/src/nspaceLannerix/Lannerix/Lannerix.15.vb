@@ -1,4 +1,4 @@
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 
 Namespace nspaceLannerix.Lannerix
 

@@ -1,6 +1,6 @@
 Imports System.Data.OleDb
 
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 Imports nspaceLannerix.AppGlobals
 
 Namespace nspaceLannerix.Lannerix

@@ -11,7 +11,7 @@ Imports CrystalDecisions.Shared
 Imports System.Drawing.Drawing2D
 Imports MySql.Data.MySqlClient
 Imports App.Text
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 
 Namespace nspaceLannerix.Lannerix
 

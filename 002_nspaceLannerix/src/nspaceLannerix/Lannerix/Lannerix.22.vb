@@ -1,5 +1,5 @@
 Option Strict Off
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 
 Namespace nspaceLannerix.Lannerix
 Partial Public Class Lannerix

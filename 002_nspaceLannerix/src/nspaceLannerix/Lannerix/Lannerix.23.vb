@@ -5,7 +5,7 @@ Imports System.ComponentModel
 Imports System
 Imports System.IO
 Imports System.Text
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer.DL_General
 Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Shared
 Imports CrystalDecisions.ReportSource

@@ -1,7 +1,7 @@
 Imports System.Runtime.InteropServices
 Imports ICSharpCode.SharpZipLib.Zip
-Imports nspaceLannerix.DataLayer
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer
+Imports DataLayer.DL_General
 Imports MySql.Data.MySqlClient
 Imports Microsoft.Office.Interop
 Imports CrystalDecisions.CrystalReports.Engine

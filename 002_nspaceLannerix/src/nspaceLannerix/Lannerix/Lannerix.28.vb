@@ -1,7 +1,7 @@
 Imports nspaceLannerix.AppGlobals
 Imports nspaceLannerix.AppGlobals.AppData
 Imports nspaceLannerix.AppStrings
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 
 Namespace nspaceLannerix.Lannerix
 

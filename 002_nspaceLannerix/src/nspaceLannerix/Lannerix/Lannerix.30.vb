@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Imports App.Text.SharedState
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer.DL_General
 
 Namespace nspaceLannerix.Lannerix
 Partial Public Class Lannerix

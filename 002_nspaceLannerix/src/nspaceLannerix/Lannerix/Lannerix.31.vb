@@ -1,4 +1,4 @@
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer.DL_General
 Imports System.Data.OleDb
 Imports App.Text
 

@@ -1,6 +1,6 @@
 Imports nspaceLannerix.Lannerix.Lannerix
 Imports System.Data.OleDb
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 Imports nspaceLannerix.ST
 Imports App.Text.SharedState
 

@@ -1,4 +1,4 @@
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 Imports App.Text
 Imports System.IO
 Imports System.Data.OleDb

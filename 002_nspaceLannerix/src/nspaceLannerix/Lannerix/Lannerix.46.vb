@@ -1,6 +1,6 @@
 Option Explicit On
 
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer.DL_General
 Imports System.Data.OleDb
 Imports System.Runtime.InteropServices
 Imports CrystalDecisions.CrystalReports.Engine

@@ -3,7 +3,7 @@ Option Explicit On
 Imports System.Threading
 Imports System.Data.OleDb
 Imports Microsoft.Win32
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer.DL_General
 Imports nspaceLannerix.AppGlobals
 Imports nspaceLannerix.AppGlobals.AppData
 Imports nspaceLannerix.AppStrings

@@ -6,7 +6,7 @@ Imports System.Threading
 Imports System.Globalization 'Para cambiar de idioma
 Imports RichTextBoxLinks
 Imports MySql.Data.MySqlClient
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 
 Namespace nspaceLannerix.Lannerix
 Partial Public Class Lannerix

@@ -1,7 +1,7 @@
 Imports System.Data.OleDb
 Imports System.ComponentModel
 
-Imports nspaceLannerix.DataLayer
+Imports DataLayer
 
 
 Namespace nspaceLannerix.nspaceGestionCatalogos

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Data.OleDb
 Imports nspaceLannerix.nspaceUtilidades
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer.DL_General
 Imports nspaceLannerix.DataLayer.DL_Catalogos
 Imports nspaceLannerix.dtoLannerix
 

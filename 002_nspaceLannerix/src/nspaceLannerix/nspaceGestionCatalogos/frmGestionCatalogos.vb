@@ -1,7 +1,7 @@
 Imports System.Data.OleDb
 Imports nspaceLannerix.ClsLannerixDB.estructurasDB
-Imports nspaceLannerix.DataLayer
-Imports nspaceLannerix.DataLayer.DL_General
+Imports DataLayer
+Imports DataLayer.DL_General
 
 Namespace nspaceLannerix.nspaceGestionCatalogos
     Partial Public Class frmGestionCatalogos
