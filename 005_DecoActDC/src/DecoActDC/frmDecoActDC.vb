@@ -754,7 +754,7 @@ Public Class frmDecoActDC
                     Return Nothing
                 End Try
 
-                conexionFTP(datos_ftp, servidor_mysql, usuario_mysql, base_datos, clave_mysql, directorio_ftp)
+                conexionFTP(datos_ftp, servidor_mysql, usuario_mysql, clave_mysql, base_datos, directorio_ftp)
 
                 'obtenemos la lista de ficheros del FTP
                 Try

@@ -43,11 +43,11 @@ Friend Module GlobalState
     ' Colección de los catálogos existentes en la BBDD por fabricante
     Public gg_fabricantes_catalogos As Hashtable
     ''' <summary>
-    ''' These are declared without New, so they stay Nothing until assigned, unlike gg_dsIdiomas,
-    ''' which exists from startup.
+    ''' This is declared without New, so it stays Nothing until assigned, unlike gg_dsIdiomas and
+    ''' gg_catalogos_error_actualizacion, which exist from startup.
     ''' </summary>
     Public gg_catalogos As Hashtable
-    Public gg_catalogos_error_actualizacion As ArrayList
+    Public gg_catalogos_error_actualizacion As New ArrayList
 
     'Librerias usadas
     Public Declare Function GenMod Lib "LORROLIO_Inc.dll" Alias "GenMod" (ByVal valor1 As String, ByVal valor2 As String, ByVal valor3 As String) As Boolean
