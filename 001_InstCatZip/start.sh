@@ -1,7 +1,8 @@
-#!/bin/bash
-# Starts InstCatZip under Xvfb and Mono. Mono keeps the registry as files under MONO_REGISTRY_PATH:
-# this writes there the values the program reads, lays out its folders in a data folder (the
-# program is copied beside dls_cd, the catalogue CD folder, as the program expects) and runs it.
+#!/usr/bin/env bash
+# Starts InstCatZip under Mono (and Xvfb when there is no display). Mono keeps the registry as
+# files under MONO_REGISTRY_PATH: this writes there the values the program reads, lays out its
+# folders in a data folder (the program is copied beside dls_cd, the catalogue CD folder, as the
+# program expects) and runs it.
 # Usage: 001_InstCatZip/start.sh [data folder, default /tmp/instcatzip]
 set -euo pipefail
 part=$(cd "$(dirname "$0")" && pwd)
@@ -19,4 +20,5 @@ reg() { # key, value name, value: under the names the code itself reads
 reg 1644473048 1644472993 "$data/datos"   # data folder
 reg 1644473009 1644473011 "$data/deco"    # Deco catalogue folder
 reg 1644472964 1644472930 "$data/dls"     # DLS catalogue folder
-exec xvfb-run -a mono "$data/programa/InstCatZip.exe"
+cd "$data/programa"
+if [ -n "${DISPLAY:-}" ]; then exec mono InstCatZip.exe; else exec xvfb-run -a mono InstCatZip.exe; fi

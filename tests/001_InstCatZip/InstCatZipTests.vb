@@ -7,7 +7,7 @@ Imports InstCatZip
 ''' The jobs of InstCatZip through its own forms. One class, so the forms' tests run one at a time.
 ''' </summary>
 Public Class InstCatZipTests
-    Private Shared ReadOnly Raiz As String = Path.Combine(Path.GetTempPath(), "instcatzip-tests")
+    Private Shared ReadOnly Raiz As String = Path.Combine(Path.GetTempPath(), "instcatzip-tests-" & Process.GetCurrentProcess().Id)
     Private Shared ReadOnly Globales As Type = GetType(frmRutas).Assembly.GetType("Config.Globals")
 
     Private Shared Function G(nombre As String) As Object
@@ -18,24 +18,17 @@ Public Class InstCatZipTests
         Return f.Controls.Find(nombre, True)(0)
     End Function
 
-    Private Shared Function Hilo(f As frmExportacionCatalogo) As FieldInfo
-        Return GetType(frmExportacionCatalogo).GetField("thrdP", BindingFlags.NonPublic Or BindingFlags.Instance)
-    End Function
+    Private Shared ReadOnly Hilo As FieldInfo = GetType(frmExportacionCatalogo).GetField("thrdP", BindingFlags.NonPublic Or BindingFlags.Instance)
 
     ' Mono keeps the registry as files: a folder of this test's own, with the program's own key names.
     Private Shared Sub Registro(conClaves As Boolean)
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Path.Combine(Raiz, "registry"))
-        Dim lm = Microsoft.Win32.Registry.LocalMachine
-        Dim claves = {({"1644473048", "1644472993", "datos"}), ({"1644473009", "1644473011", "deco"}), ({"1644472964", "1644472930", "dls"})}
+        Directory.CreateDirectory(Path.Combine(Raiz, "datos")) : Directory.CreateDirectory(Path.Combine(Raiz, "dls"))
         If Directory.Exists(Path.Combine(Raiz, "deco")) Then Directory.Delete(Path.Combine(Raiz, "deco"), True)
-        For Each c In claves
-            lm.DeleteSubKeyTree(c(0), False)
-            If conClaves Then
-                Directory.CreateDirectory(Path.Combine(Raiz, c(2)))
-                lm.CreateSubKey(c(0)).SetValue(c(1), Path.Combine(Raiz, c(2)))
-            End If
+        For Each c In {({"1644473048", "1644472993", "datos"}), ({"1644473009", "1644473011", "deco"}), ({"1644472964", "1644472930", "dls"})}
+            Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(c(0), False)
+            If conClaves Then Microsoft.Win32.Registry.LocalMachine.CreateSubKey(c(0)).SetValue(c(1), Path.Combine(Raiz, c(2)))
         Next
-        If conClaves Then Directory.Delete(Path.Combine(Raiz, "deco"))
     End Sub
 
     ' Runs accion, closing every message box it shows (until hecho is true); gives their captions.
@@ -61,8 +54,11 @@ Public Class InstCatZipTests
     Public Sub Inicio_LeeElRegistroYExportaEnSuHilo()
         Registro(True)
         Dim f As New frmExportacionCatalogo()
-        ' No CD folder (dls_cd) lies beside the test host: nothing is copied and the code goes on to its end message.
-        Dim vistos = Avisos(Sub() f.Show(), Function() Hilo(f).GetValue(f) IsNot Nothing AndAlso Not CType(Hilo(f).GetValue(f), Thread).IsAlive)
+        ' Load is raised without showing the form: under Mono a worker that hides the form while Show is still
+        ' running deadlocks. No CD folder (dls_cd) lies beside the test host: nothing is copied and the code
+        ' goes on to its end message.
+        Dim cargar = GetType(Form).GetMethod("OnLoad", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim vistos = Avisos(Sub() cargar.Invoke(f, {EventArgs.Empty}), Function() Hilo.GetValue(f) IsNot Nothing AndAlso Not CType(Hilo.GetValue(f), Thread).IsAlive)
         Assert.Equal("0.0.0", Ctl(f, "lblversion").Text)
         Assert.StartsWith(Path.Combine(Raiz, "dls"), G("g_rutaCatalogosDls"))
         Assert.True(Directory.Exists(Path.Combine(Raiz, "deco")))
@@ -75,7 +71,7 @@ Public Class InstCatZipTests
         Registro(False)
         Dim f As New frmExportacionCatalogo()
         Assert.Single(Avisos(Sub() f.Show()))
-        Assert.Null(Hilo(f).GetValue(f))
+        Assert.Null(Hilo.GetValue(f))
         f.Dispose()
     End Sub
 
@@ -86,7 +82,7 @@ Public Class InstCatZipTests
         Avisos(Sub() f.Show())
         Dim trabajo As New Thread(Sub() Thread.Sleep(400))
         trabajo.Start()
-        Hilo(f).SetValue(f, trabajo)
+        Hilo.SetValue(f, trabajo)
         CType(Ctl(f, "btnCancelar"), Button).PerformClick()
         Assert.False(f.IsDisposed)
         trabajo.Join()
@@ -122,6 +118,20 @@ Public Class InstCatZipTests
         End Using
         Assert.Equal(New Byte() {1, 2, 3}, Exportar.descomprimir(ms.ToArray()))
         Assert.Null(Exportar.descomprimir(New Byte() {1, 2, 3}))
+    End Sub
+
+    <Fact>
+    Public Sub Conexion_AbreElCatalogo_ONadaSiFalta_YLasCuentasOcultasDanCero()
+        Directory.CreateDirectory(Path.Combine(Raiz, "dls", "ABC_123"))
+        Globales.GetField("g_rutaDatosLanneRix").SetValue(Nothing, Raiz)
+        Globales.GetField("g_rutaCatalogosDls").SetValue(Nothing, "dls\")
+        Assert.Null(Exportar.Conexion("XYZ_999"))
+        Assert.Equal(ConnectionState.Open, Exportar.Conexion("ABC_123").State)
+        ' The counting queries are hidden literals: each fails, and the code reports it and counts 0.
+        Dim contar = GetType(frmExportacionCatalogo).GetMethod("ComprimirCatalogos", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Using f As New frmExportacionCatalogo()
+            Assert.Equal(0L, contar.Invoke(f, Nothing))
+        End Using
     End Sub
 
     <Fact>

@@ -23,9 +23,9 @@ Public Class FTPLineParser
 
         Dim result As New FTPLineResult()
 
-        result.IsDirectory = match.Item("1").Value.Equals(dir, StringComparison.InvariantCultureIgnoreCase)
-        result.Name = match.Item("9").Value
-        If Not result.IsDirectory Then result.Size = Long.Parse(match.Item("2").Value)
+        result.IsDirectory = match.Item("1").Value.StartsWith(dir, StringComparison.InvariantCultureIgnoreCase)
+        result.Name = match.Item("10").Value
+        If Not result.IsDirectory Then result.Size = Long.Parse(match.Item("5").Value)
 
         Return result
     End Function

@@ -1091,6 +1091,8 @@ Public Class frmDecoActDC
 
                     nombre_fichero_destino = (datos(0) & "_" & i).ToLower() & cd
                     fichero_destino = (datos(0) & "_" & i & ".dls").ToLower()
+                    ' The complete version 1 is the first merge's origin.
+                    If i = 1 Then nombre_fichero_origen = fichero_destino
 
                     datosFichero.Item("cad") = gg_rutaCatalogos & nombre_fichero_destino
 
@@ -1307,6 +1309,8 @@ Public Class frmDecoActDC
 
                     nombre_fichero_destino = (datos(0) & "_" & i).ToLower() & cd
                     fichero_destino = (datos(0) & "_" & i & ".dls").ToLower()
+                    ' The complete version 1 is the first merge's origin.
+                    If i = 1 Then nombre_fichero_origen = fichero_destino
 
                     datosFichero.Item("cad") = gg_rutaCatalogos & nombre_fichero_destino
 

@@ -1,0 +1,55 @@
+''' <summary>Job 2's export of an updated catalogue to the Deco folders, and job 1's start.</summary>
+Public Class ExportTests
+    Private ReadOnly deco As String = NewFolder(), catalogue As String = NewFolder() & "ab_cd_2.dls"
+
+    Public Sub New()
+        SetGlobal("gg_rutaCatalogosDeco", deco)
+        SetGlobal("gg_rutaCatalogos", NewFolder())
+        CType(GetGlobal("gg_catalogos_error_actualizacion"), ArrayList)?.Clear()
+        ' The part's own OleDbConnection (the Jet stand-in compiled into it), as the program opens catalogues.
+        Dim jet As Type = GetType(Actualizar).Assembly.GetType("System.Data.OleDb.OleDbConnection")
+        SetGlobal("gg_cnCatalogo", Activator.CreateInstance(jet, "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & catalogue))
+    End Sub
+
+    Private Sub Export()
+        Using form As New frmDecoActDC()
+            Run(form, "actualizarCatalogo", "ab", "cd", "ab_cd", "ab_cd", 1, 2, "AB CD")
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UpdatedCatalogueIsExportedToTheDecoFoldersAndLeftUnactivated()
+        Make(catalogue, True, "INSERT INTO Configuracion VALUES ('FAB', 'CAT', 'Imagenes', 'Docs', x'01', x'02', x'03', x'04', x'05', x'06');" &
+             "INSERT INTO Imagenes VALUES ('img1', x'FFD8'), ('img1', x'0000');" &
+             "INSERT INTO Miniaturas VALUES ('m1', x'42'); INSERT INTO Documentos VALUES ('doc.pdf', x'25');" &
+             "INSERT INTO Informacion VALUES ('cat.txt', 'hola'); INSERT INTO FicherosRecetas VALUES ('receta.txt', x'31');")
+        Export()
+        Dim ruta As String = deco & "FAB/CAT/"
+        Assert.Equal({&HFF, &HD8}, File.ReadAllBytes(ruta & "Imagenes/img1.jpg").Select(Function(b) CInt(b)))
+        Assert.Equal({&H42}, File.ReadAllBytes(ruta & "Miniaturas/m1.bmp").Select(Function(b) CInt(b)))
+        Assert.True(File.Exists(ruta & "Docs/doc.pdf"))
+        Assert.Equal("hola", File.ReadAllText(ruta & "info_cat.txt").Trim())
+        Assert.Equal("1", File.ReadAllText(ruta & "receta.txt"))
+        Assert.Equal({1}, File.ReadAllBytes(ruta & "logo.jpg").Select(Function(b) CInt(b)))
+        Assert.Equal({4}, File.ReadAllBytes(ruta & "parametros.ini").Select(Function(b) CInt(b)))
+        Assert.True(File.Exists(ruta & "Sonidos/fin.wav"))
+        Assert.Empty(CType(GetGlobal("gg_catalogos_error_actualizacion"), ArrayList))
+    End Sub
+
+    <Fact>
+    Public Sub MissingCatalogueDatabaseIsReportedAsAFailedCatalogue()
+        Export()
+        Assert.Equal({"ab_cd"}, CType(GetGlobal("gg_catalogos_error_actualizacion"), ArrayList).Cast(Of String))
+        Assert.Empty(Directory.GetFileSystemEntries(deco))
+    End Sub
+
+    <Fact>
+    Public Sub StartBeginsAFreshLogAndStopsAtTheHiddenDatabaseConnection()
+        SetGlobal("gg_ficheroLog", "decoactdc-tests.log")
+        Dim log As String = Path.Combine(Application.StartupPath, "decoactdc-tests.log")
+        File.WriteAllText(log, "previous run")
+        frmDecoActDC.Main(New String() {})
+        Assert.False(File.Exists(log))
+        Assert.Equal(0, Application.OpenForms.Count)
+    End Sub
+End Class

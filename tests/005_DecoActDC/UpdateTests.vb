@@ -1,0 +1,37 @@
+Imports Microsoft.Win32
+
+''' <summary>Job 2: the update from a CD or server folder.</summary>
+Public Class UpdateTests
+    <Fact>
+    Public Sub FolderUpdateCopiesTheVersionChainAndMergesIt()
+        Dim server As String = NewFolder(), local As String = NewFolder()
+        Directory.CreateDirectory(server & "catalogos")
+        Make(server & "catalogos/ab_cd_1.dls", True, "INSERT INTO Imagenes VALUES ('a', x'01');")
+        Make(server & "catalogos/ab_cd_2", False, "CREATE TABLE Imagenes (Codigo TEXT, Imagen BLOB); INSERT INTO Imagenes VALUES ('b', x'02');")
+        SetGlobal("gg_carpetaCatalogosCD", "catalogos/")
+        SetGlobal("gg_rutaCatalogos", local)
+        Using form As New frmDecoActDC()
+            SetField(form, "ruta_catalogos_servidor", server)
+            SetField(form, "catalogos_servidor", New ArrayList From {"ab_cd|0|2|100|ab_cd|0|AB CD"})
+            Run(form, "actualizarCategoriasDEPURAR")
+        End Using
+        Assert.Equal({"ab_cd_2.dls"}, Directory.GetFiles(local).Select(Function(f) Path.GetFileName(f)).ToArray())
+        Assert.Equal("a,b", Scalar(local & "ab_cd_2.dls", "SELECT group_concat(Codigo) FROM (SELECT Codigo FROM Imagenes ORDER BY Codigo)"))
+    End Sub
+
+    <Fact>
+    Public Sub FolderScanFindsNothingWithoutADecryptableAuthorisedList()
+        Dim server As String = NewFolder(), local As String = NewFolder()
+        Directory.CreateDirectory(server & "catalogos")
+        File.WriteAllText(server & "catalogos/ab_cd_1.dls", "")
+        SetGlobal("gg_carpetaCatalogosCD", "catalogos/")
+        SetGlobal("gg_rutaCatalogos", local)
+        Using form As New frmDecoActDC()
+            SetField(form, "ruta_catalogos_servidor", server)
+            Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\DecoActDC", False)
+            Assert.Null(Run(form, "comprobarTamCatalogosDEPURAR"))
+            Registry.LocalMachine.CreateSubKey("SOFTWARE\DecoActDC").SetValue("Catalogos", "AB_CD;")
+            Assert.Null(Run(form, "comprobarTamCatalogosDEPURAR"))
+        End Using
+    End Sub
+End Class
