@@ -639,6 +639,9 @@ Namespace System.Data.OleDb
             s = Regex.Replace(s, "@\w+", "?")
             s = Regex.Replace(s, "\bLen\s*\(", "length(", Opt)
             s = Regex.Replace(s, "\bIsNull\s*\(", "jet_isnull(", Opt)
+            ' Jet reads a bare name that starts with digits (010_TABLA, 2_lineas) as a name, SQLite
+            ' does not: such names are bracketed. Numbers, 1e5 among them, and [names] stay.
+            s = Regex.Replace(s, "\[[^\]]*\]|(?<![\w\x01])(?>\d+)(?![eE][+-]?\d)[A-Za-z_]\w*", Function(m) If(m.Value.StartsWith("["), m.Value, "[" & m.Value & "]"))
 
             ' DDL: Jet's LONG is a 32-bit integer; a column's type change is not kept by SQLite, so
             ' it only checks that the column is there; SQLite cannot add a primary key to a table,

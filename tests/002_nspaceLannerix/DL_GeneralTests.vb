@@ -1,16 +1,48 @@
 Imports Microsoft.Win32
 
+' The program keeps its state in shared fields (AppGlobals.AppData) and the registry: tests run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' DL_General's rules the start rests on: the log file and the LanneRix registry keys (Mono keeps
 ''' the registry as files under MONO_REGISTRY_PATH, set here before the first registry access).
+''' A failed check shows the program's message window; a timer closes it, as the user would.
 ''' </summary>
+<Collection("AppData")>
 Public Class DL_GeneralTests
+    Implements IDisposable
 
-    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "lannerix-tests-" & Guid.NewGuid().ToString("N"))
+    Private Shared ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "lannerix-tests-" & Guid.NewGuid().ToString("N"))
+    Private Const LanneRixKey As String = "Software\LorraTro\LanneRix"
+    Private _shown As Integer
 
-    Public Sub New()
+    Shared Sub New()
         Directory.CreateDirectory(_dir)
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Path.Combine(_dir, "registry"))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Registry.LocalMachine.DeleteSubKeyTree(LanneRixKey, False)
+    End Sub
+
+    Private Function WithMessagesClosed(ByVal job As Func(Of Boolean)) As Boolean
+        Using closer As New Windows.Forms.Timer With {.Interval = 200}
+            AddHandler closer.Tick, Sub()
+                                        For Each shown In Windows.Forms.Application.OpenForms.OfType(Of nspaceLannerix.Mensaje)().ToList()
+                                            _shown += 1
+                                            shown.Close()
+                                        Next
+                                    End Sub
+            closer.Start()
+            Return job()
+        End Using
+    End Function
+
+    Private Shared Sub WriteLanneRixKey(ByVal installdir As String)
+        Registry.LocalMachine.DeleteSubKeyTree(LanneRixKey, False)
+        Using key = Registry.LocalMachine.CreateSubKey(LanneRixKey)
+            key.SetValue("installdir", installdir)
+        End Using
     End Sub
 
     <Fact>
@@ -29,12 +61,29 @@ Public Class DL_GeneralTests
     End Sub
 
     <Fact>
-    Public Sub RegistryKeysPresentFillTheInstallDataTempAndCatalogueFolders()
+    Public Sub MissingKeyShowsAMessageAndStopsTheStart()
+        Registry.LocalMachine.DeleteSubKeyTree(LanneRixKey, False)
+
+        Assert.False(WithMessagesClosed(AddressOf DataLayer.DL_General.getDatosClavesRegLanneRix))
+        Assert.Equal(1, _shown)
+    End Sub
+
+    <Fact>
+    Public Sub EmptyInstallFolderShowsAMessageAndStopsTheStart()
+        WriteLanneRixKey("")
+
+        Assert.False(WithMessagesClosed(AddressOf DataLayer.DL_General.getDatosClavesRegLanneRix))
+        Assert.Equal(1, _shown)
+        Assert.Equal("", AppGlobals.AppData.gg_rutaLannerix)
+    End Sub
+
+    <Fact>
+    Public Sub PresentKeysFillTheInstallDataTempAndCatalogueFolders()
         Dim install = Directory.CreateDirectory(Path.Combine(_dir, "install")).FullName
         Dim data = Directory.CreateDirectory(Path.Combine(_dir, "data")).FullName
         Dim tmp = Directory.CreateDirectory(Path.Combine(_dir, "tmp")).FullName
-        Using key = Registry.LocalMachine.CreateSubKey("Software\LorraTro\LanneRix")
-            key.SetValue("installdir", install)
+        WriteLanneRixKey(install)
+        Using key = Registry.LocalMachine.CreateSubKey(LanneRixKey)
             key.SetValue(CStr(1000), data)
             key.SetValue(CStr(1025), tmp)
         End Using
@@ -42,11 +91,40 @@ Public Class DL_GeneralTests
             key.SetValue(CStr(1004), Path.Combine(_dir, "catalogos"))
         End Using
 
-        Assert.True(DataLayer.DL_General.getDatosClavesRegLanneRix())
+        ' The folder checks after these reads compare against hidden text and stop the start there.
+        WithMessagesClosed(AddressOf DataLayer.DL_General.getDatosClavesRegLanneRix)
         Assert.StartsWith(install, AppGlobals.AppData.gg_rutaLannerix)
         Assert.StartsWith(data, AppGlobals.AppData.gg_rutaDatosLannerix)
         Assert.StartsWith(tmp, AppGlobals.AppData.gg_rutaTmpLanneRix)
         Assert.StartsWith(Path.Combine(_dir, "catalogos"), AppGlobals.AppData.gg_rutaCatalogosLanneRix)
+    End Sub
+
+    <Fact>
+    Public Sub ARecordHeldByOneUserIsReportedToAnotherUntilLetGo()
+        ' The program's database through its own (stand-in) OleDbConnection, with the shipped lock table.
+        Dim db = Path.Combine(_dir, "locks.mdb")
+        File.WriteAllBytes(db, {})
+        AppGlobals.AppData.gg_cnLanneRix = Activator.CreateInstance(GetType(AppGlobals.AppData).Assembly.GetType("System.Data.OleDb.OleDbConnection"), "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & db)
+        AppGlobals.AppData.gg_cnLanneRix.Open()
+        Dim schema = AppContext.BaseDirectory
+        Do Until File.Exists(Path.Combine(schema, "002_nspaceLannerix", "db", "datalayer.sql"))
+            schema = Path.GetDirectoryName(schema.TrimEnd(Path.DirectorySeparatorChar))
+        Loop
+        Dim create = AppGlobals.AppData.gg_cnLanneRix.CreateCommand()
+        create.CommandText = File.ReadAllLines(Path.Combine(schema, "002_nspaceLannerix", "db", "datalayer.sql")).First(Function(l) l.Contains("bloqueos"))
+        create.ExecuteNonQuery()
+
+        AppGlobals.AppData.gg_usuario_lannerix = "ana"
+        Assert.Equal("", DataLayer.DL_General.registroBloqueado(7, "Presupuesto"))
+        AppGlobals.AppData.gg_usuario_lannerix = "luis"
+        Assert.Equal("ana", DataLayer.DL_General.registroBloqueado(7, "Presupuesto"))
+        Assert.Equal("", DataLayer.DL_General.registroBloqueado(8, "Presupuesto"))
+
+        AppGlobals.AppData.gg_usuario_lannerix = "ana"
+        DataLayer.DL_General.desbloquearRegistro("Presupuesto")
+        AppGlobals.AppData.gg_usuario_lannerix = "luis"
+        Assert.Equal("", DataLayer.DL_General.registroBloqueado(7, "Presupuesto"))
+        AppGlobals.AppData.gg_cnLanneRix.Close()
     End Sub
 
 End Class

@@ -89,6 +89,35 @@ Public Class OleDbTests
         Assert.Equal(ConnectionState.Closed, cn.State)
     End Sub
 
+    ' As frmAgregarFenvio loads Fenvio (nombreF then set in memory) and deletes one method: the
+    ' optimistic WHERE compares NULL originals through its "? = 1 AND col IS NULL" checks.
+    <Fact>
+    Public Sub CommandBuilderDeletesAndUpdatesRowsWithNullOriginals()
+        Dim cn = OpenDb("fenvio.mdb", "CREATE TABLE FENVIO (idFenvio INTEGER PRIMARY KEY, FEnvio TEXT, nombreF TEXT, IdProveedor INTEGER, id INTEGER, descripcion TEXT)",
+                        "INSERT INTO FENVIO (idFenvio, FEnvio) VALUES (1, 'Agencia')", "INSERT INTO FENVIO (idFenvio, FEnvio) VALUES (2, 'Correo')")
+        Dim ad = New OleDbDataAdapter(New OleDbCommand("select * from Fenvio ", cn))
+        Dim cb = New OleDbCommandBuilder(ad)
+        Dim ds As New DataSet
+        ad.Fill(ds, "Fenvio")
+        For Each dRow As DataRow In ds.Tables("Fenvio").Rows
+            dRow("nombreF") = dRow("FEnvio").ToString
+        Next
+        ds.Tables("Fenvio").Rows(1).Delete()
+        ad.Update(ds, "Fenvio")
+        Assert.Equal({"Agencia Agencia"}, Fill(cn, "SELECT FEnvio, nombreF FROM Fenvio").Rows.Cast(Of DataRow).Select(Function(r) r(0) & " " & r(1)).ToArray())
+    End Sub
+
+    ' frmListadoFabricantes' list and Lannerix's "UPDATE 2_lineas": Jet takes bare names that
+    ' start with digits.
+    <Fact>
+    Public Sub TableNamesStartingWithDigitsNeedNoBrackets()
+        Dim cn = OpenDb("catalogo.mdb", "CREATE TABLE 010_TABLA_MAESTRA_FABRICANTES (id INTEGER PRIMARY KEY, Fabricante TEXT)",
+                        "INSERT INTO 010_TABLA_MAESTRA_FABRICANTES VALUES (1, 'Zeta')", "INSERT INTO [010_TABLA_MAESTRA_FABRICANTES] VALUES (2, 'Alfa')")
+        Dim t = Fill(cn, "SELECT * FROM 010_TABLA_MAESTRA_FABRICANTES ORDER BY Fabricante ASC")
+        Assert.Equal({"Alfa", "Zeta"}, t.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Fabricante"))).ToArray())
+        Assert.Equal(1, Exec(cn, "UPDATE 010_TABLA_MAESTRA_FABRICANTES SET id = id + 1E1 WHERE id >= 2"))
+    End Sub
+
     <Fact>
     Public Sub RolledBackTransactionKeepsRowsAndCommittedOneRemovesThem()
         Dim cn = OpenDb("tm.mdb", "CREATE TABLE CAT_TIPOSMARCAS (id INT, nombre VARCHAR(20))",

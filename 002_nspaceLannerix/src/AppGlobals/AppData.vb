@@ -9,7 +9,7 @@ Namespace AppGlobals
 ''' nspaceLannerix.AppGlobals.AppData/SharedState and DataLayer.DL_General reach these same
 ''' shared fields by inheriting this class, so a value set under one name is read under the others.
 ''' </summary>
-Public Class AppData
+Partial Public Class AppData
 
 #Region "Conexiones y datos"
     Public Shared gg_cnLanneRix As OleDbConnection
@@ -31,7 +31,7 @@ Public Class AppData
     Public Shared gg_builderFEnvio As OleDbCommandBuilder
     Public Shared gg_builderFPago As OleDbCommandBuilder
     Public Shared gg_builderLineasDetalle As OleDbCommandBuilder
-    Public Shared gg_dsIdiomas As DataSet
+    Public Shared gg_dsIdiomas As New DataSet
     Public Shared gg_dsLineasDetalle As DataSet
     Public Shared gg_dsLineasEntregaCuenta As DataSet
     Public Shared gg_dsPresupuesto As DataSet
@@ -51,10 +51,10 @@ Public Class AppData
     Public Shared gg_nombreMDBIdiomas As String = "Idiomas.mdb"
     Public Shared gg_nombreMDBBase As String = "Base.mdb"
     Public Shared gg_nombreMDBVacio As String = "Vacio.mdb"
-    Public Shared gg_passwordMDBDatosLannerix As String = ""
-    Public Shared gg_passwordMDBIdiomas As String = ""
-    Public Shared gg_passwordMDBBase As String = ""
-    Public Shared gg_passwordMDBVacia As String = ""
+    Public Shared gg_passwordMDBDatosLannerix As String
+    Public Shared gg_passwordMDBIdiomas As String
+    Public Shared gg_passwordMDBBase As String
+    Public Shared gg_passwordMDBVacia As String
     Public Shared gg_TB_COMBINACIONES_ACABADOS_MUEBLE2 As String
     Public Shared gg_tabla_opciones_partes_posibles As String
 #End Region
@@ -195,8 +195,8 @@ Public Class AppData
     Public Shared gg_id_cliente As Integer = -1
     Public Shared gg_id_comercial As Integer = -1
     Public Shared gg_datos_cliente As Boolean
-    Public Shared gg_busca_nombre As String = ""
-    Public Shared gg_busca_por As String = ""
+    Public Shared gg_busca_nombre As String
+    Public Shared gg_busca_por As String
     Public Shared gg_dto As String
     Public Shared gg_tarifa As Integer
     Public Shared gg_nombre_tarifas As String()
@@ -206,9 +206,6 @@ Public Class AppData
     Public Shared gg_saltar_cambio_check_especial As Boolean
     Public Shared GG_PRIORIDAD_ORDEN_POSICION As Boolean
     Public Shared gg_ldCabecera As LineaDetalleCabecera
-    Public Shared gg_ldElementos As LineaDetalleElementos
-    Public Shared gg_ldGrupos As LineaDetalleGrupos
-    Public Shared gg_ldCompo As LineaDetalleComposicion
     Public Shared gg_ldElemGrupos As LineaDetalleElementosGrupos
     Public Shared gg_ldElementosPedidos As LineaDetalleElementosPedidos
     Public Shared gg_ldGruposPedidos As LineaDetalleGruposPedidos
@@ -250,7 +247,19 @@ Public Class AppData
     Public Declare Function GetCalculaMedicion Lib "C_M_LORROLIO.dll" Alias "GetCalculaMedicion" (ByVal codigo As String) As Double
     Public Declare Function LeerCodigoJavaScript Lib "C_M_LORROLIO.dll" Alias "LeerCodigoJavaScript" (ByVal codigo As String, ByVal opcion As Integer) As Boolean
     Public Declare Function GetPuntos Lib "C_M_LORROLIO.dll" Alias "GetPuntos" () As Double
-    Public Declare Function GetPlus Lib "C_M_LORROLIO.dll" Alias "GetPlus" () As Double
+    Public Declare Function GetPlus Lib "C_M_LORROLIO.dll" Alias "GetPlus" () As IntPtr
+    Public Declare Function GetPuntosMinimo Lib "C_M_LORROLIO.dll" Alias "GetPuntosMinimo" () As Double
+    Public Declare Function GetPuntosMaximo Lib "C_M_LORROLIO.dll" Alias "GetPuntosMaximo" () As Double
+    Public Declare Function GetIncrementoEspecial Lib "C_M_LORROLIO.dll" Alias "GetIncrementoEspecial" () As Double
+    Public Declare Function GetIgnoraIncrementoEspecial Lib "C_M_LORROLIO.dll" Alias "GetIgnoraIncrementoEspecial" () As Boolean
+    Public Declare Function GetEspecialAlto Lib "C_M_LORROLIO.dll" Alias "GetEspecialAlto" () As Boolean
+    Public Declare Function GetEspecialAncho Lib "C_M_LORROLIO.dll" Alias "GetEspecialAncho" () As Boolean
+    Public Declare Function GetEspecialFondo Lib "C_M_LORROLIO.dll" Alias "GetEspecialFondo" () As Boolean
+    Public Declare Function GetResumen Lib "C_M_LORROLIO.dll" Alias "GetResumen" () As IntPtr
+    Public Declare Function GetTexto Lib "C_M_LORROLIO.dll" Alias "GetTexto" () As IntPtr
+    Public Declare Function GetReferencia Lib "C_M_LORROLIO.dll" Alias "GetReferencia" () As IntPtr
+    Public Declare Function GetMedicion Lib "C_M_LORROLIO.dll" Alias "GetMedicion" () As IntPtr
+    Public Declare Function GetUnidad Lib "C_M_LORROLIO.dll" Alias "GetUnidad" (ByVal codigo As String) As IntPtr
     Public Declare Function EmfToBmp Lib "C_M_LORROLIO.dll" Alias "EmfToBmp" (ByVal fichero As String, ByVal opcion As Integer, ByRef longitud As Long, ByVal ancho As Integer, ByVal alto As Integer) As IntPtr
 
     ''' <summary>Decrypts a file through the one declaration, frmProgresoDescarga's.</summary>

@@ -1,7 +1,6 @@
 Imports System.Data
 Imports MySql.Data.MySqlClient
 Imports CrystalDecisions.Shared
-Imports CrystalDecisions.CrystalReports.Engine
 Imports System.Data.OleDb
 Imports FuncionesGlobalesNativas.Paso_Datos_FGN
 Imports FuncionesGlobales

@@ -104,29 +104,29 @@ Partial Public Class DL_General
             ' Every True call that succeeds is paired with a False call, also on the error path.
             ' If it returns False, no table is filled and ds.Tables(0) throws into the outer
             ' catch.
-            If comentarClaveBinarema(True) Then
+            If comentarClaveIxtelor(True) Then
                 Try
                     gg_ad.Fill(vds)
                 Catch ex As Exception
-                    comentarClaveBinarema(False)
+                    comentarClaveIxtelor(False)
                     escribirFicheroLog("Error " & ex.TargetSite.Name & PTOS2 & ex.ToString)
                     Return Nothing
                 End Try
-                comentarClaveBinarema(False)
+                comentarClaveIxtelor(False)
             End If
 
             gg_ad = New OleDbDataAdapter(SELECT_DBF & path & SELECT_0, sc)
             Dim ds As New DataSet
 
-            If comentarClaveBinarema(True) Then
+            If comentarClaveIxtelor(True) Then
                 Try
                     gg_ad.Fill(ds)
                 Catch ex As Exception
-                    comentarClaveBinarema(False)
+                    comentarClaveIxtelor(False)
                     escribirFicheroLog("Error " & ex.TargetSite.Name & PTOS2 & ex.ToString)
                     Return Nothing
                 End Try
-                comentarClaveBinarema(False)
+                comentarClaveIxtelor(False)
             End If
 
             For Each dr As DataRow In ds.Tables(0).Rows
@@ -448,7 +448,7 @@ Partial Public Class DL_General
     Public Shared Function FechaGenerica(ByVal fecha As DateTime) As String
         Try
             If IsDate(fecha) Then
-                Dim dia As String = Day(fecha)
+                Dim dia As String = DateAndTime.Day(fecha)
                 Dim mes As String = Month(fecha)
                 Dim año As String = Year(fecha)
                 ' Adding 100 pads to two digits, e.g. month 7 gives 107 and then "07". The year is

@@ -249,7 +249,7 @@ Partial Public Class Lannerix
             ' RemoveHandler on an unattached handler does nothing.
             RemoveHandler NameTextBox.TextChanged, AddressOf CalculateDueDate
             RemoveHandler CodeBox.TextChanged, AddressOf RecalculateAmounts
-            RemoveHandler ValueBox.TextChanged, AddressOf OnPaymentIdTextChanged
+            RemoveHandler ValueBox.TextChanged, AddressOf txt_pem_importe_global_TextChanged
             NameTextBox.Text = LookupTables3.GetString(741581146)
 
             LoadRoundingPreference()
@@ -266,7 +266,7 @@ Partial Public Class Lannerix
 
             AddHandler NameTextBox.TextChanged, AddressOf CalculateDueDate
             AddHandler CodeBox.TextChanged, AddressOf RecalculateAmounts
-            AddHandler ValueBox.TextChanged, AddressOf OnPaymentIdTextChanged
+            AddHandler ValueBox.TextChanged, AddressOf txt_pem_importe_global_TextChanged
 
             rellenarComboFPago()
             rellenarcomboFEnvio()
@@ -458,8 +458,8 @@ Partial Public Class Lannerix
 
             ' These handlers are detached so that setting SelectedValue below doesn't run
             ' OnPaymentShippingChanged; they are reattached right after.
-            RemoveHandler cmbFPago.SelectedIndexChanged, AddressOf OnPaymentShippingChanged
-            RemoveHandler cmbFEnvio.SelectedIndexChanged, AddressOf OnPaymentShippingChanged
+            RemoveHandler cmbFPago.SelectedIndexChanged, AddressOf SaveComboSelection
+            RemoveHandler cmbFEnvio.SelectedIndexChanged, AddressOf SaveComboSelection
 
             ' Only the first returned row sets the combos. With no row they keep whatever
             ' selection the refill left.
@@ -467,8 +467,8 @@ Partial Public Class Lannerix
                 cmbFPago.SelectedValue = ds_clientes.Tables(SymbolTable.GetString(741581122)).Rows(0).Item(Tables.GetString(741581161)).ToString
                 cmbFEnvio.SelectedValue = ds_clientes.Tables(LookupTables3.GetString(741581148)).Rows(0).Item(Lookup.LookupTables.GetString(741581149)).ToString
             End If
-            AddHandler cmbFPago.SelectedIndexChanged, AddressOf OnPaymentShippingChanged
-            AddHandler cmbFEnvio.SelectedIndexChanged, AddressOf OnPaymentShippingChanged
+            AddHandler cmbFPago.SelectedIndexChanged, AddressOf SaveComboSelection
+            AddHandler cmbFEnvio.SelectedIndexChanged, AddressOf SaveComboSelection
 
             LoadBudget(g_id_presupuesto, TextTables.GetString(741581123))
 

@@ -41,6 +41,7 @@ Public Class LineaDetalleElementos
     Public aplicar_tarifas As Boolean 'Si se aplica el cálculo de tarifas normal a la línea...
     Public compo As String 'Clasificación ABC
     Public orden_linea As Integer 'Posición de la línea
+    Public decoentity As String = ""
     ''' <summary>
     ''' Declared without a type, so it holds an Object. The Leave handlers cast it to
     ''' Lannerix.Lannerix, which throws if it is still Nothing or holds another form.
@@ -336,6 +337,63 @@ Public Class LineaDetalleElementos
             DirectCast(frm_lannerix, Lannerix.Lannerix).SaveLineChanges(gg_ldElementos, True, False, True, False, False)
         End If
     End Sub
+
+    Friend ReadOnly Property txtPunto As TextBox
+        Get
+            Return TxtLineaPunto
+        End Get
+    End Property
+
+    Friend ReadOnly Property txtPrecio As TextBox
+        Get
+            Return TxtLineaPrecio
+        End Get
+    End Property
+
+    Friend ReadOnly Property txtPvp As TextBox
+        Get
+            Return TxtLineaImportePunto
+        End Get
+    End Property
+
+    Friend ReadOnly Property txtImporte As TextBox
+        Get
+            Return TxtLineaImporte
+        End Get
+    End Property
+
+    Friend ReadOnly Property txtImporteNeto As TextBox
+        Get
+            Return TxtLineaImporteNeto
+        End Get
+    End Property
+
+    Friend ReadOnly Property txtImporteEspecial As TextBox
+        Get
+            Return TxtLineaIncrementoEspecialMoneda
+        End Get
+    End Property
+
+    Friend ReadOnly Property txtIncrementoEspecial As TextBox
+        Get
+            Return TxtLineaIncrementoEspecial
+        End Get
+    End Property
+
+    Friend ReadOnly Property txtDescripcion As TextBox
+        Get
+            Return TxtLineaRes
+        End Get
+    End Property
+
+    ' Labels the quote window's price trace writes to; no layout places them.
+    Friend punto_lbl As New Label
+    Friend precio_descuentos_lbl As New Label
+    Friend precio_con_incremento_lbl As New Label
+    Friend lbimporte As New Label
+    Friend lbPrecio As New Label
+    Friend importe_lbl As New Label
+    Friend importe_con_desc_lbl As New Label
 
 End Class
 End Namespace

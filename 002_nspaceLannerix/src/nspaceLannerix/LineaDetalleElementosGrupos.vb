@@ -102,5 +102,63 @@ Public Class LineaDetalleElementosGrupos
 
     End Sub
 
+    Friend Function GetIconPictureBox() As PictureBox
+        Return PictureBox1
+    End Function
+
+    Friend Function GetSpecialCheckBox() As CheckBox
+        Return chkEspecial
+    End Function
+
+    Friend Function GetLineRefBox() As TextBox
+        Return txtLineaRef
+    End Function
+
+    Friend Function GetLineResBox() As TextBox
+        Return txtLineaRes
+    End Function
+
+    Friend Function GetLineQuantityBox() As TextBox
+        Return txtLineaCantidad
+    End Function
+
+    Friend Function GetLinePriceBox() As TextBox
+        Return txtLineaPrecio
+    End Function
+
+    Friend Function GetLineDiscountBox() As TextBox
+        Return txtLineaDto
+    End Function
+
+    Friend Function GetLineAmountBox() As TextBox
+        Return txtLineaImporte
+    End Function
+
+    Friend Function GetLineNetAmountBox() As TextBox
+        Return txtLineaImporteNeto
+    End Function
+
+    Friend Function GetLinePointBox() As TextBox
+        Return txtLineaPunto
+    End Function
+
+    Friend Function GetLineAmountPointBox() As TextBox
+        Return txtLineaImportePunto
+    End Function
+
+    Friend Function GetSpecialIncrementBox() As TextBox
+        Return txtLineaIncrementoEspecial
+    End Function
+
+    Friend Function GetSpecialIncrementCurrencyBox() As TextBox
+        Return txtLineaIncrementoEspecialMoneda
+    End Function
+
+    ' Labels the quote window's price trace writes to; no layout places them.
+    Friend lbimporte As New Label
+    Friend lbcantidad As New Label
+    Friend lbPrecio As New Label
+    Friend lbDescuento As New Label
+
 End Class
 End Namespace

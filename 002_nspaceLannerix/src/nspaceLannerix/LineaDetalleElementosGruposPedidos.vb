@@ -123,5 +123,9 @@ Public Class LineaDetalleElementosGruposPedidos
         End If
     End Sub
 
+    Friend Function compo_id() As PictureBox
+        Return PictureBox1
+    End Function
+
 End Class
 End Namespace

@@ -315,5 +315,93 @@ Public Class LineaDetalleGrupos
         End If
     End Sub
 
+    Friend Function GetTableLayoutPanel2() As TableLayoutPanel
+        Return TableLayoutPanel2
+    End Function
+
+    Friend Function GetPictureBox1() As PictureBox
+        Return PictureBox1
+    End Function
+
+    Friend Function GetBorrarCheckBox() As CheckBox
+        Return chkBorrar
+    End Function
+
+    Friend Function GetEspecialCheckBox() As CheckBox
+        Return chkEspecial
+    End Function
+
+    Friend Function GetLineaDtoTextBox() As TextBox
+        Return txtLineaDto
+    End Function
+
+    Friend Function GetLineaPrecioTextBox() As TextBox
+        Return txtLineaPrecio
+    End Function
+
+    Friend Function GetLineaImportePuntoTextBox() As TextBox
+        Return txtLineaImportePunto
+    End Function
+
+    Friend Function GetLineaResEspecialTextBox() As TextBox
+        Return txtLineaResEspecial
+    End Function
+
+    Friend Function GetLineaIncrementoEspecialTextBox() As TextBox
+        Return txtLineaIncrementoEspecial
+    End Function
+
+    Friend Function GetLineaIncrementoEspecialMonedaTextBox() As TextBox
+        Return txtLineaIncrementoEspecialMoneda
+    End Function
+
+    Friend Function GetLineaImporteTextBox() As TextBox
+        Return txtLineaImporte
+    End Function
+
+    Friend Function GetLineaImporteNetoTextBox() As TextBox
+        Return txtLineaImporteNeto
+    End Function
+
+    Friend Function GetNoActualizarButton() As Button
+        Return btnNoActualizar
+    End Function
+
+    Friend Function GetToolTip1() As ToolTip
+        Return ToolTip1
+    End Function
+
+    Friend Function GetLineaRefTextBox() As TextBox
+        Return txtLineaRef
+    End Function
+
+    Friend Function GetLineaResTextBox() As TextBox
+        Return txtLineaRes
+    End Function
+
+    Friend Function GetLineaResParamTextBox() As TextBox
+        Return txtLineaResParam
+    End Function
+
+    Friend Function GetLineaCantidadTextBox() As TextBox
+        Return txtLineaCantidad
+    End Function
+
+    Friend Function GetLineaPuntoTextBox() As TextBox
+        Return txtLineaPunto
+    End Function
+
+    Friend ReadOnly Property BorrarCheckBox As CheckBox
+        Get
+            Return chkBorrar
+        End Get
+    End Property
+
+    ' Labels the quote window's price trace writes to; no layout places them.
+    Friend lbcantidad As New Label
+    Friend lbPunto As New Label
+    Friend lbPrecio As New Label
+    Friend lbDescuento As New Label
+
 End Class
 End Namespace

@@ -64,5 +64,29 @@ Public Class LineaEntregaCuenta
 
     End Sub
 
+    Friend Function GetAccountCombo() As ComboBox
+        Return cmbECuenta
+    End Function
+
+    Friend Function GetAddAccountButton() As Button
+        Return btnAgregarECuenta
+    End Function
+
+    Friend Function GetAmountBox() As TextBox
+        Return txtLineaImporte
+    End Function
+
+    Friend Function GetDeleteDeliveryCheck() As CheckBox
+        Return chkBorrarEntrega
+    End Function
+
+    Friend Function GetDeliveryDateBox() As TextBox
+        Return txtLineaFechaEntrega
+    End Function
+
+    Friend Function GetPromotionBox() As TextBox
+        Return txtPromocion
+    End Function
+
 End Class
 End Namespace

@@ -79,9 +79,6 @@ Public Class Mensaje
                     btn1.Text = "Cancelar"
                     btn1.Name = "Cancelar"
                     btn2.Text = "Si"
-                    ' The "Si" button is named "Ok", so pressing it sets respuesta.ok and not
-                    ' respuesta.si. Clicks are told apart by Name, not Text.
-                    btn2.Name = "Ok"
                 Case 3 'Cuando se producen distintos fallos. En el formulario de error de programa
                     btn1.Text = "Enviar error"
                     btn1.Name = "EnviarError"
@@ -167,8 +164,8 @@ Public Class Mensaje
         Try
 
             Const REINTENTAR = "Reintentar"
-            ' This matches only a button that still has its designer name, because Load renames
-            ' the buttons in cases 0, 2, 3 and 4.
+            ' This matches the button that keeps its designer name: the "Si" of case 2 (Load
+            ' renames the buttons in cases 0, 3 and 4).
             Const SI = "btn2"
             Const OK = "Ok"
             Const CANCELAR = "Cancelar"
@@ -226,7 +223,7 @@ Public Class Mensaje
                     ' from 1. For example "Info=3" shows gg_funciones_error(2). A non-numeric or
                     ' out-of-range N throws, the empty Catch swallows it, and nothing is shown.
                     Dim a As String = patch.Replace("Info=", "").Trim
-                    x.lblTitulo.Text = AppGlobals.AppData.gg_funciones_error(CInt(a) - 1)
+                    x.rtbFuncion.Text = AppGlobals.AppData.gg_funciones_error(CInt(a) - 1)
                     x.ShowDialog()
                 End If
             End If

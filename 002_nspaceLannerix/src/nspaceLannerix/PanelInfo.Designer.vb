@@ -95,5 +95,18 @@ Partial Class PanelInfo
     Friend WithEvents lblPanelInfoRef As System.Windows.Forms.Label
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
 
+    ' The accessors the catalogue windows reach this tile's controls through.
+    Friend Function GetResumenLabel() As Label
+        Return lblPanelInfoRes
+    End Function
+    Friend Function GetReferenciaLabel() As Label
+        Return lblPanelInfoRef
+    End Function
+    Friend Function GetImageBox() As PictureBox
+        Return pboxImagen
+    End Function
+    Friend Function GetMasBox() As PictureBox
+        Return pBoxMas
+    End Function
 End Class
 End Namespace

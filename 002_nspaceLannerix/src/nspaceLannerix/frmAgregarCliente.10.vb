@@ -115,7 +115,7 @@ Partial Public Class frmAgregarCliente
 
             ' The select list always begins with the customer code, so every chosen field is
             ' appended after a comma.
-            criterioWhere = "CliPresClientes.Cli_cod , "
+            criterioWhere = "CliPresClientes.Cli_cod"
             For cont = 0 To lsCriterioSeleccion.Count - 1
                 ' A field is exported only when a ticked checkbox's Tag holds exactly the same
                 ' text as its entry here. Its heading is taken from the same index, so both lists
@@ -237,7 +237,7 @@ Partial Public Class frmAgregarCliente
                     ' Values are read by column position, so their order follows the select list.
                     For Col = 0 To lsCriterioBusquedaNombres.Count - 1
                         ai(CantidadLineas, Col) = _
-                        Dt.Tables("Criterios").Rows(Fil).Item(Col).ToString
+                        Dt.Tables("Clientes").Rows(Fil).Item(Col).ToString
                     Next Col
                     CantidadLineas = CantidadLineas + 1
                 Next Fil

@@ -107,8 +107,8 @@ Partial Public Class frmAgregarCliente
                     da_Fuente = New OleDb.OleDbDataAdapter("SELECT " & cadCampos & " FROM clientes WHERE cp LIKE ? ORDER BY empresa", AppGlobals.AppData.gg_cnLanneRix)
                     da_Fuente.SelectCommand.Parameters.AddWithValue("?", "%" & Me.SearchPostalCodeTextBox.Text.Trim & "%")
                 Case "FILTFECH"
-                    Dim fechaDesde As String = nspaceLannerix.DataLayer.DL_General.FechaGenerica(Convert.ToDateTime(Me.StartDatePicker.Text))
-                    Dim fechaHasta As String = nspaceLannerix.DataLayer.DL_General.FechaGenerica(Convert.ToDateTime(Me.ExpiryDatePicker.Text))
+                    Dim fechaDesde As String = DL_General.FechaGenerica(Convert.ToDateTime(Me.StartDatePicker.Text))
+                    Dim fechaHasta As String = DL_General.FechaGenerica(Convert.ToDateTime(Me.ExpiryDatePicker.Text))
                     ' If either date converts to Nothing, the report stops here without any
                     ' message.
                     If fechaDesde Is Nothing Or fechaHasta Is Nothing Then
@@ -118,8 +118,8 @@ Partial Public Class frmAgregarCliente
                     da_Fuente.SelectCommand.Parameters.AddWithValue("?", fechaDesde)
                     da_Fuente.SelectCommand.Parameters.AddWithValue("?", fechaHasta)
                 Case "FILTFEC_BAJA"
-                    Dim fechaDesde2 As String = nspaceLannerix.DataLayer.DL_General.FechaGenerica(Convert.ToDateTime(Me.EndDatePicker.Text))
-                    Dim fechaHasta2 As String = nspaceLannerix.DataLayer.DL_General.FechaGenerica(Convert.ToDateTime(Me.BirthDatePicker.Text))
+                    Dim fechaDesde2 As String = DL_General.FechaGenerica(Convert.ToDateTime(Me.EndDatePicker.Text))
+                    Dim fechaHasta2 As String = DL_General.FechaGenerica(Convert.ToDateTime(Me.BirthDatePicker.Text))
                     If fechaDesde2 Is Nothing Or fechaHasta2 Is Nothing Then
                         Exit Sub
                     End If

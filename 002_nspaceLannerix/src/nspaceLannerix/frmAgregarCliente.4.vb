@@ -1194,5 +1194,18 @@ Partial Public Class frmAgregarCliente
 
     End Sub
 
+    ' Controls this designer creates that frmagregarcliente.vb (the other version) does not declare.
+    Friend WithEvents CityLabel, ClientNameLabel, FaxLabel, HintLabel, IdLabel, NameLabel2, NotesLabel2, PhoneLabel2, PostalLabel, ReferenceLabel, RegionLabel, RemarksLabel, StatusLabel, StatusLabel2, TaxLabel, TitleLabel, ZipLabel As System.Windows.Forms.Label
+    Friend WithEvents CancelButton2, ClearButton, ClearButton2, CloseButton, PrintButton, SaveButton, SaveButton2 As System.Windows.Forms.Button
+    Friend Shadows WithEvents CancelButton, HelpButton As System.Windows.Forms.Button
+    Friend WithEvents AddressInput, CodeInput, CommentInput, FaxInput, NotesInput, PhoneInput, RemarksTextBox, SearchInput As System.Windows.Forms.TextBox
+    Friend WithEvents BirthDatePicker, EndDatePicker, ExpiryDatePicker, StartDatePicker As System.Windows.Forms.DateTimePicker
+    Friend WithEvents ContactGroup, OptionsGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents CategoryCombo, CityCombo, CountryCombo, SalesRepCombo, StateCombo, TypeCombo As System.Windows.Forms.ComboBox
+    Friend WithEvents ActiveCheckBox, EmailCheckBox, FaxCheckBox, MailCheckBox, NewsletterCheckBox, PhoneCheckBox, ReferralCheckBox, SmsCheckBox, TaxExemptCheckBox, VipCheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents ButtonPanel, ContactPanel, DetailsPanel As System.Windows.Forms.Panel
+    Friend WithEvents Validator As System.Windows.Forms.ErrorProvider
+    Friend WithEvents ClientKindRadio, ClientTypeRadio, MaleRadio As System.Windows.Forms.RadioButton
+
 End Class
 End Namespace

@@ -54,7 +54,7 @@ Partial Public Class frmAgregarCliente
 
             _fieldsCleared = True
 
-            gg_id_cliente = getMaxID(strNombreCampoID, strNombreTabla, gg_cnLanneRix)
+            gg_id_cliente = getMaxID(strNombreTabla, strNombreCampoID, gg_cnLanneRix)
 
             LoadCustomers(False, "tab_principal")
 

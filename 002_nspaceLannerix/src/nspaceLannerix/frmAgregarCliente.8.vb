@@ -451,5 +451,48 @@ Partial Public Class frmAgregarCliente
 
 #End Region
 
+    ''' <summary>
+    ''' Closing with unsaved edits asks through SaveClient(True) and stays open unless it may go on;
+    ''' the Excel instance this form started is quit.
+    ''' </summary>
+    Private Sub OnFormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        If _hasPendingChanges AndAlso Not SaveClient(True) Then
+            e.Cancel = True
+            Exit Sub
+        End If
+        If ExcelApp IsNot Nothing Then ExcelApp.Quit()
+        ExcelApp = Nothing
+    End Sub
+
+    ''' <summary>A selected client in the list is loaded into the fields.</summary>
+    Private Sub OnCloseClick(ByVal sender As Object, ByVal e As EventArgs)
+        LoadClientDetails()
+    End Sub
+
+    ''' <summary>A required box that holds text loses its error mark.</summary>
+    Private Sub ValidateTextBox(ByVal sender As Object, ByVal e As EventArgs)
+        If CType(sender, TextBox).Text.Trim.Length > 0 Then Validator.SetError(CType(sender, Control), "")
+    End Sub
+
+    ''' <summary>
+    ''' A province picked in the filter limits the town filter to the towns of its clients; the
+    ''' "all" entry (empty value) brings every town back.
+    ''' </summary>
+    Private Sub RefreshDependentComboBoxes(ByVal sender As Object, ByVal e As EventArgs)
+        Try
+            If sender IsNot StateCombo OrElse CityCombo.DataSource Is Nothing Then Exit Sub
+            Dim towns As DataTable = CType(CityCombo.DataSource, DataView).Table
+            For i As Integer = towns.Rows.Count - 1 To 1 Step -1
+                towns.Rows.RemoveAt(i)
+            Next
+            Dim ad As New OleDb.OleDbDataAdapter("SELECT DISTINCT loc_cli, loc_cli AS loc_con_cli FROM Clientes WHERE len(loc_cli)>0 AND (prov_cli = ? OR ? = '') ORDER BY loc_cli", gg_cnLanneRix)
+            ad.SelectCommand.Parameters.AddWithValue("@prov_cli", CStr(StateCombo.SelectedValue))
+            ad.SelectCommand.Parameters.AddWithValue("@todas", CStr(StateCombo.SelectedValue))
+            ad.Fill(towns)
+        Catch ex As Exception
+            escribirFicheroLog(gs_funcion & ex.TargetSite.Name & gs_error & ex.ToString)
+        End Try
+    End Sub
+
 End Class
 End Namespace

@@ -125,7 +125,7 @@ Public Class frmAgregarFenvio
 
                 ltbFEnvio.DataSource = _dataSet.Tables("Fenvio")
                 ltbFEnvio.ValueMember = _dataSet.Tables("Fenvio").Columns(0).ToString
-                ltbFEnvio.DisplayMember = _dataSet.Tables("Consulta").Columns(1).ToString
+                ltbFEnvio.DisplayMember = _dataSet.Tables("Fenvio").Columns(1).ToString
 
             Else
                 ltbFEnvio.DataSource = Nothing
@@ -242,7 +242,7 @@ Public Class frmAgregarFenvio
                     'Desasignar cualquier manejador del controlador que contenga los registros 
                     RemoveHandler ltbFEnvio.SelectedIndexChanged, AddressOf ltbFEnvio_SelectedIndexChanged 'Se desmarca el evento elegido
                     'Volver a llenar el combo con los datos actualizados
-                    If _dataSet.Tables("Consulta").Rows.Count > 0 Then
+                    If _dataSet.Tables("Fenvio").Rows.Count > 0 Then
                         ltbFEnvio.DataSource = _dataSet.Tables("Fenvio")
                         ltbFEnvio.ValueMember = _dataSet.Tables("Fenvio").Columns(0).ToString
                         ltbFEnvio.DisplayMember = _dataSet.Tables("Fenvio").Columns(1).ToString
@@ -294,7 +294,7 @@ Public Class frmAgregarFenvio
     End Sub
 
     ''' <summary>
-    ''' Empty or blank text does nothing. Unless _editMode is "agregar", the row at the list's
+    ''' Empty or blank text does nothing. Unless _editMode is "agregar" or empty (no row picked), the row at the list's
     ''' selected index is updated.
     ''' </summary>
     Private Sub guardar()
@@ -305,12 +305,12 @@ Public Class frmAgregarFenvio
             If txtFEnvio.Text.Trim.Length > 0 Then
 
 
-                If _editMode <> "agregar" Then 'Actualizar Registro
+                If _editMode <> "agregar" AndAlso _editMode <> "" Then 'Actualizar Registro
 
                     _dataSet.Tables("Fenvio").Rows(ltbFEnvio.SelectedIndex)("FEnvio") = txtFEnvio.Text
                 Else
                     'Controlar duplicados
-                    resutados = _dataSet.Tables("Consulta").Select("FEnvio='" & txtFEnvio.Text.Trim.Replace("'", "''") & "'")
+                    resutados = _dataSet.Tables("Fenvio").Select("FEnvio='" & txtFEnvio.Text.Trim.Replace("'", "''") & "'")
                     If resutados.Length > 0 Then
                         Msg(vv_msgRegDuplic, "Lannerix - Agregar Forma de Envio", botones.OKOnly, iconos.Exclamacion, tipoMsg.msgGeneral, "", 0, True)
                         Exit Sub
@@ -374,7 +374,7 @@ Public Class frmAgregarFenvio
             adFENVIO.SelectCommand.Parameters.AddWithValue("@EnvioCom", ltbFEnvio.SelectedValue)
             adFENVIO.Fill(_dataSet, "cliente")
 
-            If _dataSet.Tables("cliente").Rows.Count > 0 Then
+            If CInt(_dataSet.Tables("cliente").Rows(_dataSet.Tables("cliente").Rows.Count - 1)(0)) > 0 Then
 
                 Msg(vv_msgRegDependencia, "Lannerix - Agregar Forma de Envio", botones.OKOnly, iconos.Exclamacion, tipoMsg.msgGeneral, "fenvio", 0, True)
                 ' Fill appends to an existing table, so the cliente result is cleared before the

@@ -423,6 +423,8 @@ Partial Public Class frmAgregarFpago
                     CurrentCommand = New OleDbCommand("DELETE FROM fpagoXcliente WHERE fpago_id = " & idFPago, gg_cnLanneRix)
 
                     CurrentCommand.ExecuteNonQuery()
+                    _paymentData.Tables(tFPago).Rows(indexSelected).Delete()
+                    gg_adFPago.Update(_paymentData, tFPago)
                     cargarFPagos()
 
                     If Me.ltbFPago.Items.Count > 0 Then

@@ -298,7 +298,7 @@ Public Class frmAgregarProvincia
         Try
             If txtProvincia.Text.Trim.Length > 0 Then
                 'Comprobar la duplicidad del nombre de la provincia.
-                If Dataset.Tables("Provincias").Select("provinciaNombre=" & Chr(34) & txtProvincia.Text.Trim & Chr(34)).Length > 0 Then
+                If Dataset.Tables("Provincias").Select("provinciaNombre='" & txtProvincia.Text.Trim.Replace("'", "''") & "'").Length > 0 Then
                     DataLayer.DL_General.Msg(gs_ELEMENTOYAEXISTE, gs_TITULO_AVISO, DataLayer.DL_General.botones.OKOnly, DataLayer.DL_General.iconos.Exclamacion, DataLayer.DL_General.tipoMsg.msgGeneral, "", 0, True)
                     'Entramos el focus en el TextBox importe
                     txtProvincia.Focus()

@@ -33,7 +33,7 @@ Public Class frmBuscarRefCatalogos
         Control.CheckForIllegalCrossThreadCalls = False
 
         'Control de cambios  ev#0005 inicio
-        nspaceLannerix.DataLayer.DL_General.traducir(Me)
+        DataLayer.DL_General.traducir(Me)
         'Control de cambios ev#0005 final
 
         HintToolTip.SetToolTip(FilterTextBox, DataLayer.DL_General.traducir("Filtro"))

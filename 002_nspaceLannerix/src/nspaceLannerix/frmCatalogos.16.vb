@@ -197,9 +197,9 @@ Partial Public Class frmCatalogos
                     ' the grouped line is refreshed, and finishes are read back from the row last.
                     Agrupar(gg_dsLineasDetalle.Tables(TABLA_LINEAS_CATALOGO))
 
-                    gg_frm_lannerix.f_AddRowLineasSeleccionadas(_catalogId, True, g_control, False, True)
+                    gg_frm_lannerix.LoadBudget(_catalogId, True, g_control, False, True)
 
-                    gg_frm_lannerix.f_actualizar_linea_agrupada(False)
+                    gg_frm_lannerix.LoadBudgetTotals(False)
 
                     gg_frm_lannerix.recuperarAcabados(fil(0))
 
@@ -345,8 +345,8 @@ Partial Public Class frmCatalogos
                         CurrentCommand.ExecuteNonQuery()
 
                         Agrupar(gg_dsLineasDetalle.Tables(TABLA_LINEAS_CATALOGO))
-                        gg_frm_lannerix.f_AddRowLineasSeleccionadas(_catalogId, True, g_control, False, True)
-                        gg_frm_lannerix.f_actualizar_linea_agrupada(False)
+                        gg_frm_lannerix.LoadBudget(_catalogId, True, g_control, False, True)
+                        gg_frm_lannerix.LoadBudgetTotals(False)
 
                         ' Stored only after the database update and regrouping have run.
                         g_posiciones = style

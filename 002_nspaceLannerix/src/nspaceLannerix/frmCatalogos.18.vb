@@ -179,7 +179,7 @@ Namespace nspaceLannerix
                     grossPrice = CDbl(sourceRow(AppGlobals.PromptTexts.GetString(741581263)))
                     ' Only copied entries take the discount from the main form's text box. Default
                     ' entries use a fixed text.
-                    discountText = AppGlobals.AppData.gg_frm_lannerix.DiscountTextBox.Text
+                    discountText = AppGlobals.AppData.gg_frm_lannerix.DiscountAmountTextBox.Text
                     If IsNumeric(discountText) Then
                         ' The discount is a percentage of the gross price. For example, gross 200
                         ' with discount "15" gives 200 - 200 * 0.15 = 170. A non-numeric or empty
@@ -309,7 +309,7 @@ Namespace nspaceLannerix
                 AppGlobals.AppData.gg_ad.Fill(AppGlobals.AppData.gg_dsLineasDetalle, AppGlobals.ErrorTexts.GetString(741581152))
                 ' Totals are recalculated only after the detail lines have been reloaded.
                 AppGlobals.AppData.gg_frm_lannerix.LoadDetailLines(_catalogId, True, g_control, False, True)
-                AppGlobals.AppData.gg_frm_lannerix.UpdateTotals(False)
+                AppGlobals.AppData.gg_frm_lannerix.LoadBudgetTotals(False)
                 ' The confirmation text includes a column value from sourceRow.
                 DataLayer.DL_General.Msg(AppGlobals.QueryTexts.GetString(741581429) & sourceRow(AppGlobals.PromptTexts.GetString(741581251)) & AppStrings.MiscTexts.GetString(741581380),
                                          AppGlobals.PromptTexts.GetString(741581382),

@@ -538,8 +538,8 @@ Partial Public Class frmCatalogos
                                          " order by orden;", gg_cnLanneRix)
             gg_ad.Fill(gg_dsLineasDetalle, "tbl_pedido_cli_det")
 
-            gg_frm_lannerix.cargarListaLineasDeco(_catalogId, True, g_control, False, True)
-            gg_frm_lannerix.mostrarPlazoTotal(False)
+            gg_frm_lannerix.LoadBudget(_catalogId, True, g_control, False, True)
+            gg_frm_lannerix.LoadBudgetTotals(False)
 
             Msg("Las líneas de deco para el producto " & c_acabados.codigo & " se han añadido al presupuesto.", "Añadir acabado", botones.OKOnly, iconos.AñadirAlPre, tipoMsg.msgGeneral, "", 0, True)
         Catch ex As Exception

@@ -241,7 +241,7 @@ Partial Public Class frmCatalogos
         ByVal p_ref As String, ByVal p_tipo As String, ByVal p_res As String,
         ByVal p_alto As String, ByVal p_largo As String, ByVal p_fondo As String,
         ByVal p_origalto As String, ByVal p_origlargo As String, ByVal p_origfondo As String, ByVal p_sim_x As String, ByVal p_sim_z As String,
-        ByVal p_style, ByVal p_opcion As String, ByVal p_control, ByVal p_cortes As String, ByVal p_posiciones As String, Optional ByVal p_bloquear_añadir As Boolean = False)
+        ByVal p_style As Object, ByVal p_opcion As String, ByVal p_control As Object, ByVal p_cortes As String, ByVal p_posiciones As String, Optional ByVal p_bloquear_añadir As Boolean = False)
 
         ' Esta llamada es exigida por el diseñador de Windows Forms.
         InitializeComponent()
@@ -328,5 +328,11 @@ Partial Public Class frmCatalogos
             MyBase.Dispose(disposing)
         End Try
     End Sub
+    Friend Function GetCatalogFlowPanel() As FlowLayoutPanel
+        Return CatalogFlowPanel
+    End Function
+    Friend Function GetActiveCheckBox() As CheckBox
+        Return ActiveCheckBox
+    End Function
 End Class
 End Namespace

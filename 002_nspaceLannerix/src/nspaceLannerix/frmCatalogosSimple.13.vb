@@ -164,7 +164,7 @@ Partial Public Class frmCatalogosSimple
                     ' the edited line, so totals are computed from the saved lines.
                     Agrupar(AppGlobals.AppData.gg_dsLineasDetalle.Tables(AppGlobals.MessageTexts.GetText(741581137)))
 
-                    DirectCast(Owner, Lannerix.Lannerix).SaveBudgetLines(_catalogId, True, g_control, False, True) 'YA GUARDAMOS EN BASE DE DATOS.
+                    DirectCast(Owner, Lannerix.Lannerix).LoadBudget(_catalogId, True, g_control, False, True) 'YA GUARDAMOS EN BASE DE DATOS.
 
                     DirectCast(Owner, Lannerix.Lannerix).LoadBudgetTotals(False)
 
@@ -354,7 +354,7 @@ Partial Public Class frmCatalogosSimple
 
                         Agrupar(AppGlobals.AppData.gg_dsLineasDetalle.Tables(AppStrings.MiscTexts.GetText(741581155)))
 
-                        DirectCast(Owner, Lannerix.Lannerix).SaveBudgetLines(_catalogId, True, g_control, False, True) 'YA GUARDAMOS EN BASE DE DATOS.
+                        DirectCast(Owner, Lannerix.Lannerix).LoadBudget(_catalogId, True, g_control, False, True) 'YA GUARDAMOS EN BASE DE DATOS.
 
                         DirectCast(Owner, Lannerix.Lannerix).LoadBudgetTotals(False)
 

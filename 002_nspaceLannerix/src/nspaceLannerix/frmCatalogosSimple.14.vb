@@ -315,7 +315,7 @@ Partial Public Class frmCatalogosSimple
 			' so it ends as it was before the refresh. CInt throws on a non-numeric value, and by
 			' then the new line and the renumbering are already done.
 			markedRow = CInt(CType(Owner, Lannerix.Lannerix).g_idFilaMarcada)
-			CType(Owner, Lannerix.Lannerix).ReloadLines(_catalogId, True, g_control, False, True)
+			CType(Owner, Lannerix.Lannerix).LoadBudget(_catalogId, True, g_control, False, True)
 			CType(Owner, Lannerix.Lannerix).LoadBudgetTotals(False)
 			CType(Owner, Lannerix.Lannerix).g_idFilaMarcada = CStr(markedRow)
 		Catch ex As Exception

@@ -696,7 +696,7 @@ Namespace nspaceLannerix
                 SharedState.gg_adLineasDetalle = New OleDbDataAdapter(TextTables.GetString(741581210) & idPresupuesto & SymbolTable.GetString(741581358), SharedState.gg_cnLanneRix)
                 SharedState.gg_adLineasDetalle.Fill(SharedState.gg_dsLineasDetalle, Delimiters.GetString(741581182))
                 ' Lines are refreshed before the totals, which are recalculated last.
-                CType(Owner, nspaceLannerix.Lannerix.Lannerix).RefreshBudgetLines(_catalogId, True, g_control, False, True)
+                CType(Owner, nspaceLannerix.Lannerix.Lannerix).LoadBudget(_catalogId, True, g_control, False, True)
                 CType(Owner, nspaceLannerix.Lannerix.Lannerix).LoadBudgetTotals(False)
             Catch ex As Exception
                 ' The exception is only logged. The caller gets no signal and the form stays as it

@@ -78,20 +78,6 @@ Partial Public Class frmCatalogosSimple
     Friend WithEvents txtCodigoNuevaCarpeta As System.Windows.Forms.TextBox
     Friend WithEvents txtResumenNuevaCarpeta As System.Windows.Forms.TextBox
     Friend WithEvents Label3 As System.Windows.Forms.Label
-    Friend WithEvents _folderImageBox As System.Windows.Forms.PictureBox
-    Friend WithEvents _removeFolderImageBox As System.Windows.Forms.PictureBox
-    Friend WithEvents _newFolderPanel As System.Windows.Forms.Panel
-    Friend WithEvents _editManufacturerSummaryPanel As System.Windows.Forms.Panel
-    Friend WithEvents _catalogSummaryLabel As System.Windows.Forms.Label
-    Friend WithEvents _catalogSummaryTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents _manufacturerSummaryTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents _manufacturerSummaryLabel As System.Windows.Forms.Label
-    Friend WithEvents _manufacturerNameLabel As System.Windows.Forms.Label
-    Friend WithEvents _manufacturerEditPanel As System.Windows.Forms.Panel
-    Friend WithEvents _manufacturerLogoBox As System.Windows.Forms.PictureBox
-    Friend WithEvents _manufacturerTitleLabel As System.Windows.Forms.Label
-    Friend WithEvents _closeManufacturerPanelButton As System.Windows.Forms.Button
-    Friend WithEvents _showInactiveCheckBox As System.Windows.Forms.CheckBox
 
     ''' <summary>
     ''' With SetLastError set, the Win32 error of a failed call can be read with

@@ -10,6 +10,7 @@ Public Class frmClaveTarifasPrograma
 
     Dim catalogo As String = String.Empty
     Dim plataforma As String = String.Empty
+    Private Declare Function Encripta Lib "EncriptaLorrolio.dll" Alias "Encripta" (ByVal clave As String, ByVal texto As String) As IntPtr
 
     Public Sub New(ByVal p_catalogo As String, ByVal p_clave_deco As String)
         Me.Text = traducir("Clave Tarifas Programa")

@@ -108,7 +108,7 @@ Public Class frmConfiguracion
             ' globals are already saved by then, and the failure is only logged.
             CType(Owner, Lannerix.Lannerix).LoadBudget(Lannerix.Lannerix.g_id_presupuesto, "GridAlbaran")
 
-            CType(Owner, Lannerix.Lannerix).cargarPresupuesto(Lannerix.Lannerix.g_id_presupuesto, False, Nothing, True, True)
+            CType(Owner, Lannerix.Lannerix).LoadBudget(Lannerix.Lannerix.g_id_presupuesto, False, Nothing, True, True)
         Catch ex As Exception
             escribirFicheroLog(gc_nombreFicheroLog & ex.TargetSite.Name & gc_separadorLogs & ex.ToString)
         End Try

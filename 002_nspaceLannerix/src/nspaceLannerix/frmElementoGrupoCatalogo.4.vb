@@ -155,7 +155,7 @@ Partial Public Class frmElementoGrupoCatalogo
                     ' mark the same line by its id.
                     elementoActual = gg_ldElementos
                     Agrupar(gg_dsLineasDetalle.Tables(TABLA_LINEA_DETALLE))
-                    CType(Owner, Lannerix.Lannerix).ReloadBudget(g_id_Presupuesto, True, g_control, False, True)
+                    CType(Owner, Lannerix.Lannerix).LoadBudget(g_id_Presupuesto, True, g_control, False, True)
                     CType(Owner, Lannerix.Lannerix).LoadBudgetTotals(False)
                     CType(Owner, Lannerix.Lannerix).recuperarAcabados(dr(0))
 

@@ -42,7 +42,7 @@ Partial Public Class frmElementoGrupoCatalogo
                 ' "_" and "part=finish", while the per-group lists use "," and "part_finish".
                 Dim l_ls_acabado_aux As New ArrayList
                 Dim l_num_sabor_acabado_aux As New ArrayList
-                For Each l_grupo_acabado In p_ucPanelInfoGrupo.get_LstPiezas().Items
+                For Each l_grupo_acabado In p_ucPanelInfoGrupo.LstPiezas.Items
                     l_ls_acabado = New ArrayList
                     l_s_acabado = New ArrayList
 

@@ -193,7 +193,7 @@ Partial Public Class frmElementoGrupoCatalogo
                         ' window shows the regrouped rows. Owner must be a Lannerix.Lannerix, or
                         ' the cast fails and is logged.
                         Me.Agrupar(SharedState.gg_dsLineasDetalle.Tables(""))
-                        CType(Me.Owner, Lannerix.Lannerix).ReloadBudgetLines(g_id_Presupuesto, True, g_control, False, True)
+                        CType(Me.Owner, Lannerix.Lannerix).LoadBudget(g_id_Presupuesto, True, g_control, False, True)
                         CType(Me.Owner, Lannerix.Lannerix).LoadBudgetTotals(False)
                         g_posiciones = indice_subgrupo
                     End If

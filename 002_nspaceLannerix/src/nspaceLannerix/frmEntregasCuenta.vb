@@ -279,7 +279,8 @@ Public Class frmEntregasCuenta
             ' This local adapter hides the shared gg_adECuenta, so the adapter that salvarRegistro
             ' uses for inserts keeps its own command.
             Dim gg_adECuenta As OleDbDataAdapter = New OleDbDataAdapter
-            gg_adECuenta = New OleDbDataAdapter(CONST_BORRARENTREGAACUENTA & AccountListBox.SelectedValue, gg_cnLanneRix)
+            gg_adECuenta = New OleDbDataAdapter(CONST_BORRARENTREGAACUENTA, gg_cnLanneRix)
+            gg_adECuenta.SelectCommand.Parameters.AddWithValue("id_entrega", AccountListBox.SelectedValue)
             ' The usage query is filled into a separate table of the same dataset; any row means
             ' the entry is in use and deletion is refused.
             gg_adECuenta.Fill(AccountData, TAB_CONCEPTOSSUMA)
@@ -293,7 +294,8 @@ Public Class frmEntregasCuenta
                     Dim currentRow As Integer = AccountListBox.SelectedIndex
                     Dim id As Integer = CType(AccountListBox.SelectedItem, DataRowView).Row.Item(FLD_ID)
 
-                    CurrentCommand = New OleDbCommand(CONST_BORRARCUENTAS & CStr(id), gg_cnLanneRix)
+                    CurrentCommand = New OleDbCommand(CONST_BORRARCUENTAS, gg_cnLanneRix)
+                    CurrentCommand.Parameters.AddWithValue("id", id)
                     CurrentCommand.ExecuteNonQuery()
 
                     cargarDatos()

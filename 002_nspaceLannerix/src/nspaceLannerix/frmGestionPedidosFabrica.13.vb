@@ -224,7 +224,7 @@ Partial Public Class frmGestionPedidosFabrica
             'Deshacemos los cambios, es decir no insertamos los datos
             If tx IsNot Nothing Then tx.Rollback()
             ' The log entry records the failing method's name and the full exception text.
-            Call nspaceLannerix.DataLayer.DL_General.escribirFicheroLog("Error en " & ex.TargetSite.Name & ". Mensaje de error: " & ex.ToString())
+            Call DataLayer.DL_General.escribirFicheroLog("Error en " & ex.TargetSite.Name & ". Mensaje de error: " & ex.ToString())
         Finally
             ' The button is re-enabled after both success and failure.
             Me.btnDuplicarPedido.Enabled = True

@@ -100,5 +100,17 @@ Partial Public Class frmGestionPedidosFabrica
     Public Sub New()
         InitializeComponent()
     End Sub
+    Friend Function GetTableCabeceraLineasDetalle() As TableLayoutPanel
+        Return TableCabeceraLineasDetalle
+    End Function
+
+    Friend Function GetBtnSubirLineaDetalle() As Button
+        Return btnSubirLineaDetalle
+    End Function
+
+    Friend Function GetBtnBajarLineaDetalle() As Button
+        Return btnBajarLineaDetalle
+    End Function
+
 End Class
 End Namespace

@@ -49,6 +49,11 @@ Public Class frmImprimir
         Me.p_fabricantes_email = p_fabricantes_email
         AddHandler Me.Load, AddressOf frmImprimir_Load
     End Sub
+    ' The mail settings the send uses are read as the viewer opens.
+    Private Sub frmImprimir_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+        traducir(Me)
+        cargarDatosCorreo()
+    End Sub
 #End Region
 
     Private Sub btnEnviarEmail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SendEmailButton.Click

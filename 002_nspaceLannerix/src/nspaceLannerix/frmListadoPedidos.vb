@@ -203,7 +203,7 @@ Public Class frmListadoPedidos
                 frm.btnAceptar.Location = New Point(770, 672)
                 'Y simulamos que venimos de frmLannerix para los cambios tipo pasar a proveedor 
                 frm.LoadBudget(idPresupuesto, "Lannerix")
-                frm.datosPresupueto_load(idPresupuesto, False, Nothing, True, True)
+                frm.LoadBudget(idPresupuesto, False, Nothing, True, True)
                 frm.ShowDialog()
                 ' The reference is dropped so that the next double-click builds a fresh window.
                 frm = Nothing
@@ -212,7 +212,7 @@ Public Class frmListadoPedidos
                 ' into that window.
                 Lannerix.Lannerix.g_id_presupuesto = idPresupuesto
                 frm.LoadBudget(idPresupuesto, "Lannerix")
-                frm.datosPresupueto_load(idPresupuesto, False, Nothing, True, True)
+                frm.LoadBudget(idPresupuesto, False, Nothing, True, True)
                 ' The list closes only after the budget has been loaded into the calling window.
                 Me.Close()
             End If

@@ -2,7 +2,6 @@ Imports nspaceLannerix.DataLayer.DL_GestorDocumental
 Imports DataLayer
 Imports System.Drawing.Printing
 Imports CrystalDecisions.Shared
-Imports CrystalDecisions.CrystalReports.Engine
 Imports App.Text
 Imports Lookup
 

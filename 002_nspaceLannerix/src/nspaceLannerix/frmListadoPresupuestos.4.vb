@@ -295,7 +295,7 @@ Partial Public Class frmListadoPresupuestos
                 ' this handler is swallowed without logging.
                 _budgetGrid.LoadBudget(idPresupuesto, "")
 
-                _budgetGrid.mostrarPresupuesto(idPresupuesto, False, Nothing, True, True)
+                _budgetGrid.LoadBudget(idPresupuesto, False, Nothing, True, True)
             End If
         Catch ex As Exception
         End Try

@@ -239,14 +239,14 @@ Partial Public Class frmListadoPresupuestos
                 _budgetGrid.lblMenu.Image = My.Resources.MENU_1
 
                 _budgetGrid.LoadBudget(lngID, LookupTables2.GetString(741581151))
-                _budgetGrid.LoadBudgetLines(lngID, False, Nothing, True, True)
+                _budgetGrid.LoadBudget(lngID, False, Nothing, True, True)
                 _budgetGrid.Show()
                 Me.cargarPresupuestos(SharedState.gg_mostrar_presupuestos_por)
                 _budgetGrid = Nothing
             Else
                 Lannerix.Lannerix.g_id_presupuesto = lngID
                 _budgetGrid.LoadBudget(lngID, LookupTables2.GetString(741581151))
-                _budgetGrid.LoadBudgetLines(lngID, False, Nothing, False, True)
+                _budgetGrid.LoadBudget(lngID, False, Nothing, False, True)
                 Me.Close()
 
             End If
@@ -348,13 +348,13 @@ Partial Public Class frmListadoPresupuestos
                         lngID = CurrRow.Cells(Lexicon.GetString(741581087)).Value
                         Lannerix.Lannerix.g_id_presupuesto = lngID
                         _budgetGrid.LoadBudget(lngID, Tables.GetString(741581146))
-                        _budgetGrid.LoadBudgetLines(lngID, False, Nothing, True, True)
+                        _budgetGrid.LoadBudget(lngID, False, Nothing, True, True)
 
                     End If
                 Else
                     If Not _budgetGrid Is Nothing Then
                         _budgetGrid.LoadBudget(-1, Lookup.LookupTables.GetText(741581125))
-                        _budgetGrid.LoadBudgetLines(-1, False, Nothing, False, True)
+                        _budgetGrid.LoadBudget(-1, False, Nothing, False, True)
                     End If
                     Lannerix.Lannerix.g_id_presupuesto = -1
                 End If

@@ -1,4 +1,3 @@
-Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Shared
 Imports System.IO
 Imports App.Text
@@ -974,7 +973,7 @@ Namespace nspaceLannerix
                     altura = 14817
                 End If
 
-                rpUnidad = CType(listado_presupuesto.ReportDefinition.ReportObjects(Lexicon.GetString(741581151)), SubreportObject)
+                rpUnidad = CType(listado_presupuesto.ReportDefinition.ReportObjects(Lexicon.GetString(741581151)), CrystalDecisions.CrystalReports.Engine.SubreportObject)
                 rpDinamicoRE = rpUnidad.OpenSubreport(rpUnidad.SubreportName)
 
                 ' Both named fields get the same height. The change is made on the subreport

@@ -11,6 +11,9 @@ Partial Public Class frmOpcionesImpresion
 #End Region
 
 #Region "Métodos"
+    Private Sub frmOpcionesImpresion_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        LoadPrintOptions(gs_LANNERIX)
+    End Sub
     Private Sub LoadPrintOptions(ByVal ConQue As String)
 
         ' Any exception stops the remaining steps. Controls already set keep their loaded values.

@@ -20,6 +20,9 @@ Public Class frmPrevImagenes
         InitializeComponent()
         AddHandler Load, AddressOf frmPrevImagenes_Load
     End Sub
+    Private Sub frmPrevImagenes_Load(ByVal sender As Object, ByVal e As EventArgs)
+        crearPanelInfo()
+    End Sub
     Protected Overrides Function ProcessCmdKey(ByRef msg As System.Windows.Forms.Message, ByVal keyData As System.Windows.Forms.Keys) As Boolean
         ' The function returns False for every key, including Escape, so normal key handling still
         ' runs after the close.

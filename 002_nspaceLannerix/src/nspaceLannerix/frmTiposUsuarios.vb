@@ -142,7 +142,7 @@ Public Class frmTiposUsuarios
                 CurrentTypeName = dr.Item(1)
                 txtTipoUsuario.Enabled = True
                 lblUsuarioBloqueo.Text = literal_NuevoTipoUsuario.Text
-                registroBloqueado = nspaceLannerix.DataLayer.DL_General.registroBloqueado(CType(dr.Item(0), Integer), cadena_tablaTiposUsuarios)
+                registroBloqueado = DataLayer.DL_General.registroBloqueado(CType(dr.Item(0), Integer), cadena_tablaTiposUsuarios)
 
                 ' A non-empty result means another user holds the record: editing is disabled and
                 ' the label shows who holds it, in upper case.
@@ -264,7 +264,7 @@ Public Class frmTiposUsuarios
                     dr = UserTypesDataSet.Tables(cadena_tablaTiposUsuariosCopy3).NewRow
                     ' The ID is set before Rows.Add because assigning PrimaryKey makes that column
                     ' reject nulls, and Add would throw without it.
-                    dr.Item(txtIDUsuario.Text) = nspaceLannerix.DataLayer.DL_General.getMaxID(txtTiposusTabla.Text, txtIDUsuario.Text, gg_cnLanneRix)
+                    dr.Item(txtIDUsuario.Text) = DataLayer.DL_General.getMaxID(txtTiposusTabla.Text, txtIDUsuario.Text, gg_cnLanneRix)
                     dr.Item(txtRestText.Text) = txtTipoUsuario.Text
                     UserTypesDataSet.Tables(cadena_tablaTiposUsuariosCopy).Rows.Add(dr)
                     gg_adTiposUsuario.Update(UserTypesDataSet, cadena_tablaTiposUsuarios)
@@ -320,7 +320,7 @@ Public Class frmTiposUsuarios
             ' Three guards come before any delete: something is selected, it is not the
             ' administrator type, and no user has this type.
             If ltbTiposUsuarios.SelectedIndex = -1 Then
-                nspaceLannerix.DataLayer.DL_General.Msg(txtTiEl.Text, txtSeleccionarRegistroEliminar.Text, botones.OKOnly, iconos.Exclamacion, tipoMsg.msgGeneral, txtEliminarTipoUsuarioCaption.Text, 0, True)
+                DataLayer.DL_General.Msg(txtTiEl.Text, txtSeleccionarRegistroEliminar.Text, botones.OKOnly, iconos.Exclamacion, tipoMsg.msgGeneral, txtEliminarTipoUsuarioCaption.Text, 0, True)
                 Exit Sub
             End If
 

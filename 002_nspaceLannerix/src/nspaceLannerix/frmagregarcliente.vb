@@ -49,7 +49,7 @@ Partial Public Class frmAgregarCliente
     Private _savedText6 As String
     Private _savedText7 As String
     Private _savedText8 As String
-    Private FilterMode As String = "cliente_codigo LIKE @c"
+    Private FilterMode As String = ""
     Friend WithEvents FifthColumnHeader As System.Windows.Forms.ColumnHeader
     Friend WithEvents SearchPostalCodeTextBox As System.Windows.Forms.TextBox
     Friend WithEvents SearchByPostalCodeRadio As System.Windows.Forms.RadioButton

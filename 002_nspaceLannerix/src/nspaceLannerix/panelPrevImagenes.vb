@@ -82,6 +82,28 @@ Public Class panelPrevImagenes
         End Try
 
     End Sub
+    ' The names frmPrevImagenes gives this panel's controls: the thumbnail, the remove icon, the
+    ' listing name and the file name.
+    Friend ReadOnly Property panelImagen() As PictureBox
+        Get
+            Return pboxImagen
+        End Get
+    End Property
+    Friend ReadOnly Property panelImagenGrande() As PictureBox
+        Get
+            Return imgQuitarImagen
+        End Get
+    End Property
+    Friend ReadOnly Property lblNombre() As TextBox
+        Get
+            Return txtNombrePlano
+        End Get
+    End Property
+    Friend ReadOnly Property btnEliminarImagen() As Label
+        Get
+            Return lblNombreArchivo
+        End Get
+    End Property
     Public Sub New()
         ' Llamada necesaria para el diseñador.
         InitializeComponent()

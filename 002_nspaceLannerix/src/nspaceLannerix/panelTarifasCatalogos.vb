@@ -4,5 +4,19 @@ Namespace nspaceLannerix
 ''' </summary>
 Public Class panelTarifasCatalogos
 
+    ' The names frmGestionCatalogos gives this panel's grid and title.
+    Friend ReadOnly Property CatalogGrid() As DataGridView
+        Get
+            Return dgCatalogos
+        End Get
+    End Property
+    Friend Function GetCatalogGrid() As DataGridView
+        Return dgCatalogos
+    End Function
+    Friend ReadOnly Property CaptionLabel() As Label
+        Get
+            Return Label1
+        End Get
+    End Property
 End Class
 End Namespace

@@ -4,5 +4,17 @@ Namespace nspaceLannerix
 ''' </summary>
 Public Class panelTarifasEntidades
 
+    ' The names frmGestionCatalogos gives this panel's grid and title.
+    Friend Function EntityGrid() As DataGridView
+        Return dgEntidades
+    End Function
+    Friend Function get_EntityGrid() As DataGridView
+        Return dgEntidades
+    End Function
+    Friend ReadOnly Property CaptionLabel() As Label
+        Get
+            Return Label1
+        End Get
+    End Property
 End Class
 End Namespace

@@ -30,5 +30,17 @@ Public Class panelTarifasFabricantes
 
     End Sub
 
+    ' The names frmGestionCatalogos gives this panel's grid and title.
+    Friend Function ManufacturerGrid() As DataGridView
+        Return dgFabricantes
+    End Function
+    Friend Function get_ManufacturerGrid() As DataGridView
+        Return dgFabricantes
+    End Function
+    Friend ReadOnly Property CaptionLabel() As Label
+        Get
+            Return Label1
+        End Get
+    End Property
 End Class
 End Namespace

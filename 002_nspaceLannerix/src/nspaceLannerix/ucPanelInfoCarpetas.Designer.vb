@@ -95,5 +95,26 @@ Partial Class ucPanelInfoCarpetas
     Friend WithEvents lblPanelInfoRef As System.Windows.Forms.Label
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
 
+    ' The names the catalogue windows give this panel's controls.
+    Friend ReadOnly Property ResultLabel() As Label
+        Get
+            Return lblPanelInfoRes
+        End Get
+    End Property
+    Friend ReadOnly Property ReferenceLabel() As Label
+        Get
+            Return lblPanelInfoRef
+        End Get
+    End Property
+    Friend ReadOnly Property PlusPicture() As PictureBox
+        Get
+            Return pBoxMas
+        End Get
+    End Property
+    Friend ReadOnly Property ImagePicture() As PictureBox
+        Get
+            Return pboxImagen
+        End Get
+    End Property
 End Class
 End Namespace

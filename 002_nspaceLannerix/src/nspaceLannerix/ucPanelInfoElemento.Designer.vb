@@ -358,5 +358,71 @@ Partial Class ucPanelInfoElemento
     Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
     Friend WithEvents imgQuitarImagen As System.Windows.Forms.PictureBox
     Friend WithEvents lblPanelInfo As System.Windows.Forms.Label
+    ' The accessors the catalogue windows reach this panel's controls through.
+    Friend Function GetBtnAnadirAlPresupuesto() As Button
+        Return btnAñadirAlPresupuesto
+    End Function
+    Friend Function GetButton3() As Button
+        Return btnAñadirAlPresupuesto
+    End Function
+    Friend Function GetFlPanelAcabadosSel() As FlowLayoutPanel
+        Return flPanelAcabadosSel
+    End Function
+    Friend Function GetFlowLayoutPanel1() As FlowLayoutPanel
+        Return FlowLayoutPanel1
+    End Function
+    Friend Function GetFlowLayoutPanel2() As FlowLayoutPanel
+        Return FlowLayoutPanel2
+    End Function
+    Friend Function GetImageList1() As ImageList
+        Return ImageList1
+    End Function
+    Friend Function GetImgQuitarImagen() As PictureBox
+        Return imgQuitarImagen
+    End Function
+    Friend Function GetLabel3() As Label
+        Return Label3
+    End Function
+    Friend Function GetLblAlto() As Label
+        Return lblAlto
+    End Function
+    Friend Function GetLblAncho() As Label
+        Return lblAncho
+    End Function
+    Friend Function GetLblFondo() As Label
+        Return lblFondo
+    End Function
+    Friend Function GetLblPanelInfo() As Label
+        Return lblPanelInfo
+    End Function
+    Friend Function GetLblPuntos() As Label
+        Return lblPuntos
+    End Function
+    Friend Function GetPanelCodigoElemento() As Panel
+        Return panelCodigoElemento
+    End Function
+    Friend Function GetPanelPrecioEditable() As Panel
+        Return panelPrecioEditable
+    End Function
+    Friend Function GetPboxImagen() As PictureBox
+        Return pboxImagen
+    End Function
+    Friend Function GetToolTip1() As ToolTip
+        Return ToolTip1
+    End Function
+    Friend Function GetTxtCodigo() As TextBox
+        Return txtCodigo
+    End Function
+    Friend Function GetTxtPuntos() As TextBox
+        Return txtPuntos
+    End Function
+    Friend Function GetTxtResumen() As TextBox
+        Return txtResumen
+    End Function
+    Friend ReadOnly Property g_tlpBotones() As Panel
+        Get
+            Return Panel1
+        End Get
+    End Property
 End Class
 End Namespace

@@ -86,15 +86,15 @@ Namespace DataLayer
                 Dim tarRB_NO As strucTarifas = getTarifaLannerix(tbRB_NO)
                 Dim tarAND_NO As strucTarifas = getTarifaLannerix(tbAND_NO)
 
-                Dim pnl As Panel = CType(frmPpal, Lannerix.Lannerix).GroupPanel
+                Dim pnl As Panel = CType(frmPpal, nspaceLannerix.Lannerix.Lannerix).GroupPanel
                 Dim p As Point
-                p = New Point((CType(frmPpal, Lannerix.Lannerix).Size.Width / 2) - (CType(frmPpal, Lannerix.Lannerix).ContentPanel.Size.Width / 2), (CType(frmPpal, Lannerix.Lannerix).Size.Height / 2) - (CType(frmPpal, Lannerix.Lannerix).ContentPanel.Size.Height))
+                p = New Point((CType(frmPpal, nspaceLannerix.Lannerix.Lannerix).Size.Width / 2) - (CType(frmPpal, nspaceLannerix.Lannerix.Lannerix).ContentPanel.Size.Width / 2), (CType(frmPpal, nspaceLannerix.Lannerix.Lannerix).Size.Height / 2) - (CType(frmPpal, nspaceLannerix.Lannerix.Lannerix).ContentPanel.Size.Height))
                 pnl.Location = p
-                CType(frmPpal, Lannerix.Lannerix).GroupPanel.Visible = True
-                CType(frmPpal, Lannerix.Lannerix).GroupPanel.BringToFront()
+                CType(frmPpal, nspaceLannerix.Lannerix.Lannerix).GroupPanel.Visible = True
+                CType(frmPpal, nspaceLannerix.Lannerix.Lannerix).GroupPanel.BringToFront()
                 ' The loop runs on the UI thread, so the panel is repainted explicitly. Without
                 ' this it would not show until the import ends.
-                CType(frmPpal, Lannerix.Lannerix).Refresh()
+                CType(frmPpal, nspaceLannerix.Lannerix.Lannerix).Refresh()
 
                 'Recorremos cada catátogo autorizado y buscamos en la bbdd de Catálogos si tiene tarifas de Canal, asociadas, y en el caso de existan las copiamos
                 'en la tabla de Tarifas de Catálogos Fabricante de la bbdd LanneRix
@@ -120,9 +120,9 @@ Namespace DataLayer
                     nFicheros += 1
                     ' Progress in percent by file count. The 3rd of 4 files gives 3*100/4 = 75,
                     ' and 1 of 3 gives 33.33, which is stored as 33.
-                    CType(frmPpal, Lannerix.Lannerix).MainProgress.Value = nFicheros * 100 / fFiles.Count
-                    CType(frmPpal, Lannerix.Lannerix).ProgressLabel.Text = traducir("342_151") & " " & CatItem(0).Trim & " - " & CatItem(1).Trim
-                    CType(frmPpal, Lannerix.Lannerix).GroupPanel.Refresh()
+                    CType(frmPpal, nspaceLannerix.Lannerix.Lannerix).MainProgress.Value = nFicheros * 100 / fFiles.Count
+                    CType(frmPpal, nspaceLannerix.Lannerix.Lannerix).ProgressLabel.Text = traducir("342_151") & " " & CatItem(0).Trim & " - " & CatItem(1).Trim
+                    CType(frmPpal, nspaceLannerix.Lannerix.Lannerix).GroupPanel.Refresh()
 
                     ' Reset for each file, so entity tariffs are only computed for a catalogue
                     ' whose own database passed the table check.
@@ -356,9 +356,9 @@ Namespace DataLayer
                                             i += 1
                                             ' Sub-progress in percent by row: row 5 of 20 gives
                                             ' 25.
-                                            CType(frmPpal, Lannerix.Lannerix).SubProgress.Value = i * 100 / dCat.Rows.Count
-                                            CType(frmPpal, Lannerix.Lannerix).PathLabel.Text = traducir("342_165") & " " & fDCat("342_174")
-                                            CType(frmPpal, Lannerix.Lannerix).GroupPanel.Refresh()
+                                            CType(frmPpal, nspaceLannerix.Lannerix.Lannerix).SubProgress.Value = i * 100 / dCat.Rows.Count
+                                            CType(frmPpal, nspaceLannerix.Lannerix.Lannerix).PathLabel.Text = traducir("342_165") & " " & fDCat("342_174")
+                                            CType(frmPpal, nspaceLannerix.Lannerix.Lannerix).GroupPanel.Refresh()
                                             If CodFabTipoEntidad.Trim.Length > 0 And strWhere.Trim.Length > 0 Then
                                                 If CodFabTipoEntidad = fDCat("342_152") And strWhere = fDCat("342_153") Then
                                                     Continue For
@@ -471,19 +471,19 @@ Namespace DataLayer
                                         Next
                                         ' Resets the sub-progress after each catalogue so the next
                                         ' one starts from zero.
-                                        CType(frmPpal, Lannerix.Lannerix).SubProgress.Value = 0
-                                        CType(frmPpal, Lannerix.Lannerix).PathLabel.Text = traducir("342_193")
-                                        CType(frmPpal, Lannerix.Lannerix).GroupPanel.Refresh()
+                                        CType(frmPpal, nspaceLannerix.Lannerix.Lannerix).SubProgress.Value = 0
+                                        CType(frmPpal, nspaceLannerix.Lannerix.Lannerix).PathLabel.Text = traducir("342_193")
+                                        CType(frmPpal, nspaceLannerix.Lannerix.Lannerix).GroupPanel.Refresh()
                                     End If
                                 End If
                             End If
                         End If
                     End If
                 Next
-                CType(frmPpal, Lannerix.Lannerix).SubProgress.Value = 100
-                CType(frmPpal, Lannerix.Lannerix).SubProgress.Refresh()
-                CType(frmPpal, Lannerix.Lannerix).ProgressLabel.Text = traducir("342_192")
-                CType(frmPpal, Lannerix.Lannerix).GroupPanel.Refresh()
+                CType(frmPpal, nspaceLannerix.Lannerix.Lannerix).SubProgress.Value = 100
+                CType(frmPpal, nspaceLannerix.Lannerix.Lannerix).SubProgress.Refresh()
+                CType(frmPpal, nspaceLannerix.Lannerix.Lannerix).ProgressLabel.Text = traducir("342_192")
+                CType(frmPpal, nspaceLannerix.Lannerix.Lannerix).GroupPanel.Refresh()
                 ' Runs once, after every authorised file has been processed.
                 obtenerDescripcion_VigenteFabricanteCatalogo_mysql()
 

@@ -1,8 +1,6 @@
 Imports System.Data.OleDb
 Imports System.Data.SqlClient
-Imports CrystalDecisions
 Imports CrystalDecisions.CrystalReports
-Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.ReportSource
 Imports CrystalDecisions.Shared
 Imports System.IO
@@ -303,7 +301,7 @@ Partial Public Class Lannerix
             ' renumbering runs after generation so the new lines are included. The budget is then
             ' reloaded to show the new order.
             If SharedState.gg_listado.Trim.Length = 0 Then
-                If Not GenerateLanneRix(ds, tablaLineas) Then
+                If Not crearDesgloses(ds, tablaLineas) Then
                     Return False
                 End If
                 RebuildDecoOrder(ds, tablaLineas)

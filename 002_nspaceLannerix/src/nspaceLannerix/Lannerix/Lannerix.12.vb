@@ -1384,7 +1384,7 @@ Namespace nspaceLannerix.Lannerix
                 ProgressIndicator.Value += 5
                 Agrupar(DtResultado, True)
                 ProgressIndicator.Value += 5
-                ReloadBudgetLines(g_id_presupuesto, False, Nothing, True, True)
+                LoadBudget(g_id_presupuesto, False, Nothing, True, True)
 
                 'Mensaje final con los catálogos no encontrados, sin tarifas y los errores
                 Mensaje = String.Empty

@@ -127,7 +127,7 @@ Namespace nspaceLannerix.Lannerix
                         Me.NotesBox.Text = DL_General.soloEnteros(AppData.gg_dsPresupuesto.Tables("cabecera").Rows(0).Item("cliente"))
                     End If
                     ' tenia un problema con ponerle e l valor por defecto, pero luego al cam\biar el select de promocion, mantiene el anterior
-                    RemoveHandler Me.ValueBox.TextChanged, AddressOf OnDiscountTextChanged
+                    RemoveHandler Me.ValueBox.TextChanged, AddressOf txt_pem_importe_global_TextChanged
                     If AppData.gg_dsPresupuesto.Tables("cabecera").Rows(0).Item(enumerados.enumPresupuesto.descuento) Is DBNull.Value Then
                         Me.ValueBox.Text = 0
                     Else
@@ -136,15 +136,15 @@ Namespace nspaceLannerix.Lannerix
 
                     ' esta línea sólo existe para actuailzar la varible global gg_dto
                     AppData.gg_dto = Me.ValueBox.Text
-                    AddHandler Me.ValueBox.TextChanged, AddressOf OnDiscountTextChanged
+                    AddHandler Me.ValueBox.TextChanged, AddressOf txt_pem_importe_global_TextChanged
 
-                    RemoveHandler Me.DiscountAmountTextBox.TextChanged, AddressOf OnPromotionTextChanged
+                    RemoveHandler Me.DiscountAmountTextBox.TextChanged, AddressOf txt_dto_importe_global_TextChanged
                     If AppData.gg_dsPresupuesto.Tables("cabecera").Rows(0).Item("porcentaje_promocion") Is DBNull.Value Then
                         Me.DiscountAmountTextBox.Text = 0
                     Else
                         Me.DiscountAmountTextBox.Text = DL_General.soloEnteros(AppData.gg_dsPresupuesto.Tables("cabecera").Rows(0).Item(enumerados.enumPresupuesto.descuento))
                     End If
-                    AddHandler Me.DiscountAmountTextBox.TextChanged, AddressOf OnPromotionTextChanged
+                    AddHandler Me.DiscountAmountTextBox.TextChanged, AddressOf txt_dto_importe_global_TextChanged
 
                     ' Refilling the promotions combo selects its first item with
                     ' OnPromotionSelected detached. The discount fields above therefore keep their
@@ -263,8 +263,8 @@ Namespace nspaceLannerix.Lannerix
                         Me.CustomerCodeTextBox.Text = datosCliente.Tables("cliente").Rows(0).Item("observaciones").ToString()
                         Me.CustomerAddressTextBox.Text = datosCliente.Tables("cliente").Rows(0).Item("razon_social").ToString.Trim
 
-                        RemoveHandler Me.PaymentCombo.SelectedIndexChanged, AddressOf OnDeliveryOptionChanged
-                        RemoveHandler Me.ShippingCombo.SelectedIndexChanged, AddressOf OnDeliveryOptionChanged
+                        RemoveHandler Me.PaymentCombo.SelectedIndexChanged, AddressOf SaveComboSelection
+                        RemoveHandler Me.ShippingCombo.SelectedIndexChanged, AddressOf SaveComboSelection
 
                         rellenarComboFPago()
                         rellenarcomboFEnvio()
@@ -281,8 +281,8 @@ Namespace nspaceLannerix.Lannerix
                             Me.ShippingCombo.SelectedValue = 0
                         End If
 
-                        AddHandler Me.PaymentCombo.SelectedIndexChanged, AddressOf OnDeliveryOptionChanged
-                        AddHandler Me.ShippingCombo.SelectedIndexChanged, AddressOf OnDeliveryOptionChanged
+                        AddHandler Me.PaymentCombo.SelectedIndexChanged, AddressOf SaveComboSelection
+                        AddHandler Me.ShippingCombo.SelectedIndexChanged, AddressOf SaveComboSelection
 
                         ' AgreeCheck is enabled only when a customer row was found.
                         Me.AgreeCheck.Enabled = True
@@ -395,12 +395,12 @@ Namespace nspaceLannerix.Lannerix
 
                 ' Binding and the initial selection happen with OnDeliveryOptionChanged detached,
                 ' so filling the list does not count as a user choice.
-                RemoveHandler Me.PaymentCombo.SelectedIndexChanged, AddressOf OnDeliveryOptionChanged
+                RemoveHandler Me.PaymentCombo.SelectedIndexChanged, AddressOf SaveComboSelection
                 Me.PaymentCombo.DataSource = dsFormasPago.Tables("forma_pagos")
                 Me.PaymentCombo.DisplayMember = "descripcion"
                 Me.PaymentCombo.ValueMember = "id"
                 Me.PaymentCombo.SelectedValue = "0"
-                AddHandler Me.PaymentCombo.SelectedIndexChanged, AddressOf OnDeliveryOptionChanged
+                AddHandler Me.PaymentCombo.SelectedIndexChanged, AddressOf SaveComboSelection
             Catch ex As Exception
                 DL_General.escribirFicheroLog(AppData.gg_texto_estandar_error & " " & ex.TargetSite.Name & " " & ex.ToString)
             End Try
@@ -435,12 +435,12 @@ Namespace nspaceLannerix.Lannerix
                     fila("descripcion") = DL_General.traducir(fila("descripcion").ToString)
                 Next
 
-                RemoveHandler Me.ShippingCombo.SelectedIndexChanged, AddressOf OnDeliveryOptionChanged
+                RemoveHandler Me.ShippingCombo.SelectedIndexChanged, AddressOf SaveComboSelection
                 Me.ShippingCombo.DataSource = dsFormasEnvio.Tables("forma_envios")
                 Me.ShippingCombo.DisplayMember = "descripcion"
                 Me.ShippingCombo.ValueMember = "id"
                 Me.ShippingCombo.SelectedValue = "0"
-                AddHandler Me.ShippingCombo.SelectedIndexChanged, AddressOf OnDeliveryOptionChanged
+                AddHandler Me.ShippingCombo.SelectedIndexChanged, AddressOf SaveComboSelection
             Catch ex As Exception
                 DL_General.escribirFicheroLog(AppData.gg_texto_estandar_error & " " & ex.TargetSite.Name & " " & ex.ToString)
             End Try
@@ -453,12 +453,12 @@ Namespace nspaceLannerix.Lannerix
         ''' </summary>
         Public Sub rellenarComboPromociones()
             Try
-                RemoveHandler Me.FilterCombo.SelectedIndexChanged, AddressOf OnPromotionSelected
+                RemoveHandler Me.FilterCombo.SelectedIndexChanged, AddressOf OnFilterComboChanged
                 Me.FilterCombo.DataSource = GetDtoItems()
                 Me.FilterCombo.DisplayMember = "Text"
                 Me.FilterCombo.ValueMember = "Value"
                 Me.FilterCombo.SelectedIndex = 0
-                AddHandler Me.FilterCombo.SelectedIndexChanged, AddressOf OnPromotionSelected
+                AddHandler Me.FilterCombo.SelectedIndexChanged, AddressOf OnFilterComboChanged
             Catch ex As Exception
                 DL_General.escribirFicheroLog(AppData.gg_texto_estandar_error & " " & ex.TargetSite.Name & " " & ex.ToString)
             End Try

@@ -103,7 +103,7 @@ Partial Public Class Lannerix
 
                     gg_id_comercial = -1
                     NotesTextBox.Text = "Alta nuevo comercial..."
-                    _txtComercialNom.Text = "Seleccione..."
+                    NotesTextBox.Text = "Seleccione..."
 
                 ElseIf DL_General.Msg("Comercial no encontrado, desea darlo de alta?", "0", DL_General.botones.YesNo, DL_General.iconos.Pregunta, DL_General.tipoMsg.msgGeneral, "Seleccione...", 0, True) = Mensaje.respuesta.si Then
                     Dim frm As New frmAgregarComercial
@@ -112,17 +112,17 @@ Partial Public Class Lannerix
                     If frm.ShowDialog = Windows.Forms.DialogResult.Cancel Then
                         gg_id_comercial = -1
                         NotesTextBox.Text = "No asignado"
-                        _txtComercialNom.Text = "Seleccione..."
+                        NotesTextBox.Text = "Seleccione..."
                     Else
                         NotesTextBox.Text = frm.CodeTextBox.Text
-                        _txtComercialNom.Text = frm.NameTextBox.Text
+                        NotesTextBox.Text = frm.NameTextBox.Text
                     End If
 
 
                 Else
                     gg_id_comercial = -1
                     NotesTextBox.Text = "Seleccione..."
-                    _txtComercialNom.Text = "No asignado"
+                    NotesTextBox.Text = "No asignado"
                 End If
 
 
@@ -131,7 +131,7 @@ Partial Public Class Lannerix
                 ' what was typed.
                 gg_id_comercial = dsComercial.Tables(0).Rows(0)("IDComercial")
                 NotesTextBox.Text = dsComercial.Tables(0).Rows(0)("NcomCom")
-                _txtComercialNom.Text = dsComercial.Tables(0).Rows(0)("NomComercial")
+                NotesTextBox.Text = dsComercial.Tables(0).Rows(0)("NomComercial")
             End If
 
             ' Like the client save, every branch reaches this UPDATE, so an unresolved rep is
@@ -151,20 +151,20 @@ Partial Public Class Lannerix
 
             Dim dsComercial As New DataSet
 
-            If _cachedClient = _txtComercialNom.Text Then Exit Sub
+            If _cachedClient = NotesTextBox.Text Then Exit Sub
 
 
             ' This is an exact name match. If several reps share the name, the first row returned
             ' is used.
             gg_ad = New OleDbDataAdapter("SELECT * FROM PE_COMERCIALES WHERE NOMCOMERCIAL = ?", gg_cnLanneRix)
-            gg_ad.SelectCommand.Parameters.AddWithValue("@valor", _txtComercialNom.Text)
+            gg_ad.SelectCommand.Parameters.AddWithValue("@valor", NotesTextBox.Text)
             gg_ad.Fill(dsComercial)
 
             If dsComercial.Tables(0).Rows.Count = 0 Then
-                If _txtComercialNom.Text.Trim.Length = 0 Then
+                If NotesTextBox.Text.Trim.Length = 0 Then
                     gg_id_comercial = -1
                     NotesTextBox.Text = "No asignado"
-                    _txtComercialNom.Text = "Seleccione..."
+                    NotesTextBox.Text = "Seleccione..."
 
                 Else
                     NotesTextBox.Text = "Alta nuevo comercial..."
@@ -172,20 +172,20 @@ Partial Public Class Lannerix
                     If DL_General.Msg("Comercial no encontrado, desea darlo de alta?", "0", DL_General.botones.YesNo, DL_General.iconos.Pregunta, DL_General.tipoMsg.msgGeneral, "No asignado", 0, True) = Mensaje.respuesta.si Then
                         Dim frm As New frmAgregarComercial
 
-                        frm.NameTextBox.Text = _txtComercialNom.Text
+                        frm.NameTextBox.Text = NotesTextBox.Text
 
                         If frm.ShowDialog = Windows.Forms.DialogResult.Cancel Then
                             gg_id_comercial = -1
                             NotesTextBox.Text = "Seleccione..."
-                            _txtComercialNom.Text = "No asignado"
+                            NotesTextBox.Text = "No asignado"
                         Else
                             NotesTextBox.Text = frm.CodeTextBox.Text
-                            _txtComercialNom.Text = frm.NameTextBox.Text
+                            NotesTextBox.Text = frm.NameTextBox.Text
                         End If
                     Else
                         gg_id_comercial = -1
                         NotesTextBox.Text = "No asignado"
-                        _txtComercialNom.Text = "Seleccione..."
+                        NotesTextBox.Text = "Seleccione..."
                     End If
                 End If
 

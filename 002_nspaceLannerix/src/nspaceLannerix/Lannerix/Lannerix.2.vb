@@ -9,11 +9,8 @@ Partial Public Class Lannerix
     Friend WithEvents _openDbfDialog As System.Windows.Forms.OpenFileDialog
     Friend WithEvents _codeTextBox As System.Windows.Forms.TextBox
     Friend WithEvents _codeLabel As System.Windows.Forms.Label
-    Friend WithEvents _summaryLabel As System.Windows.Forms.Label
     Friend WithEvents _summaryTextBox As System.Windows.Forms.TextBox
     Friend WithEvents _notesLabel As System.Windows.Forms.Label
-    Friend WithEvents _notesTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents _clientLabel As System.Windows.Forms.Label
     Friend WithEvents _clientTextBox As System.Windows.Forms.TextBox
     Friend WithEvents _salesRepLabel As System.Windows.Forms.Label
     Friend WithEvents _salesRepTextBox As System.Windows.Forms.TextBox
@@ -21,7 +18,6 @@ Partial Public Class Lannerix
     Friend WithEvents _addSalesRepButton As System.Windows.Forms.Button
     Friend WithEvents _paymentTermsLabel As System.Windows.Forms.Label
     Friend WithEvents _shippingLabel As System.Windows.Forms.Label
-    Friend WithEvents _printButton As System.Windows.Forms.Button
     Friend WithEvents _addShippingButton As System.Windows.Forms.Button
     Friend WithEvents _addPaymentButton As System.Windows.Forms.Button
     Friend WithEvents _shippingComboBox As System.Windows.Forms.ComboBox
@@ -32,11 +28,8 @@ Partial Public Class Lannerix
     Friend WithEvents _detailContextMenu As System.Windows.Forms.ContextMenu
     Friend WithEvents _addCompositionMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents _addElementMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents _deleteMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents _secondLabel As System.Windows.Forms.Label
     Friend WithEvents _thirdLabel As System.Windows.Forms.Label
-
-    Private g_texto_error As String = "007777777"
 
     ''' <summary>
     ''' The quote id is stored before traducir runs, and the designer controls already exist by
@@ -91,8 +84,8 @@ Partial Public Class Lannerix
             Return
         End Try
 
-        ' With an argument, a quote is opened directly. The argument becomes the quote id, and a
-        ' value that does not convert to Integer throws into the Catch below.
+        ' With an argument, the quote window opens on it: Sub New(String) keeps it as the design
+        ' (.dbf) file to read.
         If args.Length > 0 Then
             Try
                 If args(0).ToUpper() = "" Then
@@ -139,13 +132,8 @@ Partial Public Class Lannerix
 #End Region
 
 #Region "Clipboard"
-    Private OriginalAmountText As String = "007777777"
 
 #End Region
-
-    Private g_idElementoGrupo_Compo As String = "007777777"
-
-    Private g_idFilaMarcada As String = "0077777779"
 
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
         If disposing Then
@@ -157,8 +145,6 @@ Partial Public Class Lannerix
     End Sub
 
 
-    Private _cachedFirstText As String = ""
-    Private _cachedSecondText As String = ""
 
 End Class
 End Namespace

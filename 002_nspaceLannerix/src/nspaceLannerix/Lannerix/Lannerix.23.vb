@@ -6,7 +6,6 @@ Imports System
 Imports System.IO
 Imports System.Text
 Imports DataLayer.DL_General
-Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Shared
 Imports CrystalDecisions.ReportSource
 Imports System.Data.OleDb
@@ -1195,7 +1194,7 @@ Partial Public Class Lannerix
                         mensaje_productos_no_existe &= elem
                     Next
                     If mensaje_productos_no_existe.Trim().Length > 0 Then
-                        nspaceLannerix.DataLayer.DL_General.Msg(ResourceStrings.Delimiters.GetString(741581192), SymbolTable.GetString(741581305), nspaceLannerix.DataLayer.DL_General.botones.OKOnly, nspaceLannerix.DataLayer.DL_General.iconos.Exclamacion, nspaceLannerix.DataLayer.DL_General.tipoMsg.msgConCajaInfo, mensaje_productos_no_existe, 0, True)
+                        DataLayer.DL_General.Msg(ResourceStrings.Delimiters.GetString(741581192), SymbolTable.GetString(741581305), DataLayer.DL_General.botones.OKOnly, DataLayer.DL_General.iconos.Exclamacion, DataLayer.DL_General.tipoMsg.msgConCajaInfo, mensaje_productos_no_existe, 0, True)
                     End If
                 End If
             Else

@@ -10,7 +10,7 @@ Namespace nspaceLannerix.Lannerix
         ''' Flips the row's "do not update" flag, saves it, marks the row and loads its details.
         ''' Element and group rows take different paths; the sender's type names pick the path.
         ''' </summary>
-        Private Sub OnNoUpdateClick(sender As Object, e As EventArgs)
+        Private Sub OnNoActualizarClick(sender As Object, e As EventArgs)
             Dim l_comando As OleDbCommand
             Dim l_fila_elemento As LineaDetalleElementos = Nothing
             Dim l_linea As LineaDetalleElementosGrupos = Nothing

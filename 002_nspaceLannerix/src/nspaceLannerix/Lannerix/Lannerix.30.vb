@@ -188,7 +188,7 @@ Partial Public Class Lannerix
         End Try
     End Sub
 
-    Private Sub OnCompanyDataClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnCompanyDataClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles companyDataLabel.Click
         Dim bloquearPresupuesto As Boolean = False
         Try
             'Si se esta viendo el pedido y el presupuesto asociado 

@@ -117,21 +117,21 @@ Partial Public Class Lannerix
                 m_mto_imp = 0
                 ' The handler is detached so that setting the text here does not raise
                 ' txt_TextChanged.
-                RemoveHandler ValueBox.TextChanged, AddressOf txt_TextChanged
+                RemoveHandler ValueBox.TextChanged, AddressOf txt_pem_importe_global_TextChanged
                 ValueBox.Text = ""
-                AddHandler ValueBox.TextChanged, AddressOf txt_TextChanged
-                RemoveHandler DiscountAmountTextBox.TextChanged, AddressOf var_TextChanged
+                AddHandler ValueBox.TextChanged, AddressOf txt_pem_importe_global_TextChanged
+                RemoveHandler DiscountAmountTextBox.TextChanged, AddressOf txt_dto_importe_global_TextChanged
                 DiscountAmountTextBox.Text = "0,00"
-                AddHandler DiscountAmountTextBox.TextChanged, AddressOf var_TextChanged
+                AddHandler DiscountAmountTextBox.TextChanged, AddressOf txt_dto_importe_global_TextChanged
             Else
                 If CInt(m_mto_bruto) > 0 Then
                     ' For example, bruto 200 and descontado 150 give 100 - 75 = 25. When
                     ' CInt(bruto) is 0, gg_dto keeps whatever value it already had.
                     gg_dto = CStr(Math.Round(100 - (m_mto_dto * 100 / m_mto_bruto), 2))
                 End If
-                RemoveHandler ValueBox.TextChanged, AddressOf txt_TextChanged
+                RemoveHandler ValueBox.TextChanged, AddressOf txt_pem_importe_global_TextChanged
                 ValueBox.Text = gg_dto
-                AddHandler ValueBox.TextChanged, AddressOf txt_TextChanged
+                AddHandler ValueBox.TextChanged, AddressOf txt_pem_importe_global_TextChanged
             End If
 
             If m_mto_bruto Is System.DBNull.Value Then
@@ -162,9 +162,9 @@ Partial Public Class Lannerix
             End If
 
             If p_filtro Then
-                RemoveHandler DiscountAmountTextBox.TextChanged, AddressOf var_TextChanged
+                RemoveHandler DiscountAmountTextBox.TextChanged, AddressOf txt_dto_importe_global_TextChanged
                 DiscountAmountTextBox.Text = CStr(m_dto)
-                AddHandler DiscountAmountTextBox.TextChanged, AddressOf var_TextChanged
+                AddHandler DiscountAmountTextBox.TextChanged, AddressOf txt_dto_importe_global_TextChanged
 
             End If
             ' Index 0 stores an empty compo_dbf, any other index stores the selected value, and an

@@ -1,6 +1,5 @@
 Imports System.Data.SqlClient
 Imports System.Data.OleDb
-Imports CrystalDecisions
 Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Shared
 
@@ -181,7 +180,7 @@ Partial Public Class Lannerix
         End Try
     End Sub
 
-    Private Sub OnAddButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnAddButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles newDepositButton.Click
         AddEntry(False)
     End Sub
 
@@ -368,7 +367,7 @@ Partial Public Class Lannerix
     ''' This asks for confirmation, then deletes every checked line from the database and the panel.
     ''' The header is dropped once no lines remain.
     ''' </summary>
-    Private Sub OnDeleteButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnDeleteButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles deleteDepositButton.Click
         Dim i As Integer
         Dim lin As LineaEntregaCuenta
         Dim fila As LineaCabeceraEntregaCuenta

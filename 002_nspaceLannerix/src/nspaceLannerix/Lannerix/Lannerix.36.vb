@@ -263,7 +263,7 @@ Partial Public Class Lannerix
 
     End Sub
 
-    Private Sub ProcessMarkedRowIndex(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ProcessMarkedRowIndex(ByVal sender As Object, ByVal e As EventArgs) Handles moveLineUpButton.Click
 
         Try
             ' Zero or below means no detail row is marked.
@@ -275,7 +275,7 @@ Partial Public Class Lannerix
         End Try
     End Sub
 
-    Private Sub ProcessMarkedRowId(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ProcessMarkedRowId(ByVal sender As Object, ByVal e As EventArgs) Handles moveLineDownButton.Click
 
         Try
 

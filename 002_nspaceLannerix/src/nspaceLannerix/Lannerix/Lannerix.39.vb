@@ -209,7 +209,7 @@ Partial Public Class Lannerix
     ''' Each toggle handler follows the same order: it replaces the stored preference, updates the
     ''' visible cells, and then sets the global flag.
     ''' </summary>
-    Private Sub OnParametricColumnToggled(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnParametricColumnToggled(ByVal sender As Object, ByVal e As System.EventArgs) Handles parametricMenuItem.Click
         Try
             ' While gg_cambio_mostrar_columnas is False, a change to the menu check is ignored.
             ' Nothing is written, no cell changes, and the global flag keeps its old value.
@@ -241,7 +241,7 @@ Partial Public Class Lannerix
     ''' Same order as the parametric handler, but driven by SortItem and
     ''' gg_mostrar_columna_especial.
     ''' </summary>
-    Private Sub OnSpecialColumnToggled(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnSpecialColumnToggled(ByVal sender As Object, ByVal e As System.EventArgs) Handles specialMenuItem.Click
         Try
             If Not AppGlobals.AppData.gg_cambio_mostrar_columnas Then
                 Return
@@ -267,7 +267,7 @@ Partial Public Class Lannerix
     ''' <summary>
     ''' Same order as the parametric handler, driven by PointsMenuItem and gg_mostrar_columna_punto.
     ''' </summary>
-    Private Sub OnPointColumnToggled(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnPointColumnToggled(ByVal sender As Object, ByVal e As System.EventArgs) Handles PointsMenuItem.Click
         Try
             If Not AppGlobals.AppData.gg_cambio_mostrar_columnas Then
                 Return
@@ -294,7 +294,7 @@ Partial Public Class Lannerix
     ''' Same order as the parametric handler, driven by SpecialAmountMenuItem and
     ''' gg_mostrar_columna_importe_especial.
     ''' </summary>
-    Private Sub OnSpecialAmountColumnToggled(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnSpecialAmountColumnToggled(ByVal sender As Object, ByVal e As System.EventArgs) Handles SpecialAmountMenuItem.Click
         Try
             If Not AppGlobals.AppData.gg_cambio_mostrar_columnas Then
                 Return
@@ -321,7 +321,7 @@ Partial Public Class Lannerix
     ''' Same order as the parametric handler, driven by AmountInPointsMenuItem and
     ''' gg_mostrar_columna_importe_puntos.
     ''' </summary>
-    Private Sub OnPointsAmountColumnToggled(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnPointsAmountColumnToggled(ByVal sender As Object, ByVal e As System.EventArgs) Handles AmountInPointsMenuItem.Click
         Try
             If Not AppGlobals.AppData.gg_cambio_mostrar_columnas Then
                 Return

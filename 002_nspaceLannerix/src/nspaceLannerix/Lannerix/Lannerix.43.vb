@@ -1,6 +1,7 @@
 Imports System.Data.OleDb
 Imports System.IO
 Imports DataLayer
+Imports DataLayer.DL_UtilBBDD
 Imports App.Text
 
 Namespace nspaceLannerix.Lannerix

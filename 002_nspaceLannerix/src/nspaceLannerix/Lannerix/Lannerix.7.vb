@@ -109,7 +109,7 @@ Partial Public Class Lannerix
                     Msg(QueryTexts.GetString(741581127) & g_ficheroDBF & QueryTexts.GetString(741581125), QueryTexts.GetString(741581122), botones.OKOnly, iconos.Informacion, tipoMsg.msgGeneral, ErrorTexts.GetString(741581146), 0, True)
                 End If
             Else
-                CargarPresupuesto(g_id_presupuesto, False, Nothing, False, True)
+                LoadBudget(g_id_presupuesto, False, Nothing, False, True)
             End If
 
             ' Runs for both a new and a loaded quote. SearchButton is enabled after

@@ -12,7 +12,7 @@ Partial Public Class Lannerix
 
 
     'Imprimir presupuesto - copia cliente-
-    Private Sub OnPrintClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnPrintClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintButton.Click
         Try
             ' frmOpcionesImpresion gets the quotation Id and its number. Owner keeps the dialog
             ' above this form.
@@ -49,9 +49,9 @@ Partial Public Class Lannerix
             LoadRoundingPreference()
             ' The handler is detached so that resetting the discount to "0" does not run
             ' AplicarDescuentoEnImporte on the new quotation.
-            RemoveHandler Me.ValueBox.TextChanged, AddressOf AplicarDescuentoEnImporte
+            RemoveHandler Me.ValueBox.TextChanged, AddressOf txt_pem_importe_global_TextChanged
             Me.ValueBox.Text = "0"
-            AddHandler Me.ValueBox.TextChanged, AddressOf AplicarDescuentoEnImporte
+            AddHandler Me.ValueBox.TextChanged, AddressOf txt_pem_importe_global_TextChanged
             gg_dto = cEstrNoProcesado
             Me.NotesBox.Text = "0"
             Me.PathBox.Text = cEstrNoProcesado
@@ -174,14 +174,14 @@ Partial Public Class Lannerix
 
             ' Detached while the combos are reset, so that ComprobarDatosCambiadosEnPre does not
             ' treat the reset as a user change.
-            RemoveHandler CmbFPago.SelectedIndexChanged, AddressOf ComprobarDatosCambiadosEnPre
-            RemoveHandler CmbFEnvio.SelectedIndexChanged, AddressOf ComprobarDatosCambiadosEnPre
+            RemoveHandler CmbFPago.SelectedIndexChanged, AddressOf SaveComboSelection
+            RemoveHandler CmbFEnvio.SelectedIndexChanged, AddressOf SaveComboSelection
 
             Me.CmbFPago.SelectedValue = 0
             Me.CmbFEnvio.SelectedValue = 0
 
-            AddHandler CmbFPago.SelectedIndexChanged, AddressOf ComprobarDatosCambiadosEnPre
-            AddHandler CmbFEnvio.SelectedIndexChanged, AddressOf ComprobarDatosCambiadosEnPre
+            AddHandler CmbFPago.SelectedIndexChanged, AddressOf SaveComboSelection
+            AddHandler CmbFEnvio.SelectedIndexChanged, AddressOf SaveComboSelection
 
             Me.AgreeCheck.Checked = False
             Me.AgreeCheck.Enabled = False
@@ -268,7 +268,7 @@ Partial Public Class Lannerix
             gg_ad.Fill(ds, cEstrTabla)
             rellenarComboFPago()
 
-            RemoveHandler CmbFPago.SelectedIndexChanged, AddressOf ComprobarDatosCambiadosEnPre
+            RemoveHandler CmbFPago.SelectedIndexChanged, AddressOf SaveComboSelection
             ' -1 means the dialog chose no row. In that case the earlier selection is looked up by
             ' its text.
             If g_fpagoSelecc <> -1 Then
@@ -276,7 +276,7 @@ Partial Public Class Lannerix
             Else
                 Me.CmbFPago.SelectedIndex = Me.CmbFPago.FindString(selectedRowFPago.Row(1))
             End If
-            AddHandler CmbFPago.SelectedIndexChanged, AddressOf ComprobarDatosCambiadosEnPre
+            AddHandler CmbFPago.SelectedIndexChanged, AddressOf SaveComboSelection
         Catch ex As Exception
             escribirFicheroLog("Lannerix." & ex.TargetSite.Name & "/AddNewFPago: " & ex.ToString)
         End Try
@@ -300,7 +300,7 @@ Partial Public Class Lannerix
             gg_ad.Fill(ds, "FEnvio")
             rellenarcomboFEnvio()
 
-            RemoveHandler CmbFEnvio.SelectedIndexChanged, AddressOf ComprobarDatosCambiadosEnPre
+            RemoveHandler CmbFEnvio.SelectedIndexChanged, AddressOf SaveComboSelection
             ' -1 means the dialog chose no row. In that case the earlier selection is looked up by
             ' its text.
             If g_fenvioSelecc <> -1 Then
@@ -309,7 +309,7 @@ Partial Public Class Lannerix
                 Me.CmbFEnvio.SelectedIndex = Me.CmbFEnvio.FindString(selectedRowFEnvio.Row(1))
             End If
 
-            AddHandler CmbFEnvio.SelectedIndexChanged, AddressOf ComprobarDatosCambiadosEnPre
+            AddHandler CmbFEnvio.SelectedIndexChanged, AddressOf SaveComboSelection
         Catch ex As Exception
             escribirFicheroLog("Lannerix." & ex.TargetSite.Name & "/AddNewFEnvio: " & ex.ToString)
         End Try
@@ -317,7 +317,7 @@ Partial Public Class Lannerix
     End Sub
 #End Region
 #Region "promociones"
-    Private Sub OnAddPromotionClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnAddPromotionClick(ByVal sender As Object, ByVal e As EventArgs) Handles addPromotionsButton.Click
         Try
             If g_presupuestoConPedido Then
                 Msg("Esta acción no está permitida en el presupuesto actual",

@@ -1,0 +1,8 @@
+-- Manufacturers, for the catalogue screens (issue 10): the manufacturer list of the start
+-- (frmListadoFabricantes) and the manufacturer data window (frmDatosFabricantes). Main database.
+CREATE TABLE IF NOT EXISTS "010_TABLA_MAESTRA_FABRICANTES" (id INTEGER PRIMARY KEY, Fabricante TEXT);
+CREATE TABLE IF NOT EXISTS FABRICANTES (id_fabricante INTEGER PRIMARY KEY, nombre_fabricante TEXT, Nombre TEXT,
+  NombreComercial TEXT, CIF TEXT, Direccion TEXT, CP TEXT, Telefono TEXT, Fax TEXT, Email TEXT, Web TEXT,
+  Localidad INTEGER, Provincia INTEGER, Logotipo BLOB);
+INSERT OR IGNORE INTO "010_TABLA_MAESTRA_FABRICANTES" (id, Fabricante) VALUES (1, 'PRUEBA');
+INSERT OR IGNORE INTO FABRICANTES (id_fabricante, nombre_fabricante, Nombre, NombreComercial) VALUES (1, 'PRUEBA', 'Muebles Prueba', 'Muebles');

@@ -1,0 +1,248 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports nspaceLannerix
+Imports AppGlobals
+
+''' <summary>
+''' Customers, master data, company, configuration and users (issue 13), through the forms' own
+''' code on a database made from the shipped schema (db/customers.sql, then the other main-database
+''' scripts) through the Jet stand-in. Mensaje dialogs are answered by a timer, as a user would.
+''' </summary>
+<Collection("AppData")>
+Public Class CustomersTests
+    Implements IDisposable
+
+    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "lannerix-customers-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Directory.CreateDirectory(_dir)
+        File.WriteAllBytes(Path.Combine(_dir, "LanneRix.mdb"), {})
+        AppData.gg_ficheroLog = Path.Combine(_dir, "LanneRix.log")
+        AppData.gg_dsIdiomas = New DataSet
+        AppData.gg_usuario_lannerix = "test"
+        AppData.gg_cnLanneRix = Connection(Path.Combine(_dir, "LanneRix.mdb"))
+        AppData.gg_cnLanneRix.Open()
+        Dim db = AppContext.BaseDirectory
+        Do Until Directory.Exists(Path.Combine(db, "002_nspaceLannerix", "db"))
+            db = Path.GetDirectoryName(db.TrimEnd(Path.DirectorySeparatorChar))
+        Loop
+        db = Path.Combine(db, "002_nspaceLannerix", "db")
+        Run(File.ReadAllText(Path.Combine(db, "customers.sql")))
+        For Each script In Directory.GetFiles(db, "*.sql")
+            If {"customers.sql", "ejemplo.sql", "catalogo.sql", "idiomas.sql"}.Contains(Path.GetFileName(script)) Then Continue For
+            Run(File.ReadAllText(script))
+        Next
+    End Sub
+
+    Private Shared Function Connection(file As String) As Object
+        Return Activator.CreateInstance(GetType(AppData).Assembly.GetType("System.Data.OleDb.OleDbConnection"), "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & file)
+    End Function
+
+    Private Sub Run(sql As String)
+        For Each statement In sql.Split({";" & vbLf, ";" & vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+            Dim text = String.Join(vbLf, statement.Split({vbLf}, StringSplitOptions.None).Where(Function(l) Not l.TrimStart().StartsWith("--")))
+            If text.Trim().Length = 0 Then Continue For
+            Dim command = AppData.gg_cnLanneRix.CreateCommand()
+            command.CommandText = text
+            command.ExecuteNonQuery()
+        Next
+    End Sub
+
+    Private Function Scalar(sql As String) As Object
+        Dim command = AppData.gg_cnLanneRix.CreateCommand()
+        command.CommandText = sql
+        Return command.ExecuteScalar()
+    End Function
+
+    ''' <summary>A control by the form's field name (the designer may name it otherwise).</summary>
+    Private Shared Function Find(Of T As Control)(owner As Control, name As String) As T
+        Dim field = owner.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)
+        Return CType(If(field IsNot Nothing, field.GetValue(owner), owner.Controls.Find(name, True)(0)), T)
+    End Function
+
+    Private Shared Function [Call](target As Object, method As String, ParamArray args As Object()) As Object
+        Return target.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(target, args)
+    End Function
+
+    ''' <summary>Runs the action, answering each Mensaje with "Si"/"OK" (yes) or "Cancelar"; gives the texts shown.</summary>
+    Private Shared Function Answering(yes As Boolean, action As Action) As List(Of String)
+        Dim shown As New List(Of String)
+        Using t As New Timer With {.Interval = 100}
+            AddHandler t.Tick, Sub()
+                                   For Each m In Application.OpenForms.OfType(Of Mensaje)().ToList()
+                                       shown.Add(Find(Of Label)(m, "lblTextoMsg").Text)
+                                       Dim buttons = m.Controls.Find("FlowLayoutPanel1", True)(0).Controls.OfType(Of Button)().Where(Function(b) b.Visible)
+                                       Dim pick = If(yes, buttons.FirstOrDefault(Function(b) b.Text = "Si" OrElse b.Text = "OK"), buttons.FirstOrDefault(Function(b) b.Text = "Cancelar"))
+                                       If pick Is Nothing Then pick = buttons.First()
+                                       pick.PerformClick()
+                                   Next
+                               End Sub
+            t.Start()
+            action()
+        End Using
+        Return shown
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        AppData.gg_cnLanneRix.Close()
+    End Sub
+
+    <Fact>
+    Public Sub MensajeAnswersSiOkAndCancel()
+        Dim answer As Mensaje.respuesta
+        Answering(True, Sub() answer = DataLayer.DL_General.Msg("¿Seguro?", "t", DataLayer.DL_General.botones.YesNo, DataLayer.DL_General.iconos.Pregunta))
+        Assert.Equal(Mensaje.respuesta.si, answer)
+        Answering(False, Sub() answer = DataLayer.DL_General.Msg("¿Seguro?", "t", DataLayer.DL_General.botones.YesNo, DataLayer.DL_General.iconos.Pregunta))
+        Assert.Equal(Mensaje.respuesta.no, answer)
+        Answering(True, Sub() answer = DataLayer.DL_General.Msg("Hecho", "t", DataLayer.DL_General.botones.OKOnly, DataLayer.DL_General.iconos.Informacion))
+        Assert.Equal(Mensaje.respuesta.ok, answer)
+    End Sub
+
+    <Fact>
+    Public Sub ShippingMethodsAreAddedRefusedTwiceAndKeptWhileAClientUsesThem()
+        Using frm As New frmAgregarFenvio
+            frm.Show()
+            Dim box = Find(Of TextBox)(frm, "txtFEnvio")
+            box.Text = "Agencia"
+            [Call](frm, "guardar")
+            box.Text = "Correo"
+            [Call](frm, "guardar")
+            Assert.Equal(2L, Scalar("SELECT COUNT(*) FROM Fenvio"))
+            box.Text = "Correo"
+            Dim shown = Answering(True, Sub() [Call](frm, "guardar"))
+            Assert.Contains("Ya existe", shown.Single())
+            Assert.Equal(2L, Scalar("SELECT COUNT(*) FROM Fenvio"))
+
+            Dim list = Find(Of ListBox)(frm, "ltbFEnvio")
+            Run("INSERT INTO Cliente VALUES (1, " & Scalar("SELECT idFenvio FROM Fenvio WHERE FEnvio = 'Agencia'").ToString & ");")
+            list.SelectedIndex = 0
+            shown = Answering(True, Sub() [Call](frm, "eliminar"))
+            Assert.Contains("asignada a algún cliente", shown.Single())
+            list.SelectedIndex = 1
+            Assert.Contains("¿Desea borrar", Answering(True, Sub() [Call](frm, "eliminar")).Single())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PaymentMethodsAreAddedRefusedTwiceAndKeptWhileAClientHasThem()
+        Using frm As New frmAgregarFpago
+            frm.Show()
+            Dim box = Find(Of TextBox)(frm, "txtFPago")
+            Dim list = Find(Of ListBox)(frm, "ltbFPago")
+            box.Text = "Contado"
+            [Call](frm, "btnConfirmarEdicionFPago")
+            box.Text = "Recibo"
+            [Call](frm, "btnConfirmarEdicionFPago")
+            Assert.Equal(2L, Scalar("SELECT COUNT(*) FROM FPago"))
+            box.Text = "Recibo"
+            Assert.Contains("ya existe", Answering(True, Sub() [Call](frm, "btnConfirmarEdicionFPago")).Single())
+
+            Run("INSERT INTO CLIENTES (id, fpa) VALUES (7, 1);")
+            list.SelectedIndex = 0
+            Assert.Contains("asociada a algún cliente", Answering(True, Sub() [Call](frm, "eliminarFPago")).Single())
+            list.SelectedIndex = 1
+            Assert.Contains("¿Está seguro", Answering(True, Sub() [Call](frm, "eliminarFPago")).Single())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ProvincesAndTownsAreAddedAndKeptWhileSomethingUsesThem()
+        Using frm As New frmAgregarProvincia
+            frm.Show()
+            Dim box = Find(Of TextBox)(frm, "txtProvincia")
+            [Call](frm, "ClearProvinceInput")
+            box.Text = "Teruel"
+            [Call](frm, "botonOK")
+            Assert.Equal("Teruel", Scalar("SELECT provinciaNombre FROM tblProvincias"))
+            [Call](frm, "ClearProvinceInput")
+            box.Text = "Teruel"
+            Assert.Contains("Ya existe", Answering(True, Sub() [Call](frm, "botonOK")).Single())
+            Assert.Equal(1L, Scalar("SELECT COUNT(*) FROM tblProvincias"))
+        End Using
+
+        Using frm As New frmAgregarLocalidad
+            frm.g_indice_provincia = 1
+            frm.Show()
+            Dim box = Find(Of TextBox)(frm, "txtLocalidad")
+            box.Text = "Alcañiz"
+            [Call](frm, "GuardarRecord")
+            Assert.Equal("Alcañiz", Scalar("SELECT poblacionNombre FROM tblPoblaciones WHERE ProvinciaID = 1"))
+            Run("INSERT INTO CLIENTES (id, dirloc) VALUES (3, 1);")
+            Find(Of ListBox)(frm, "ltbLocalidades").SelectedIndex = 0
+            Assert.Contains("asignada a algún cliente", Answering(True, Sub() [Call](frm, "EliminarRecordLocalidades")).Single())
+            Assert.Equal(1L, Scalar("SELECT COUNT(*) FROM tblPoblaciones"))
+        End Using
+
+        Using frm As New frmAgregarProvincia
+            frm.Show()
+            Find(Of ListBox)(frm, "ltbProvincias").SelectedIndex = 0
+            Assert.Contains("poblaciones", Answering(True, Sub() [Call](frm, "botonBorrar")).Single())
+            Assert.Equal(1L, Scalar("SELECT COUNT(*) FROM tblProvincias"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CustomersAreListedByNameAndAnEmptyNameIsRefused()
+        Run("INSERT INTO CLIENTES (cod_cli, nom_cli, prov_cli, loc_cli) VALUES ('C2', 'Zoe', 'Teruel', 'Alcañiz');" & vbLf &
+            "INSERT INTO CLIENTES (cod_cli, nom_cli, prov_cli, loc_cli) VALUES ('C1', 'Ana', 'Huesca', 'Jaca');")
+        Using frm As New frmAgregarCliente
+            frm.Show()
+            Dim list = Find(Of ListView)(frm, "ClientList")
+            Assert.Equal({"Ana", "Zoe"}, list.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
+
+            ' A province in the filter leaves only its clients' towns.
+            Dim provinces = Find(Of ComboBox)(frm, "StateCombo")
+            Dim towns = Find(Of ComboBox)(frm, "CityCombo")
+            provinces.SelectedValue = "Huesca"
+            Assert.Equal({"", "Jaca"}, CType(towns.DataSource, DataView).Cast(Of DataRowView).Select(Function(r) r("loc_cli").ToString))
+
+            Find(Of TextBox)(frm, "CodeTextBox").Text = "C3"
+            Find(Of TextBox)(frm, "SearchInput").Text = ""
+            Assert.False(CBool([Call](frm, "SaveClient", False)))
+            Assert.Equal(2L, Scalar("SELECT COUNT(*) FROM CLIENTES"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CustomersExportToExcelAndClosingQuitsIt()
+        Run("INSERT INTO CliPresClientes (cli_cod, cli_dna) VALUES ('C1', 'Ana');" & vbLf & "INSERT INTO CliPresClientes (cli_cod, cli_dna) VALUES ('C2', 'Zoe');")
+        Dim csv = Path.Combine(Path.GetTempPath(), "Criterios.csv")
+        File.Delete(csv)
+        Dim frm As New frmAgregarCliente
+        frm.Show()
+        CType(Find(Of GroupBox)(frm, "OptionsGroup").Controls(0), CheckBox).Checked = True
+        [Call](frm, "ExportToExcel")
+        Assert.True(File.Exists(csv))
+        Assert.Equal(2 + 5, File.ReadAllLines(csv).Length) ' the two clients' rows below the headings
+        File.Delete(csv)
+        frm.Close()
+        Assert.True(frm.IsDisposed)
+        Assert.True(File.Exists(csv)) ' closing quits Excel, which saves its workbook again
+    End Sub
+
+    <Fact>
+    Public Sub ConfigurationListsTheLanguagesAndTurnsFtpOnAndOff()
+        Dim languages = Path.Combine(_dir, "Idiomas.mdb")
+        File.WriteAllBytes(languages, {})
+        AppData.gg_cnIdiomas = Connection(languages)
+        AppData.gg_cnIdiomas.Open()
+        Dim command = AppData.gg_cnIdiomas.CreateCommand()
+        command.CommandText = "CREATE TABLE IDIOMAS (ID INTEGER PRIMARY KEY, SPANISH TEXT, ENGLISH TEXT)"
+        command.ExecuteNonQuery()
+        AppData.gg_LanguageDeco = ""
+        AppData.gg_idiomaBBDDPreferencias = "ENGLISH"
+        Using frm As New frmConfiguracion
+            frm.Show()
+            [Call](frm, "cargarIdiomas")
+            Dim list = Find(Of CheckedListBox)(frm, "CheckedListLanguages")
+            Assert.Equal({"SPANISH", "ENGLISH"}, list.Items.Cast(Of String))
+            Assert.Equal({"ENGLISH"}, list.CheckedItems.Cast(Of String))
+
+            Dim ftp = Find(Of CheckBox)(frm, "CheckConnectionType")
+            ftp.Checked = True
+            Assert.False(AppData.gg_conexion_activa_ftp)
+            ftp.Checked = False
+            Assert.True(AppData.gg_conexion_activa_ftp)
+        End Using
+    End Sub
+End Class

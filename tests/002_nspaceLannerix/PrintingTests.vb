@@ -1,0 +1,146 @@
+Imports System.Text.RegularExpressions
+Imports System.Windows.Forms
+Imports Microsoft.Win32
+Imports nspaceLannerix
+Imports AppGlobals
+
+''' <summary>
+''' Printing and e-mail (issue 12): a quote's report sent from the report viewer by e-mail, through
+''' the viewer's and the e-mail window's own code, on a database made from the shipped schema and
+''' against the SMTP sink (stubs/SmtpSink). The program's dialogs are answered as a user would.
+''' </summary>
+<Collection("AppData")>
+Public Class PrintingTests
+    Implements IDisposable
+
+    Private Const CorreoKey As String = "Software\LorraTro\LanneRix\Correo"
+    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "lannerix-printing-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly _sink As SmtpSink.Sink
+
+    Public Sub New()
+        Directory.CreateDirectory(_dir)
+        If Environment.GetEnvironmentVariable("MONO_REGISTRY_PATH") Is Nothing Then Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Path.Combine(_dir, "registry"))
+        File.WriteAllBytes(Path.Combine(_dir, "LanneRix.mdb"), {})
+        AppData.gg_ficheroLog = Path.Combine(_dir, "LanneRix.log")
+        AppData.gg_rutaTmpLanneRix = _dir
+        AppData.gg_dsIdiomas = New DataSet
+        AppData.gg_cnLanneRix = Activator.CreateInstance(GetType(AppData).Assembly.GetType("System.Data.OleDb.OleDbConnection"), "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(_dir, "LanneRix.mdb"))
+        AppData.gg_cnLanneRix.Open()
+        Dim db = AppContext.BaseDirectory
+        Do Until Directory.Exists(Path.Combine(db, "002_nspaceLannerix", "db"))
+            db = Path.GetDirectoryName(db.TrimEnd(Path.DirectorySeparatorChar))
+        Loop
+        For Each script In Directory.GetFiles(Path.Combine(db, "002_nspaceLannerix", "db"), "*.sql")
+            If {"ejemplo.sql", "catalogo.sql", "idiomas.sql"}.Contains(Path.GetFileName(script)) Then Continue For
+            Run(File.ReadAllText(script))
+        Next
+        Run("INSERT INTO EMPRESA (Nombre, EmailEmpresa) VALUES ('Decoraciones Sur', 'tienda@sur.test');
+INSERT INTO PRESUPUESTOS (ID, CODIGO, TITULO, TOTAL, TOTAL_CON_IVA) VALUES (1, 'P-0001', 'Salón', 1500, 1815);
+INSERT INTO LINEAS_DETALLE (id, id_presupuesto, ref, des, cantidad, precio, importe) VALUES (1, 1, 'MES-01', 'Mesa de roble', 1, 900, 900);
+INSERT INTO LINEAS_DETALLE (id, id_presupuesto, ref, des, cantidad, precio, importe) VALUES (2, 1, 'SIL-02', 'Silla tapizada', 4, 150, 600);")
+        _sink = New SmtpSink.Sink(0, Path.Combine(_dir, "mails"))
+        Registry.LocalMachine.DeleteSubKeyTree(CorreoKey, False)
+    End Sub
+
+    Private Sub Run(sql As String)
+        For Each statement In sql.Split({";" & vbLf, ";" & vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+            Dim text = String.Join(vbLf, statement.Split({vbLf}, StringSplitOptions.None).Where(Function(l) Not l.TrimStart().StartsWith("--")))
+            If text.Trim().Length = 0 Then Continue For
+            Dim command = AppData.gg_cnLanneRix.CreateCommand()
+            command.CommandText = text
+            command.ExecuteNonQuery()
+        Next
+    End Sub
+
+    Private Function Query(sql As String, name As String) As DataTable
+        Dim table As New DataTable(name)
+        Dim adapter As Object = Activator.CreateInstance(GetType(AppData).Assembly.GetType("System.Data.OleDb.OleDbDataAdapter"), sql, AppData.gg_cnLanneRix)
+        adapter.Fill(table)
+        Return table
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _sink.Stop()
+        Registry.LocalMachine.DeleteSubKeyTree(CorreoKey, False)
+        AppData.gg_cnLanneRix.Close()
+        Directory.Delete(_dir, True)
+    End Sub
+
+    ''' <summary>
+    ''' Opens the viewer on quote 1's report (its rows as the quote's print path hands them to the
+    ''' report) and clicks "send by e-mail"; the e-mail window that opens is sent to <paramref name="para"/>
+    ''' and every message box is answered yes/OK. True when the e-mail window opened.
+    ''' </summary>
+    Private Function SendQuoteFromViewer(para As String) As Boolean
+        Dim data As New DataSet
+        data.Tables.Add(Query("SELECT CODIGO, TITULO, TOTAL, TOTAL_CON_IVA FROM PRESUPUESTOS WHERE ID = 1", "PRESUPUESTOS"))
+        data.Tables.Add(Query("SELECT ref, des, cantidad, precio, importe FROM LINEAS_DETALLE WHERE id_presupuesto = 1 ORDER BY id", "LINEAS_DETALLE"))
+        Dim report As New listadoPresupuesto
+        report.SetDataSource(data)
+        Dim sent = False
+        Dim answer As EventHandler =
+            Sub(s, e)
+                For Each open In Application.OpenForms.Cast(Of Form).ToList()
+                    If TypeOf open Is frmEnvioMail AndAlso Not sent Then
+                        sent = True
+                        open.Controls.Find("txtPara", True)(0).Text = para
+                        CType(open.Controls.Find("btnEnviarMail", True)(0), Button).PerformClick()
+                        open.Close()
+                    ElseIf open.GetType().Name = "MessageBoxForm" Then
+                        open.Close()
+                    ElseIf TypeOf open Is Mensaje Then
+                        Dim buttons = open.Controls.Find("btn2", True).Concat(open.Controls.Find("Ok", True)).Cast(Of Button)
+                        buttons.First(Function(b) b.Visible).PerformClick()
+                        open.Close()
+                    End If
+                Next
+            End Sub
+        AddHandler Application.Idle, answer
+        Try
+            Using viewer As New frmImprimir("1")
+                viewer.g_tipo_Listado = "presupuestos"
+                viewer.g_num_Listado = "P-0001"
+                viewer.g_listadoPresupuesto = report
+                viewer.Show()
+                CType(viewer.Controls.Find("btnEnviarEmail", True)(0), Button).PerformClick()
+            End Using
+        Finally
+            RemoveHandler Application.Idle, answer
+        End Try
+        Return sent
+    End Function
+
+    <Fact>
+    Public Sub QuoteSentFromTheViewerReachesTheMailServerWithItsLinesAndTotalsAttachedAndIsLogged()
+        Using key = Registry.LocalMachine.CreateSubKey(CorreoKey)
+            key.SetValue("servidorSMTP", "127.0.0.1:" & _sink.Port)
+            key.SetValue("cuenta_correo_informes", "informes@sur.test")
+        End Using
+
+        Assert.True(SendQuoteFromViewer("cliente@casa.test"))
+
+        Dim mails = Directory.GetFiles(Path.Combine(_dir, "mails"), "*.eml")
+        Assert.Single(mails)
+        Dim mail = File.ReadAllText(mails(0))
+        Assert.Contains("cliente@casa.test", mail)
+        Assert.Contains("informes@sur.test", mail)
+        Dim attached = Regex.Match(mail, "Content-Disposition: attachment[^\r\n]*(\r\n[^\r\n]+)*\r\n\r\n(?<data>[A-Za-z0-9+/=\r\n]+)", RegexOptions.IgnoreCase)
+        Assert.True(attached.Success, "no attachment")
+        Dim export = Text.Encoding.UTF8.GetString(Convert.FromBase64String(attached.Groups("data").Value.Replace(vbCrLf, "")))
+        Assert.Contains("MES-01" & vbTab & "Mesa de roble" & vbTab & "1" & vbTab & "900" & vbTab & "900", export)
+        Assert.Contains("SIL-02" & vbTab & "Silla tapizada" & vbTab & "4" & vbTab & "150" & vbTab & "600", export)
+        Assert.Contains("P-0001" & vbTab & "Salón" & vbTab & "1500" & vbTab & "1815", export)
+        Dim log = Query("SELECT id_doc, email, tipo_doc FROM registro_envios_email", "log")
+        Assert.Equal({"1 cliente@casa.test presupuestos"}, log.Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)))
+    End Sub
+
+    <Fact>
+    Public Sub WithoutMailSettingsTheSendFailsAndWithoutTheCompanysEmailTheMailWindowDoesNotOpen()
+        Assert.True(SendQuoteFromViewer("cliente@casa.test"))
+        Assert.False(Directory.EnumerateFiles(Path.Combine(_dir, "mails")).Any())
+        Assert.Equal(0, Query("SELECT * FROM registro_envios_email", "log").Rows.Count)
+
+        Run("UPDATE EMPRESA SET EmailEmpresa = NULL")
+        Assert.False(SendQuoteFromViewer("cliente@casa.test"))
+    End Sub
+End Class

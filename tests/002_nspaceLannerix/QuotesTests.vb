@@ -1,0 +1,123 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports nspaceLannerix
+Imports AppGlobals
+
+''' <summary>
+''' Quotes, orders and payments on account (issue 11), through the screens' own code on a database
+''' made from the shipped schema (002_nspaceLannerix/db/*.sql) through the Jet stand-in.
+''' </summary>
+<Collection("AppData")>
+Public Class QuotesTests
+    Implements IDisposable
+
+    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "lannerix-quotes-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Directory.CreateDirectory(_dir)
+        File.WriteAllBytes(Path.Combine(_dir, "LanneRix.mdb"), {}) ' an empty file is an empty SQLite database
+        AppData.gg_ficheroLog = Path.Combine(_dir, "LanneRix.log")
+        AppData.gg_dsIdiomas = New DataSet ' as the start leaves it with no translations
+        ' The program's own (stand-in) OleDbConnection: System.Data holds one of the same name.
+        AppData.gg_cnLanneRix = Activator.CreateInstance(GetType(AppData).Assembly.GetType("System.Data.OleDb.OleDbConnection"), "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(_dir, "LanneRix.mdb"))
+        AppData.gg_cnLanneRix.Open()
+        Dim db = AppContext.BaseDirectory
+        Do Until Directory.Exists(Path.Combine(db, "002_nspaceLannerix", "db"))
+            db = Path.GetDirectoryName(db.TrimEnd(Path.DirectorySeparatorChar))
+        Loop
+        ' The main database's schema: every script but the example data and the other databases'.
+        For Each script In Directory.GetFiles(Path.Combine(db, "002_nspaceLannerix", "db"), "*.sql")
+            If {"ejemplo.sql", "catalogo.sql", "idiomas.sql"}.Contains(Path.GetFileName(script)) Then Continue For
+            Run(File.ReadAllText(script))
+        Next
+    End Sub
+
+    Private Sub Run(sql As String)
+        For Each statement In sql.Split({";" & vbLf, ";" & vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+            Dim text = String.Join(vbLf, statement.Split({vbLf}, StringSplitOptions.None).Where(Function(l) Not l.TrimStart().StartsWith("--")))
+            If text.Trim().Length = 0 Then Continue For
+            Dim command = AppData.gg_cnLanneRix.CreateCommand()
+            command.CommandText = text
+            command.ExecuteNonQuery()
+        Next
+    End Sub
+
+    Private Shared Function Find(Of T As Control)(owner As Control, name As String) As T
+        Return CType(owner.Controls.Find(name, True)(0), T)
+    End Function
+
+    Private Shared Sub Raise(target As Control, method As String, args As EventArgs)
+        target.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {args})
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        AppData.gg_cnLanneRix.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SearchListsCustomersByNameAndEnterOrEscapeHandsBackTheChoice()
+        Run("INSERT INTO t_clientes VALUES (1, 'Luis');" & vbLf & "INSERT INTO t_clientes VALUES (2, 'Andrés');" & vbLf & "INSERT INTO t_clientes VALUES (3, 'Ana');")
+        AppData.gg_busca_por = "cliente"
+        AppData.gg_busca_nombre = ""
+        Using frm As New frmBuscar
+            frm.Show()
+            Dim list = Find(Of ListView)(frm, "lstListado")
+            Assert.Equal({"3 Ana", "2 Andrés", "1 Luis"}, list.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & " " & i.SubItems(1).Text))
+            Raise(list, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+            Assert.Equal(3, AppData.gg_id_cliente)
+            Assert.Equal("Ana", AppData.gg_busca_nombre)
+        End Using
+
+        AppData.gg_busca_por = "comercial"
+        AppData.gg_id_comercial = 5
+        Using frm As New frmBuscar
+            frm.Show()
+            Dim list = Find(Of ListView)(frm, "lstListado")
+            Assert.Empty(list.Items)
+            Raise(list, "OnKeyDown", New KeyEventArgs(Keys.Escape))
+            Assert.Equal(-1, AppData.gg_id_comercial)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PaymentAmountTakesDigitsAndOneDecimalSeparatorUnlessOnlyWholeAmounts()
+        Dim line As New LineaEntregaCuenta
+        Dim box = Find(Of TextBox)(line, "txtLineaImporte")
+        Dim accepted = Function(c As Char)
+                           Dim e As New KeyPressEventArgs(c)
+                           Raise(box, "OnKeyPress", e)
+                           Return Not e.Handled
+                       End Function
+        AppData.gg_separadorDecimal = ","c
+        AppData.gg_soloEnteros = True
+        Assert.True(accepted("7"c))
+        Assert.False(accepted(","c))
+        Assert.True(accepted(ChrW(8)))
+
+        AppData.gg_soloEnteros = False
+        box.Text = "12"
+        Assert.True(accepted(","c))
+        box.Text = "12,5"
+        Assert.False(accepted(","c))
+        Assert.False(accepted("a"c))
+    End Sub
+
+    <Fact>
+    Public Sub DuplicateCodeOfAQuoteWithAnOpenOrderCannotBeUpdatedOverAFreeCodeCan()
+        AppData.gg_id_usuario = 1
+        Run("INSERT INTO presupuestos_cab VALUES ('P-1', 1, 'C1');" & vbLf & "INSERT INTO pedidos_cab VALUES ('O-1', 'P-1', 1, 0);" & vbLf &
+            "INSERT INTO presupuestos_cab VALUES ('P-2', 2, 'C2');" & vbLf & "INSERT INTO pedidos_cab VALUES ('O-2', 'P-2', 2, 0);")
+        Using frm As New frmPresupuestoDuplicado("P-1", "")
+            frm.Show()
+            Assert.False(Find(Of Button)(frm, "btnActualizar").Enabled)
+            Assert.Contains("pedido [P-1]", Find(Of Label)(frm, "lblTexto").Text)
+        End Using
+        ' P-2 is another user's: for this user the code is free.
+        Using frm As New frmPresupuestoDuplicado("P-2", "")
+            frm.Show()
+            Assert.True(Find(Of Button)(frm, "btnActualizar").Enabled)
+            Assert.Contains("duplicado", Find(Of Label)(frm, "lblTexto").Text)
+        End Using
+    End Sub
+
+End Class
