@@ -391,8 +391,11 @@ Public Class frmAgregarFenvio
                     ' selection.
                     Dim vl_nregistro As Integer = ltbFEnvio.SelectedIndex 'Se guarda la longitud de la selección realizada
 
+                    ' The list is bound to the table: Delete moves its selection, whose handler reloads the data.
+                    RemoveHandler ltbFEnvio.SelectedIndexChanged, AddressOf ltbFEnvio_SelectedIndexChanged
                     _dataSet.Tables("Fenvio").Rows(ltbFEnvio.SelectedIndex).Delete() 'Borrando registro
                     SharedState.gg_adFEnvio.Update(_dataSet, "Fenvio") 'Guardar los cambios al dataset
+                    AddHandler ltbFEnvio.SelectedIndexChanged, AddressOf ltbFEnvio_SelectedIndexChanged
 
                     If ltbFEnvio.Items.Count > 0 Then 'Controlar que exista algun elemento en el combo para poder asignarle el índice
 

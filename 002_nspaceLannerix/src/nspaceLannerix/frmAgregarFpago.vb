@@ -423,8 +423,11 @@ Partial Public Class frmAgregarFpago
                     CurrentCommand = New OleDbCommand("DELETE FROM fpagoXcliente WHERE fpago_id = " & idFPago, gg_cnLanneRix)
 
                     CurrentCommand.ExecuteNonQuery()
+                    ' The list is bound to the table: Delete moves its selection, whose handler reloads the data.
+                    RemoveHandler ltbFPago.SelectedIndexChanged, AddressOf ltbFPago_SelectedIndexChanged
                     _paymentData.Tables(tFPago).Rows(indexSelected).Delete()
                     gg_adFPago.Update(_paymentData, tFPago)
+                    AddHandler ltbFPago.SelectedIndexChanged, AddressOf ltbFPago_SelectedIndexChanged
                     cargarFPagos()
 
                     If Me.ltbFPago.Items.Count > 0 Then

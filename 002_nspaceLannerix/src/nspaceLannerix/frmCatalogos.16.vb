@@ -153,7 +153,7 @@ Partial Public Class frmCatalogos
 
                     anyadido = CBool(fil(0).Item("a"))
                     codgen = CStr(fil(0)(""))
-                    codprov = gg_frm_lannerix.txtProveedor.Text
+                    codprov = gg_frm_lannerix.txtFabricanteLinea.Text
                     costes = CStr(fil(0)(""))
                     cod_art = CStr(fil(0)(""))
                     res = CStr(fil(0)(""))
@@ -302,7 +302,7 @@ Partial Public Class frmCatalogos
                             For j = 0 To cantidad - 1
                                 If _finishItems(idx) <> row("") Then
                                     If cantidad > 1 Then
-                                        nuevaFila = BuildDetailRow(row)
+                                        nuevaFila = BuildDetailRow(row, g_nombre_catalogo, _catalogId)
                                         If nuevaFila IsNot Nothing Then
                                             nuevaFila("") = _catalogItems(idx)
                                             nuevaFila("") = _finishItems(idx)

@@ -13,7 +13,7 @@ Partial Public Class frmCatalogos
     ''' it. Each row.Item value is converted to the declared type of its variable. A DBNull in a
     ''' column read as String, Integer or Boolean throws, and the function then returns Nothing.
     ''' </summary>
-    Private Function BuildDetailRow(ByVal row As DataRow) As DataRow
+    Friend Shared Function BuildDetailRow(ByVal row As DataRow, ByVal g_nombre_catalogo As String, ByVal _catalogId As Integer) As DataRow
         Try
             Dim dt_NuevaLinea As DataRow
             ' NewRow only gives the row this table's schema. The row is not in the table until the
@@ -164,7 +164,7 @@ Partial Public Class frmCatalogos
             dt_NuevaLinea(AppGlobals.ErrorTexts.GetString(741581110)) = lv_id_detalle_presupuesto
             dt_NuevaLinea(AppGlobals.MessageTexts.GetString(741581163)) = lv_id_presupuesto
             dt_NuevaLinea(AppStrings.MiscTexts.GetString(741581180)) = lv_orden
-            dt_NuevaLinea(AppGlobals.CaptionTexts.GetString(741581092)) = Me.g_nombre_catalogo
+            dt_NuevaLinea(AppGlobals.CaptionTexts.GetString(741581092)) = g_nombre_catalogo
             dt_NuevaLinea(AppStrings.SqlTexts.GetString(741581182)) = lv_codigo_catalogo
             dt_NuevaLinea(AppStrings.ConfigTexts.GetString(741581175)) = lv_codigo_familia
             dt_NuevaLinea(AppGlobals.PromptTexts.GetString(741581204)) = lv_codigo_articulo_albaran

@@ -308,7 +308,7 @@ Namespace nspaceLannerix
                 AppGlobals.AppData.gg_ad = New OleDbDataAdapter(AppStrings.MiscTexts.GetString(741581208) & CStr(catalogId) & AppStrings.SqlTexts.GetString(741581717), AppGlobals.AppData.gg_cnLanneRix)
                 AppGlobals.AppData.gg_ad.Fill(AppGlobals.AppData.gg_dsLineasDetalle, AppGlobals.ErrorTexts.GetString(741581152))
                 ' Totals are recalculated only after the detail lines have been reloaded.
-                AppGlobals.AppData.gg_frm_lannerix.LoadDetailLines(_catalogId, True, g_control, False, True)
+                AppGlobals.AppData.gg_frm_lannerix.LoadDetailLines(_catalogId, True, g_control, False)
                 AppGlobals.AppData.gg_frm_lannerix.LoadBudgetTotals(False)
                 ' The confirmation text includes a column value from sourceRow.
                 DataLayer.DL_General.Msg(AppGlobals.QueryTexts.GetString(741581429) & sourceRow(AppGlobals.PromptTexts.GetString(741581251)) & AppStrings.MiscTexts.GetString(741581380),

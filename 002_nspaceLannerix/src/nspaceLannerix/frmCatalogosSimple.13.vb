@@ -291,7 +291,7 @@ Partial Public Class frmCatalogosSimple
 
                                     If count > 1 Then
 
-                                        newRow = BuildDetailRow(lineRow)
+                                        newRow = frmCatalogos.BuildDetailRow(lineRow, g_nombre_catalogo, _catalogId)
 
                                         If newRow IsNot Nothing Then
 

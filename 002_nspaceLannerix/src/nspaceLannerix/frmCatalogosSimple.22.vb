@@ -258,13 +258,15 @@ Partial Public Class frmCatalogosSimple
         End Property
 
         ''' <summary>
-        ''' Id is fixed by the constructor and has no setter; the parameterless constructor leaves
-        ''' it at 0.
+        ''' The parameterless constructor leaves Id at 0; the code stores a price total in it.
         ''' </summary>
-        Friend ReadOnly Property Id() As Integer
+        Friend Property Id() As Integer
             Get
                 Return _id
             End Get
+            Set(ByVal value As Integer)
+                _id = value
+            End Set
         End Property
 
         Friend Property Finishes() As ArrayList
@@ -321,10 +323,13 @@ Partial Public Class frmCatalogosSimple
             End Set
         End Property
 
-        Friend ReadOnly Property Category() As String
+        Friend Property Category() As String
             Get
                 Return _category
             End Get
+            Set(ByVal value As String)
+                _category = value
+            End Set
         End Property
 
         Friend Property Group() As String
@@ -432,10 +437,13 @@ Partial Public Class frmCatalogosSimple
             End Get
         End Property
 
-        Friend ReadOnly Property Catalog() As String
+        Friend Property Catalog() As String
             Get
                 Return _catalog
             End Get
+            Set(ByVal value As String)
+                _catalog = value
+            End Set
         End Property
 
         Friend Property Code() As String
@@ -493,7 +501,7 @@ Partial Public Class frmCatalogosSimple
         End Property
 
         ''' <summary>
-        ''' No code shown assigns _name, so this returns Nothing unless set elsewhere in the class.
+        ''' Nothing until SetName stores a name.
         ''' </summary>
         Friend ReadOnly Property Name() As String
             Get
@@ -693,8 +701,7 @@ Partial Public Class frmCatalogosSimple
                        ByRef p_tipo As Integer)
             _code = p_num_am
             _name = p_factor
-            ' Name and DisplayName both start as p_factor; only DisplayName can be changed, so
-            ' Name keeps the original value.
+            ' Name and DisplayName both start as p_factor.
             _displayName = p_factor
             _description = p_clave
             _finishes = p_acabado
@@ -707,10 +714,13 @@ Partial Public Class frmCatalogosSimple
             End Get
         End Property
 
-        Friend ReadOnly Property Name() As String
+        Friend Property Name() As String
             Get
                 Return _name
             End Get
+            Set(ByVal value As String)
+                _name = value
+            End Set
         End Property
 
         Friend Property DisplayName() As String

@@ -164,14 +164,14 @@ Partial Public Class frmCatalogosSimple
                     ' The finishes are copied to the selected node and to its direct children
                     ' only. Deeper descendants keep their previous finishes.
                     If Me.SecondaryTree.SelectedNode.GetNodeCount(False) > 0 Then
-                        DirectCast(Me.SecondaryTree.SelectedNode.Tag, Acabados).Finishes = hash
-                        DirectCast(Me.SecondaryTree.SelectedNode.Tag, Acabados).SelectedFinishes = listhijah
+                        DirectCast(Me.SecondaryTree.SelectedNode.Tag, Acabados).SelectedFinishes = hash
+                        DirectCast(Me.SecondaryTree.SelectedNode.Tag, Acabados).Finishes = listhijah
 
                         For i As Integer = 0 To Me.SecondaryTree.SelectedNode.GetNodeCount(False) - 1
 
-                            DirectCast(Me.SecondaryTree.SelectedNode.Nodes(i).Tag, Acabados).Finishes = hash
+                            DirectCast(Me.SecondaryTree.SelectedNode.Nodes(i).Tag, Acabados).SelectedFinishes = hash
 
-                            DirectCast(Me.SecondaryTree.SelectedNode.Nodes(i).Tag, Acabados).SelectedFinishes = listhijah
+                            DirectCast(Me.SecondaryTree.SelectedNode.Nodes(i).Tag, Acabados).Finishes = listhijah
 
                             ' Reference, Id and Summary come from the selected node, not from the
                             ' child. Every child therefore receives the same price.
@@ -207,8 +207,8 @@ Partial Public Class frmCatalogosSimple
                     ElseIf Me.SecondaryTree.Nodes.Count > 0 Then
                         Dim nodo As TreeNode = Me.SecondaryTree.SelectedNode
 
-                        DirectCast(nodo.Tag, Acabados).Finishes = hash
-                        DirectCast(nodo.Tag, Acabados).SelectedFinishes = listhijah
+                        DirectCast(nodo.Tag, Acabados).SelectedFinishes = hash
+                        DirectCast(nodo.Tag, Acabados).Finishes = listhijah
 
                         referencia = DirectCast(Me.SecondaryTree.SelectedNode.Tag, Acabados).Reference
                         idNodo = DirectCast(Me.SecondaryTree.SelectedNode.Tag, Acabados).Id

@@ -868,7 +868,7 @@ Public Class frmOpcionesEspecial
                         subconjunto_importe += dtaux("Importe")
                     Next
                     gg_ldCompo.importe = DataLayer.DL_General.soloEnteros(subconjunto_importe)
-                    gg_ldCompo.TxtLineaImporte.Text = DataLayer.DL_General.soloEnteros(subconjunto_importe)
+                    gg_ldCompo.TxtLineaImporteNeto.Text = DataLayer.DL_General.soloEnteros(subconjunto_importe)
                 End If
             Else
                 ' Nothing is written back when the displayed total equals the line's stored
@@ -929,7 +929,7 @@ Public Class frmOpcionesEspecial
                         subconjunto_importe += dtaux("Importe")
                     Next
                     gg_ldCompo.importe = DataLayer.DL_General.soloEnteros(subconjunto_importe)
-                    gg_ldCompo.TxtLineaImporte.Text = DataLayer.DL_General.soloEnteros(subconjunto_importe)
+                    gg_ldCompo.TxtLineaImporteNeto.Text = DataLayer.DL_General.soloEnteros(subconjunto_importe)
                 End If
             End If
 

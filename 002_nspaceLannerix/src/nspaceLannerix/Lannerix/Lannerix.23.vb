@@ -30,7 +30,7 @@ Partial Public Class Lannerix
     ''' otherwise the first row is. mostrarEspecial only changes which description boxes a group row
     ''' fills. Exceptions are logged and not rethrown.
     ''' </summary>
-    Private Sub LoadDetailLines(ByVal cambios As String, Optional ByVal seleccionar As Boolean = False, Optional ByVal controlActivo As Object = Nothing, Optional ByVal mostrarEspecial As Boolean = True)
+    Friend Sub LoadDetailLines(ByVal cambios As String, Optional ByVal seleccionar As Boolean = False, Optional ByVal controlActivo As Object = Nothing, Optional ByVal mostrarEspecial As Boolean = True)
         ' Each of these locals is reassigned from the current row before any line is built, so
         ' these starting values never reach a line.
         Dim id_prod As String = Tables.GetString(741581146)

@@ -30,6 +30,12 @@ Partial Public Class Lannerix
     Friend WithEvents VatLabel As System.Windows.Forms.Label
     Friend WithEvents PaymentCombo As System.Windows.Forms.ComboBox
     Friend WithEvents ShippingCombo As System.Windows.Forms.ComboBox
+    Friend WithEvents cm_comercial As System.Windows.Forms.ComboBox
+    Friend WithEvents cm_jefeproducto As System.Windows.Forms.ComboBox
+    Friend WithEvents cb_proveedores_Principal As System.Windows.Forms.ComboBox
+    Friend WithEvents cb_proveedores_Secundario As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBoxIdiomas As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBoxLenguaje_tema As System.Windows.Forms.ComboBox
     Friend WithEvents SalesRepEmailTextBox As System.Windows.Forms.TextBox
     Friend WithEvents cmdCatalogo As System.Windows.Forms.Button
     Friend WithEvents cmdGenerarClicks As System.Windows.Forms.Button

@@ -273,7 +273,7 @@ Partial Public Class frmGestionCatalogos
 
             ' TableLayoutPanel1 must hold the catalogue panel at index 1 and the entity panel at
             ' index 2. Any other order makes these casts throw and the exception is only logged.
-            Call selecciona_Tarifas(CType(TableLayoutPanel1.Controls(2), panelTarifasEntidades), strCodNN, _currentEntityId)
+            Call sfGrid_Cat_Ent(CType(TableLayoutPanel1.Controls(2), panelTarifasEntidades), strCodNN, _currentEntityId)
 
             If HasCatalogData() Then
                 Dim catalogGrid As DataGridView = CType(TableLayoutPanel1.Controls(1), panelTarifasCatalogos).CatalogGrid
@@ -283,7 +283,7 @@ Partial Public Class frmGestionCatalogos
                 catalogGrid.Rows(CType(sender, DataGridView).CurrentRow.Index).Selected = True
             End If
 
-            If existe_Tarifa_ent_Relacionadas() Then
+            If psValid_DataSet() Then
 
                 With CType(TableLayoutPanel1.Controls(2), panelTarifasEntidades).EntityGrid
 

@@ -143,7 +143,7 @@ Partial Public Class frmGestionCatalogos
                 CatalogDataSet.Tables.Add(dtw_dtCatalogo)
             End If
 
-            Call pConfiguraGrid_Cat_Ent(unPanel)
+            Call ConfigureGrid(unPanel)
 
             ' Row 0 and its fourth cell exist only if the catalogue table has rows, which this
             ' check ensures.

@@ -234,7 +234,7 @@ Partial Public Class frmGestionCatalogos
     ''' <summary>
     ''' Switches the flag and then rebuilds the manufacturer and catalogue grids, which read it.
     ''' </summary>
-    Private Sub ToggleExtendedColumns()
+    Private Sub ToggleExtendedColumns() Handles btnMostrarColumnas.Click
 
         Try
             ' The flag is changed before the grids are rebuilt, so if rebuilding fails the new

@@ -49,7 +49,7 @@ Partial Public Class frmGestionCatalogos
     ''' Toggles the message panel: a hidden panel is brought to the front, centred and shown, and a
     ''' visible one is hidden. The loop body runs exactly once.
     ''' </summary>
-    Private Sub ShowCenteredPanel(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ShowCenteredPanel(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInfo.Click
 
         While True
 
@@ -73,7 +73,7 @@ Partial Public Class frmGestionCatalogos
 
     Private Sub HandleRefresh(sender As System.Object, e As System.EventArgs)
 
-        closePMensaje()
+        HidePanel(sender, e)
 
 
     End Sub
@@ -234,7 +234,7 @@ Partial Public Class frmGestionCatalogos
     End Sub
 
 
-    Private Sub HidePanel(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HidePanel(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCerrarPanel.Click
         GetPanelInfo.Visible = False
     End Sub
 
@@ -247,13 +247,13 @@ Partial Public Class frmGestionCatalogos
     ''' <summary>
     ''' Marks the button as held. The drag origin is taken on the first move, not here.
     ''' </summary>
-    Private Sub HandlePanelMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub HandlePanelMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel7.MouseDown
 
         _isDirty = True
 
     End Sub
 
-    Private Sub HandlePanelMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub HandlePanelMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel7.MouseUp
 
         _isDirty = False
         _isDragging = False
@@ -261,7 +261,7 @@ Partial Public Class frmGestionCatalogos
     End Sub
 
 
-    Private Sub HandlePanelMouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub HandlePanelMouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel7.MouseMove
 
 
         If _isDirty = True Then

@@ -74,7 +74,7 @@ Namespace nspaceLannerix.nspaceGestionCatalogos
                 CatalogDataSet = New DataSet
                 CreateTariffPanels()
                 'Cargamos los datos de los grids
-                cargarTodosGrids()
+                LoadTariffCodes()
                 _catalogItemsBackup = New ArrayList
 
                 If HasLoadedData() Then
@@ -95,9 +95,9 @@ Namespace nspaceLannerix.nspaceGestionCatalogos
                             AddHandler DirectCast(TableLayoutPanel1.Controls.Item(1), panelTarifasCatalogos).CatalogGrid.CurrentCellChanged, AddressOf OnCurrentCellChanged
                             Dim v_sCatalogo As Object = CatalogDataSet.Tables(tblCatalogosTarifas).Rows(0).Item(catCatalogo)
                             Dim v_iCodAlmacen As Object = CatalogDataSet.Tables(tblEntidadesTarifas).Rows(0).Item(entCodigo)
-                            Me.ExpandirAlmacen(DirectCast(TableLayoutPanel1.Controls.Item(2), panelTarifasEntidades), CStr(v_sCatalogo), CInt(v_iCodAlmacen))
+                            Me.sfGrid_Cat_Ent(DirectCast(TableLayoutPanel1.Controls.Item(2), panelTarifasEntidades), CStr(v_sCatalogo), CInt(v_iCodAlmacen))
                             'Marcamos al primer registro
-                            If Me.bColumnasAsignado() Then
+                            If Me.psValid_DataSet() Then
                                 Dim dgv As DataGridView = DirectCast(TableLayoutPanel1.Controls.Item(2), panelTarifasEntidades).EntityGrid
                                 dgv.Rows(0).Selected = True
                                 dgv.CurrentCell = dgv.Rows(0).Cells(3)
@@ -218,7 +218,7 @@ Namespace nspaceLannerix.nspaceGestionCatalogos
                 ' Handlers are attached only after the panels are in the layout.
                 AddHandler v_pnlFabricantes.ManufacturerGrid.CurrentCellChanged, AddressOf OnManufacturerRowChanged
                 AddHandler v_pnlCatalogos.CatalogGrid.CurrentCellChanged, AddressOf OnCurrentCellChanged
-                AddHandler v_pnlEntidades.EntityGrid.CurrentCellChanged, AddressOf OnEntityCellChanged
+                AddHandler v_pnlEntidades.EntityGrid.CurrentCellChanged, AddressOf OnEntityCurrentCellChanged
             Catch ex As Exception
                 escribirFicheroLog("" & ex.TargetSite.Name & "" & ex.ToString)
             End Try
