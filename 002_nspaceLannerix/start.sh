@@ -10,14 +10,14 @@ EXE="$HERE/src/bin/Debug/net48/Lannerix.exe"
 [ -f "$EXE" ] || dotnet build "$HERE/src/App.vbproj" -v q -nologo >/dev/null
 
 export MONO_IOMAP=all MONO_REGISTRY_PATH="$DATA/registry"
-mkdir -p "$DATA/programa/1005" "$DATA/datos" "$DATA/tmp" "$DATA/catalogos"
+mkdir -p "$DATA/programa/1005" "$DATA/datos" "$DATA/tmp" "$DATA/catalogos" "$DATA/deco/usuario" "$DATA/deco/trabajo"
 
 # HKLM\Software\LorraTro\LanneRix: installdir, data folder ("1000"), temporary folder ("1025");
-# ...\Catalogos: the catalogue folder ("1004"). Value names as the code has them.
+# ...\Catalogos: the catalogue folder ("1004"), DECO's user and work folders ("1037", "1038"). Value names as the code has them.
 reg() { local dir="$MONO_REGISTRY_PATH/LocalMachine/$1"; shift; mkdir -p "$dir"
   { echo "<values>"; while [ $# -gt 1 ]; do echo "<value name=\"$1\" type=\"string\">$2</value>"; shift 2; done; echo "</values>"; } > "$dir/values.xml"; }
 reg software/lorratro/lannerix installdir "$DATA/programa/" 1000 "$DATA/datos/" 1025 "$DATA/tmp/"
-reg software/lorratro/lannerix/catalogos 1004 "$DATA/catalogos/"
+reg software/lorratro/lannerix/catalogos 1004 "$DATA/catalogos/" 1037 "$DATA/deco/usuario/" 1038 "$DATA/deco/trabajo/"
 
 # The program appends its own suffixes to these folders ("1005" to the install folder, "1026" to the
 # data folder, "1032" to the catalogue folder): the databases are made at the paths it then opens.

@@ -6,3 +6,5 @@ CREATE TABLE IF NOT EXISTS FABRICANTES (id_fabricante INTEGER PRIMARY KEY, nombr
   Localidad INTEGER, Provincia INTEGER, Logotipo BLOB);
 INSERT OR IGNORE INTO "010_TABLA_MAESTRA_FABRICANTES" (id, Fabricante) VALUES (1, 'PRUEBA');
 INSERT OR IGNORE INTO FABRICANTES (id_fabricante, nombre_fabricante, Nombre, NombreComercial) VALUES (1, 'PRUEBA', 'Muebles Prueba', 'Muebles');
+-- The image preview's title edits (panelPrevImagenes).
+CREATE TABLE IF NOT EXISTS archivos (id_presupuesto INTEGER, nombre TEXT, nombre_completo TEXT);

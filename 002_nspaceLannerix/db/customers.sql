@@ -32,7 +32,15 @@ CREATE TABLE IF NOT EXISTS Poblaciones (Id INTEGER PRIMARY KEY, Descripcion TEXT
 CREATE TABLE IF NOT EXISTS EMPRESA (Id INTEGER PRIMARY KEY, Nombre TEXT, CIF TEXT, Localidad TEXT, Cp TEXT, TelefonoEmpresa TEXT,
   TelefonoPedidos TEXT, Provincia TEXT, Poblacion TEXT, EmailEmpresa TEXT, EmailPedidos TEXT, Web TEXT, Logo BLOB);
 -- Salespeople's sign-ups, users (Admin marks the administrators) and their products.
-CREATE TABLE IF NOT EXISTS ComercialesAltas (idComercial INTEGER PRIMARY KEY, Codigo TEXT);
+-- ComercialesAltas: the salespeople signed up, a view of COMERCIALES (the form takes new ids from it
+-- and deletes through it before it deletes from COMERCIALES).
+CREATE VIEW IF NOT EXISTS ComercialesAltas AS SELECT * FROM COMERCIALES;
+CREATE TRIGGER IF NOT EXISTS ComercialesAltasDelete INSTEAD OF DELETE ON ComercialesAltas
+  BEGIN DELETE FROM COMERCIALES WHERE idComercial = OLD.idComercial; END;
+-- Promotions (lannerix.sql's columns): frmAgregarPromocion also reads NOMBRE (the name it checks for
+-- duplicates, which it saves as Descripcion), TRADUCIDO and FK_Promociones.
+CREATE TABLE IF NOT EXISTS PROMOCIONES (ID_PROMOCIONES INTEGER PRIMARY KEY, Descripcion TEXT, Dto DOUBLE, IMPORTE DOUBLE,
+  FK_CLIENTES INTEGER, NOMBRE TEXT GENERATED ALWAYS AS (Descripcion) VIRTUAL, TRADUCIDO TEXT, FK_Promociones INTEGER);
 CREATE TABLE IF NOT EXISTS USUARIOS (ID INTEGER PRIMARY KEY, DESCRIPCION TEXT, CLAVE TEXT, ID_TIPO_USUARIO INTEGER,
   FECHA_BAJA DATETIME, FECHAS_ANADIDO_SISTEMA DATETIME, EMPRESA TEXT, Admin BOOLEAN DEFAULT 0);
 CREATE TABLE IF NOT EXISTS PRODUCTOS_COMERCIALES (ID_USUARIO INTEGER, ID_PRODUCTO INTEGER);

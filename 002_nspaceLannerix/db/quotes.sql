@@ -14,3 +14,9 @@ CREATE TABLE IF NOT EXISTS t_clientes (id_cliente INTEGER PRIMARY KEY, nombre TE
 CREATE TABLE IF NOT EXISTS t_comerciales (id_comercial INTEGER PRIMARY KEY, nombre TEXT);
 CREATE TABLE IF NOT EXISTS t_poblaciones (id_poblacion INTEGER PRIMARY KEY, nombre TEXT);
 CREATE TABLE IF NOT EXISTS t_prescriptores (id_prescriptor INTEGER PRIMARY KEY, nombre TEXT);
+-- A quote's totals (the quote window's LoadBudgetTotals): gross, discounted and final amounts.
+CREATE TABLE IF NOT EXISTS complin (id_linea_presupuesto INTEGER, cantidad DOUBLE, bruto DOUBLE, descontado DOUBLE, importe DOUBLE,
+  descuento DOUBLE, compo_dbf TEXT, descompuesto DOUBLE, es_fase BOOLEAN DEFAULT 0, tipo INTEGER DEFAULT 0, caridad INTEGER DEFAULT 0,
+  caridad_mat INTEGER DEFAULT 0, almacen INTEGER DEFAULT 0);
+-- A factory order's state: closed and sent to the factory (frmGestionPedidosFabrica).
+CREATE TABLE IF NOT EXISTS tb_pedidos_clientes (id_pedido INTEGER PRIMARY KEY, env_fabrica BOOLEAN DEFAULT 0);

@@ -1,10 +1,12 @@
+Imports System.Diagnostics
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports nspaceLannerix
 Imports AppGlobals
 
 ''' <summary>
-''' The catalogue screens' jobs (issue 10) through the screens' own code. A screen not yet in the
-''' build is reached by name, so this file compiles with the program as it stands.
+''' The catalogue screens' jobs (issue 10) through the screens' own code, on the main database and
+''' a test catalogue made from 002_nspaceLannerix/db (catalogo.sql) as start.sh makes them.
 ''' </summary>
 <Collection("AppData")>
 Public Class CatalogTests
@@ -14,18 +16,16 @@ Public Class CatalogTests
         Directory.CreateDirectory(_dir)
         AppData.gg_ficheroLog = _dir & "LanneRix.log"
         AppData.gg_dsIdiomas = New DataSet ' as the start leaves it with no translations
+        AppData.gg_rutaLannerix = _dir ' the install folder, which the connection strings name first
     End Sub
 
     ''' <summary>The main database, made from the shipped schema through the Jet stand-in.</summary>
     Private Sub OpenMainDatabase()
         File.WriteAllBytes(_dir & "LanneRix.mdb", {}) ' an empty file is an empty SQLite database
+        AppData.gg_rutaDatosLannerix = _dir & "LanneRix.mdb" ' where a screen's conexionLanneRix() finds it
         AppData.gg_cnLanneRix = Activator.CreateInstance(GetType(AppData).Assembly.GetType("System.Data.OleDb.OleDbConnection"), "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _dir & "LanneRix.mdb")
         AppData.gg_cnLanneRix.Open()
-        Dim db = AppContext.BaseDirectory
-        Do Until Directory.Exists(Path.Combine(db, "002_nspaceLannerix", "db"))
-            db = Path.GetDirectoryName(db.TrimEnd(Path.DirectorySeparatorChar))
-        Loop
-        For Each script In Directory.GetFiles(Path.Combine(db, "002_nspaceLannerix", "db"), "*.sql")
+        For Each script In Directory.GetFiles(DbFolder(), "*.sql")
             If {"ejemplo.sql", "catalogo.sql", "idiomas.sql"}.Contains(Path.GetFileName(script)) Then Continue For
             For Each statement In File.ReadAllText(script).Split({";" & vbLf}, StringSplitOptions.RemoveEmptyEntries)
                 Dim text = String.Join(vbLf, statement.Split({vbLf}, StringSplitOptions.None).Where(Function(l) Not l.TrimStart().StartsWith("--")))
@@ -35,6 +35,49 @@ Public Class CatalogTests
                 command.ExecuteNonQuery()
             Next
         Next
+    End Sub
+
+    Private Shared Function DbFolder() As String
+        Dim db = AppContext.BaseDirectory
+        Do Until Directory.Exists(Path.Combine(db, "002_nspaceLannerix", "db"))
+            db = Path.GetDirectoryName(db.TrimEnd(Path.DirectorySeparatorChar))
+        Loop
+        Return Path.Combine(db, "002_nspaceLannerix", "db")
+    End Function
+
+    ''' <summary>The test catalogue (db/catalogo.sql) made with sqlite3 in the catalogue folder under that name.</summary>
+    Private Sub MakeCatalogue(name As String)
+        AppData.gg_rutaCatalogosLanneRix = Directory.CreateDirectory(_dir & "catalogos").FullName & "/"
+        Dim p = Process.Start(New ProcessStartInfo("sqlite3", """" & AppData.gg_rutaCatalogosLanneRix & name & """") With {.UseShellExecute = False, .RedirectStandardInput = True})
+        p.StandardInput.Write(File.ReadAllText(Path.Combine(DbFolder(), "catalogo.sql")))
+        p.StandardInput.Close()
+        p.WaitForExit()
+        Assert.Equal(0, p.ExitCode)
+    End Sub
+
+    ''' <summary>Runs the action while a timer closes every message box (Mensaje) it opens; gives their count.</summary>
+    Private Shared Function ClosingMessages(action As Action) As Integer
+        Dim seen = 0
+        Using t As New Timer With {.Interval = 200}
+            AddHandler t.Tick, Sub()
+                                   For Each m In Application.OpenForms.OfType(Of Mensaje)().ToList()
+                                       seen += 1
+                                       m.Close()
+                                   Next
+                               End Sub
+            t.Start()
+            action()
+        End Using
+        Return seen
+    End Function
+
+    ''' <summary>A control a form holds under its field name (Friend WithEvents).</summary>
+    Private Shared Function Member(Of T)(owner As Object, name As String) As T
+        Return CType(owner.GetType().GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(owner), T)
+    End Function
+
+    Private Shared Sub Raise(target As Control, method As String, args As EventArgs)
+        target.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {args})
     End Sub
 
     Private Shared Function Screen(name As String, ParamArray args() As Object) As Form
@@ -97,6 +140,105 @@ Public Class CatalogTests
             Assert.Equal("PRUEBA", list.Items(0).Text)
             Assert.True(list.Items(0).Selected)
             Assert.Equal("Muebles Prueba", Find(Of TextBox)(f, "txtNombre").Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ManufacturerListShowsTheMasterTableSortedWithTheFirstSelected()
+        OpenMainDatabase()
+        Dim command = AppData.gg_cnLanneRix.CreateCommand()
+        command.CommandText = "INSERT INTO [010_TABLA_MAESTRA_FABRICANTES] (id, Fabricante) VALUES (2, 'ALFA')"
+        command.ExecuteNonQuery()
+        Using f As New frmListadoFabricantes
+            f.Show()
+            Dim list = Member(Of ListView)(f, "ManufacturerList")
+            Assert.Equal({"ALFA", "PRUEBA"}, list.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+            Assert.True(list.Items(0).Selected)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OpeningACatalogueConnectsToItsFileAndReadsItsName()
+        OpenMainDatabase()
+        MakeCatalogue("PRUEBA_X_01.mdb")
+        Using f As New frmCatalogos(1) ' as the quote window opens it
+            f.Show()
+            Member(Of ListView)(f, "ItemList").Items.Add(New ListViewItem("PRUEBA") With {.Tag = "PRUEBA"}).Selected = True
+            Dim catalogues = Member(Of ListView)(f, "DetailList")
+            catalogues.Items.Add(New ListViewItem("CATALOGO 01") With {.Tag = "01"}).Selected = True
+            Raise(catalogues, "OnDoubleClick", EventArgs.Empty)
+            Assert.Equal("PRUEBA_X_01.mdb", f.g_catalogoDLS)
+            Assert.Equal(AppData.gg_rutaCatalogosLanneRix & "PRUEBA_X_01.mdb", AppData.gg_cnCatalogo.DataSource)
+            Assert.Equal("Catálogo de prueba", f.g_nombre_catalogo)
+            ' The tree of groups and elements stops here: crearArbol's query is hidden text.
+            Assert.Empty(Member(Of TreeView)(f, "CategoryTree").Nodes)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OpeningACatalogueWithoutItsFileSaysSoAndOpensNothing()
+        OpenMainDatabase()
+        MakeCatalogue("OTRO_X_02.mdb")
+        Using f As New frmCatalogos(1)
+            f.Show()
+            Member(Of ListView)(f, "ItemList").Items.Add(New ListViewItem("PRUEBA") With {.Tag = "PRUEBA"}).Selected = True
+            Dim catalogues = Member(Of ListView)(f, "DetailList")
+            catalogues.Items.Add(New ListViewItem("CATALOGO 01") With {.Tag = "01"}).Selected = True
+            Assert.Equal(1, ClosingMessages(Sub() Raise(catalogues, "OnDoubleClick", EventArgs.Empty)))
+            Assert.Equal("catalogoDLS", f.g_catalogoDLS)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SearchByReferenceListsTheTreeReferencesThatMatchAndNothingForNoMatch()
+        MakeCatalogue("PRUEBA_X_01.mdb")
+        DataLayer.DL_General.Conexion("PRUEBA_X_01.mdb")
+        Using owner As New frmCatalogos, f As New frmBuscarRefCatalogos
+            owner.g_hash_entidades = New Hashtable From {{"M001,Mesa,", Nothing}, {"S001,Silla,", Nothing}} ' as the tree leaves them
+            f.Owner = owner ' as Ctrl+B in the catalogue window opens it
+            f.Show()
+            Dim filter = Member(Of TextBox)(f, "FilterTextBox"), results = Member(Of ListView)(f, "ResultList")
+            filter.Text = "M0"
+            Assert.Equal({"M001 Mesa"}, results.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+            Assert.Equal("M001+1", results.Items(0).Name)
+            filter.Text = "ZZ"
+            Assert.Empty(results.Items)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ImagePreviewShowsTheQuoteImagesAndEnlargesOneOnClick()
+        OpenMainDatabase()
+        Dim png = Convert.FromBase64String("iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mNk+M9QDwADhgGAWjR9awAAAABJRU5ErkJggg==") ' a 1x1 PNG
+        Dim command = AppData.gg_cnLanneRix.CreateCommand()
+        command.CommandText = "INSERT INTO T_FICHEROS (ID, PRESUPUESTO, NOMBRE, LISTADO, IMPRIMIR, IMAGEN) VALUES (1, 5, 'plano.png', 'Plano', 1, @imagen)"
+        command.Parameters.AddWithValue("@imagen", png)
+        command.ExecuteNonQuery()
+        nspaceLannerix.Lannerix.Lannerix.g_id_presupuesto = 5
+        Using f As New frmPrevImagenes
+            f.Show()
+            Dim panel = Assert.Single(f.FlowLayoutPanel1.Controls.OfType(Of panelPrevImagenes))
+            Assert.Equal("Plano", Member(Of TextBox)(panel, "txtNombrePlano").Text)
+            Assert.True(panel.chkImprimir.Checked)
+            Raise(Member(Of PictureBox)(panel, "pboxImagen"), "OnClick", EventArgs.Empty)
+            Assert.True(Member(Of Panel)(f, "panelImagenGrande").Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ElementWindowShowsTheQuoteLineElementFromItsCatalogue()
+        OpenMainDatabase()
+        MakeCatalogue("PRUEBA_X_01.mdb")
+        AppData.gg_ldElementos = New LineaDetalleElementos With {.id = "7", .codigo_fabricante = "PRUEBA", .codigo_catalogo = "X", .ref = "M001", .res = "Mesa"}
+        AppData.gg_dsLineasDetalle = New DataSet
+        AppData.gg_dsLineasDetalle.Tables.Add("lineas_detalle").Columns.AddRange({New DataColumn("ide_elemento_grupo", GetType(Integer)), New DataColumn("imagen", GetType(Byte())), New DataColumn("imagen_comp", GetType(Byte()))})
+        AppData.gg_dsLineasDetalle.Tables(0).Rows.Add(7)
+        ' As the quote window opens it for the selected element line (Lannerix.40).
+        Using f As New frmElementoGrupoCatalogo With {.g_codigo_fabricante = "PRUEBA", .g_codigo_catalogo = "X", .g_ref = "M001", .g_tipo = "2"}
+            f.Show()
+            Dim panel = Assert.Single(Member(Of FlowLayoutPanel)(f, "FlowLayoutPanel1").Controls.OfType(Of ucPanelInfoElemento))
+            Assert.Equal("M001", Member(Of TextBox)(panel, "txtCodigo").Text)
+            Assert.Equal("PRUEBA_X_01.mdb", f.g_catalogoDLS)
         End Using
     End Sub
 End Class

@@ -114,12 +114,17 @@ Public Class CustomersTests
             Assert.Equal(2L, Scalar("SELECT COUNT(*) FROM Fenvio"))
 
             Dim list = Find(Of ListBox)(frm, "ltbFEnvio")
+            list.SelectedIndex = 1
+            box.Text = "Mensajero"
+            [Call](frm, "guardar")
+            Assert.Equal("Mensajero", Scalar("SELECT FEnvio FROM Fenvio WHERE idFenvio = 2"))
             Run("INSERT INTO Cliente VALUES (1, " & Scalar("SELECT idFenvio FROM Fenvio WHERE FEnvio = 'Agencia'").ToString & ");")
             list.SelectedIndex = 0
             shown = Answering(True, Sub() [Call](frm, "eliminar"))
             Assert.Contains("asignada a algún cliente", shown.Single())
             list.SelectedIndex = 1
             Assert.Contains("¿Desea borrar", Answering(True, Sub() [Call](frm, "eliminar")).Single())
+            Assert.Equal("Agencia", Scalar("SELECT MAX(FEnvio) FROM Fenvio"))
         End Using
     End Sub
 
@@ -137,11 +142,17 @@ Public Class CustomersTests
             box.Text = "Recibo"
             Assert.Contains("ya existe", Answering(True, Sub() [Call](frm, "btnConfirmarEdicionFPago")).Single())
 
+            list.SelectedIndex = 1
+            box.Text = "Pagaré"
+            [Call](frm, "btnConfirmarEdicionFPago")
+            Assert.Equal("Pagaré", Scalar("SELECT FPago FROM FPago WHERE idFPago = 2"))
+
             Run("INSERT INTO CLIENTES (id, fpa) VALUES (7, 1);")
             list.SelectedIndex = 0
             Assert.Contains("asociada a algún cliente", Answering(True, Sub() [Call](frm, "eliminarFPago")).Single())
             list.SelectedIndex = 1
             Assert.Contains("¿Está seguro", Answering(True, Sub() [Call](frm, "eliminarFPago")).Single())
+            Assert.Equal("Contado", Scalar("SELECT MAX(FPago) FROM FPago"))
         End Using
     End Sub
 
@@ -171,6 +182,16 @@ Public Class CustomersTests
             Find(Of ListBox)(frm, "ltbLocalidades").SelectedIndex = 0
             Assert.Contains("asignada a algún cliente", Answering(True, Sub() [Call](frm, "EliminarRecordLocalidades")).Single())
             Assert.Equal(1L, Scalar("SELECT COUNT(*) FROM tblPoblaciones"))
+            Run("DELETE FROM CLIENTES;")
+            Find(Of ListBox)(frm, "ltbLocalidades").SelectedIndex = -1
+            Find(Of ListBox)(frm, "ltbLocalidades").SelectedIndex = 0
+            box.Text = "Calanda"
+            [Call](frm, "GuardarRecord")
+            Assert.Equal("Calanda", Scalar("SELECT poblacionNombre FROM tblPoblaciones"))
+            Find(Of ListBox)(frm, "ltbLocalidades").SelectedIndex = 0
+            Answering(True, Sub() [Call](frm, "EliminarRecordLocalidades"))
+            Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM tblPoblaciones"))
+            Run("INSERT INTO tblPoblaciones VALUES (5, 'Calanda', 1);")
         End Using
 
         Using frm As New frmAgregarProvincia
@@ -178,6 +199,19 @@ Public Class CustomersTests
             Find(Of ListBox)(frm, "ltbProvincias").SelectedIndex = 0
             Assert.Contains("poblaciones", Answering(True, Sub() [Call](frm, "botonBorrar")).Single())
             Assert.Equal(1L, Scalar("SELECT COUNT(*) FROM tblProvincias"))
+        End Using
+
+        Run("DELETE FROM tblPoblaciones;")
+        Using frm As New frmAgregarProvincia
+            frm.Show()
+            Find(Of ListBox)(frm, "ltbProvincias").SelectedIndex = -1
+            Find(Of ListBox)(frm, "ltbProvincias").SelectedIndex = 0
+            Find(Of TextBox)(frm, "txtProvincia").Text = "Soria"
+            [Call](frm, "botonOK")
+            Assert.Equal("Soria", Scalar("SELECT provinciaNombre FROM tblProvincias"))
+            Find(Of ListBox)(frm, "ltbProvincias").SelectedIndex = 0
+            Answering(True, Sub() [Call](frm, "botonBorrar"))
+            Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM tblProvincias"))
         End Using
     End Sub
 
@@ -243,6 +277,126 @@ Public Class CustomersTests
             Assert.False(AppData.gg_conexion_activa_ftp)
             ftp.Checked = False
             Assert.True(AppData.gg_conexion_activa_ftp)
+
+            ' Integers only: amounts lose their decimals (the preference's own SQL is hidden).
+            Dim integers = Find(Of CheckBox)(frm, "CheckIntegersOnly")
+            integers.Checked = False
+            integers.Checked = True
+            Assert.Equal(0, AppData.gg_decimales_importes)
+            integers.Checked = False
+            Assert.Equal(2, AppData.gg_decimales_importes)
+        End Using
+    End Sub
+    <Fact>
+    Public Sub SalespeopleAreAddedEditedRefusedTwiceAndDeleted()
+        Using frm As New frmAgregarComercial
+            frm.Show()
+            Dim surname = Find(Of TextBox)(frm, "CodeTextBox"), phone = Find(Of TextBox)(frm, "NameTextBox")
+            Dim list = Find(Of ListView)(frm, "MerchantsListView")
+            surname.Text = ""
+            phone.Text = "976000001"
+            Answering(True, Sub() Assert.False(CBool([Call](frm, "Save", False))))
+            Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM Comerciales"))
+            For Each name In {"Pérez", "López"}
+                surname.Text = name
+                phone.Text = "976000001"
+                Assert.Contains("¿Desea insertar", Answering(True, Sub() [Call](frm, "Save", False)).Single())
+            Next
+            Assert.Equal(2L, Scalar("SELECT COUNT(DISTINCT idComercial) FROM Comerciales"))
+            surname.Text = "López"
+            phone.Text = "1"
+            Assert.Contains("Ya existe", Answering(True, Sub() [Call](frm, "Save", False)).Single())
+            Assert.Equal(2L, Scalar("SELECT COUNT(*) FROM Comerciales"))
+
+            list.Items.Cast(Of ListViewItem).First(Function(i) i.SubItems(2).Text = "López").Selected = True
+            Assert.Equal("976000001", phone.Text)
+            phone.Text = "974111111"
+            Assert.Contains("¿Desea actualizar", Answering(True, Sub() [Call](frm, "Save", False)).Single())
+            Assert.Equal("974111111", Scalar("SELECT Telefono FROM Comerciales WHERE Apellidos = 'López'"))
+
+            list.Items.Cast(Of ListViewItem).First(Function(i) i.SubItems(2).Text = "López").Selected = True
+            Assert.Contains("¿Desea eliminar", Answering(True, Sub() [Call](frm, "Eliminar")).Single())
+            Assert.Equal("Pérez", Scalar("SELECT Apellidos FROM Comerciales"))
+            Assert.Equal(1L, Scalar("SELECT COUNT(*) FROM Comerciales"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PromotionsAreAddedRefusedAndDeleted()
+        Using frm As New frmAgregarPromocion
+            frm.Show()
+            Dim name = Find(Of TextBox)(frm, "DescriptionTextBox"), discount = Find(Of TextBox)(frm, "DiscountTextBox"), amount = Find(Of TextBox)(frm, "AmountTextBox")
+            name.Text = ""
+            Assert.Contains("requerido", Answering(True, Sub() [Call](frm, "ejecutarAccion")).Single())
+            name.Text = "Verano"
+            discount.Text = "10"
+            amount.Text = "5"
+            Assert.Contains("descuento o importe", Answering(True, Sub() [Call](frm, "ejecutarAccion")).Single())
+            amount.Text = ""
+            [Call](frm, "ejecutarAccion")
+            Assert.Equal(10.0, CDbl(Scalar("SELECT Dto FROM Promociones WHERE Descripcion = 'Verano'")))
+            name.Text = "Verano"
+            Assert.Contains("ya existe", Answering(True, Sub() [Call](frm, "ejecutarAccion")).Single())
+            Dim list = Find(Of ListView)(frm, "PromotionListView")
+            Assert.Equal({"Verano"}, list.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+
+            list.Items(0).Selected = True
+            Assert.Contains("¿Está seguro", Answering(True, Sub() [Call](frm, "eliminar")).Single())
+            Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM Promociones"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CompanyDataAndLogoAreSavedAndReadBack()
+        Run("INSERT INTO Provincias (id, Descripcion) VALUES (44, 'Teruel');" & vbLf & "INSERT INTO Poblaciones (Id, Descripcion, Provincia) VALUES (7, 'Alcañiz', 44);")
+        Using frm As New frmDatosEmpresa
+            frm.Show()
+            Find(Of TextBox)(frm, "NameTextBox").Text = "Muebles Pérez"
+            Find(Of TextBox)(frm, "WebTextBox").Text = "www.example.com"
+            Find(Of ComboBox)(frm, "ProvinceComboBox").SelectedValue = "44"
+            Find(Of ComboBox)(frm, "LocalityComboBox").SelectedValue = "7"
+            Find(Of PictureBox)(frm, "CompanyPictureBox").Image = New Drawing.Bitmap(3, 2)
+            Find(Of PictureBox)(frm, "RemoveImageBox").Visible = True
+            Assert.Contains("guardado", Answering(True, Sub() [Call](frm, "grabar_registro", True)).Single())
+        End Using
+        Using frm As New frmDatosEmpresa
+            frm.Show()
+            Assert.Equal("Muebles Pérez", Find(Of TextBox)(frm, "NameTextBox").Text)
+            Assert.Equal("www.example.com", Find(Of TextBox)(frm, "WebTextBox").Text)
+            Assert.Equal("44", Find(Of ComboBox)(frm, "ProvinceComboBox").SelectedValue)
+            Assert.Equal("7", Find(Of ComboBox)(frm, "LocalityComboBox").SelectedValue)
+            Assert.Equal(3, Find(Of PictureBox)(frm, "CompanyPictureBox").Image.Width)
+            Assert.Contains("eliminar el logo", Answering(True, Sub() [Call](frm, "PictureBox2_Click", frm, EventArgs.Empty)).Single())
+            Assert.Equal(DBNull.Value, Scalar("SELECT Logo FROM Empresa"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UsersAreAddedRefusedTwiceAndRetired()
+        Run("INSERT INTO TIPOS_USUARIOS (ID, DESCRIPCION) VALUES (1, 'ADMINISTRADOR');" & vbLf & "INSERT INTO USUARIOS (ID, DESCRIPCION, CLAVE, ID_TIPO_USUARIO) VALUES (1, 'admin', 'admin', 1);")
+        Using frm As New frmUsuarios
+            frm.Show()
+            Dim list = Find(Of ListView)(frm, "UsersListView"), name = Find(Of TextBox)(frm, "NameTextBox"), password = Find(Of TextBox)(frm, "PasswordTextBox")
+            Dim types = Find(Of ComboBox)(frm, "UserTypeComboBox")
+            [Call](frm, "fn_btnNuevoUsuario")
+            name.Text = "ana"
+            password.Text = "admin"
+            types.SelectedValue = "1"
+            Assert.Contains("esa clave", Answering(True, Sub() [Call](frm, "fn_btnguardar")).Single())
+            name.Text = "admin"
+            Assert.Contains("ese nombre", Answering(True, Sub() [Call](frm, "fn_btnguardar")).Single())
+            name.Text = "ana"
+            password.Text = "s3cret"
+            [Call](frm, "fn_btnguardar")
+            Assert.Equal("s3cret", Scalar("SELECT CLAVE FROM USUARIOS WHERE DESCRIPCION = 'ana' AND ID_TIPO_USUARIO = 1"))
+
+            Dim ana = list.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "ana")
+            Run("INSERT INTO PRODUCTOS_COMERCIALES VALUES (" & ana.Tag.ToString.Split("|"c)(0) & ", 9);")
+            ana.Selected = True
+            Assert.Contains("No se puede eliminar", Answering(True, Sub() [Call](frm, "fn_btneliminar")).Single())
+            Run("DELETE FROM PRODUCTOS_COMERCIALES;")
+            Assert.Contains("¿Estás seguro", Answering(True, Sub() [Call](frm, "fn_btneliminar")).Single())
+            Assert.Equal(1L, Scalar("SELECT COUNT(*) FROM USUARIOS WHERE DESCRIPCION = 'ana' AND FECHA_BAJA IS NOT NULL"))
         End Using
     End Sub
 End Class

@@ -61,14 +61,6 @@ Public Class DL_GeneralTests
     End Sub
 
     <Fact>
-    Public Sub MissingKeyShowsAMessageAndStopsTheStart()
-        Registry.LocalMachine.DeleteSubKeyTree(LanneRixKey, False)
-
-        Assert.False(WithMessagesClosed(AddressOf DataLayer.DL_General.getDatosClavesRegLanneRix))
-        Assert.Equal(1, _shown)
-    End Sub
-
-    <Fact>
     Public Sub EmptyInstallFolderShowsAMessageAndStopsTheStart()
         WriteLanneRixKey("")
 

@@ -110,6 +110,142 @@ INSERT INTO LINEAS_DETALLE (id, id_presupuesto, ref, des, cantidad, precio, impo
         Return sent
     End Function
 
+    ''' <summary>
+    ''' Shows <paramref name="dialog"/> modally and, each time the program is idle, closes any message box or
+    ''' report viewer it opened (noting its title) or else runs the next of <paramref name="steps"/> on it;
+    ''' after the last step the dialog is closed. Gives back the titles of the windows that opened.
+    ''' </summary>
+    Private Shared Function Drive(dialog As Form, ParamArray steps As Action(Of Form)()) As List(Of String)
+        Dim opened As New List(Of String)
+        Dim nextStep = 0
+        Dim answer As EventHandler =
+            Sub(s, e)
+                Dim other = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f IsNot dialog AndAlso f.Visible)
+                If other IsNot Nothing Then
+                    opened.Add(other.GetType().Name & ": " & other.Text)
+                    other.Close()
+                ElseIf nextStep < steps.Length Then
+                    nextStep += 1
+                    steps(nextStep - 1)(dialog)
+                Else
+                    dialog.Close()
+                End If
+            End Sub
+        AddHandler Application.Idle, answer
+        Try
+            dialog.ShowDialog()
+        Finally
+            RemoveHandler Application.Idle, answer
+        End Try
+        Return opened
+    End Function
+
+    Private Shared Sub Click(form As Form, name As String)
+        CType(form.Controls.Find(name, True)(0), Button).PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub PrintOptionsOfAQuoteAskForTheFileNameAndStopWhenTheDeliveryNoteHasNoHeader()
+        ' As the quote window's print button opens them: the quote's id, "P" and its number.
+        Using options As New frmOpcionesImpresion(1, "P", "P-0001")
+            Dim opened = Drive(options,
+                               Sub(f) Click(f, "btnPrevOK"),
+                               Sub(f) f.Controls.Find("txtFrom", True)(0).Text = "albaran",
+                               Sub(f) Click(f, "btnPrevOK"),
+                               Sub(f) Run("INSERT INTO Cabecera_Nota_Entrega VALUES (1);"),
+                               Sub(f) Click(f, "btnPrevOK"),
+                               Sub(f) Click(f, "btnVistaPrevia"),
+                               Sub(f) CType(f.Controls.Find("chkCopiarDe", True)(0), CheckBox).Checked = True,
+                               Sub(f) Click(f, "btnOK"))
+            ' The delivery note with a header, the quote's own listing and the accepted offer stop
+            ' on hidden queries: no report viewer opens.
+            Assert.Equal({"Mensaje: Advertencia", "Mensaje: Atención"}, opened)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CatalogueListingShowsTheManufacturerAndCatalogueInTheViewer()
+        ' The catalogue's filter tables, in the program's database as the catalogue's connection.
+        AppData.gg_cnCatalogo = AppData.gg_cnLanneRix
+        Run("CREATE TABLE catalogo_tipos_filtros (id INTEGER, mostrar INTEGER);
+CREATE TABLE catalogo_elementos_filtros_valores (id INTEGER, visible INTEGER);
+CREATE TABLE catalogo_filtros (nivel INTEGER, orden_visualizacion INTEGER, filtro INTEGER, no_mostrar INTEGER, g_elemento INTEGER, DESCRIPCION TEXT, ncivel INTEGER);")
+        Dim shown As String = Nothing
+        Using listing As New frmImprimirCatalogo With {.g_nombre_fabricante = "Muebles Sur", .g_nombre_catalogo = "Salones"}
+            ' The listing runs on its own thread and shows the viewer from there.
+            Dim answer As EventHandler =
+                Sub(s, e)
+                    Dim viewer = Application.OpenForms.OfType(Of frmImprimir).FirstOrDefault()
+                    If viewer Is Nothing Then Return
+                    shown = viewer.Controls.Find("crvImprimir", True)(0).Controls(0).Text
+                    viewer.Invoke(Sub() viewer.Close())
+                End Sub
+            AddHandler Application.Idle, answer
+            listing.Show()
+            Click(listing, "btnImprimir")
+            Do While listing.g_hilo.IsAlive
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            Loop
+            RemoveHandler Application.Idle, answer
+        End Using
+        Assert.Contains("remite = Muebles Sur Salones", shown)
+    End Sub
+
+    <Fact>
+    Public Sub MailLogListsTheSendsOfTheOrderOnly()
+        Run("INSERT INTO tbl_log_email_pedido (ref_pedido, fecha, email, ricambio) VALUES (7, '01/02/2026', 'fab@prov.test', 'R-1');
+INSERT INTO tbl_log_email_pedido (ref_pedido, fecha, email) VALUES (7, '03/02/2026', 'otro@prov.test');
+INSERT INTO tbl_log_email_pedido (ref_pedido, fecha, email, ricambio) VALUES (8, '04/02/2026', 'x@prov.test', 'R-9');")
+        Using log As New frmGestionEmail With {.g_id_pedido = 7}
+            log.Show()
+            Dim list = CType(log.Controls.Find("lstEmails", True)(0), ListView)
+            Assert.Equal({"01/02/2026 fab@prov.test R-1", "03/02/2026 otro@prov.test "},
+                         list.Items.Cast(Of ListViewItem).Select(Function(i) String.Join(" ", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(x) x.Text))))
+            Assert.True(list.Items(0).Selected)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ALinkInAMessageShowsTheFunctionThatFailed()
+        AppData.gg_funciones_error.Clear()
+        AppData.gg_funciones_error.Add("CREATE TABLE x (a INTEGER)")
+        Dim shown As String = Nothing
+        Using message As New Mensaje("Error", "Falló una función", 0, 0, 0, "Info=1", 0, False)
+            Dim answer As EventHandler =
+                Sub(s, e)
+                    Dim window = Application.OpenForms.OfType(Of frmMostrarFuncionError).FirstOrDefault()
+                    If window Is Nothing Then Return
+                    shown = window.Controls.Find("rtbFuncion", True)(0).Text
+                    Click(window, "btnSalir")
+                End Sub
+            AddHandler Application.Idle, answer
+            Try
+                Dim info = message.Controls.Find("txtInfo", True)(0)
+                info.GetType().GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(info, {New LinkClickedEventArgs("Info=1")})
+            Finally
+                RemoveHandler Application.Idle, answer
+            End Try
+        End Using
+        Assert.Equal("CREATE TABLE x (a INTEGER)", shown)
+    End Sub
+
+    <Fact>
+    Public Sub SpecialOptionsOfALineTakeTheCataloguesSettingsAndPriceThePersonalIncrement()
+        Run("INSERT INTO cl_generico (codigo, ex_ancho, ex_alto, ex_fondo) VALUES ('CAT1', '10', NULL, '5(');")
+        AppData.gg_ldElementos = New LineaDetalleElementos With {.id_catalogo = "CAT1", .precio = 100, .cantidad = "1", .dto = "0", .precio_minimo = "0", .precio_maximo = "0"}
+        Using special As New frmOpcionesEspecial
+            special.Show()
+            Dim text = Function(name As String) special.Controls.Find(name, True)(0).Text
+            Assert.Equal({"10", "Exp. numérica", "5x"}, {text("TxtIncEspAncho"), text("TxtIncEspAlto"), text("TxtIncEspFondo")})
+            special.Controls.Find("TxtIncEspPersonal", True)(0).Text = "25"
+            CType(special.Controls.Find("CboOperacionPersonal", True)(0), ComboBox).SelectedItem = "*"
+            CType(special.Controls.Find("ChkEspecialPersonal", True)(0), CheckBox).Checked = True
+            Assert.Equal("25", text("LblPrecioIncPersonal"))
+            Assert.Equal("2500", text("LblIncTotal"))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub QuoteSentFromTheViewerReachesTheMailServerWithItsLinesAndTotalsAttachedAndIsLogged()
         Using key = Registry.LocalMachine.CreateSubKey(CorreoKey)

@@ -50,6 +50,36 @@ Public Class QuotesTests
         target.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {args})
     End Sub
 
+    ''' <summary>A key pressed in a focused control, through the form's key processing (ProcessCmdKey).</summary>
+    Private Shared Sub Press(target As Control, key As Keys)
+        target.Focus()
+        Dim msg = Message.Create(target.Handle, &H100, New IntPtr(CInt(key)), IntPtr.Zero)
+        target.PreProcessMessage(msg)
+    End Sub
+
+    ''' <summary>Runs the action while a timer answers every message box (Mensaje) it opens, Yes when asked; gives how many.</summary>
+    Private Shared Function ClosingMessages(action As Action, Optional yes As Boolean = False) As Integer
+        Dim seen = 0
+        Using t As New Timer With {.Interval = 200}
+            AddHandler t.Tick, Sub()
+                                   For Each f In Application.OpenForms.OfType(Of Mensaje)().ToList()
+                                       seen += 1
+                                       Dim si = f.Controls.Find("btn2", True)
+                                       If yes AndAlso si.Length > 0 AndAlso si(0).Visible Then CType(si(0), Button).PerformClick() Else f.Close()
+                                   Next
+                               End Sub
+            t.Start()
+            action()
+        End Using
+        Return seen
+    End Function
+
+    Private Function Scalar(sql As String) As Object
+        Dim command = AppData.gg_cnLanneRix.CreateCommand()
+        command.CommandText = sql
+        Return command.ExecuteScalar()
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         AppData.gg_cnLanneRix.Close()
     End Sub
@@ -120,4 +150,66 @@ Public Class QuotesTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub PaymentConceptsAreListedAddedAndRenamedWithEnterAndAKnownNameIsRefused()
+        Run("INSERT INTO entrgsacuenta VALUES (1, 'Señal');")
+        Using frm As New frmEntregasCuenta
+            frm.Show()
+            frm.Activate()
+            Dim list = Find(Of ListBox)(frm, "ltbECuenta")
+            Dim box = Find(Of TextBox)(frm, "txtECuenta")
+            Assert.Equal({"Señal"}, list.Items.Cast(Of Object).Select(Function(i) list.GetItemText(i)))
+
+            box.Text = "Transferencia"
+            Press(box, Keys.Return)
+            Assert.Equal({"Señal", "Transferencia"}, list.Items.Cast(Of Object).Select(Function(i) list.GetItemText(i)))
+            Assert.Equal(2L, Scalar("SELECT id FROM entrgsacuenta WHERE ECuentas = 'Transferencia'"))
+
+            list.SelectedIndex = 0
+            Assert.Equal("Señal", box.Text)
+            box.Text = "Señal y resto"
+            Press(box, Keys.Return)
+            Assert.Equal("Señal y resto", Scalar("SELECT ECuentas FROM entrgsacuenta WHERE id = 1"))
+
+            box.Text = "Transferencia"
+            Assert.Equal(1, ClosingMessages(Sub() Press(box, Keys.Return)))
+            Assert.Equal(2L, Scalar("SELECT COUNT(*) FROM entrgsacuenta"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OrdersListShowsAllSentOrClosedOrdersByTheChosenOption()
+        Run("INSERT INTO PEDIDOS (id_pedido, IDpres, Num_Pre, Nom_pre, enviado) VALUES (1, 10, 'P-10', 'Salón', 1);" & vbLf &
+            "INSERT INTO PEDIDOS (id_pedido, IDpres, Num_Pre, enviado) VALUES (2, 11, 'P-11', 0);" & vbLf &
+            "INSERT INTO Presupuesto VALUES (11, 'CERRADO');")
+        Using frm As New frmListadoPedidos(Nothing)
+            frm.Show()
+            Dim list = Find(Of ListView)(frm, "lstPedidosFabrica")
+            Dim rows = Function() list.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & " " & i.SubItems(1).Text & " " & i.SubItems(2).Text).ToArray()
+            Assert.Equal({"P-10 10 Salón", "P-11 11 Nombre"}, rows())
+            Find(Of RadioButton)(frm, "rbtEnviados").Checked = True
+            Assert.Equal({"P-10 10 Salón"}, rows())
+            Find(Of RadioButton)(frm, "rbtCerrados").Checked = True
+            Assert.Equal({"P-11 11 Nombre"}, rows())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeleteInThePaymentConceptsListRemovesAConceptNoQuoteUsesAndKeepsAUsedOne()
+        Run("INSERT INTO entrgsacuenta VALUES (1, 'Señal');" & vbLf & "INSERT INTO entrgsacuenta VALUES (2, 'Transferencia');" & vbLf &
+            "INSERT INTO entregas_cuenta (id, id_presupuesto, id_entrega, importe) VALUES (1, 1, 1, 300);")
+        Using frm As New frmEntregasCuenta
+            frm.Show()
+            frm.Activate()
+            Dim list = Find(Of ListBox)(frm, "ltbECuenta")
+            list.SelectedIndex = 0
+            Assert.Equal(1, ClosingMessages(Sub() Press(list, Keys.Delete), yes:=True))
+            Assert.Equal(2L, Scalar("SELECT COUNT(*) FROM entrgsacuenta"))
+
+            list.SelectedIndex = 1
+            Assert.Equal(1, ClosingMessages(Sub() Press(list, Keys.Delete), yes:=True))
+            Assert.Equal("Señal", Scalar("SELECT group_concat(ECuentas) FROM entrgsacuenta"))
+            Assert.Equal({"Señal"}, list.Items.Cast(Of Object).Select(Function(i) list.GetItemText(i)))
+        End Using
+    End Sub
 End Class

@@ -1,11 +1,13 @@
 Imports System.Diagnostics
 Imports System.Reflection
+Imports System.Threading
 Imports System.Windows.Forms
 Imports Microsoft.Win32
 
 ''' <summary>
-''' The start's steps through the program's own code: Main with the registry key missing, and the
-''' login window with a good and a wrong password on a database made from db/*.sql as start.sh makes it.
+''' The start's steps through the program's own code: Main with the registry key missing; the login window
+''' with a good and a wrong password (then the quote list) on a database made from db/*.sql as start.sh makes it; Main with a
+''' design (.dbf) argument, through every step up to the login check; the quote window on that design.
 ''' </summary>
 <Collection("AppData")>
 Public Class StartTests
@@ -18,19 +20,34 @@ Public Class StartTests
         AppGlobals.AppData.gg_ficheroLog = Path.Combine(_dir, "LanneRix.log")
     End Sub
 
-    ''' <summary>Runs the action while a timer closes every window that opens, and gives their type names.</summary>
+    ''' <summary>Runs the action on a thread of its own while a timer there closes the newest open window
+    ''' each time it ticks, and gives their type names. Fails, instead of hanging, when the action has not
+    ''' ended within a minute.</summary>
     Private Shared Function ClosingWindows(ByVal action As Action) As List(Of String)
         Dim seen As New List(Of String)
-        Using t As New Timer With {.Interval = 300}
-            AddHandler t.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                       seen.Add(f.GetType().Name)
-                                       f.Close()
-                                   Next
-                               End Sub
-            t.Start()
-            action()
-        End Using
+        Dim thrown As Exception = Nothing
+        Dim worker As New Thread(Sub()
+                                     Try
+                                         Using t As New Windows.Forms.Timer With {.Interval = 300}
+                                             AddHandler t.Tick, Sub()
+                                                                    Dim f = Application.OpenForms.Cast(Of Form)().LastOrDefault()
+                                                                    If f Is Nothing Then Return
+                                                                    SyncLock seen
+                                                                        seen.Add(f.GetType().Name)
+                                                                    End SyncLock
+                                                                    f.Close()
+                                                                End Sub
+                                             t.Start()
+                                             action()
+                                         End Using
+                                     Catch ex As Exception
+                                         thrown = ex
+                                     End Try
+                                 End Sub) With {.IsBackground = True}
+        worker.SetApartmentState(ApartmentState.STA)
+        worker.Start()
+        Assert.True(worker.Join(TimeSpan.FromMinutes(1)), "still running after a minute; windows: " & String.Join(", ", seen))
+        If thrown IsNot Nothing Then Throw New Exception("the action threw", thrown)
         Return seen
     End Function
 
@@ -48,6 +65,68 @@ Public Class StartTests
 
     <Fact>
     Public Sub TheLoginAcceptsAUserOfUsuariosAndRefusesAWrongPassword()
+        StartUpToTheLogin()
+
+        Assert.True(LogIn("admin", "admin"))
+        Assert.Equal("admin", AppGlobals.AppData.gg_usuario_lannerix)
+        Assert.Equal(1, AppGlobals.AppData.gg_id_tipo_usuario)
+        ' Main goes on to the quote list (whose query is hidden text, so it lists nothing).
+        Assert.Contains("frmListadoPresupuestos", ClosingWindows(Sub() Application.Run(New nspaceLannerix.frmListadoPresupuestos())))
+        Assert.False(LogIn("admin", "mala"))
+    End Sub
+
+    <Fact>
+    Public Sub MainWithADesignArgumentTakesEveryStepUpToTheHiddenLoginQuery()
+        StartUpToTheLogin() ' the databases where Main will open them
+        Dim deco = Directory.CreateDirectory(Path.Combine(_dir, "deco")).FullName & "/"
+        Using key = Registry.LocalMachine.CreateSubKey("SOFTWARE\LorraTro\LanneRix\Catalogos")
+            key.SetValue(CStr(1037), deco) ' DECO's user and work folders, as start.sh writes them
+            key.SetValue(CStr(1038), deco)
+        End Using
+        AppGlobals.AppData.gg_login_ok = False
+        AppGlobals.AppData.gg_rutaArcWorkDeco = Nothing
+        Dim main As MethodInfo = GetType(nspaceLannerix.frmLogin).Assembly.GetType("nspaceLannerix.Lannerix.Lannerix").GetMethod("Main")
+
+        Dim seen = ClosingWindows(Sub() main.Invoke(Nothing, New Object() {New String() {MakeDesign()}}))
+
+        ' Only the language texts' message (their column name is hidden); the DECO keys were read last;
+        ' mostrarFrmLogin's hidden count query fails into its Catch, so no login and no quote window.
+        Assert.Equal(New String() {"Mensaje"}, seen.ToArray())
+        Assert.StartsWith(deco, AppGlobals.AppData.gg_rutaArcWorkDeco)
+        Assert.False(AppGlobals.AppData.gg_login_ok)
+        Assert.Contains("at nspaceLannerix.Lannerix.Lannerix.mostrarFrmLogin", File.ReadAllText(AppGlobals.AppData.gg_ficheroLog))
+    End Sub
+
+    <Fact>
+    Public Sub TheQuoteWindowOnADesignStopsBuildingAtItsHiddenImageListKey()
+        Dim design = MakeDesign()
+        AppGlobals.AppData.gg_archivoDBF = Nothing
+
+        ' Its designer reads the image list and the icon under hidden resource names: the list stays
+        ' empty and naming its first image throws, which Main's Catch logs.
+        Assert.Throws(Of IndexOutOfRangeException)(Function() New nspaceLannerix.Lannerix.Lannerix(design))
+        Assert.Null(AppGlobals.AppData.gg_archivoDBF)
+    End Sub
+
+    ''' <summary>A small design (.dbf) made through the program's dBase provider: one line of catalogue PRUEBA.</summary>
+    Private Function MakeDesign() As String
+        Dim folder = Directory.CreateDirectory(Path.Combine(_dir, "diseno")).FullName
+        Using cn = DirectCast(Activator.CreateInstance(GetType(AppGlobals.AppData).Assembly.GetType("System.Data.OleDb.OleDbConnection"),
+                                                       "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & folder & ";Extended Properties=dBase IV"), Data.Common.DbConnection)
+            cn.Open()
+            For Each statement In {"CREATE TABLE SALON01 (CATALOGO VARCHAR(20), REF VARCHAR(20), DES VARCHAR(50), CANTIDAD DOUBLE)",
+                             "INSERT INTO SALON01 VALUES ('PRUEBA', 'M1', 'Mesa', 2)"}
+                Using c = cn.CreateCommand()
+                    c.CommandText = statement
+                    c.ExecuteNonQuery()
+                End Using
+            Next
+        End Using
+        Return Path.Combine(folder, "SALON01.dbf")
+    End Function
+
+    ''' <summary>The start's steps up to the login as Main takes them, on databases made as start.sh makes them.</summary>
+    Private Sub StartUpToTheLogin()
         Dim install = Directory.CreateDirectory(Path.Combine(_dir, "programa")).FullName & "/"
         Directory.CreateDirectory(install & "1005") ' the install folder as the program reads it back (start.sh makes it too)
         Using key = Registry.LocalMachine.CreateSubKey("Software\LorraTro\LanneRix")
@@ -66,11 +145,6 @@ Public Class StartTests
         Assert.True(DataLayer.DL_General.conexionIdiomas())
         MakeDatabase(AppGlobals.AppData.gg_cnIdiomas.DataSource, "idiomas.sql")
         ClosingWindows(Sub() DataLayer.DL_General.cargarTextosIdioma()) ' as Main does before any form is built
-
-        Assert.True(LogIn("admin", "admin"))
-        Assert.Equal("admin", AppGlobals.AppData.gg_usuario_lannerix)
-        Assert.Equal(1, AppGlobals.AppData.gg_id_tipo_usuario)
-        Assert.False(LogIn("admin", "mala"))
     End Sub
 
     ''' <summary>Types the user and password into frmLogin and presses its OK button; gives gg_login_ok.</summary>

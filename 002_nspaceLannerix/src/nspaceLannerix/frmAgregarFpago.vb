@@ -463,7 +463,7 @@ Partial Public Class frmAgregarFpago
                 If _currentMode <> g_texto_sin_seleccion Then
                     ' This path writes the change into the DataTable and lets gg_adFPago.Update
                     ' send it, unlike the KeyPress path, which runs its own UPDATE.
-                    _paymentData.Tables(tFPago).Rows(Me.ltbFPago.SelectedIndex).Item(c2Val) = Me.txtFPago.Text
+                    _paymentData.Tables(tFPago).Rows(Me.ltbFPago.SelectedIndex).Item(c2) = Me.txtFPago.Text
                 Else
 
                     Dim drClase As DataRow

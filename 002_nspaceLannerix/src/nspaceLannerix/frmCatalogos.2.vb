@@ -181,7 +181,7 @@ Partial Public Class frmCatalogos
 
         End Try
     End Sub
-    Private Sub OnCatalogSelected(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnCatalogSelected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ItemList.SelectedIndexChanged
         Try
             ' Exits before anything is cleared, so with no selection the previous entries stay on
             ' screen.

@@ -358,7 +358,7 @@ Partial Public Class frmCatalogos
     ''' Opens the print dialog as a modal child of this form. It passes the current catalogue and
     ''' display options, so the printout matches the screen settings.
     ''' </summary>
-    Private Sub ShowPrintDialog(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ShowPrintDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintToolButton.Click
         Dim f_impresion As frmImprimirCatalogo = New frmImprimirCatalogo
         f_impresion.Owner = Me
         f_impresion.g_nombre_catalogo = Me.DetailTab.Tag

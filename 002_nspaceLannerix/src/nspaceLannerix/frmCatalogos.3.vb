@@ -13,7 +13,7 @@ Partial Public Class frmCatalogos
     Inherits Form
 
 
-    Private Sub CatalogSelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CatalogSelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DetailList.SelectedIndexChanged
     Dim selectedKey As String = ""
     Try
         ' SelectedIndexChanged also fires on deselection, so an empty selection leaves the screen
@@ -36,7 +36,7 @@ Partial Public Class frmCatalogos
     End Sub
 
 
-    Private Sub OpenSelectedCatalog(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OpenSelectedCatalog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DetailList.Click
     Dim manufacturerKey As String = ""
     Dim manufacturerName As String = ""
     Dim catalogName As String = ""
@@ -108,7 +108,7 @@ Partial Public Class frmCatalogos
     End Try
     End Sub
 
-    Private Sub LoadCatalogDataSets(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub LoadCatalogDataSets(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DetailList.DoubleClick
     Dim fileBaseName As String = ""
     Dim manufacturerName As String = ""
     Dim catalogKey As String = ""

@@ -261,11 +261,12 @@ Namespace nspaceLannerix
                 l_cmd.Parameters.Add(New OleDb.OleDbParameter("Cp", OleDb.OleDbType.LongVarChar)).Value = PostalCodeTextBox.Text
                 l_cmd.Parameters.Add(New OleDb.OleDbParameter("TelefonoEmpresa", OleDb.OleDbType.LongVarChar)).Value = PhoneTextBox.Text
                 l_cmd.Parameters.Add(New OleDb.OleDbParameter("TelefonoPedidos", OleDb.OleDbType.LongVarChar)).Value = OrderPhoneTextBox.Text
+                ' Jet binds by position: these two follow the statements' column order.
+                l_cmd.Parameters.Add(New OleDb.OleDbParameter("Provincia", OleDb.OleDbType.Integer)).Value = ProvinceComboBox.SelectedValue
+                l_cmd.Parameters.Add(New OleDb.OleDbParameter("Poblacion", OleDb.OleDbType.Integer)).Value = LocalityComboBox.SelectedValue
                 l_cmd.Parameters.Add(New OleDb.OleDbParameter("EmailEmpresa", OleDb.OleDbType.LongVarChar)).Value = FaxTextBox.Text
                 l_cmd.Parameters.Add(New OleDb.OleDbParameter("EmailPedidos", OleDb.OleDbType.LongVarChar)).Value = EmailTextBox.Text
                 l_cmd.Parameters.Add(New OleDb.OleDbParameter("Web", OleDb.OleDbType.LongVarChar)).Value = WebTextBox.Text
-                l_cmd.Parameters.Add(New OleDb.OleDbParameter("Provincia", OleDb.OleDbType.Integer)).Value = LocalityComboBox.SelectedValue
-                l_cmd.Parameters.Add(New OleDb.OleDbParameter("Poblacion", OleDb.OleDbType.Integer)).Value = ProvinceComboBox.SelectedValue
 
                 ' RemoveImageBox.Visible is the only record of whether a logo is set. It is shown
                 ' when a logo is loaded or picked and hidden when there is none; while it is

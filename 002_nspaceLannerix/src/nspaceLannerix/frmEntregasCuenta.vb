@@ -198,6 +198,11 @@ Public Class frmEntregasCuenta
                 ' EditState holds either the insert marker or the description of the selected
                 ' entry; anything other than the insert marker means renaming an existing row.
                 If Not EditState = CONST_INSERTANDO Then
+                    ' Editing the bound row may clear the list's selection (and raise mostrarRegistros,
+                    ' which puts the stored name back in the box): the id is read first, the handler
+                    ' detached until the row is saved.
+                    Dim idRegistro As Object = AccountListBox.SelectedValue
+                    RemoveHandler AccountListBox.SelectedIndexChanged, AddressOf mostrarRegistros
                     AccountData.Tables(TAB_ENTREGASACUENTA).Rows(AccountListBox.SelectedIndex).BeginEdit()
                     AccountData.Tables(TAB_ENTREGASACUENTA).Rows(AccountListBox.SelectedIndex).Item(FLD_DESCRIPCION) = AccountTextBox.Text
 
@@ -211,9 +216,10 @@ Public Class frmEntregasCuenta
                     ' OLE DB parameters are bound by position, so they must be added in the order
                     ' of the ? marks: description first, then id.
                     cm.Parameters.Add(New OleDbParameter("ECUENTAS", OleDbType.VarChar)).Value = AccountTextBox.Text
-                    cm.Parameters.Add(New OleDbParameter("ID_REGISTRO", OleDbType.Integer)).Value = AccountListBox.SelectedValue
+                    cm.Parameters.Add(New OleDbParameter("ID_REGISTRO", OleDbType.Integer)).Value = idRegistro
                     cm.CommandText = "update entrgsacuenta set ECuentas=? where id=?"
                     cm.ExecuteNonQuery()
+                    AddHandler AccountListBox.SelectedIndexChanged, AddressOf mostrarRegistros
                 Else
                     Dim nuevoRegistro As DataRow
 
@@ -269,7 +275,7 @@ Public Class frmEntregasCuenta
         End Try
     End Sub
 
-    Private Sub eliminarRegistro()
+    Friend Sub eliminarRegistro()
         Try
             If AccountListBox.SelectedIndex = -1 Then
                 Msg(CONST_MSGREGNOSELEC, STR_ATENCION, botones.OKOnly, iconos.Informacion, tipoMsg.msgGeneral, CONST_ID, 0, 1)

@@ -255,7 +255,7 @@ Namespace nspaceLannerix
             f_emails.Owner = Me
             f_emails.ShowDialog()
         End Sub
-        Private Sub OnLockCheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Private Sub OnLockCheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChkCerrarPedido.CheckedChanged
             Try
                 ' An order already closed is never reopened from here; further changes to the box
                 ' are ignored.

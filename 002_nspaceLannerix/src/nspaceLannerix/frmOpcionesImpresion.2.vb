@@ -209,7 +209,7 @@ Partial Public Class frmOpcionesImpresion
     End Sub
 
 
-    Private Sub OnPrintClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnPrintClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintButton.Click
         Try
             PrintProgressBar.Value = 0
             PrintProgressBar.Visible = True
@@ -236,7 +236,7 @@ Partial Public Class frmOpcionesImpresion
 
     End Sub
 
-    Private Sub OnAcceptClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnAcceptClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ConfirmButton.Click
         Try
 
             ' Reopens the shared connection only when it is Closed.
@@ -271,7 +271,7 @@ Partial Public Class frmOpcionesImpresion
     ''' <summary>
     ''' Preview needs only a non-blank file name. Unlike accept, it does not require FifthCheckBox.
     ''' </summary>
-    Private Sub OnPreviewClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnPreviewClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ResetButton.Click
         Try
 
             If FileNameTextBox.Text.Trim.Length = 0 Then

@@ -265,7 +265,7 @@ Partial Public Class frmOpcionesImpresion
 
 
     'Para la Barra de Progreso
-    Private Sub UpdateProgressValue(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs)
+    Private Sub UpdateProgressValue(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles PrintWorker.ProgressChanged
         Try
             ' ProgressBar throws when the value falls outside Minimum to Maximum. The error is
             ' swallowed, so an out-of-range percentage leaves the bar at its last value.
@@ -274,7 +274,7 @@ Partial Public Class frmOpcionesImpresion
         End Try
     End Sub
 
-    Private Sub HideProgressBar(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub HideProgressBar(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles PrintWorker.RunWorkerCompleted
         ' RunWorkerCompleted fires whether the work succeeded, failed or was cancelled, so the bar
         ' is hidden in every case.
         Me.PrintProgressBar.Visible = False

@@ -47,7 +47,7 @@ Public Class frmPrevImagenes
         Try
             Me.FlowLayoutPanel1.Controls.Clear()
             ds = New DataSet()
-            da = New OleDbDataAdapter("SELECT ID,NOMBRE,PRESUPUESTO,IMPRIMIR,IMAGEN FROM t_ficheros WHERE PRESUPUESTO=" & Lannerix.Lannerix.g_id_presupuesto, SharedState.gg_cnLanneRix)
+            da = New OleDbDataAdapter("SELECT ID,NOMBRE,PRESUPUESTO,IMPRIMIR,IMAGEN,FICHERO,LISTADO FROM t_ficheros WHERE PRESUPUESTO=" & Lannerix.Lannerix.g_id_presupuesto, SharedState.gg_cnLanneRix)
             da.Fill(ds, "DatosPresupuestos")
             ' Rows are read in query order. A row whose NOMBRE equals the next row's ID gets no
             ' panel, and the last row is always tried. For example, a row with NOMBRE 7 followed

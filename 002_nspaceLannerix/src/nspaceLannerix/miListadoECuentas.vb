@@ -32,6 +32,10 @@ Public Class miListadoECuentas
                 End If
 
                 If keydata = Keys.Delete Then
+                    ' The concepts window's own delete (entrgsacuenta, its usage check and reload);
+                    ' the t_ecuenta lines below are another version's, reached by nothing else.
+                    frmEntregasCuenta.ActiveInstance.eliminarRegistro()
+                    Return True
                     If Me.SelectedIndex = -1 Then
                         DataLayer.DL_General.Msg("No se ha seleccionado ninguna Entrega a Cuenta", "No se selecció ninguna Entrega a cuenta.", DataLayer.DL_General.botones.OKOnly, DataLayer.DL_General.iconos.Informacion, DataLayer.DL_General.tipoMsg.msgGeneral, "", 0, True)
                     Else
