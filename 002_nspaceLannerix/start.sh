@@ -9,7 +9,8 @@ DATA="${LANNERIX_DATA:-$HOME/.lannerix}"
 EXE="$HERE/src/bin/Debug/net48/Lannerix.exe"
 [ -f "$EXE" ] || dotnet build "$HERE/src/App.vbproj" -v q -nologo >/dev/null
 
-export MONO_IOMAP=all MONO_REGISTRY_PATH="$DATA/registry"
+# mscorlib's COM creation (JRO compaction) finds the ole32 stand-in (stubs/Native/ole32.c) beside the program.
+export MONO_IOMAP=all MONO_REGISTRY_PATH="$DATA/registry" LD_LIBRARY_PATH="$(dirname "$EXE")${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}"
 mkdir -p "$DATA/programa/1005" "$DATA/datos" "$DATA/tmp" "$DATA/catalogos" "$DATA/deco/usuario" "$DATA/deco/trabajo"
 
 # HKLM\Software\LorraTro\LanneRix: installdir, data folder ("1000"), temporary folder ("1025");

@@ -643,6 +643,17 @@ Namespace System.Data.OleDb
             ' does not: such names are bracketed. Numbers, 1e5 among them, and [names] stay.
             s = Regex.Replace(s, "\[[^\]]*\]|(?<![\w\x01])(?>\d+)(?![eE][+-]?\d)[A-Za-z_]\w*", Function(m) If(m.Value.StartsWith("["), m.Value, "[" & m.Value & "]"))
 
+            ' Jet reads a bare name in ORDER BY as the output column of that name (t.name in the
+            ' select list); SQLite calls it ambiguous where another table has the name too.
+            Dim order = Regex.Match(s, "^(\s*SELECT\s+(.+?)\s+FROM\s.+\bORDER\s+BY\s)(.+)$", Opt)
+            If order.Success Then
+                s = order.Groups(1).Value & Regex.Replace(order.Groups(3).Value, "(?<![\w.\[])[A-Za-z_]\w*(?![\w.(])",
+                    Function(m)
+                        Dim column = Regex.Match(order.Groups(2).Value & ",", "(?<![\w.\[])\w+\." & m.Value & "(?=\s*,)", Opt)
+                        Return If(column.Success, column.Value, m.Value)
+                    End Function)
+            End If
+
             ' DDL: Jet's LONG is a 32-bit integer; a column's type change is not kept by SQLite, so
             ' it only checks that the column is there; SQLite cannot add a primary key to a table,
             ' so the table is built again with it.

@@ -288,6 +288,16 @@ Public Class CustomersTests
         End Using
     End Sub
     <Fact>
+    Public Sub ConfigurationCompactionFailsIntoItsCatchAtTheComCall()
+        AppData.gg_rutaDatosLannerix = _dir & Path.DirectorySeparatorChar
+        AppData.gg_rutaTmpLanneRix = ""
+        Using frm As New frmConfiguracion
+            Assert.Contains("compactación", Answering(True, Sub() Assert.False(frm.compactarBBDD_Lannerix())).Single())
+        End Using
+        Assert.Contains("InvalidCastException", File.ReadAllText(AppData.gg_ficheroLog))
+    End Sub
+
+    <Fact>
     Public Sub SalespeopleAreAddedEditedRefusedTwiceAndDeleted()
         Using frm As New frmAgregarComercial
             frm.Show()

@@ -166,6 +166,15 @@ Public Class OleDbTests
         Assert.Equal(#2/1/2024#, Fill(cn, "SELECT * FROM Clientes WHERE nom_cli = '#Gamma#' OR cod_cli = 3").Rows(0)("fecha"))
     End Sub
 
+    ' frmUsuarios' list: ORDER BY a name both tables have takes the select list's column, as in Jet.
+    <Fact>
+    Public Sub OrderByANameTwoTablesHaveTakesTheSelectedColumn()
+        Dim cn = OpenDb("usu.mdb", "CREATE TABLE USUARIOS (ID INT, DESCRIPCION VARCHAR(50), ID_TIPO_USUARIO INT)", "CREATE TABLE TIPOS_USUARIOS (ID INT, DESCRIPCION VARCHAR(50))",
+                        "INSERT INTO TIPOS_USUARIOS VALUES (1, 'B'), (2, 'A')", "INSERT INTO USUARIOS VALUES (1, 'ana', 1), (2, 'luis', 2)")
+        Dim t = Fill(cn, "select a.ID, a.DESCRIPCION, b.ID, b.DESCRIPCION 'DESCRIPCION_TIPO_USUARIO' from USUARIOS as a, TIPOS_USUARIOS as b where a.ID_TIPO_USUARIO = b.ID Order by DESCRIPCION ASC")
+        Assert.Equal({"ana", "luis"}, t.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("DESCRIPCION"))).ToArray())
+    End Sub
+
     <Fact>
     Public Sub MissingTableIsAnOleDbException()
         Dim cn = OpenDb("vacia.mdb")

@@ -17,6 +17,8 @@ Public Class dsCatalogo
     
     Private tableCatalogo As CatalogoDataTable
     
+    Private tableTecnica As TecnicaDataTable
+    
     Private _schemaSerializationMode As Global.System.Data.SchemaSerializationMode = Global.System.Data.SchemaSerializationMode.IncludeSchema
     
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
@@ -170,6 +172,12 @@ Public Class dsCatalogo
                 Me.tableCatalogo.BindColumns
             End If
         End If
+        Me.tableTecnica = CType(MyBase.Tables("tecnica"),TecnicaDataTable)
+        If (initTable = true) Then
+            If (Not (Me.tableTecnica) Is Nothing) Then
+                Me.tableTecnica.BindColumns
+            End If
+        End If
     End Sub
     
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
@@ -181,6 +189,8 @@ Public Class dsCatalogo
         Me.SchemaSerializationMode = Global.System.Data.SchemaSerializationMode.IncludeSchema
         Me.tableCatalogo = New CatalogoDataTable
         MyBase.Tables.Add(Me.tableCatalogo)
+        Me.tableTecnica = New TecnicaDataTable
+        MyBase.Tables.Add(Me.tableTecnica)
     End Sub
     
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
@@ -270,6 +280,18 @@ Public Class dsCatalogo
         Private tableRuta_ppalColumn As Global.System.Data.DataColumn
         
         Private tablePreciosColumn As Global.System.Data.DataColumn
+        
+        Private tableClaveColumn As Global.System.Data.DataColumn
+        
+        Private tableDescripcionColumn As Global.System.Data.DataColumn
+        
+        Private tableT1Column As Global.System.Data.DataColumn
+        
+        Private tableT2Column As Global.System.Data.DataColumn
+        
+        Private tableRemiteColumn As Global.System.Data.DataColumn
+        
+        Private tablePrecioColumn As Global.System.Data.DataColumn
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Public Sub New()
@@ -420,6 +442,12 @@ Public Class dsCatalogo
             Me.tableImagenColumn = MyBase.Columns("imagen")
             Me.tableRuta_ppalColumn = MyBase.Columns("ruta_ppal")
             Me.tablePreciosColumn = MyBase.Columns("precios")
+            Me.tableClaveColumn = MyBase.Columns("clave")
+            Me.tableDescripcionColumn = MyBase.Columns("descripcion")
+            Me.tableT1Column = MyBase.Columns("t1")
+            Me.tableT2Column = MyBase.Columns("t2")
+            Me.tableRemiteColumn = MyBase.Columns("remite")
+            Me.tablePrecioColumn = MyBase.Columns("precio")
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
@@ -438,6 +466,18 @@ Public Class dsCatalogo
             MyBase.Columns.Add(Me.tableRuta_ppalColumn)
             Me.tablePreciosColumn = New Global.System.Data.DataColumn("precios", GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.tablePreciosColumn)
+            Me.tableClaveColumn = New Global.System.Data.DataColumn("clave", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.tableClaveColumn)
+            Me.tableDescripcionColumn = New Global.System.Data.DataColumn("descripcion", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.tableDescripcionColumn)
+            Me.tableT1Column = New Global.System.Data.DataColumn("t1", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.tableT1Column)
+            Me.tableT2Column = New Global.System.Data.DataColumn("t2", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.tableT2Column)
+            Me.tableRemiteColumn = New Global.System.Data.DataColumn("remite", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.tableRemiteColumn)
+            Me.tablePrecioColumn = New Global.System.Data.DataColumn("precio", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.tablePrecioColumn)
             Me.Constraints.Add(New Global.System.Data.UniqueConstraint("Constraint1", New Global.System.Data.DataColumn() {Me.tableIdColumn}, true))
             Me.tableIdColumn.AutoIncrement = true
             Me.tableIdColumn.AutoIncrementSeed = -1
@@ -562,6 +602,61 @@ Public Class dsCatalogo
             xs.Add(dsSchema)
             Return type
         End Function
+    End Class
+    
+    '''<summary>
+    '''Represents the strongly named DataTable class: the techniques of the catalogue listing.
+    '''</summary>
+    <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "2.0.0.0")>  _
+    Public Class TecnicaDataTable
+        Inherits Global.System.Data.DataTable
+        
+        Private tableTecnicaColumn As Global.System.Data.DataColumn
+        
+        Private tableDescripcionColumn As Global.System.Data.DataColumn
+        
+        Private tableT1Column As Global.System.Data.DataColumn
+        
+        Private tableRemiteColumn As Global.System.Data.DataColumn
+        
+        Private tableImagenColumn As Global.System.Data.DataColumn
+        
+        Private tablePrecioColumn As Global.System.Data.DataColumn
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public Sub New()
+            MyBase.New
+            Me.TableName = "tecnica"
+            Me.BeginInit
+            Me.InitClass
+            Me.EndInit
+        End Sub
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Friend Sub BindColumns()
+            Me.tableTecnicaColumn = MyBase.Columns("tecnica")
+            Me.tableDescripcionColumn = MyBase.Columns("descripcion")
+            Me.tableT1Column = MyBase.Columns("t1")
+            Me.tableRemiteColumn = MyBase.Columns("remite")
+            Me.tableImagenColumn = MyBase.Columns("imagen")
+            Me.tablePrecioColumn = MyBase.Columns("precio")
+        End Sub
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Private Sub InitClass()
+            Me.tableTecnicaColumn = New Global.System.Data.DataColumn("tecnica", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.tableTecnicaColumn)
+            Me.tableDescripcionColumn = New Global.System.Data.DataColumn("descripcion", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.tableDescripcionColumn)
+            Me.tableT1Column = New Global.System.Data.DataColumn("t1", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.tableT1Column)
+            Me.tableRemiteColumn = New Global.System.Data.DataColumn("remite", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.tableRemiteColumn)
+            Me.tableImagenColumn = New Global.System.Data.DataColumn("imagen", GetType(Byte()), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.tableImagenColumn)
+            Me.tablePrecioColumn = New Global.System.Data.DataColumn("precio", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.tablePrecioColumn)
+        End Sub
     End Class
     
     '''<summary>
