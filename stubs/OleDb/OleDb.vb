@@ -636,6 +636,9 @@ Namespace System.Data.OleDb
             s = Regex.Replace(s, "#([^#\x01]+)#", AddressOf DateLiteral)
             s = Regex.Replace(s, "^\s*DELETE\s+\*\s+FROM\b", "DELETE FROM", Opt)
             s = Regex.Replace(s, "@@IDENTITY\b", "last_insert_rowid()", Opt)
+            ' Jet takes UPDATE t SET t.col = …; SQLite only a bare column name after SET.
+            Dim upd = Regex.Match(s, "^\s*UPDATE\s+(\w+)\s+SET\b", Opt)
+            If upd.Success Then s = Regex.Replace(s, "\b" & upd.Groups(1).Value & "\.(?=\w)", "", Opt)
             s = Regex.Replace(s, "@\w+", "?")
             s = Regex.Replace(s, "\bLen\s*\(", "length(", Opt)
             s = Regex.Replace(s, "\bIsNull\s*\(", "jet_isnull(", Opt)

@@ -146,6 +146,13 @@ Public Class OleDbTests
     End Sub
 
     <Fact>
+    Public Sub UpdateNamesItsColumnsThroughTheTableAsTheQuoteTotalsDo()
+        Dim cn = OpenDb("tot.mdb", "CREATE TABLE complin (id_presupuesto INT, cantidad DOUBLE, bruto DOUBLE)", "INSERT INTO complin VALUES (7, 0, 0)")
+        Exec(cn, "UPDATE complin SET complin.cantidad = 2, complin.bruto = 150.5 WHERE complin.id_presupuesto = 7")
+        Assert.Equal(150.5, CDbl(New OleDbCommand("SELECT bruto FROM complin WHERE cantidad = 2", cn).ExecuteScalar()))
+    End Sub
+
+    <Fact>
     Public Sub DateLiteralsAndTopSelectAsJetDoes()
         Dim cn = OpenDb("cli.mdb", "CREATE TABLE Clientes (cod_cli INT, nom_cli VARCHAR(50), cif_cli VARCHAR(9), telf_cli VARCHAR(9), prov_cli VARCHAR(20), loc_cli VARCHAR(20), ban_cli INT, fecha DATE)")
         Dim cm = cn.CreateCommand()
