@@ -21,29 +21,9 @@ Public Class CatalogTests
 
     ''' <summary>The main database, made from the shipped schema through the Jet stand-in.</summary>
     Private Sub OpenMainDatabase()
-        File.WriteAllBytes(_dir & "LanneRix.mdb", {}) ' an empty file is an empty SQLite database
         AppData.gg_rutaDatosLannerix = _dir & "LanneRix.mdb" ' where a screen's conexionLanneRix() finds it
-        AppData.gg_cnLanneRix = Activator.CreateInstance(GetType(AppData).Assembly.GetType("System.Data.OleDb.OleDbConnection"), "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _dir & "LanneRix.mdb")
-        AppData.gg_cnLanneRix.Open()
-        For Each script In Directory.GetFiles(DbFolder(), "*.sql")
-            If {"ejemplo.sql", "catalogo.sql", "idiomas.sql"}.Contains(Path.GetFileName(script)) Then Continue For
-            For Each statement In File.ReadAllText(script).Split({";" & vbLf}, StringSplitOptions.RemoveEmptyEntries)
-                Dim text = String.Join(vbLf, statement.Split({vbLf}, StringSplitOptions.None).Where(Function(l) Not l.TrimStart().StartsWith("--")))
-                If text.Trim().Length = 0 Then Continue For
-                Dim command = AppData.gg_cnLanneRix.CreateCommand()
-                command.CommandText = text
-                command.ExecuteNonQuery()
-            Next
-        Next
+        TestDatabase.OpenMainDatabase(_dir & "LanneRix.mdb")
     End Sub
-
-    Private Shared Function DbFolder() As String
-        Dim db = AppContext.BaseDirectory
-        Do Until Directory.Exists(Path.Combine(db, "002_nspaceLannerix", "db"))
-            db = Path.GetDirectoryName(db.TrimEnd(Path.DirectorySeparatorChar))
-        Loop
-        Return Path.Combine(db, "002_nspaceLannerix", "db")
-    End Function
 
     ''' <summary>The test catalogue (db/catalogo.sql) made with sqlite3 in the catalogue folder under that name.</summary>
     Private Sub MakeCatalogue(name As String)

@@ -20,38 +20,11 @@ Public Class CustomersTests
         AppData.gg_ficheroLog = Path.Combine(_dir, "LanneRix.log")
         AppData.gg_dsIdiomas = New DataSet
         AppData.gg_usuario_lannerix = "test"
-        AppData.gg_cnLanneRix = Connection(Path.Combine(_dir, "LanneRix.mdb"))
-        AppData.gg_cnLanneRix.Open()
-        Dim db = AppContext.BaseDirectory
-        Do Until Directory.Exists(Path.Combine(db, "002_nspaceLannerix", "db"))
-            db = Path.GetDirectoryName(db.TrimEnd(Path.DirectorySeparatorChar))
-        Loop
-        db = Path.Combine(db, "002_nspaceLannerix", "db")
-        Run(File.ReadAllText(Path.Combine(db, "customers.sql")))
-        For Each script In Directory.GetFiles(db, "*.sql")
-            If {"customers.sql", "ejemplo.sql", "catalogo.sql", "idiomas.sql"}.Contains(Path.GetFileName(script)) Then Continue For
-            Run(File.ReadAllText(script))
-        Next
+        OpenMainDatabase(Path.Combine(_dir, "LanneRix.mdb"), "customers.sql")
     End Sub
 
     Private Shared Function Connection(file As String) As Object
         Return Activator.CreateInstance(GetType(AppData).Assembly.GetType("System.Data.OleDb.OleDbConnection"), "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & file)
-    End Function
-
-    Private Sub Run(sql As String)
-        For Each statement In sql.Split({";" & vbLf, ";" & vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
-            Dim text = String.Join(vbLf, statement.Split({vbLf}, StringSplitOptions.None).Where(Function(l) Not l.TrimStart().StartsWith("--")))
-            If text.Trim().Length = 0 Then Continue For
-            Dim command = AppData.gg_cnLanneRix.CreateCommand()
-            command.CommandText = text
-            command.ExecuteNonQuery()
-        Next
-    End Sub
-
-    Private Function Scalar(sql As String) As Object
-        Dim command = AppData.gg_cnLanneRix.CreateCommand()
-        command.CommandText = sql
-        Return command.ExecuteScalar()
     End Function
 
     ''' <summary>A control by the form's field name (the designer may name it otherwise).</summary>

@@ -24,32 +24,13 @@ Public Class PrintingTests
         AppData.gg_ficheroLog = Path.Combine(_dir, "LanneRix.log")
         AppData.gg_rutaTmpLanneRix = _dir
         AppData.gg_dsIdiomas = New DataSet
-        AppData.gg_cnLanneRix = Activator.CreateInstance(GetType(AppData).Assembly.GetType("System.Data.OleDb.OleDbConnection"), "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(_dir, "LanneRix.mdb"))
-        AppData.gg_cnLanneRix.Open()
-        Dim db = AppContext.BaseDirectory
-        Do Until Directory.Exists(Path.Combine(db, "002_nspaceLannerix", "db"))
-            db = Path.GetDirectoryName(db.TrimEnd(Path.DirectorySeparatorChar))
-        Loop
-        For Each script In Directory.GetFiles(Path.Combine(db, "002_nspaceLannerix", "db"), "*.sql")
-            If {"ejemplo.sql", "catalogo.sql", "idiomas.sql"}.Contains(Path.GetFileName(script)) Then Continue For
-            Run(File.ReadAllText(script))
-        Next
+        OpenMainDatabase(Path.Combine(_dir, "LanneRix.mdb"))
         Run("INSERT INTO EMPRESA (Nombre, EmailEmpresa) VALUES ('Decoraciones Sur', 'tienda@sur.test');
 INSERT INTO PRESUPUESTOS (ID, CODIGO, TITULO, TOTAL, TOTAL_CON_IVA) VALUES (1, 'P-0001', 'Salón', 1500, 1815);
 INSERT INTO LINEAS_DETALLE (id, id_presupuesto, ref, des, cantidad, precio, importe) VALUES (1, 1, 'MES-01', 'Mesa de roble', 1, 900, 900);
 INSERT INTO LINEAS_DETALLE (id, id_presupuesto, ref, des, cantidad, precio, importe) VALUES (2, 1, 'SIL-02', 'Silla tapizada', 4, 150, 600);")
         _sink = New SmtpSink.Sink(0, Path.Combine(_dir, "mails"))
         Registry.LocalMachine.DeleteSubKeyTree(CorreoKey, False)
-    End Sub
-
-    Private Sub Run(sql As String)
-        For Each statement In sql.Split({";" & vbLf, ";" & vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
-            Dim text = String.Join(vbLf, statement.Split({vbLf}, StringSplitOptions.None).Where(Function(l) Not l.TrimStart().StartsWith("--")))
-            If text.Trim().Length = 0 Then Continue For
-            Dim command = AppData.gg_cnLanneRix.CreateCommand()
-            command.CommandText = text
-            command.ExecuteNonQuery()
-        Next
     End Sub
 
     Private Function Query(sql As String, name As String) As DataTable

@@ -18,28 +18,7 @@ Public Class QuotesTests
         File.WriteAllBytes(Path.Combine(_dir, "LanneRix.mdb"), {}) ' an empty file is an empty SQLite database
         AppData.gg_ficheroLog = Path.Combine(_dir, "LanneRix.log")
         AppData.gg_dsIdiomas = New DataSet ' as the start leaves it with no translations
-        ' The program's own (stand-in) OleDbConnection: System.Data holds one of the same name.
-        AppData.gg_cnLanneRix = Activator.CreateInstance(GetType(AppData).Assembly.GetType("System.Data.OleDb.OleDbConnection"), "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(_dir, "LanneRix.mdb"))
-        AppData.gg_cnLanneRix.Open()
-        Dim db = AppContext.BaseDirectory
-        Do Until Directory.Exists(Path.Combine(db, "002_nspaceLannerix", "db"))
-            db = Path.GetDirectoryName(db.TrimEnd(Path.DirectorySeparatorChar))
-        Loop
-        ' The main database's schema: every script but the example data and the other databases'.
-        For Each script In Directory.GetFiles(Path.Combine(db, "002_nspaceLannerix", "db"), "*.sql")
-            If {"ejemplo.sql", "catalogo.sql", "idiomas.sql"}.Contains(Path.GetFileName(script)) Then Continue For
-            Run(File.ReadAllText(script))
-        Next
-    End Sub
-
-    Private Sub Run(sql As String)
-        For Each statement In sql.Split({";" & vbLf, ";" & vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
-            Dim text = String.Join(vbLf, statement.Split({vbLf}, StringSplitOptions.None).Where(Function(l) Not l.TrimStart().StartsWith("--")))
-            If text.Trim().Length = 0 Then Continue For
-            Dim command = AppData.gg_cnLanneRix.CreateCommand()
-            command.CommandText = text
-            command.ExecuteNonQuery()
-        Next
+        OpenMainDatabase(Path.Combine(_dir, "LanneRix.mdb"))
     End Sub
 
     Private Shared Function Find(Of T As Control)(owner As Control, name As String) As T
@@ -72,12 +51,6 @@ Public Class QuotesTests
             action()
         End Using
         Return seen
-    End Function
-
-    Private Function Scalar(sql As String) As Object
-        Dim command = AppData.gg_cnLanneRix.CreateCommand()
-        command.CommandText = sql
-        Return command.ExecuteScalar()
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
