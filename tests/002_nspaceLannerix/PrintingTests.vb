@@ -138,8 +138,8 @@ INSERT INTO LINEAS_DETALLE (id, id_presupuesto, ref, des, cantidad, precio, impo
                                Sub(f) Click(f, "btnVistaPrevia"),
                                Sub(f) CType(f.Controls.Find("chkCopiarDe", True)(0), CheckBox).Checked = True,
                                Sub(f) Click(f, "btnOK"))
-            ' The delivery note with a header, the quote's own listing and the accepted offer stop
-            ' on hidden queries: no report viewer opens.
+            ' The delivery note with a header and the accepted offer stop on hidden queries, and
+            ' "P" matches none of the print button's listing names: no report viewer opens.
             Assert.Equal({"Mensaje: Advertencia", "Mensaje: Atención"}, opened)
         End Using
     End Sub

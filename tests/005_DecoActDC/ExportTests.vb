@@ -1,3 +1,5 @@
+Imports Microsoft.Win32
+
 ''' <summary>Job 2's export of an updated catalogue to the Deco folders, and job 1's start.</summary>
 Public Class ExportTests
     Private ReadOnly deco As String = NewFolder(), catalogue As String = NewFolder() & "ab_cd_2.dls"
@@ -44,12 +46,36 @@ Public Class ExportTests
     End Sub
 
     <Fact>
-    Public Sub StartBeginsAFreshLogAndStopsAtTheHiddenDatabaseConnection()
-        SetGlobal("gg_ficheroLog", "decoactdc-tests.log")
-        Dim log As String = Path.Combine(Application.StartupPath, "decoactdc-tests.log")
-        File.WriteAllText(log, "previous run")
-        frmDecoActDC.Main(New String() {})
-        Assert.False(File.Exists(log))
-        Assert.Equal(0, Application.OpenForms.Count)
+    Public Sub StartOpensTheExportWindowAndWithAnArgumentTheUpdateWindow()
+        ' What start.sh makes: the databases beside the program (here the test host's folder), the
+        ' folders and the values in the registry.
+        Dim databases As String() = {"decoactdc.mdb", "decoact_lng.mdb"}.Select(Function(f) Path.Combine(Application.StartupPath, f)).ToArray()
+        IO.File.Delete(databases(0)) : IO.File.Delete(databases(1))
+        Make(databases(0), False, Schema("decoactdc.sql"))
+        Make(databases(1), False, Schema("idiomas.sql"))
+        With Registry.LocalMachine
+            .CreateSubKey("SOFTWARE\DecoActDC").SetValue("RutaCatalogosDeco", NewFolder())
+            .CreateSubKey("SOFTWARE\DecoActDC").SetValue("Language", "es")
+            .CreateSubKey("SOFTWARE\DecoActDC\Lotus").SetValue("RutaTmpDecoAct", NewFolder())
+            .CreateSubKey("SOFTWARE\DecoActDC\Lotus").SetValue("RutaPathDecoAct", NewFolder())
+            .CreateSubKey("SOFTWARE\DecoActDC\Sky").SetValue("RutaCatalogosSky", NewFolder())
+        End With
+        Dim log As String = NewLog(), seen As New List(Of String)
+        Using closer As New Timer With {.Interval = 200}
+            AddHandler closer.Tick, Sub()
+                                        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                            If f.Visible Then seen.Add(f.GetType().Name) : f.Close()
+                                        Next
+                                    End Sub
+            closer.Start()
+            frmDecoActDC.Main(New String() {})
+            Assert.Equal({"frmExportarCatalogos"}, seen)
+            seen.Clear()
+            ' The update window runs its routes in Load, finds nothing to update and closes itself.
+            frmDecoActDC.Main(New String() {"update"})
+        End Using
+        IO.File.Delete(databases(0)) : IO.File.Delete(databases(1))
+        Assert.Empty(seen)
+        Assert.Contains("Inicio del proceso. Actualizamos", ReadLog(log))
     End Sub
 End Class

@@ -58,7 +58,8 @@ Namespace nspaceLannerix.nspaceGestionCatalogos
 
     ' A name that two parts of the form share (a lock, a preference key, a checkbox, a DataSet table) holds
     ' one value under each of its names; a type, separator or SQL keyword holds what its name says; the
-    ' rest are texts, columns and SQL the program hides and stay empty.
+    ' rest are texts, columns and SQL of a module the tree does not hold (ClsLannerixDB.estructurasDB) and
+    ' stay empty.
     Private Const cteTR = "GESTION_CATALOGOS", cteGG_tarifa = "iTarifaFab", ArchivoExcelBuscar = "*.xls"
     Private Const cbGF_Mostrar = "APFPrecio1", sqlTF_actualizacion = cbGF_Mostrar, sqlTF_sMox = cbGF_Mostrar
     Private Const cbRR_Mostrar = "APFPrecio2", sqlTF_preciosAlta = cbRR_Mostrar, cbTF_Mostrar = "APFPrecio3", sqlTF_ultimosPrecios = cbTF_Mostrar
