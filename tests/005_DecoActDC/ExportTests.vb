@@ -50,15 +50,15 @@ Public Class ExportTests
         ' What start.sh makes: the databases beside the program (here the test host's folder), the
         ' folders and the values in the registry.
         Dim databases As String() = {"decoactdc.mdb", "decoact_lng.mdb"}.Select(Function(f) Path.Combine(Application.StartupPath, f)).ToArray()
-        IO.File.Delete(databases(0)) : IO.File.Delete(databases(1))
+        Array.ForEach(databases, AddressOf IO.File.Delete)
         Make(databases(0), False, Schema("decoactdc.sql"))
         Make(databases(1), False, Schema("idiomas.sql"))
-        With Registry.LocalMachine
-            .CreateSubKey("SOFTWARE\DecoActDC").SetValue("RutaCatalogosDeco", NewFolder())
-            .CreateSubKey("SOFTWARE\DecoActDC").SetValue("Language", "es")
-            .CreateSubKey("SOFTWARE\DecoActDC\Lotus").SetValue("RutaTmpDecoAct", NewFolder())
-            .CreateSubKey("SOFTWARE\DecoActDC\Lotus").SetValue("RutaPathDecoAct", NewFolder())
-            .CreateSubKey("SOFTWARE\DecoActDC\Sky").SetValue("RutaCatalogosSky", NewFolder())
+        With Registry.LocalMachine.CreateSubKey("SOFTWARE\DecoActDC")
+            .SetValue("RutaCatalogosDeco", NewFolder())
+            .SetValue("Language", "es")
+            .CreateSubKey("Lotus").SetValue("RutaTmpDecoAct", NewFolder())
+            .CreateSubKey("Lotus").SetValue("RutaPathDecoAct", NewFolder())
+            .CreateSubKey("Sky").SetValue("RutaCatalogosSky", NewFolder())
         End With
         Dim log As String = NewLog(), seen As New List(Of String)
         Using closer As New Timer With {.Interval = 200}
@@ -74,7 +74,7 @@ Public Class ExportTests
             ' The update window runs its routes in Load, finds nothing to update and closes itself.
             frmDecoActDC.Main(New String() {"update"})
         End Using
-        IO.File.Delete(databases(0)) : IO.File.Delete(databases(1))
+        Array.ForEach(databases, AddressOf IO.File.Delete)
         Assert.Empty(seen)
         Assert.Contains("Inicio del proceso. Actualizamos", ReadLog(log))
     End Sub
