@@ -33,7 +33,7 @@ namespace Microsoft.Office.Interop.Word
 			// asked for.
 			System.Guid aEventGuid = new System.Guid(new byte[] { 254, 9, 2, 0, 0, 0, 0, 0, 192, 0, 0, 0, 0, 0, 0, 70 });
 			this.m_ConnectionPointContainer.FindConnectionPoint(ref aEventGuid, out aConnectionPoint);
-			this.m_ConnectionPoint = (global::System.Runtime.InteropServices.ComTypes.IConnectionPoint)aConnectionPoint;
+			this.m_ConnectionPoint = aConnectionPoint;
 			this.m_aEventSinkHelpers = new System.Collections.ArrayList();
 		}
 

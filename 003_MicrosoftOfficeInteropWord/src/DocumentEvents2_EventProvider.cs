@@ -24,7 +24,7 @@ namespace Microsoft.Office.Interop.Word
             // If the source has no connection point for this interface, this throws. The fields
             // then keep their earlier values, and the next add tries again.
             this.m_ConnectionPointContainer.FindConnectionPoint(ref guid, out pcp);
-            this.m_ConnectionPoint = (IConnectionPoint)pcp;
+            this.m_ConnectionPoint = pcp;
             this.m_aEventSinkHelpers = new ArrayList();
         }
         /// <summary>

@@ -163,12 +163,12 @@ namespace Microsoft.Office.Interop.Word
         private IConnectionPoint m_ConnectionPoint;
         private void Init()
         {
-            IConnectionPoint tmp = null;
+            IConnectionPoint connectionPoint = null;
             // Interface ID of the outgoing event interface that FindConnectionPoint looks up on
             // the container.
-            Guid tmp2 = new System.Guid(new byte[] { (byte)246, (byte)9, (byte)2, (byte)0, (byte)0, (byte)0, (byte)0, (byte)0, (byte)192, (byte)0, (byte)0, (byte)0, (byte)0, (byte)0, (byte)0, (byte)70 });
-            m_ConnectionPointContainer.FindConnectionPoint(ref tmp2, out tmp);
-            m_ConnectionPoint = ((IConnectionPoint)(tmp));
+            Guid eventGuid = new System.Guid(new byte[] { 246, 9, 2, 0, 0, 0, 0, 0, 192, 0, 0, 0, 0, 0, 0, 70 });
+            m_ConnectionPointContainer.FindConnectionPoint(ref eventGuid, out connectionPoint);
+            m_ConnectionPoint = connectionPoint;
             // The sink list is created only here, so an add always finds a list after the Init
             // check above.
             m_aEventSinkHelpers = new ArrayList();
