@@ -1,4 +1,4 @@
--- Manufacturers, for the catalogue screens (issue 10): the manufacturer list of the start
+-- Manufacturers, for the catalogue screens: the manufacturer list of the start
 -- (frmListadoFabricantes) and the manufacturer data window (frmDatosFabricantes). Main database.
 CREATE TABLE IF NOT EXISTS "010_TABLA_MAESTRA_FABRICANTES" (id INTEGER PRIMARY KEY, Fabricante TEXT);
 CREATE TABLE IF NOT EXISTS FABRICANTES (id_fabricante INTEGER PRIMARY KEY, nombre_fabricante TEXT, Nombre TEXT,

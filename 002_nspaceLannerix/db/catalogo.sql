@@ -13,7 +13,7 @@ CREATE TABLE IF NOT EXISTS REFERENCIAS ("IDEC-REF" TEXT, REF TEXT, DESCRIPCION T
 INSERT INTO TCatalogos (Tarifa, Catalogo) VALUES ('1', 'PRUEBA');
 INSERT INTO Elementos (REF_PRV, referencia, DESCRIPCION, PVP_REF, PRECIO_REF, DTO, IVA, GRUPO_ELEMENTO, puntos, ID, REF)
   VALUES ('M001', 'M001', 'Mesa', 300, 200, 0, 21, 0, 1, 1, 'M001'), ('S001', 'S001', 'Silla', 90, 60, 0, 21, 0, 1, 2, 'S001');
--- The catalogue screens (issue 10): reference search (frmBuscarRefCatalogos), the element window
+-- The catalogue screens: reference search (frmBuscarRefCatalogos), the element window
 -- (frmElementoGrupoCatalogo), opening a catalogue (frmCatalogos) and printing it (frmImprimirCatalogo).
 CREATE TABLE IF NOT EXISTS tipos (id INTEGER PRIMARY KEY, NumTipElem INTEGER, Descripcion TEXT, Nombre TEXT, precio DOUBLE);
 CREATE TABLE IF NOT EXISTS Diccionario (id INTEGER PRIMARY KEY, Descripcion TEXT);

@@ -1,4 +1,4 @@
--- Customers, master data, company and users (issue 13): the tables and columns the plain SQL of
+-- Customers, master data, company and users: the tables and columns the plain SQL of
 -- frmAgregarCliente, frmAgregarFenvio/Fpago/Localidad/Provincia/Comercial, frmDatosEmpresa and
 -- frmUsuarios reads and writes. Load before lannerix.sql: CLIENTES, FENVIO, FPAGO, PROVINCIAS,
 -- EMPRESA and USUARIOS here also hold the columns lannerix.sql gives them.

@@ -1,4 +1,4 @@
--- Quotes, factory orders and payments on account (issue 11): the tables the plain SQL of these
+-- Quotes, factory orders and payments on account: the tables the plain SQL of these
 -- screens reads and writes, beside lannerix.sql.
 -- Payment-on-account concepts (frmEntregasCuenta) and the quote lines that use them.
 CREATE TABLE IF NOT EXISTS entrgsacuenta (id INTEGER PRIMARY KEY, ECuentas TEXT);
