@@ -5,7 +5,7 @@ Imports nspaceLannerix
 Imports AppGlobals
 
 ''' <summary>
-''' The catalogue screens' jobs (issue 10) through the screens' own code, on the main database and
+''' The catalogue screens' jobs through the screens' own code, on the main database and
 ''' a test catalogue made from 002_nspaceLannerix/db (catalogo.sql) as start.sh makes them.
 ''' </summary>
 <Collection("AppData")>

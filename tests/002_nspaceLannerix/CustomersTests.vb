@@ -4,7 +4,7 @@ Imports nspaceLannerix
 Imports AppGlobals
 
 ''' <summary>
-''' Customers, master data, company, configuration and users (issue 13), through the forms' own
+''' Customers, master data, company, configuration and users, through the forms' own
 ''' code on a database made from the shipped schema (db/customers.sql, then the other main-database
 ''' scripts) through the Jet stand-in. Mensaje dialogs are answered by a timer, as a user would.
 ''' </summary>

@@ -5,7 +5,7 @@ Imports nspaceLannerix
 Imports AppGlobals
 
 ''' <summary>
-''' Printing and e-mail (issue 12): a quote's report sent from the report viewer by e-mail, through
+''' Printing and e-mail: a quote's report sent from the report viewer by e-mail, through
 ''' the viewer's and the e-mail window's own code, on a database made from the shipped schema and
 ''' against the SMTP sink (stubs/SmtpSink). The program's dialogs are answered as a user would.
 ''' </summary>

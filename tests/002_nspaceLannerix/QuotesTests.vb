@@ -4,7 +4,7 @@ Imports nspaceLannerix
 Imports AppGlobals
 
 ''' <summary>
-''' Quotes, orders and payments on account (issue 11), through the screens' own code on a database
+''' Quotes, orders and payments on account, through the screens' own code on a database
 ''' made from the shipped schema (002_nspaceLannerix/db/*.sql) through the Jet stand-in.
 ''' </summary>
 <Collection("AppData")>
