@@ -1,6 +1,6 @@
 Imports Microsoft.Win32
 
-''' <summary>Job 2's export of an updated catalogue to the Deco folders, and job 1's start.</summary>
+''' <summary>The export of an updated catalogue to the Deco folders, and the start.</summary>
 Public Class ExportTests
     Private ReadOnly deco As String = NewFolder(), catalogue As String = NewFolder() & "ab_cd_2.dls"
 

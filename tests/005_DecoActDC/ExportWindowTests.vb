@@ -1,6 +1,6 @@
 Imports System.ComponentModel
 
-''' <summary>Job 4: the export window.</summary>
+''' <summary>The export window.</summary>
 Public Class ExportWindowTests
     Private ReadOnly local As String = NewFolder(), deco As String = NewFolder()
 

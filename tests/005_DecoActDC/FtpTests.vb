@@ -1,4 +1,4 @@
-''' <summary>Job 3 and the update download: the FTP route through the FTP stand-in.</summary>
+''' <summary>The catalogue descriptions and the update download: the FTP route through the FTP stand-in.</summary>
 Public Class FtpTests
     Private ReadOnly root As String = NewFolder()
 

@@ -1,6 +1,6 @@
 Imports Microsoft.Win32
 
-''' <summary>Job 2: the update from a CD or server folder.</summary>
+''' <summary>The update from a CD or server folder.</summary>
 Public Class UpdateTests
     <Fact>
     Public Sub FolderUpdateCopiesMergesAndExportsTheVersionChain()
