@@ -141,8 +141,8 @@ Public Class InstCatZipTests
         Globales.GetField("g_rutaCatalogosDls").SetValue(Nothing, Nothing)
         Dim f As New frmRutas()
         f.Show()
-        Dim aceptar = Function(a As String, b As String, c As String)
-                          Ctl(f, "txtRutaDls").Text = a : Ctl(f, "txtRutaExportacion").Text = b : Ctl(f, "txtFicheroDsg").Text = c
+        Dim aceptar = Function(rutaDls As String, rutaDeco As String, rutaDatos As String)
+                          Ctl(f, "txtRutaDls").Text = rutaDls : Ctl(f, "txtRutaExportacion").Text = rutaDeco : Ctl(f, "txtFicheroDsg").Text = rutaDatos
                           Return Avisos(Sub() CType(Ctl(f, "btnAceptar"), Button).PerformClick())
                       End Function
         Assert.Single(aceptar("  ", deco, datos))
