@@ -94,7 +94,7 @@ Partial Public Class DL_ComprobarBBDD_pre
                             For Each row As DataRow In ds.Tables(Lexicon.GetString(741580897)).Rows
                                 ' The default of 0 is what gets written when the row fails the
                                 ' null or numeric checks below.
-                                Dim id As Object = 0
+                                Dim percentage As Object = 0
                                 If (row.Item(TextTables.GetString(741581163)) Is System.DBNull.Value = False) AndAlso (row.Item(SymbolTable.GetString(741581064)) Is Nothing = False) Then
                                     ' The divisor must be numeric and above zero before the lookup
                                     ' runs, so the percentage-style division below never divides
@@ -111,16 +111,16 @@ Partial Public Class DL_ComprobarBBDD_pre
                                             ' × 100 ÷ the field checked above. For example, 120
                                             ' and 100 with a divisor of 20 give (120 − 100) × 100
                                             ' ÷ 20 = 100.
-                                            id = (CDbl(row.Item(LookupTables3.GetString(741581156))) - CDbl(result.ToString)) * 100 / CDbl(row.Item(Lookup.LookupTables.GetString(741581072)))
-                                            If Not IsNumeric(id) Then
-                                                id = 0
+                                            percentage = (CDbl(row.Item(LookupTables3.GetString(741581156))) - CDbl(result.ToString)) * 100 / CDbl(row.Item(Lookup.LookupTables.GetString(741581072)))
+                                            If Not IsNumeric(percentage) Then
+                                                percentage = 0
                                             End If
                                         Catch Ex As Exception
                                             ' Any failure in the lookup or the arithmetic falls
                                             ' back to 0. A query that returns no row makes result
                                             ' Nothing, so result.ToString throws and lands here,
                                             ' and the row is still updated with 0.
-                                            id = 0
+                                            percentage = 0
                                         End Try
                                     End If
                                 End If
@@ -129,7 +129,7 @@ Partial Public Class DL_ComprobarBBDD_pre
                                 SharedState.CurrentCommand = conn.CreateCommand
                                 ' Math.Round with no mode rounds halves to the nearest even
                                 ' number, so 2.5 is written as 2 and 3.5 as 4.
-                                SharedState.CurrentCommand.Parameters.Add(New OleDbParameter(Delimiters.GetString(741580915), OleDbType.Double)).Value = Math.Round(CDbl(id))
+                                SharedState.CurrentCommand.Parameters.Add(New OleDbParameter(Delimiters.GetString(741580915), OleDbType.Double)).Value = Math.Round(CDbl(percentage))
                                 ' OLE DB binds parameters by position, not by name, so the order
                                 ' of these Add calls must match the placeholder order in the
                                 ' command text.
