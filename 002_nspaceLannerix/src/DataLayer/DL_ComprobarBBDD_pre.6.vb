@@ -9,14 +9,14 @@ Partial Public Class DL_ComprobarBBDD_pre
     ''' is written to the update log and the next step still runs; no step's exception leaves this
     ''' method. Steps run in the order written, and later ones can depend on columns added earlier.
     ''' </summary>
-    Private Shared Sub UpgradeDatabase(gg_cnLanneRix As OleDbConnection)
+    Private Shared Sub UpgradeDatabase(cnLanneRix As OleDbConnection)
         ' This is reused by every step; each step assigns it before building its command.
         Dim elt_sql As String = ""
 
         Try
             ' The ALTER runs only when the check returns False. This keeps the step repeatable at
             ' every startup, since adding a column that already exists makes ALTER TABLE throw.
-            If DL_UtilBBDD.comprobarColumnasBBDD(gg_cnLanneRix, "TIENDAS", "LOGO") = False Then
+            If DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "TIENDAS", "LOGO") = False Then
                 Dim falloProg As String = ""
                 ' The log call comes before the ALTER, so it is made even when the ALTER then
                 ' throws.
@@ -25,12 +25,12 @@ Partial Public Class DL_ComprobarBBDD_pre
                 elt_sql = "ALTER TABLE TIENDAS ADD COLUMN LOGO LONGBINARY"
                 ' SharedState.CurrentCommand is replaced by every step. After this method it holds
                 ' whatever command ran last, and other code reading it sees that command.
-                SharedState.CurrentCommand = gg_cnLanneRix.CreateCommand
+                SharedState.CurrentCommand = cnLanneRix.CreateCommand
                 SharedState.CurrentCommand.CommandText = elt_sql
                 ' Calling Open on an OleDbConnection that is already open throws. The connection
                 ' is opened here only when it is closed, and this method never closes it.
-                If gg_cnLanneRix.State = ConnectionState.Closed Then
-                    gg_cnLanneRix.Open()
+                If cnLanneRix.State = ConnectionState.Closed Then
+                    cnLanneRix.Open()
                 End If
                 SharedState.CurrentCommand.ExecuteNonQuery()
             End If
@@ -40,15 +40,15 @@ Partial Public Class DL_ComprobarBBDD_pre
         End Try
 
         Try
-            If DL_UtilBBDD.comprobarColumnasBBDD(gg_cnLanneRix, "TIPOSMARCAS", "DES_T_M") = False Then
+            If DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "TIPOSMARCAS", "DES_T_M") = False Then
                 Dim falloProg As String = ""
                 DL_ComprobarBBDD_pre.crearFicheroBBDDActualizada(falloProg)
                 ' control de fallos
                 elt_sql = "ALTER TABLE TIPOSMARCAS ADD COLUMN DES_T_M VARCHAR(50)"
-                SharedState.CurrentCommand = gg_cnLanneRix.CreateCommand
+                SharedState.CurrentCommand = cnLanneRix.CreateCommand
                 SharedState.CurrentCommand.CommandText = elt_sql
-                If gg_cnLanneRix.State = ConnectionState.Closed Then
-                    gg_cnLanneRix.Open()
+                If cnLanneRix.State = ConnectionState.Closed Then
+                    cnLanneRix.Open()
                 End If
                 SharedState.CurrentCommand.ExecuteNonQuery()
             End If
@@ -57,15 +57,15 @@ Partial Public Class DL_ComprobarBBDD_pre
         End Try
 
         Try
-            If DL_UtilBBDD.comprobarColumnasBBDD(gg_cnLanneRix, "REFERENCIAS", "ID_MODELO") = False Then
+            If DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "REFERENCIAS", "ID_MODELO") = False Then
                 Dim falloProg As String = ""
                 DL_ComprobarBBDD_pre.crearFicheroBBDDActualizada(falloProg)
                 ' control de fallos
                 elt_sql = "ALTER TABLE REFERENCIAS ADD COLUMN ID_MODELO LONG"
-                SharedState.CurrentCommand = gg_cnLanneRix.CreateCommand
+                SharedState.CurrentCommand = cnLanneRix.CreateCommand
                 SharedState.CurrentCommand.CommandText = elt_sql
-                If gg_cnLanneRix.State = ConnectionState.Closed Then
-                    gg_cnLanneRix.Open()
+                If cnLanneRix.State = ConnectionState.Closed Then
+                    cnLanneRix.Open()
                 End If
                 SharedState.CurrentCommand.ExecuteNonQuery()
             End If
@@ -74,15 +74,15 @@ Partial Public Class DL_ComprobarBBDD_pre
         End Try
 
         Try
-            If DL_UtilBBDD.comprobarColumnasBBDD(gg_cnLanneRix, "CAT_DES_T_M", "ID_FILA_TL_TM") = False Then
+            If DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "CAT_DES_T_M", "ID_FILA_TL_TM") = False Then
                 Dim falloProg As String = ""
                 DL_ComprobarBBDD_pre.crearFicheroBBDDActualizada(falloProg)
                 ' control de fallos
                 elt_sql = "ALTER TABLE CAT_DES_T_M ADD COLUMN ID_FILA_TL_TM LONG"
-                SharedState.CurrentCommand = gg_cnLanneRix.CreateCommand
+                SharedState.CurrentCommand = cnLanneRix.CreateCommand
                 SharedState.CurrentCommand.CommandText = elt_sql
-                If gg_cnLanneRix.State = ConnectionState.Closed Then
-                    gg_cnLanneRix.Open()
+                If cnLanneRix.State = ConnectionState.Closed Then
+                    cnLanneRix.Open()
                 End If
                 SharedState.CurrentCommand.ExecuteNonQuery()
             End If
@@ -91,15 +91,15 @@ Partial Public Class DL_ComprobarBBDD_pre
         End Try
 
         Try
-            If DL_UtilBBDD.comprobarColumnasBBDD(gg_cnLanneRix, "TODAS_TIENDAS", "NOM_TDA_BUSQUEDA") = False Then
+            If DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "TODAS_TIENDAS", "NOM_TDA_BUSQUEDA") = False Then
                 Dim falloProg As String = ""
                 DL_ComprobarBBDD_pre.crearFicheroBBDDActualizada(falloProg)
                 ' control de fallos
                 elt_sql = "ALTER TABLE TODAS_TIENDAS ADD COLUMN NOM_TDA_BUSQUEDA VARCHAR(80)"
-                SharedState.CurrentCommand = gg_cnLanneRix.CreateCommand
+                SharedState.CurrentCommand = cnLanneRix.CreateCommand
                 SharedState.CurrentCommand.CommandText = elt_sql
-                If gg_cnLanneRix.State = ConnectionState.Closed Then
-                    gg_cnLanneRix.Open()
+                If cnLanneRix.State = ConnectionState.Closed Then
+                    cnLanneRix.Open()
                 End If
                 SharedState.CurrentCommand.ExecuteNonQuery()
             End If
@@ -108,15 +108,15 @@ Partial Public Class DL_ComprobarBBDD_pre
         End Try
 
         Try
-            If DL_UtilBBDD.comprobarColumnasBBDD(gg_cnLanneRix, "TIPOSMARCAS", "NOM_T_M_BUSQUEDAS") = False Then
+            If DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "TIPOSMARCAS", "NOM_T_M_BUSQUEDAS") = False Then
                 Dim falloProg As String = ""
                 DL_ComprobarBBDD_pre.crearFicheroBBDDActualizada(falloProg)
                 ' control de fallos
                 elt_sql = "ALTER TABLE TIPOSMARCAS ADD COLUMN NOM_T_M_BUSQUEDAS VARCHAR(120)"
-                SharedState.CurrentCommand = gg_cnLanneRix.CreateCommand
+                SharedState.CurrentCommand = cnLanneRix.CreateCommand
                 SharedState.CurrentCommand.CommandText = elt_sql
-                If gg_cnLanneRix.State = ConnectionState.Closed Then
-                    gg_cnLanneRix.Open()
+                If cnLanneRix.State = ConnectionState.Closed Then
+                    cnLanneRix.Open()
                 End If
                 SharedState.CurrentCommand.ExecuteNonQuery()
             End If
@@ -125,15 +125,15 @@ Partial Public Class DL_ComprobarBBDD_pre
         End Try
 
         Try
-            If DL_UtilBBDD.comprobarColumnasBBDD(gg_cnLanneRix, "DECODORES", "TX_COM_SAT") = True Then
+            If DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "DECODORES", "TX_COM_SAT") = True Then
                 Dim falloProg As String = ""
                 DL_ComprobarBBDD_pre.crearFicheroBBDDActualizada(falloProg)
                 ' control de fallos
                 elt_sql = "ALTER TABLE DECODORES ADD COLUMN TX_COM_SAT LONGTEXT"
-                SharedState.CurrentCommand = gg_cnLanneRix.CreateCommand
+                SharedState.CurrentCommand = cnLanneRix.CreateCommand
                 SharedState.CurrentCommand.CommandText = elt_sql
-                If gg_cnLanneRix.State = ConnectionState.Closed Then
-                    gg_cnLanneRix.Open()
+                If cnLanneRix.State = ConnectionState.Closed Then
+                    cnLanneRix.Open()
                 End If
                 SharedState.CurrentCommand.ExecuteNonQuery()
             End If
@@ -145,15 +145,15 @@ Partial Public Class DL_ComprobarBBDD_pre
             ' Whenever COD_T_M is absent, this deletes every row of CAT_TIPOSMARCAS. This method
             ' never adds COD_T_M, so the table is emptied again on each run until that column
             ' exists.
-            If DL_UtilBBDD.comprobarColumnasBBDD(gg_cnLanneRix, "CAT_TIPOSMARCAS", "COD_T_M") = False Then
+            If DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "CAT_TIPOSMARCAS", "COD_T_M") = False Then
                 Dim falloProg As String = ""
                 DL_ComprobarBBDD_pre.crearFicheroBBDDActualizada(falloProg)
                 ' control de fallos
                 elt_sql = "DELETE * FROM CAT_TIPOSMARCAS"
-                SharedState.CurrentCommand = gg_cnLanneRix.CreateCommand
+                SharedState.CurrentCommand = cnLanneRix.CreateCommand
                 SharedState.CurrentCommand.CommandText = elt_sql
-                If gg_cnLanneRix.State = ConnectionState.Closed Then
-                    gg_cnLanneRix.Open()
+                If cnLanneRix.State = ConnectionState.Closed Then
+                    cnLanneRix.Open()
                 End If
                 SharedState.CurrentCommand.ExecuteNonQuery()
             End If
@@ -162,15 +162,15 @@ Partial Public Class DL_ComprobarBBDD_pre
         End Try
 
         Try
-            If DL_UtilBBDD.comprobarColumnasBBDD(gg_cnLanneRix, "REFERENCIAS", "PRESUPUESTO") = False Then
+            If DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "REFERENCIAS", "PRESUPUESTO") = False Then
                 Dim falloProg As String = ""
                 DL_ComprobarBBDD_pre.crearFicheroBBDDActualizada(falloProg)
                 ' control de fallos
                 elt_sql = "ALTER TABLE REFERENCIAS ADD COLUMN PRESUPUESTO DOUBLE"
-                SharedState.CurrentCommand = gg_cnLanneRix.CreateCommand
+                SharedState.CurrentCommand = cnLanneRix.CreateCommand
                 SharedState.CurrentCommand.CommandText = elt_sql
-                If gg_cnLanneRix.State = ConnectionState.Closed Then
-                    gg_cnLanneRix.Open()
+                If cnLanneRix.State = ConnectionState.Closed Then
+                    cnLanneRix.Open()
                 End If
                 SharedState.CurrentCommand.ExecuteNonQuery()
             End If
@@ -179,15 +179,15 @@ Partial Public Class DL_ComprobarBBDD_pre
         End Try
 
         Try
-            If DL_UtilBBDD.comprobarColumnasBBDD(gg_cnLanneRix, "CAT_ESTAD_REP", "COD_EST_R") = False Then
+            If DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "CAT_ESTAD_REP", "COD_EST_R") = False Then
                 Dim falloProg As String = ""
                 DL_ComprobarBBDD_pre.crearFicheroBBDDActualizada(falloProg)
                 ' control de fallos
                 elt_sql = "ALTER TABLE CAT_ESTAD_REP ADD COLUMN COD_EST_R VARCHAR(20)"
-                SharedState.CurrentCommand = gg_cnLanneRix.CreateCommand
+                SharedState.CurrentCommand = cnLanneRix.CreateCommand
                 SharedState.CurrentCommand.CommandText = elt_sql
-                If gg_cnLanneRix.State = ConnectionState.Closed Then
-                    gg_cnLanneRix.Open()
+                If cnLanneRix.State = ConnectionState.Closed Then
+                    cnLanneRix.Open()
                 End If
                 SharedState.CurrentCommand.ExecuteNonQuery()
             End If
@@ -196,15 +196,15 @@ Partial Public Class DL_ComprobarBBDD_pre
         End Try
 
         Try
-            If DL_UtilBBDD.comprobarColumnasBBDD(gg_cnLanneRix, "DECODORES", "DAT_REC_P") = False Then
+            If DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "DECODORES", "DAT_REC_P") = False Then
                 Dim falloProg As String = ""
                 DL_ComprobarBBDD_pre.crearFicheroBBDDActualizada(falloProg)
                 ' control de fallos
                 elt_sql = "ALTER TABLE DECODORES ADD COLUMN DAT_REC_P VARCHAR(40)"
-                SharedState.CurrentCommand = gg_cnLanneRix.CreateCommand
+                SharedState.CurrentCommand = cnLanneRix.CreateCommand
                 SharedState.CurrentCommand.CommandText = elt_sql
-                If gg_cnLanneRix.State = ConnectionState.Closed Then
-                    gg_cnLanneRix.Open()
+                If cnLanneRix.State = ConnectionState.Closed Then
+                    cnLanneRix.Open()
                 End If
                 SharedState.CurrentCommand.ExecuteNonQuery()
             End If
@@ -213,15 +213,15 @@ Partial Public Class DL_ComprobarBBDD_pre
         End Try
 
         Try
-            If DL_UtilBBDD.comprobarColumnasBBDD(gg_cnLanneRix, "DECODORES", "IMP_REC_P") = False Then
+            If DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "DECODORES", "IMP_REC_P") = False Then
                 Dim falloProg As String = ""
                 DL_ComprobarBBDD_pre.crearFicheroBBDDActualizada(falloProg)
                 ' control de fallos
                 elt_sql = "ALTER TABLE DECODORES ADD COLUMN IMP_REC_P DOUBLE"
-                SharedState.CurrentCommand = gg_cnLanneRix.CreateCommand
+                SharedState.CurrentCommand = cnLanneRix.CreateCommand
                 SharedState.CurrentCommand.CommandText = elt_sql
-                If gg_cnLanneRix.State = ConnectionState.Closed Then
-                    gg_cnLanneRix.Open()
+                If cnLanneRix.State = ConnectionState.Closed Then
+                    cnLanneRix.Open()
                 End If
                 SharedState.CurrentCommand.ExecuteNonQuery()
             End If
@@ -231,15 +231,15 @@ Partial Public Class DL_ComprobarBBDD_pre
 
         Try
             ' In Access SQL, BIT creates a Yes/No column.
-            If DL_UtilBBDD.comprobarColumnasBBDD(gg_cnLanneRix, "PRECIO_COM_GEN", "ORDEN") = False Then
+            If DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "PRECIO_COM_GEN", "ORDEN") = False Then
                 Dim falloProg As String = ""
                 DL_ComprobarBBDD_pre.crearFicheroBBDDActualizada(falloProg)
                 ' control de fallos
                 elt_sql = "ALTER TABLE PRECIO_COM_GEN ADD COLUMN ORDEN BIT"
-                SharedState.CurrentCommand = gg_cnLanneRix.CreateCommand
+                SharedState.CurrentCommand = cnLanneRix.CreateCommand
                 SharedState.CurrentCommand.CommandText = elt_sql
-                If gg_cnLanneRix.State = ConnectionState.Closed Then
-                    gg_cnLanneRix.Open()
+                If cnLanneRix.State = ConnectionState.Closed Then
+                    cnLanneRix.Open()
                 End If
                 SharedState.CurrentCommand.ExecuteNonQuery()
             End If
@@ -248,15 +248,15 @@ Partial Public Class DL_ComprobarBBDD_pre
         End Try
 
         Try
-            If DL_UtilBBDD.comprobarColumnasBBDD(gg_cnLanneRix, "PRECIO_COM_GEN", "COD_COM_PROV1") = False Then
+            If DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "PRECIO_COM_GEN", "COD_COM_PROV1") = False Then
                 Dim falloProg As String = ""
                 DL_ComprobarBBDD_pre.crearFicheroBBDDActualizada(falloProg)
                 ' control de fallos
                 elt_sql = "ALTER TABLE PRECIO_COM_GEN ADD COLUMN COD_COM_PROV1 VARCHAR(50)"
-                SharedState.CurrentCommand = gg_cnLanneRix.CreateCommand
+                SharedState.CurrentCommand = cnLanneRix.CreateCommand
                 SharedState.CurrentCommand.CommandText = elt_sql
-                If gg_cnLanneRix.State = ConnectionState.Closed Then
-                    gg_cnLanneRix.Open()
+                If cnLanneRix.State = ConnectionState.Closed Then
+                    cnLanneRix.Open()
                 End If
                 SharedState.CurrentCommand.ExecuteNonQuery()
             End If
@@ -265,15 +265,15 @@ Partial Public Class DL_ComprobarBBDD_pre
         End Try
 
         Try
-            If DL_UtilBBDD.comprobarColumnasBBDD(gg_cnLanneRix, "REFERENCIAS", "ref_codcom") = False Then
+            If DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "REFERENCIAS", "ref_codcom") = False Then
                 Dim falloProg As String = ""
                 DL_ComprobarBBDD_pre.crearFicheroBBDDActualizada(falloProg)
                 ' control de fallos
                 elt_sql = "ALTER TABLE REFERENCIAS ADD COLUMN ref_codcom VARCHAR(20)"
-                SharedState.CurrentCommand = gg_cnLanneRix.CreateCommand
+                SharedState.CurrentCommand = cnLanneRix.CreateCommand
                 SharedState.CurrentCommand.CommandText = elt_sql
-                If gg_cnLanneRix.State = ConnectionState.Closed Then
-                    gg_cnLanneRix.Open()
+                If cnLanneRix.State = ConnectionState.Closed Then
+                    cnLanneRix.Open()
                 End If
                 SharedState.CurrentCommand.ExecuteNonQuery()
             End If
@@ -282,15 +282,15 @@ Partial Public Class DL_ComprobarBBDD_pre
         End Try
 
         Try
-            If DL_UtilBBDD.comprobarColumnasBBDD(gg_cnLanneRix, "TIPOSMARCAS", "id_fila_m_tl") = False Then
+            If DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "TIPOSMARCAS", "id_fila_m_tl") = False Then
                 Dim falloProg As String = ""
                 DL_ComprobarBBDD_pre.crearFicheroBBDDActualizada(falloProg)
                 ' control de fallos
                 elt_sql = "ALTER TABLE TIPOSMARCAS ADD COLUMN id_fila_m_tl LONG"
-                SharedState.CurrentCommand = gg_cnLanneRix.CreateCommand
+                SharedState.CurrentCommand = cnLanneRix.CreateCommand
                 SharedState.CurrentCommand.CommandText = elt_sql
-                If gg_cnLanneRix.State = ConnectionState.Closed Then
-                    gg_cnLanneRix.Open()
+                If cnLanneRix.State = ConnectionState.Closed Then
+                    cnLanneRix.Open()
                 End If
                 SharedState.CurrentCommand.ExecuteNonQuery()
             End If
@@ -299,15 +299,15 @@ Partial Public Class DL_ComprobarBBDD_pre
         End Try
 
         Try
-            If DL_UtilBBDD.comprobarColumnasBBDD(gg_cnLanneRix, "CAT_TIPOSMARCAS", "TARIFA_MODELO") = False Then
+            If DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "CAT_TIPOSMARCAS", "TARIFA_MODELO") = False Then
                 Dim falloProg As String = ""
                 DL_ComprobarBBDD_pre.crearFicheroBBDDActualizada(falloProg)
                 ' control de fallos
                 elt_sql = "ALTER TABLE CAT_TIPOSMARCAS ADD COLUMN TARIFA_MODELO LONG"
-                SharedState.CurrentCommand = gg_cnLanneRix.CreateCommand
+                SharedState.CurrentCommand = cnLanneRix.CreateCommand
                 SharedState.CurrentCommand.CommandText = elt_sql
-                If gg_cnLanneRix.State = ConnectionState.Closed Then
-                    gg_cnLanneRix.Open()
+                If cnLanneRix.State = ConnectionState.Closed Then
+                    cnLanneRix.Open()
                 End If
                 SharedState.CurrentCommand.ExecuteNonQuery()
             End If
@@ -316,15 +316,15 @@ Partial Public Class DL_ComprobarBBDD_pre
         End Try
 
         Try
-            If DL_UtilBBDD.comprobarColumnasBBDD(gg_cnLanneRix, "TIPOS_ANOMALIAS", "DestpAI") = False Then
+            If DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "TIPOS_ANOMALIAS", "DestpAI") = False Then
                 Dim falloProg As String = ""
                 DL_ComprobarBBDD_pre.crearFicheroBBDDActualizada(falloProg)
                 ' control de fallos
                 elt_sql = "ALTER TABLE TIPOS_ANOMALIAS ADD COLUMN DestpAI VARCHAR(4)"
-                SharedState.CurrentCommand = gg_cnLanneRix.CreateCommand
+                SharedState.CurrentCommand = cnLanneRix.CreateCommand
                 SharedState.CurrentCommand.CommandText = elt_sql
-                If gg_cnLanneRix.State = ConnectionState.Closed Then
-                    gg_cnLanneRix.Open()
+                If cnLanneRix.State = ConnectionState.Closed Then
+                    cnLanneRix.Open()
                 End If
                 SharedState.CurrentCommand.ExecuteNonQuery()
             End If
@@ -343,8 +343,8 @@ Partial Public Class DL_ComprobarBBDD_pre
             ' Dest_tp_ai is compared as a number but DestpAI is stored as text, so 42 becomes
             ' '042'. The three-digit form fits the VARCHAR(4) column added above.
             SharedState.CurrentCommand.CommandText = "UPDATE TIPOS_ANOMALIAS SET TIPOS_ANOMALIAS.DestpAI = '042' WHERE TIPOS_ANOMALIAS.Dest_tp_ai =42;"
-            If gg_cnLanneRix.State = ConnectionState.Closed Then
-                gg_cnLanneRix.Open()
+            If cnLanneRix.State = ConnectionState.Closed Then
+                cnLanneRix.Open()
             End If
             SharedState.CurrentCommand.ExecuteNonQuery()
         Catch ex As Exception
@@ -352,16 +352,16 @@ Partial Public Class DL_ComprobarBBDD_pre
         End Try
 
         Try
-            If DL_UtilBBDD.comprobarColumnasBBDD(gg_cnLanneRix, "TIPOS_ANOMALIAS", "COD_TIPO_AI") = False Then
+            If DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "TIPOS_ANOMALIAS", "COD_TIPO_AI") = False Then
                 Dim falloProg As String = ""
                 DL_ComprobarBBDD_pre.crearFicheroBBDDActualizada(falloProg)
                 ' control de fallos
                 elt_sql = "ALTER TABLE TIPOS_ANOMALIAS ADD COLUMN COD_TIPO_AI VARCHAR(9)"
 
-                SharedState.CurrentCommand = gg_cnLanneRix.CreateCommand
+                SharedState.CurrentCommand = cnLanneRix.CreateCommand
                 SharedState.CurrentCommand.CommandText = elt_sql
-                If gg_cnLanneRix.State = ConnectionState.Closed Then
-                    gg_cnLanneRix.Open()
+                If cnLanneRix.State = ConnectionState.Closed Then
+                    cnLanneRix.Open()
                 End If
                 SharedState.CurrentCommand.ExecuteNonQuery()
             End If
@@ -380,15 +380,15 @@ Partial Public Class DL_ComprobarBBDD_pre
         ' stops all the rows after it. Updates that already ran stay in place, because no
         ' transaction wraps them.
         Try
-            If DL_UtilBBDD.comprobarColumnasBBDD(gg_cnLanneRix, "TLF_TIEMPO", "NUM_TLF.FILT_CHAR") = False Then
+            If DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "TLF_TIEMPO", "NUM_TLF.FILT_CHAR") = False Then
                 Dim falloProg As String = ""
                 DL_ComprobarBBDD_pre.crearFicheroBBDDActualizada(falloProg)
                 ' control de fallos
                 elt_sql = "ALTER TABLE TLF_TIEMPO ADD COLUMN NUM_TLF_FILT_CHAR TEXT(24)"
-                SharedState.CurrentCommand = gg_cnLanneRix.CreateCommand
+                SharedState.CurrentCommand = cnLanneRix.CreateCommand
                 SharedState.CurrentCommand.CommandText = elt_sql
-                If gg_cnLanneRix.State = ConnectionState.Closed Then
-                    gg_cnLanneRix.Open()
+                If cnLanneRix.State = ConnectionState.Closed Then
+                    cnLanneRix.Open()
                 End If
                 SharedState.CurrentCommand.ExecuteNonQuery()
             End If
@@ -410,7 +410,7 @@ Partial Public Class DL_ComprobarBBDD_pre
             ' Loops over each decoder loaded above, clearing matching REFERENCIAS links before
             ' checking that decoder's other rows.
             For Each dr1 In ds1.Tables!DECODORES.Rows
-                SharedState.CurrentCommand = gg_cnLanneRix.CreateCommand
+                SharedState.CurrentCommand = cnLanneRix.CreateCommand
                 SharedState.CurrentCommand.CommandText = "UPDATE REFERENCIAS SET REFERENCIAS.[IDEC-REF] = '' WHERE REFERENCIAS.[IDEC-REF] = " & dr1.Item("")
                 ' Unlike the other steps, this runs with no connection state check, so the
                 ' connection must already be open here.
@@ -436,12 +436,12 @@ Partial Public Class DL_ComprobarBBDD_pre
                     ' drs(0), so at most one UPDATE runs per inner row, and none when drs is
                     ' empty.
                     For Each dr2 In drs
-                        SharedState.CurrentCommand = gg_cnLanneRix.CreateCommand
+                        SharedState.CurrentCommand = cnLanneRix.CreateCommand
                         SharedState.CurrentCommand.CommandText = "UPDATE REFERENCIAS SET REFERENCIAS.[IDEC-REF] = '' WHERE REFERENCIAS.[IDEC-REF] <> " & dre.Item("") & "" & drs(0).Item("")
                         ' This open check matters because the Fill above hands the connection back
                         ' in the state it found it.
-                        If gg_cnLanneRix.State = ConnectionState.Closed Then
-                            gg_cnLanneRix.Open()
+                        If cnLanneRix.State = ConnectionState.Closed Then
+                            cnLanneRix.Open()
                         End If
                         SharedState.CurrentCommand.ExecuteNonQuery()
                         Exit For
@@ -456,15 +456,15 @@ Partial Public Class DL_ComprobarBBDD_pre
         ' This step runs last, after the link-clearing block, and is attempted even if that block
         ' failed.
         Try
-            If DL_UtilBBDD.comprobarColumnasBBDD(gg_cnLanneRix, "CAT_TIPOSMARCAS", "id_fila_M_TL") = False Then
+            If DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "CAT_TIPOSMARCAS", "id_fila_M_TL") = False Then
                 Dim falloProg As String = ""
                 DL_ComprobarBBDD_pre.crearFicheroBBDDActualizada(falloProg)
                 ' control de fallos
                 elt_sql = "ALTER TABLE CAT_TIPOSMARCAS ADD COLUMN id_fila_M_TL LONG"
-                SharedState.CurrentCommand = gg_cnLanneRix.CreateCommand
+                SharedState.CurrentCommand = cnLanneRix.CreateCommand
                 SharedState.CurrentCommand.CommandText = elt_sql
-                If gg_cnLanneRix.State = ConnectionState.Closed Then
-                    gg_cnLanneRix.Open()
+                If cnLanneRix.State = ConnectionState.Closed Then
+                    cnLanneRix.Open()
                 End If
                 SharedState.CurrentCommand.ExecuteNonQuery()
 
