@@ -205,14 +205,14 @@ Partial Public Class DL_ComprobarBBDD_pre
   ''' </summary>
   Private Shared Sub SyncStoredVersion(ByVal cn As OleDbConnection)
     Dim loQuery As OleDbCommand
-    Dim lsSQL As String = Lookup.Delimiters.Ⴍ(741581135)
+    Dim lsVersionPrograma As String = Lookup.Delimiters.Ⴍ(741581135)
     Dim vsVersion As String = Tables.Ⴍ(741581146)
 
     Try
       crearFicheroBBDDActualizada(Lexicon.Ⴍ(741580849))
 
-      ' lsSQL holds the program version string, not SQL.
-      lsSQL = My.Resources.gs_VERSION
+      ' lsVersionPrograma holds the program version string.
+      lsVersionPrograma = My.Resources.gs_VERSION
       If cn.State = ConnectionState.Closed Then cn.Open()
       loQuery = cn.CreateCommand
       loQuery.CommandText = Lookup.DelimiterTable.Ⴍ(741581005)
@@ -223,9 +223,9 @@ Partial Public Class DL_ComprobarBBDD_pre
       ' The update runs only when a non-blank version is stored and it differs in an ordinal,
       ' case-sensitive comparison. For example, a stored "1.2" with a program version "1.3" is
       ' updated. A blank stored value is never overwritten.
-      If vsVersion.Trim.Length > 0 AndAlso String.Compare(vsVersion, lsSQL) <> 0 Then
+      If vsVersion.Trim.Length > 0 AndAlso String.Compare(vsVersion, lsVersionPrograma) <> 0 Then
         ' The version text is concatenated straight into the SQL statement.
-        loQuery.CommandText = LookupTables3.Ⴍ(741581006) & lsSQL & LookupTables.Ⴍ(741580998)
+        loQuery.CommandText = LookupTables3.Ⴍ(741581006) & lsVersionPrograma & LookupTables.Ⴍ(741580998)
         loQuery.ExecuteNonQuery()
       End If
     Catch ex As Exception
