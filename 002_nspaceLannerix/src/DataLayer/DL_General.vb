@@ -385,8 +385,8 @@ Partial Public Class DL_General
             If gg_cnLanneRix.State = ConnectionState.Closed Then gg_cnLanneRix.Open()
             gg_cm = gg_cnLanneRix.CreateCommand
             gg_cm.CommandText = CStr(1046) & p_nombre & CStr(1047)
-            Dim obj As Object = gg_cm.ExecuteScalar
-            Return obj
+            Dim valor As Object = gg_cm.ExecuteScalar
+            Return valor
 
         Catch ex As Exception
 
