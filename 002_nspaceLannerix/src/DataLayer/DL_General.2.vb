@@ -334,7 +334,7 @@ Partial Public Class DL_General
         Dim myFinalBitmap As Bitmap
         ' The copy is made before newBitmap and its Graphics are disposed, so the result depends
         ' on neither.
-        myFinalBitmap = New Bitmap(CType(newBitmap, Image))
+        myFinalBitmap = New Bitmap(newBitmap)
         'Nos aseguramos que no haya referencias libres antes de salir 
         myGraphics.Dispose()
         newBitmap.Dispose()
