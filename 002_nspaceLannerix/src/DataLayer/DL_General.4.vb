@@ -171,17 +171,17 @@ Partial Public Class DL_General
                     CurrentCommand.CommandText = "SELECT CONCEPTO_" & grupo_elemento & " FROM " & grupo_elemento & "s WHERE COD_" & grupo_elemento & "=?"
                     CurrentCommand.Parameters.AddWithValue("?", tipo_articulo)
 
-                    Dim cm_executeScalar As Object = CurrentCommand.ExecuteScalar
+                    Dim concepto As Object = CurrentCommand.ExecuteScalar
                     ' A null concept gives "--", no row gives "", and an error gives "--" through
                     ' the catch.
-                    If cm_executeScalar Is System.DBNull.Value Then
+                    If concepto Is System.DBNull.Value Then
                         concepto_catalogo = "--"
 
-                    ElseIf cm_executeScalar Is Nothing Then
+                    ElseIf concepto Is Nothing Then
                         concepto_catalogo = ""
 
                     Else
-                        concepto_catalogo = cm_executeScalar
+                        concepto_catalogo = concepto
                     End If
 
                 End If
