@@ -150,7 +150,7 @@ Partial Public Class DL_General
             If grupo_elemento = SymbolTable.GetString(741581018) Then
                 ' codGrupElem is 2 or 3 for the two recognised groups and stays 0 for any other
                 ' group. The value is appended to the item query below.
-                codGrupElem = 2
+                codGrupElem = TIPOS.ELEMENTO
                 ' The material lookup is optional. Any failure is swallowed, and str_material
                 ' keeps its initial value.
                 Try
@@ -171,7 +171,7 @@ Partial Public Class DL_General
                 Catch ex As Exception
                 End Try
             ElseIf grupo_elemento = LookupTables3.GetString(741581032) Then
-                codGrupElem = 3
+                codGrupElem = TIPOS.GRUPO
             End If
 
             CurrentCommand = gg_cnCatalogo.CreateCommand()

@@ -80,7 +80,7 @@ Partial Public Class DL_General
             'Saco los campos auxiliares de esta tabla
             If grupo_elemento = "2" Then '2=Elementos
                 'Para localizar el elemento, no podemos usar la tabla de elemento porque en ella solo está la comercial.
-                li_elem = 2
+                li_elem = TIPOS.ELEMENTO
 
                 ' Any error in this lookup is ignored, and codigo_fam_sub keeps "--". When no row
                 ' matches, CStr gives Nothing, which becomes "".
@@ -108,7 +108,7 @@ Partial Public Class DL_General
                 ' Any other group leaves li_elem at 0, so the query below filters on
                 ' GRUPO_ELEMENTO=0.
                 If grupo_elemento = "3" Then
-                    li_elem = 3
+                    li_elem = TIPOS.GRUPO
                 End If
             End If
 
