@@ -64,7 +64,7 @@ Partial Public Class DL_General
             ' from the id. If no row matches the code, CInt(Nothing) gives id 0.
             If p_id = -1 Then
                 ll_libreria_general = getLibreriaGeneral(p_catalogoDLS)
-                ll_contiene_opciones = CBool(getEsDecodata(p_catalogoDLS))
+                ll_contiene_opciones = getEsDecodata(p_catalogoDLS)
 
                 ll_libreria_externa = getLibreriaExterna(p_catalogoDLS, ll_contiene_opciones)
                 'buscamos el id del mueble
@@ -74,7 +74,7 @@ Partial Public Class DL_General
                 If ll_libreria_general.Trim.Length = 0 Then
                     ll_libreria_general = getLibreriaGeneral(p_catalogoDLS)
                 End If
-                ll_contiene_opciones = CBool(getEsDecodata(p_catalogoDLS))
+                ll_contiene_opciones = getEsDecodata(p_catalogoDLS)
                 If ll_libreria_externa.Trim.Length = 0 Then
                     ll_libreria_externa = getLibreriaExterna(p_catalogoDLS, ll_contiene_opciones)
                 End If
