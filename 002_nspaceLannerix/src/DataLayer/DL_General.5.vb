@@ -85,13 +85,13 @@ Partial Public Class DL_General
 
 
             p_cmd.CommandText = "SELECT [t_categoria_idioma] FROM libreria WHERE [id]=" & CStr(p_id)
-            Dim obj As Object = p_cmd.ExecuteScalar
+            Dim categoria As Object = p_cmd.ExecuteScalar
             ' A NULL column is not Nothing. CStr then throws, and the catch makes the price 0.
-            If obj Is Nothing Then
+            If categoria Is Nothing Then
                 Return 0
             End If
-            Dim ll_no_precio As String = CStr(obj)
-            ll_no_encontrado = CStr(obj)
+            Dim ll_no_precio As String = CStr(categoria)
+            ll_no_encontrado = CStr(categoria)
             Dim ll_pos As Integer
             Dim ll_data_salidas As String
             If ll_contiene_opciones Then
@@ -359,11 +359,11 @@ Partial Public Class DL_General
                 ll_libreria_general = CStr(gg_libreria_general.Item(p_catalogo))
             Else
                 CurrentCommand = New OleDb.OleDbCommand("SELECT nombre FROM _catalogos_dls WHERE activo=1", gg_cnCatalogo)
-                Dim obj As Object = CurrentCommand.ExecuteScalar
-                If obj Is Nothing Then
+                Dim nombre As Object = CurrentCommand.ExecuteScalar
+                If nombre Is Nothing Then
                     ll_libreria_general = "libreria"
                 Else
-                    ll_libreria_general = CStr(obj)
+                    ll_libreria_general = CStr(nombre)
                 End If
                 ' Add throws if the key is already present.
                 gg_libreria_general.Add(p_catalogo, ll_libreria_general)
@@ -397,11 +397,11 @@ Partial Public Class DL_General
                 If gg_cnCatalogo.State = ConnectionState.Closed Then
                     gg_cnCatalogo.Open()
                 End If
-                Dim obj As Object = CurrentCommand.ExecuteScalar
-                If obj Is Nothing Then
+                Dim tabla As Object = CurrentCommand.ExecuteScalar
+                If tabla Is Nothing Then
                     ll_libreria_externa = "libreria_internet"
                 Else
-                    ll_libreria_externa = CStr(obj)
+                    ll_libreria_externa = CStr(tabla)
                 End If
                 gg_libreria_externa.Add(p_catalogo, ll_libreria_externa)
             End If
