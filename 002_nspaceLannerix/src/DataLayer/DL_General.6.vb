@@ -333,7 +333,7 @@ Partial Public Class DL_General
                 Dim rep_parametros As String = p_para.Replace(Chr(13), ";")
 
                 'Obtener los parámetros. Dentro de parámetros los delimitaré por coma.
-                filas = rep_parametros.ToString.Split(";")
+                filas = rep_parametros.Split(";")
                 For Each parametro In filas
                     'Elimino las líneas de comentario
                     If parametro.Trim.StartsWith(Chr(39)) Then Continue For
@@ -369,7 +369,7 @@ Partial Public Class DL_General
                 ' Spaces become separators, so a value containing a space is cut at the space.
                 Dim rep_parametros As String = p_para.Replace(" ", ";")
 
-                filas = rep_parametros.ToString.Split(";")
+                filas = rep_parametros.Split(";")
                 For Each parametro In filas
                     'Elimino las líneas de comentario
                     If parametro.Trim.StartsWith(Chr(39)) Then Continue For
