@@ -63,7 +63,7 @@ Partial Public Class DL_General
             '              los borrados se hacen con el ID_CABECERA Y NO CON EL ID_PRESUPUESTO
             CurrentCommand = gg_cnLanneRix.CreateCommand()
             ' This parameter stays on the command and is reused by the second DELETE.
-            CurrentCommand.Parameters.AddWithValue("@id_presupuesto", CInt(p_id_presupuesto))
+            CurrentCommand.Parameters.AddWithValue("@id_presupuesto", p_id_presupuesto)
             CurrentCommand.CommandText = "DELETE FROM presupuestosdeta WHERE id_cabecera=@id_presupuesto"
             ' The shared connection is opened only when closed and is left open for later calls.
             If gg_cnLanneRix.State = ConnectionState.Closed Then gg_cnLanneRix.Open()
