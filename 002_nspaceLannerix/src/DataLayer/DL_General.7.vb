@@ -21,9 +21,9 @@ Partial Public Class DL_General
 
             ' Each match overwrites rastreador, so the last matching row read decides the number.
             ' The query has no ORDER BY.
-            For Each rClientes As DataRow In ds.Tables("presupuestosdeta").Rows()
-                If (rClientes("campoc20").ToString.Length > 0) Then
-                    Dim campo As String = rClientes("campoc20").ToString
+            For Each rDetalle As DataRow In ds.Tables("presupuestosdeta").Rows()
+                If (rDetalle("campoc20").ToString.Length > 0) Then
+                    Dim campo As String = rDetalle("campoc20").ToString
                     Dim array_aux() As String = campo.Split(New Char() {gg_separador_compo})
 
                     ' Only values with exactly one separator count. A value with no separator, or
