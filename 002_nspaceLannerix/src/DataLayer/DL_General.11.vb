@@ -280,10 +280,10 @@ Partial Public Class DL_General
                         ' The count reads the table named by gg_tabla_opciones_partes_posibles.
                         ' p_catLannerix serves only as the cache key.
                         CurrentCommand.CommandText = "SELECT COUNT(*) FROM " & gg_tabla_opciones_partes_posibles
-                        Dim reader2 As Object = CurrentCommand.ExecuteScalar
+                        Dim num_filas As Object = CurrentCommand.ExecuteScalar
                         ' Any row at all means True. Zero rows, or a missing table, are cached as
                         ' False.
-                        If reader2 > 0 Then
+                        If num_filas > 0 Then
                             gg_opciones_partes_posibles.Add(p_catLannerix, True)
                             f_partes_posibles_creado = True
                         Else
@@ -306,8 +306,8 @@ Partial Public Class DL_General
                             If DL_UtilBBDD.comprobarTablasBBDD(gg_cnCatalogo, gg_tabla_opciones_partes_posibles) Then
                                 CurrentCommand = gg_cnCatalogo.CreateCommand
                                 CurrentCommand.CommandText = "SELECT COUNT(*) FROM " & gg_tabla_opciones_partes_posibles
-                                Dim reader2 As Object = CurrentCommand.ExecuteScalar
-                                If reader2 > 0 Then
+                                Dim num_filas As Object = CurrentCommand.ExecuteScalar
+                                If num_filas > 0 Then
                                     gg_opciones_partes_posibles.Add(p_catLannerix, True)
                                     f_partes_posibles_creado = True
                                 Else
