@@ -108,7 +108,7 @@ Partial Public Class DL_General
                         For Each valor As String In marcasSplit
                             ' Skips the empty pieces left by leading, trailing or doubled "|"
                             ' separators.
-                            If valor.ToString.Length > 0 Then
+                            If valor.Length > 0 Then
                                 clavesList.Add(valor)
                             End If
                         Next
