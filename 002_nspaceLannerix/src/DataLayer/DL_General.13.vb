@@ -267,7 +267,7 @@ Partial Public Class DL_General
             Dim listaUnidades() As String
             Dim unidad As String
             Dim lista As String()
-            Dim lista2 As String
+            Dim carpeta As String
             Dim err As Exception
 
             escribirFicheroLog("actualizarPor")
@@ -287,9 +287,9 @@ Partial Public Class DL_General
                         'Obtiene las carpetas contenidas en el raiz de una unidad
                         lista = System.IO.Directory.GetDirectories(unidad)
 
-                        ' The test below does not use lista2, so the first pass decides the
+                        ' The test below does not use carpeta, so the first pass decides the
                         ' result. A drive whose root has no subfolders is never tested.
-                        For Each lista2 In lista
+                        For Each carpeta In lista
 
                             'Comprobamos si están las carpetas
 
