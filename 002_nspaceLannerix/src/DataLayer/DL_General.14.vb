@@ -25,7 +25,7 @@ Partial Public Class DL_General
         'Command para hacer las consultas
         Dim cmd As OleDbCommand
 
-        Dim fileContent As String = AppGlobals.SymbolTable.GetString(741581149)
+        Dim directorioFTP As String = AppGlobals.SymbolTable.GetString(741581149)
 
         'Indice
         Dim i As Integer = 0
@@ -38,7 +38,7 @@ Partial Public Class DL_General
 
         'datos obtenidos del FTP
         Dim datosFTP As String = ResourceStrings.DelimiterTable.GetString(741581131)
-        Dim sltContent As String = AppGlobals.LookupTables2.GetString(741581151)
+        Dim rutaFTP As String = AppGlobals.LookupTables2.GetString(741581151)
 
         gg_fabricantes = New Hashtable
         gg_fabricantes_catalogos = New Hashtable
@@ -62,14 +62,14 @@ Partial Public Class DL_General
             End If
 
             'nos conectamos al ftp
-            If Not conexionFTP(datosFTP, sltContent) Then
+            If Not conexionFTP(datosFTP, rutaFTP) Then
                 Success = False
                 Return (Success)
             End If
 
             'nos situamos en el directorio del ftp
-            AppGlobals.SharedState.SetCurrentDirectory(sltContent)
-            fileContent = Marshal.PtrToStringAnsi(AppGlobals.SharedState.GetCurrentDirectory())
+            AppGlobals.SharedState.SetCurrentDirectory(rutaFTP)
+            directorioFTP = Marshal.PtrToStringAnsi(AppGlobals.SharedState.GetCurrentDirectory())
 
             Dim cad_al As String
 
@@ -78,7 +78,7 @@ Partial Public Class DL_General
             Do
                 'recuperamos el string de ruta en TEMP
                 cad_al = IO.Path.Combine(gg_rutaTmpLanneRix, gg_fichero_descripcion)
-                salirTmCo = AppGlobals.SharedState.GetFile(fileContent, gg_fichero_descripcion, cad_al)
+                salirTmCo = AppGlobals.SharedState.GetFile(directorioFTP, gg_fichero_descripcion, cad_al)
                 If Not salirTmCo Then
                     'borrar el fichero que pudiera quedar, no ha copiado bien
                     File.Delete(IO.Path.Combine(gg_rutaTmpLanneRix, gg_fichero_descripcion))
@@ -88,7 +88,7 @@ Partial Public Class DL_General
             Loop Until i = 3 Or salirTmCo
 
             If Not salirTmCo Then
-                escribirFicheroLog(AppGlobals.Lexicon.GetString(741581041) & fileContent & AppGlobals.LookupTables2.GetString(741580933) & gg_fichero_descripcion & AppGlobals.SymbolTable.GetString(741580943))
+                escribirFicheroLog(AppGlobals.Lexicon.GetString(741581041) & directorioFTP & AppGlobals.LookupTables2.GetString(741580933) & gg_fichero_descripcion & AppGlobals.SymbolTable.GetString(741580943))
                 Success = False
                 Return (Success)
             Else
