@@ -491,7 +491,7 @@ Namespace DataLayer
         ''' <remarks></remarks>
         Public Shared Function getValorTarifa(ByVal p_fabricante As String, ByVal p_catalogo As String) As Object
             Dim l_cm As OleDb.OleDbCommand
-            Dim l_obj As Object
+            Dim l_valor As Object
             Try
 
                 If SharedState.gg_cnLanneRix.State = ConnectionState.Closed Then SharedState.gg_cnLanneRix.Open()
@@ -499,15 +499,15 @@ Namespace DataLayer
                 ' gg_tarifa is read from shared state at call time and inserted into the query
                 ' text.
                 l_cm.CommandText = LookupTables2.GetString(741580968) & Replace(p_fabricante, "'", "''") & DelimiterTable.GetString(741580972) & Replace(p_catalogo, "'", "''") & SymbolTable.GetString(741580971) & CStr(SharedState.gg_tarifa) & LookupTables3.GetString(741581298)
-                l_obj = l_cm.ExecuteScalar
+                l_valor = l_cm.ExecuteScalar
                 ' 1 is returned for no row, a null value and any error, so callers cannot tell
                 ' these cases from a stored value of 1.
-                If l_obj Is Nothing Then
+                If l_valor Is Nothing Then
                     Return 1
-                ElseIf l_obj Is System.DBNull.Value Then
+                ElseIf l_valor Is System.DBNull.Value Then
                     Return 1
                 Else
-                    Return l_obj
+                    Return l_valor
                 End If
 
             Catch ex As Exception
