@@ -39,10 +39,10 @@ Partial Public Class DL_General
 
             If p_catalogo.Trim.Length > 0 Then
                 'busco tarifa fabricante del catalogo
-                Dim tarifas1 As String = p_catalogo.Trim
+                Dim catalogo As String = p_catalogo.Trim
                 ' The catalogue must split into exactly two parts on "_"; otherwise the global
                 ' tariffs are used.
-                tarifas = tarifas1.Split("_")
+                tarifas = catalogo.Split("_")
                 If tarifas.Length = 2 Then
                     Dim tarifasCatalogo As New Hashtable
                     tarifasCatalogo = getValorTarifaFabricanteCatalogo(tarifas(0), tarifas(1), p_ref)
@@ -366,8 +366,8 @@ Partial Public Class DL_General
 
             Dim tarifas() As String
             If p_catalogo.Trim.Length > 0 Then
-                Dim tarifas1 As String = p_catalogo.Trim
-                tarifas = tarifas1.Split("_")
+                Dim catalogo As String = p_catalogo.Trim
+                tarifas = catalogo.Split("_")
                 ' Unlike aplicaParametros, a catalogue without exactly two parts gives 0 rather
                 ' than falling back to the global tariffs.
                 If tarifas.Length <> 2 Then Return 0
