@@ -419,10 +419,10 @@ Partial Public Class DL_General
         Try
             Dim nombre_campo As String
             Dim importe As Double
-            If p_parametros.ToString.Length > 0 Then
+            If p_parametros.Length > 0 Then
 
                 'elimino en la cadena de codigos los que van entre comillas
-                parametros_aux = p_parametros.ToString
+                parametros_aux = p_parametros
                 retorno_aux = parametros_aux
                 ' The loop stops only when no double quote is left, and each replacement keeps
                 ' quotes in the string. In effect, everything from the first double quote onward
