@@ -255,11 +255,11 @@ Partial Public Class DL_General
             'Leo N archivos que guarda el archivo
             Dim l_dt_planos_anexos As DataSet = LoadDbfDataSet()
             If Not l_dt_planos_anexos Is Nothing Then
-                For Each fi As DataRow In l_dt_planos_anexos.Tables(0).Rows
+                For Each l_fila As DataRow In l_dt_planos_anexos.Tables(0).Rows
                     ' A failing row, such as a DBNull path, which CStr rejects, skips only that
                     ' row.
                     Try
-                        Dim l_ruta_plano As String = CStr(fi.Item(0))
+                        Dim l_ruta_plano As String = CStr(l_fila.Item(0))
                         If l_ruta_plano.Trim.Length > 0 Then
                             ' Adds a missing trailing backslash, so "C:\obra" becomes "C:\obra\"
                             ' before gc_str_anexos is appended.
@@ -272,9 +272,9 @@ Partial Public Class DL_General
 
                             If l_di_planos_anexos.Exists Then
                                 l_find_file = l_di_planos_anexos.GetFiles("AP*" & p_codigo_proyecto & gc_ext_jpg)
-                                For Each fi2 As IO.FileInfo In l_find_file
+                                For Each fi As IO.FileInfo In l_find_file
                                     l_StruFichero = New g_strucfichero
-                                    l_StruFichero.fichero = fi2
+                                    l_StruFichero.fichero = fi
                                     l_StruFichero.nombre_plano = traducir("Plano de Anexo")
                                     l_array.Add(l_StruFichero)
                                 Next
