@@ -324,8 +324,8 @@ Partial Public Class DL_General
 
     Public Shared Function compactarBBDD_Lannerix_Inicio(Optional ByVal p_comprobar_tamaño_dls As Boolean = True, Optional ByVal p_mostrar_msg As Boolean = False) As Boolean
         Dim ficheroOrigen As FileInfo
-        Dim zz As String = String.Empty
-        Dim zt As String = String.Empty
+        Dim conexionDestino As String = String.Empty
+        Dim conexionOrigen As String = String.Empty
         Dim f As FileInfo
         Dim fco As frmCompactarDls = Nothing
 
@@ -356,9 +356,9 @@ Partial Public Class DL_General
                 ' Copiar duplicar la base de datos
                 Dim clsid As New System.Guid("{d2d139de-b29c-11d0-a49f-00aa003e172e}")
                 Dim jetEngine As JetEngine = CType(Activator.CreateInstance(Type.GetTypeFromCLSID(clsid)), JetEngine)
-                zz = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(gg_rutaLannerix, "LANNERIX_duplicar.mdb") & ";Jet OLEDB:Database Password=" & gg_rutaDatosLannerix & ";Jet OLEDB:Compact Database 4.0=Yes"
-                zt = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(gg_rutaLannerix, "LANNERIX_original.mdb") & ";Jet OLEDB:Database Password=" & gg_rutaDatosLannerix & ";"
-                jetEngine.CompactDatabase(zt, zz)
+                conexionDestino = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(gg_rutaLannerix, "LANNERIX_duplicar.mdb") & ";Jet OLEDB:Database Password=" & gg_rutaDatosLannerix & ";Jet OLEDB:Compact Database 4.0=Yes"
+                conexionOrigen = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(gg_rutaLannerix, "LANNERIX_original.mdb") & ";Jet OLEDB:Database Password=" & gg_rutaDatosLannerix & ";"
+                jetEngine.CompactDatabase(conexionOrigen, conexionDestino)
                 ' From here the original file is gone. Until the copy below ends, the only other
                 ' copy is the backup made above, and that exists only when the temp path is set.
                 ficheroOrigen.Delete()
