@@ -245,8 +245,8 @@ Partial Public Class DL_General
             ' The last file whose name splits into exactly three parts wins, and fab stays empty
             ' if none does. "a_b_c.catalogo" gives "a_b_c.catalogo", because the extension stays
             ' in the third part.
-            For Each si As System.IO.FileInfo In DirInfoFile
-                campos = si.Name.Split(New Char() {"_"c})
+            For Each fichero As System.IO.FileInfo In DirInfoFile
+                campos = fichero.Name.Split(New Char() {"_"c})
                 If campos.Length = 3 Then
                     fab = campos(0).Trim & "_" & campos(1).Trim & "_" & campos(2).Trim
                 End If
@@ -294,8 +294,8 @@ Partial Public Class DL_General
             Dim cat As String = String.Empty
             Dim fab As String = ""
 
-            For Each si As System.IO.FileInfo In DirInfoFile
-                campos = si.Name.Split(New Char() {"_"c})
+            For Each fichero As System.IO.FileInfo In DirInfoFile
+                campos = fichero.Name.Split(New Char() {"_"c})
                 If campos.Length = 3 Then
                     fab = campos(0).Trim & "_" & campos(1).Trim & "_" & campos(2).Trim
                 End If
@@ -336,8 +336,8 @@ Partial Public Class DL_General
             Dim cat As String = String.Empty
             Dim fab As String = ""
 
-            For Each si As System.IO.FileInfo In DirInfoFile
-                campos = si.Name.Split(New Char() {"_"c})
+            For Each fichero As System.IO.FileInfo In DirInfoFile
+                campos = fichero.Name.Split(New Char() {"_"c})
                 If campos.Length = 3 Then
                     fab = campos(0).Trim & "_" & campos(1).Trim & "_" & campos(2).Trim
                 End If
