@@ -68,10 +68,10 @@ Partial Public Class DL_General
                 cm.Parameters.AddWithValue("@id_fab", campos(0))
                 cm.Parameters.AddWithValue("@fab_id_fab", campos(1))
 
-                Dim resultado1 As Object = cm.ExecuteScalar
+                Dim resultadoCatalogo As Object = cm.ExecuteScalar
 
-                If Not resultado1 Is Nothing AndAlso resultado1 IsNot DBNull.Value AndAlso CStr(resultado1).Trim.Length > 0 Then
-                    resultado = CStr(resultado1).Replace("-1", "True")
+                If Not resultadoCatalogo Is Nothing AndAlso resultadoCatalogo IsNot DBNull.Value AndAlso CStr(resultadoCatalogo).Trim.Length > 0 Then
+                    resultado = CStr(resultadoCatalogo).Replace("-1", "True")
 
                     If resultado = True Then Return True
                 End If
