@@ -225,17 +225,17 @@ Partial Public Class DL_General
         Try
             If gg_cnLanneRix.State = ConnectionState.Closed Then gg_cnLanneRix.Open()
             Dim cm As New OleDb.OleDbCommand("SELECT usuario FROM bloqueos WHERE tabla = ? AND id_registro = ? AND usuario <> ?", gg_cnLanneRix)
-            cm.Parameters.AddWithValue("tabla", CStr(p_tabla))
+            cm.Parameters.AddWithValue("tabla", p_tabla)
             cm.Parameters.AddWithValue("id_registro", CStr(p_id))
-            cm.Parameters.AddWithValue("usuario", CStr(gg_usuario_lannerix))
+            cm.Parameters.AddWithValue("usuario", gg_usuario_lannerix)
             Dim usuario As Object = cm.ExecuteScalar()
             If usuario IsNot Nothing AndAlso usuario IsNot DBNull.Value Then Return CStr(usuario)
 
             desbloquearRegistro(p_tabla)
             cm = New OleDb.OleDbCommand("INSERT INTO bloqueos (tabla, id_registro, usuario) VALUES (?, ?, ?)", gg_cnLanneRix)
-            cm.Parameters.AddWithValue("tabla", CStr(p_tabla))
+            cm.Parameters.AddWithValue("tabla", p_tabla)
             cm.Parameters.AddWithValue("id_registro", CStr(p_id))
-            cm.Parameters.AddWithValue("usuario", CStr(gg_usuario_lannerix))
+            cm.Parameters.AddWithValue("usuario", gg_usuario_lannerix)
             cm.ExecuteNonQuery()
         Catch ex As Exception
             escribirFicheroLog("[registroBloqueado]: " & ex.ToString)
@@ -248,8 +248,8 @@ Partial Public Class DL_General
         Try
             If gg_cnLanneRix.State = ConnectionState.Closed Then gg_cnLanneRix.Open()
             Dim cm As New OleDb.OleDbCommand("DELETE FROM bloqueos WHERE tabla = ? AND usuario = ?", gg_cnLanneRix)
-            cm.Parameters.AddWithValue("tabla", CStr(p_tabla))
-            cm.Parameters.AddWithValue("usuario", CStr(gg_usuario_lannerix))
+            cm.Parameters.AddWithValue("tabla", p_tabla)
+            cm.Parameters.AddWithValue("usuario", gg_usuario_lannerix)
             cm.ExecuteNonQuery()
         Catch ex As Exception
             escribirFicheroLog("[desbloquearRegistro]: " & ex.ToString)
@@ -277,7 +277,7 @@ Partial Public Class DL_General
             If gg_cnLanneRix.State = ConnectionState.Closed Then gg_cnLanneRix.Open()
             Dim cm As New OleDb.OleDbCommand("SELECT orden_global FROM LineasDetalle WHERE id_presupuesto = ? AND ref = ?", gg_cnLanneRix)
             cm.Parameters.AddWithValue("id_presupuesto", p_id_presupuesto)
-            cm.Parameters.AddWithValue("ref", CStr(p_ref))
+            cm.Parameters.AddWithValue("ref", p_ref)
             Dim orden As Object = cm.ExecuteScalar()
             If orden IsNot Nothing AndAlso orden IsNot DBNull.Value Then Return CStr(orden)
         Catch ex As Exception
