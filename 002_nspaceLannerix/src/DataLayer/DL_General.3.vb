@@ -19,7 +19,7 @@ Partial Public Class DL_General
         Dim esSolrilio As Boolean = False
         Dim codGrupElem As Integer = 0
         Dim lista_orden_iny_med As ArrayList
-        Dim si As DatosDLS
+        Dim datos_dls As DatosDLS
         Dim i_fila As Integer
 
         Dim d_puntos As Double = 0
@@ -142,8 +142,8 @@ Partial Public Class DL_General
             Dim iCatalogo As New FileInfo(gg_rutaCatalogosLanneRix & catalogo)
             If iCatalogo.Exists = False Then
                 Dim msgError As String = "El fichero de catálogo " & gg_rutaCatalogosLanneRix & catalogo & " no existe. " & vbCrLf
-                si = New DatosDLS(0, Lookup.LookupTables.GetText(741581125), 0, 0, Lexicon.GetString(741581126), LookupTables2.GetString(741581151), Lexicon.GetString(741581126), LookupTables2.GetString(741581151), Lexicon.GetString(741581126), LookupTables2.GetString(741581151), Lexicon.GetString(741581126), LookupTables2.GetString(741581151), Lexicon.GetString(741581126), 0, TextTables.GetString(741581123), LookupTables3.GetString(741581146), TextTables.GetString(741581166), LookupTables3.GetString(741581146), especialAlto, especialLargo, especialFondo, b_ignora_incremento, esSolrilio, Tables.GetString(741581146), DelimiterTable.GetString(741581131), True, msgError, d_incremento_especial)
-                Return si
+                datos_dls = New DatosDLS(0, Lookup.LookupTables.GetText(741581125), 0, 0, Lexicon.GetString(741581126), LookupTables2.GetString(741581151), Lexicon.GetString(741581126), LookupTables2.GetString(741581151), Lexicon.GetString(741581126), LookupTables2.GetString(741581151), Lexicon.GetString(741581126), LookupTables2.GetString(741581151), Lexicon.GetString(741581126), 0, TextTables.GetString(741581123), LookupTables3.GetString(741581146), TextTables.GetString(741581166), LookupTables3.GetString(741581146), especialAlto, especialLargo, especialFondo, b_ignora_incremento, esSolrilio, Tables.GetString(741581146), DelimiterTable.GetString(741581131), True, msgError, d_incremento_especial)
+                Return datos_dls
             End If
 
             'obtenemos el código de grupo elemento
@@ -181,8 +181,8 @@ Partial Public Class DL_General
             ' error record is returned.
             If Not gg_dr.HasRows Then
                 Dim msgError As String = App.Text.LookupTables.GetString(741581029) & ref & LookupTables3.GetString(741581028) & ref & Lexicon.GetString(741581038) & codGrupElem & Lexicon.GetString(741581039)
-                si = New DatosDLS(0, Tables.GetString(741581146), 0, 0, Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), 0, Delimiters.GetString(741581135), SymbolTable.GetString(741581141), Delimiters.GetString(741581167), SymbolTable.GetString(741581141), especialAlto, especialLargo, especialFondo, b_ignora_incremento, esSolrilio, TextTables.GetString(741581123), LookupTables3.GetString(741581135), True, msgError, d_incremento_especial)
-                Return si
+                datos_dls = New DatosDLS(0, Tables.GetString(741581146), 0, 0, Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), 0, Delimiters.GetString(741581135), SymbolTable.GetString(741581141), Delimiters.GetString(741581167), SymbolTable.GetString(741581141), especialAlto, especialLargo, especialFondo, b_ignora_incremento, esSolrilio, TextTables.GetString(741581123), LookupTables3.GetString(741581135), True, msgError, d_incremento_especial)
+                Return datos_dls
             End If
             ' Only the first row is used.
             If gg_dr.Read Then
@@ -236,8 +236,8 @@ Partial Public Class DL_General
             ' zero points and error flag False. This is the only early return without the error
             ' flag.
             If s_funcion.ToString.Trim.Length = 0 Then
-                si = New DatosDLS(0, Lookup.LookupTables.GetText(741581125), 0, 0, s_descripcion_catalogo_caract_idioma_trad, s_descripcion_catalogo_idioma_trad, s_referencia, s_medicion, s_tipo_revestimiento, s_formula_medicion, s_fase_construc_virtual, codigo_fabricante, codigo_catalogo, str_material, Delimiters.GetString(741581135), SymbolTable.GetString(741581141), Delimiters.GetString(741581167), SymbolTable.GetString(741581141), especialAlto, especialLargo, especialFondo, b_ignora_incremento, esSolrilio, TextTables.GetString(741581123), LookupTables3.GetString(741581135), False, App.Text.LookupTables.GetString(741581147), d_incremento_especial)
-                Return si
+                datos_dls = New DatosDLS(0, Lookup.LookupTables.GetText(741581125), 0, 0, s_descripcion_catalogo_caract_idioma_trad, s_descripcion_catalogo_idioma_trad, s_referencia, s_medicion, s_tipo_revestimiento, s_formula_medicion, s_fase_construc_virtual, codigo_fabricante, codigo_catalogo, str_material, Delimiters.GetString(741581135), SymbolTable.GetString(741581141), Delimiters.GetString(741581167), SymbolTable.GetString(741581141), especialAlto, especialLargo, especialFondo, b_ignora_incremento, esSolrilio, TextTables.GetString(741581123), LookupTables3.GetString(741581135), False, App.Text.LookupTables.GetString(741581147), d_incremento_especial)
+                Return datos_dls
             End If
 
             ' esSolrilio must be known before getLibreriaExterna, which takes it as an argument.
@@ -253,8 +253,8 @@ Partial Public Class DL_General
             cod_grupo_precio = CurrentCommand.ExecuteScalar
             If cod_grupo_precio Is Nothing Then
                 Dim msgError As String = TextTables.GetString(741581046) & ref & LookupTables2.GetString(741580938) & grupo_elemento & Lexicon.GetString(741581047) & CStr(cod_grupo_precio) & Lexicon.GetString(741581039)
-                si = New DatosDLS(0, Tables.GetString(741581146), 0, 0, Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581133), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581133), Lookup.LookupTables.GetText(741581142), App.Text.LookupTables.GetString(741581133), especialAlto, especialLargo, especialFondo, b_ignora_incremento, esSolrilio, Lexicon.GetString(741581126), LookupTables2.GetString(741581151), True, msgError, d_incremento_especial)
-                Return si
+                datos_dls = New DatosDLS(0, Tables.GetString(741581146), 0, 0, Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581133), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581133), Lookup.LookupTables.GetText(741581142), App.Text.LookupTables.GetString(741581133), especialAlto, especialLargo, especialFondo, b_ignora_incremento, esSolrilio, Lexicon.GetString(741581126), LookupTables2.GetString(741581151), True, msgError, d_incremento_especial)
+                Return datos_dls
             End If
 
             ' s_orden starts from this fixed text. When cod_grupo_precio is 0, all formula and cut
@@ -266,8 +266,8 @@ Partial Public Class DL_General
                 ' A price group with no formula rows is reported as an error for this reference.
                 If DSFormula.Tables(DelimiterTable.GetString(741580933)).Rows.Count = 0 Then
                     Dim msgError As String = LookupTables3.GetString(741580955) & ref & Lexicon.GetString(741580930) & CStr(cod_grupo_precio) & Lexicon.GetString(741581039)
-                    si = New DatosDLS(0, Tables.GetString(741581146), 0, 0, Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), 0, Delimiters.GetString(741581135), SymbolTable.GetString(741581141), Delimiters.GetString(741581167), SymbolTable.GetString(741581141), especialAlto, especialLargo, especialFondo, b_ignora_incremento, esSolrilio, TextTables.GetString(741581123), LookupTables3.GetString(741581135), True, msgError, d_incremento_especial)
-                    Return si
+                    datos_dls = New DatosDLS(0, Tables.GetString(741581146), 0, 0, Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), 0, Delimiters.GetString(741581135), SymbolTable.GetString(741581141), Delimiters.GetString(741581167), SymbolTable.GetString(741581141), especialAlto, especialLargo, especialFondo, b_ignora_incremento, esSolrilio, TextTables.GetString(741581123), LookupTables3.GetString(741581135), True, msgError, d_incremento_especial)
+                    Return datos_dls
                 End If
 
                 'extraemos las formulas del ds y los insertamos en un array
@@ -299,8 +299,8 @@ Partial Public Class DL_General
                                 gg_dr = CurrentCommand.ExecuteReader
                                 If Not gg_dr.HasRows Then
                                     Dim msgError As String = LookupTables2.GetString(741580955) & ref & DelimiterTable.GetString(741580954) & array_signos(i_signo) & Lookup.LookupTables.GetText(741580948) & array_formulas(1, i_signo) & Lexicon.GetString(741581039)
-                                    si = New DatosDLS(0, Tables.GetString(741581146), 0, 0, Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581133), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581133), Lookup.LookupTables.GetText(741581142), App.Text.LookupTables.GetString(741581133), especialAlto, especialLargo, especialFondo, b_ignora_incremento, esSolrilio, Lexicon.GetString(741581126), LookupTables2.GetString(741581151), True, msgError, d_incremento_especial)
-                                    Return si
+                                    datos_dls = New DatosDLS(0, Tables.GetString(741581146), 0, 0, Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581133), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581133), Lookup.LookupTables.GetText(741581142), App.Text.LookupTables.GetString(741581133), especialAlto, especialLargo, especialFondo, b_ignora_incremento, esSolrilio, Lexicon.GetString(741581126), LookupTables2.GetString(741581151), True, msgError, d_incremento_especial)
+                                    Return datos_dls
                                 End If
                                 If gg_dr.Read Then
                                     ' The build phase read here selects the row in the next query.
@@ -841,8 +841,8 @@ Partial Public Class DL_General
             ' error record returned here has its increment set to 0.
             If CallByName(s_funcion, Tables.GetString(741581624), CallType.Method, Lexicon.GetString(741581687)) = -1 Then
                 Dim msgError As String = "El simbolo del codigo de operacion " & ref & " no ha sido encontrado en la consulta." & vbCrLf
-                si = New DatosDLS(0, Lexicon.GetString(741581126), 0, 0, SymbolTable.GetString(741581149), Delimiters.GetString(741581135), SymbolTable.GetString(741581149), Delimiters.GetString(741581135), SymbolTable.GetString(741581149), Delimiters.GetString(741581135), SymbolTable.GetString(741581149), Delimiters.GetString(741581135), SymbolTable.GetString(741581149), Delimiters.GetString(741581167), SymbolTable.GetString(741581149), Delimiters.GetString(741581167), SymbolTable.GetString(741581141), Delimiters.GetString(741581167), especialAlto, especialLargo, especialFondo, b_ignora_incremento, esSolrilio, LookupTables3.GetString(741581135), TextTables.GetString(741581123), True, msgError, 0)
-                Return si
+                datos_dls = New DatosDLS(0, Lexicon.GetString(741581126), 0, 0, SymbolTable.GetString(741581149), Delimiters.GetString(741581135), SymbolTable.GetString(741581149), Delimiters.GetString(741581135), SymbolTable.GetString(741581149), Delimiters.GetString(741581135), SymbolTable.GetString(741581149), Delimiters.GetString(741581135), SymbolTable.GetString(741581149), Delimiters.GetString(741581167), SymbolTable.GetString(741581149), Delimiters.GetString(741581167), SymbolTable.GetString(741581141), Delimiters.GetString(741581167), especialAlto, especialLargo, especialFondo, b_ignora_incremento, esSolrilio, LookupTables3.GetString(741581135), TextTables.GetString(741581123), True, msgError, 0)
+                Return datos_dls
             End If
 
             ' Nested late-bound calls on s_funcion give the script text that is scanned below.
@@ -1011,8 +1011,8 @@ Partial Public Class DL_General
                     End If
                 End If
                 ' Success record with error flag False. s_orden is trimmed before it is returned.
-                si = New DatosDLS(d_puntos, s_plus, d_puntos_minimo, d_puntos_maximo, s_resumen, s_texto, s_referencia, s_medicion, s_tipo_revestimiento, s_formula_medicion, s_fase_construc_virtual, codigo_fabricante, codigo_catalogo, str_material, s_orden.Trim, s_especial_alto, s_especial_ancho, s_especial_fondo, especialAlto, especialLargo, especialFondo, b_ignora_incremento, esSolrilio, CStr(o_mando), CStr(s_funcion), False, DelimiterTable.GetString(741581131), d_incremento_especial)
-                Return si
+                datos_dls = New DatosDLS(d_puntos, s_plus, d_puntos_minimo, d_puntos_maximo, s_resumen, s_texto, s_referencia, s_medicion, s_tipo_revestimiento, s_formula_medicion, s_fase_construc_virtual, codigo_fabricante, codigo_catalogo, str_material, s_orden.Trim, s_especial_alto, s_especial_ancho, s_especial_fondo, especialAlto, especialLargo, especialFondo, b_ignora_incremento, esSolrilio, CStr(o_mando), CStr(s_funcion), False, DelimiterTable.GetString(741581131), d_incremento_especial)
+                Return datos_dls
             End If
 
             ' A failed script run is counted, and its full text is kept in gg_funciones_error. The
@@ -1020,15 +1020,15 @@ Partial Public Class DL_General
             Dim msgErrorFuncion As String = Delimiters.GetString(741581591) & ref & Tables.GetString(741581764)
             gg_indiceFunciones += 1
             gg_funciones_error.Add(o_codigo)
-            si = New DatosDLS(0, LookupTables2.GetString(741581151), 0, 0, Delimiters.GetString(741581135), SymbolTable.GetString(741581149), Delimiters.GetString(741581135), SymbolTable.GetString(741581149), Delimiters.GetString(741581135), SymbolTable.GetString(741581149), Delimiters.GetString(741581135), SymbolTable.GetString(741581149), Delimiters.GetString(741581135), SymbolTable.GetString(741581141), Delimiters.GetString(741581135), SymbolTable.GetString(741581141), Delimiters.GetString(741581167), SymbolTable.GetString(741581141), especialAlto, especialLargo, especialFondo, b_ignora_incremento, esSolrilio, TextTables.GetString(741581123), LookupTables3.GetString(741581135), True, msgErrorFuncion, d_incremento_especial)
+            datos_dls = New DatosDLS(0, LookupTables2.GetString(741581151), 0, 0, Delimiters.GetString(741581135), SymbolTable.GetString(741581149), Delimiters.GetString(741581135), SymbolTable.GetString(741581149), Delimiters.GetString(741581135), SymbolTable.GetString(741581149), Delimiters.GetString(741581135), SymbolTable.GetString(741581149), Delimiters.GetString(741581135), SymbolTable.GetString(741581141), Delimiters.GetString(741581135), SymbolTable.GetString(741581141), Delimiters.GetString(741581167), SymbolTable.GetString(741581141), especialAlto, especialLargo, especialFondo, b_ignora_incremento, esSolrilio, TextTables.GetString(741581123), LookupTables3.GetString(741581135), True, msgErrorFuncion, d_incremento_especial)
         Catch ex As Exception
             ' Any other exception is logged with the method name and full details, and turned into
             ' the generic error record. The ByRef especial flags keep any values set before the
             ' failure.
             escribirFicheroLog(LookupTables3.GetString(741581151) & ex.TargetSite.Name & SymbolTable.GetString(741581072) & ex.ToString)
-            si = New DatosDLS(0, Tables.GetString(741581146), 0, 0, Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581133), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581133), Lookup.LookupTables.GetText(741581142), App.Text.LookupTables.GetString(741581133), especialAlto, especialLargo, especialFondo, b_ignora_incremento, esSolrilio, Lexicon.GetString(741581126), LookupTables2.GetString(741581151), True, TextTables.GetString(741581583) & ref & Lookup.LookupTables.GetText(741581569), d_incremento_especial)
+            datos_dls = New DatosDLS(0, Tables.GetString(741581146), 0, 0, Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581133), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581133), Lookup.LookupTables.GetText(741581142), App.Text.LookupTables.GetString(741581133), especialAlto, especialLargo, especialFondo, b_ignora_incremento, esSolrilio, Lexicon.GetString(741581126), LookupTables2.GetString(741581151), True, TextTables.GetString(741581583) & ref & Lookup.LookupTables.GetText(741581569), d_incremento_especial)
         End Try
-        Return si
+        Return datos_dls
 
     End Function
 
