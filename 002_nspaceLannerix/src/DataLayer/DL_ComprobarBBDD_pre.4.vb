@@ -20,7 +20,7 @@ Partial Public Class DL_ComprobarBBDD_pre
     Private Shared Sub UpgradeDatabaseSchema(ByVal cnLanneRix As OleDb.OleDbConnection)
         ' Holds the SQL for the current step. It is reassigned before every command built from it,
         ' so the starting value is never executed.
-        Dim psConecta As String = "Test"
+        Dim psSQL As String = "Test"
 
         Try
 
@@ -32,12 +32,12 @@ Partial Public Class DL_ComprobarBBDD_pre
                 ' The log line is written before the ALTER runs, so the log records the attempt
                 ' even when the statement then throws and the Catch writes a second entry.
                 crearFicheroBBDDActualizada("Create [Visitas].[Activo]:INTEGER,[Visitas].[NumObjetos]:INTEGER")
-                psConecta = "ALTER TABLE Visitas ADD Activo int"
+                psSQL = "ALTER TABLE Visitas ADD Activo int"
                 ' A new command is created for every statement and stored in the shared
                 ' CurrentCommand. After the method returns, that field still holds whichever
                 ' command ran last.
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 ' Each statement opens the connection first if it is closed. The method never
                 ' closes it, so the connection is left open on return and closing it is up to the
                 ' caller.
@@ -47,9 +47,9 @@ Partial Public Class DL_ComprobarBBDD_pre
                 ' If the first ALTER throws, control jumps to the Catch and NumObjetos is not
                 ' attempted in this step. The table can then be left with neither column, and a
                 ' later run will try Activo again.
-                psConecta = "ALTER TABLE Visitas ADD NumObjetos int"
+                psSQL = "ALTER TABLE Visitas ADD NumObjetos int"
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -67,15 +67,15 @@ Partial Public Class DL_ComprobarBBDD_pre
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "VentasLineFact", "Activo") Then
 
                 crearFicheroBBDDActualizada("Create [VentasLineFact].[Activo]:INTEGER,[VentasLineFact].[NumObjetos]:INTEGER")
-                psConecta = "ALTER TABLE VentasLineFact ADD Activo int"
+                psSQL = "ALTER TABLE VentasLineFact ADD Activo int"
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
 
-                psConecta = "ALTER TABLE VentasLineFact ADD NumObjetos int"
+                psSQL = "ALTER TABLE VentasLineFact ADD NumObjetos int"
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -88,15 +88,15 @@ Partial Public Class DL_ComprobarBBDD_pre
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "ComprasOrder", "Activo") Then
 
                 crearFicheroBBDDActualizada("Create [ComprasOrder].[Activo]:INTEGER,[ComprasOrder].[NumObjetos]:INTEGER")
-                psConecta = "ALTER TABLE ComprasOrder ADD Activo int"
+                psSQL = "ALTER TABLE ComprasOrder ADD Activo int"
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
 
-                psConecta = "ALTER TABLE ComprasOrder ADD NumObjetos int"
+                psSQL = "ALTER TABLE ComprasOrder ADD NumObjetos int"
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -110,9 +110,9 @@ Partial Public Class DL_ComprobarBBDD_pre
         Try
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "Visitas_archivo", "Activo") Then
                 crearFicheroBBDDActualizada("Create [Visitas_archivo].[Activo]:INTEGER,[Visitas_archivo].[NumObjetos]:INTEGER")
-                psConecta = "ALTER TABLE Visitas_archivo ADD Activo int"
+                psSQL = "ALTER TABLE Visitas_archivo ADD Activo int"
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -124,9 +124,9 @@ Partial Public Class DL_ComprobarBBDD_pre
         Try
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "VentasLineFact_archivo", "Activo") Then
                 crearFicheroBBDDActualizada("Create [VentasLineFact_archivo].[Activo]:INTEGER,[VentasLineFact_archivo].[NumObjetos]:INTEGER")
-                psConecta = "ALTER TABLE VentasLineFact_archivo ADD Activo int"
+                psSQL = "ALTER TABLE VentasLineFact_archivo ADD Activo int"
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -138,9 +138,9 @@ Partial Public Class DL_ComprobarBBDD_pre
         Try
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "ComprasOrder_archivo", "Activo") Then
                 crearFicheroBBDDActualizada("Create [ComprasOrder_archivo].[Activo]:INTEGER,[ComprasOrder_archivo].[NumObjetos]:INTEGER")
-                psConecta = "ALTER TABLE ComprasOrder_archivo ADD Activo int"
+                psSQL = "ALTER TABLE ComprasOrder_archivo ADD Activo int"
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -154,9 +154,9 @@ Partial Public Class DL_ComprobarBBDD_pre
         Try
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "VentasFactura", "DtoEsp") Then
                 crearFicheroBBDDActualizada("Create [VentasFactura].[DtoEsp]:NUMERIC")
-                psConecta = ("ALTER TABLE VentasFactura ADD DtoEsp NUMERIC")
+                psSQL = ("ALTER TABLE VentasFactura ADD DtoEsp NUMERIC")
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -170,9 +170,9 @@ Partial Public Class DL_ComprobarBBDD_pre
             ' One can succeed while the other fails, and each failure is logged on its own.
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "Tarifa_Metacrilatos", "PrecioMin") Then
                 crearFicheroBBDDActualizada("Create [Tarifa_Metacrilatos].[PrecioMin]:NUMERIC")
-                psConecta = ("ALTER TABLE Tarifa_Metacrilatos ADD PrecioMin NUMERIC")
+                psSQL = ("ALTER TABLE Tarifa_Metacrilatos ADD PrecioMin NUMERIC")
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -184,9 +184,9 @@ Partial Public Class DL_ComprobarBBDD_pre
         Try
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "Tarifa_Metacrilatos", "DtoEsp") Then
                 crearFicheroBBDDActualizada("Create [Tarifa_Metacrilatos].[DtoEsp]:NUMERIC")
-                psConecta = ("ALTER TABLE Tarifa_Metacrilatos ADD DtoEsp NUMERIC")
+                psSQL = ("ALTER TABLE Tarifa_Metacrilatos ADD DtoEsp NUMERIC")
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -198,9 +198,9 @@ Partial Public Class DL_ComprobarBBDD_pre
         Try
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "VentasFact_archivo", "DtoEsp") Then
                 crearFicheroBBDDActualizada("Create [VentasFact_archivo].[DtoEsp]:NUMERIC")
-                psConecta = ("ALTER TABLE VentasFact_archivo ADD DtoEsp NUMERIC")
+                psSQL = ("ALTER TABLE VentasFact_archivo ADD DtoEsp NUMERIC")
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -212,9 +212,9 @@ Partial Public Class DL_ComprobarBBDD_pre
         Try
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "LineDtoEspMetacril_Factura", "Total") Then
                 crearFicheroBBDDActualizada("Create [LineDtoEspMetacril_Factura].[Total]:NUMERIC")
-                psConecta = ("ALTER TABLE LineDtoEspMetacril_Factura ADD Total NUMERIC")
+                psSQL = ("ALTER TABLE LineDtoEspMetacril_Factura ADD Total NUMERIC")
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -226,9 +226,9 @@ Partial Public Class DL_ComprobarBBDD_pre
         Try
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "LineDtoEspMetacril_Factura_archivo", "Total") Then
                 crearFicheroBBDDActualizada("Create [LineDtoEspMetacril_Factura_archivo].[Total]:NUMERIC")
-                psConecta = ("ALTER TABLE LineDtoEspMetacril_Factura_archivo ADD Total NUMERIC")
+                psSQL = ("ALTER TABLE LineDtoEspMetacril_Factura_archivo ADD Total NUMERIC")
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -241,9 +241,9 @@ Partial Public Class DL_ComprobarBBDD_pre
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "LineasDtoEsp_Factura", "Total") Then
 
                 crearFicheroBBDDActualizada("Create [LineasDtoEsp_Factura].[Total]:NUMERIC")
-                psConecta = ("ALTER TABLE LineasDtoEsp_Factura ADD Total NUMERIC")
+                psSQL = ("ALTER TABLE LineasDtoEsp_Factura ADD Total NUMERIC")
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -259,9 +259,9 @@ Partial Public Class DL_ComprobarBBDD_pre
                 ' created as a yes/no flag rather than a number. Code reading DtoEsp must expect a
                 ' different type depending on the table.
                 crearFicheroBBDDActualizada("Create [VentasLineFact].[DtoEsp]:YESNO")
-                psConecta = ("ALTER TABLE VentasLineFact ADD DtoEsp YESNO")
+                psSQL = ("ALTER TABLE VentasLineFact ADD DtoEsp YESNO")
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -273,9 +273,9 @@ Partial Public Class DL_ComprobarBBDD_pre
         Try
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "VentasLineFact_archivo", "DtoEsp") Then
                 crearFicheroBBDDActualizada("Create [VentasLineFact_archivo].[DtoEsp]:YESNO")
-                psConecta = ("ALTER TABLE VentasLineFact_archivo ADD DtoEsp YESNO")
+                psSQL = ("ALTER TABLE VentasLineFact_archivo ADD DtoEsp YESNO")
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -289,9 +289,9 @@ Partial Public Class DL_ComprobarBBDD_pre
                 ' DtoEspecial is a CURRENCY column, separate from the NUMERIC DtoEsp added to the
                 ' same table above. Both can exist side by side.
                 crearFicheroBBDDActualizada("Create [VentasFactura].[DtoEspecial]:CURRENCY")
-                psConecta = ("ALTER TABLE VentasFactura ADD DtoEspecial CURRENCY")
+                psSQL = ("ALTER TABLE VentasFactura ADD DtoEspecial CURRENCY")
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -303,9 +303,9 @@ Partial Public Class DL_ComprobarBBDD_pre
         Try
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "VentasFact_archivo", "DtoEspecial") Then
                 crearFicheroBBDDActualizada("Create [VentasFact_archivo].[DtoEspecial]:CURRENCY")
-                psConecta = ("ALTER TABLE VentasFact_archivo ADD DtoEspecial CURRENCY")
+                psSQL = ("ALTER TABLE VentasFact_archivo ADD DtoEspecial CURRENCY")
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -321,9 +321,9 @@ Partial Public Class DL_ComprobarBBDD_pre
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "Visitas", "Activo") Then
 
                 crearFicheroBBDDActualizada("Create [Visitas].[Activo]:INTEGER,[Visitas].[NumObjetos]:INTEGER")
-                psConecta = "ALTER TABLE Visitas ADD Activo int"
+                psSQL = "ALTER TABLE Visitas ADD Activo int"
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -337,9 +337,9 @@ Partial Public Class DL_ComprobarBBDD_pre
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "VentasLineFact", "Activo") Then
 
                 crearFicheroBBDDActualizada("Create [VentasLineFact].[Activo]:INTEGER,[VentasLineFact].[NumObjetos]:INTEGER")
-                psConecta = "ALTER TABLE VentasLineFact ADD Activo int"
+                psSQL = "ALTER TABLE VentasLineFact ADD Activo int"
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -353,9 +353,9 @@ Partial Public Class DL_ComprobarBBDD_pre
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "ComprasOrder", "Activo") Then
 
                 crearFicheroBBDDActualizada("Create [ComprasOrder].[Activo]:INTEGER,[ComprasOrder].[NumObjetos]:INTEGER")
-                psConecta = "ALTER TABLE ComprasOrder ADD Activo int"
+                psSQL = "ALTER TABLE ComprasOrder ADD Activo int"
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -369,9 +369,9 @@ Partial Public Class DL_ComprobarBBDD_pre
             If DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "Visitas_archivo", "Activo") Then
 
                 crearFicheroBBDDActualizada("Create [Visitas_archivo].[Activo]:INTEGER,[Visitas_archivo].[NumObjetos]:INTEGER")
-                psConecta = "ALTER TABLE Visitas_archivo ADD Activo int"
+                psSQL = "ALTER TABLE Visitas_archivo ADD Activo int"
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -385,9 +385,9 @@ Partial Public Class DL_ComprobarBBDD_pre
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "VentasLineFact_archivo", "Activo") Then
 
                 crearFicheroBBDDActualizada("Create [VentasLineFact_archivo].[Activo]:INTEGER,[VentasLineFact_archivo].[NumObjetos]:INTEGER")
-                psConecta = "ALTER TABLE VentasLineFact_archivo ADD Activo int"
+                psSQL = "ALTER TABLE VentasLineFact_archivo ADD Activo int"
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -400,9 +400,9 @@ Partial Public Class DL_ComprobarBBDD_pre
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "ComprasOrder_archivo", "Activo") Then
 
                 crearFicheroBBDDActualizada("Create [ComprasOrder_archivo].[Activo]:INTEGER,[ComprasOrder_archivo].[NumObjetos]:INTEGER")
-                psConecta = "ALTER TABLE ComprasOrder_archivo ADD Activo int"
+                psSQL = "ALTER TABLE ComprasOrder_archivo ADD Activo int"
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -434,9 +434,9 @@ Partial Public Class DL_ComprobarBBDD_pre
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "VentasFactura", "DtoEsp") Then
 
                 crearFicheroBBDDActualizada("Create [VentasFactura].[DtoEsp]:NUMERIC")
-                psConecta = ("ALTER TABLE VentasFactura ADD DtoEsp NUMERIC")
+                psSQL = ("ALTER TABLE VentasFactura ADD DtoEsp NUMERIC")
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
 
@@ -450,9 +450,9 @@ Partial Public Class DL_ComprobarBBDD_pre
         Try
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "Tarifa_Metacrilatos", "PrecioMin") Then
                 crearFicheroBBDDActualizada("Create [Tarifa_Metacrilatos].[PrecioMin]:NUMERIC")
-                psConecta = ("ALTER TABLE Tarifa_Metacrilatos ADD PrecioMin NUMERIC")
+                psSQL = ("ALTER TABLE Tarifa_Metacrilatos ADD PrecioMin NUMERIC")
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -464,9 +464,9 @@ Partial Public Class DL_ComprobarBBDD_pre
         Try
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "Tarifa_Metacrilatos", "DtoEsp") Then
                 crearFicheroBBDDActualizada("Create [Tarifa_Metacrilatos].[DtoEsp]:NUMERIC")
-                psConecta = ("ALTER TABLE Tarifa_Metacrilatos ADD DtoEsp NUMERIC")
+                psSQL = ("ALTER TABLE Tarifa_Metacrilatos ADD DtoEsp NUMERIC")
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -479,9 +479,9 @@ Partial Public Class DL_ComprobarBBDD_pre
 
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "VentasFact_archivo", "DtoEsp") Then
                 crearFicheroBBDDActualizada("Create [VentasFact_archivo].[DtoEsp]:NUMERIC")
-                psConecta = ("ALTER TABLE VentasFact_archivo ADD DtoEsp NUMERIC")
+                psSQL = ("ALTER TABLE VentasFact_archivo ADD DtoEsp NUMERIC")
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -495,9 +495,9 @@ Partial Public Class DL_ComprobarBBDD_pre
         Try
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "LineDtoEspMetacril_Factura", "Total") Then
                 crearFicheroBBDDActualizada("Create [LineDtoEspMetacril_Factura].[Total]:NUMERIC")
-                psConecta = ("ALTER TABLE LineDtoEspMetacril_Factura ADD Total NUMERIC")
+                psSQL = ("ALTER TABLE LineDtoEspMetacril_Factura ADD Total NUMERIC")
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -509,9 +509,9 @@ Partial Public Class DL_ComprobarBBDD_pre
         Try
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "LineDtoEspMetacril_Factura_archivo", "Total") Then
                 crearFicheroBBDDActualizada("Create [LineDtoEspMetacril_Factura_archivo].[Total]:NUMERIC")
-                psConecta = ("ALTER TABLE LineDtoEspMetacril_Factura_archivo ADD Total NUMERIC")
+                psSQL = ("ALTER TABLE LineDtoEspMetacril_Factura_archivo ADD Total NUMERIC")
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -526,9 +526,9 @@ Partial Public Class DL_ComprobarBBDD_pre
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "LineasDtoEsp_Factura", "Total") Then
 
                 crearFicheroBBDDActualizada("Create [LineasDtoEsp_Factura].[Total]:NUMERIC")
-                psConecta = ("ALTER TABLE LineasDtoEsp_Factura ADD Total NUMERIC")
+                psSQL = ("ALTER TABLE LineasDtoEsp_Factura ADD Total NUMERIC")
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
 
@@ -543,9 +543,9 @@ Partial Public Class DL_ComprobarBBDD_pre
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "VentasLineFact", "DtoEsp") Then
 
                 crearFicheroBBDDActualizada("Create [VentasLineFact].[DtoEsp]:YESNO")
-                psConecta = ("ALTER TABLE VentasLineFact ADD DtoEsp YESNO")
+                psSQL = ("ALTER TABLE VentasLineFact ADD DtoEsp YESNO")
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
 
@@ -558,9 +558,9 @@ Partial Public Class DL_ComprobarBBDD_pre
         Try
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "VentasLineFact_archivo", "DtoEsp") Then
                 crearFicheroBBDDActualizada("Create [VentasLineFact_archivo].[DtoEsp]:YESNO")
-                psConecta = ("ALTER TABLE VentasLineFact_archivo ADD DtoEsp YESNO")
+                psSQL = ("ALTER TABLE VentasLineFact_archivo ADD DtoEsp YESNO")
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -574,9 +574,9 @@ Partial Public Class DL_ComprobarBBDD_pre
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "VentasFactura", "DtoEspecial") Then
 
                 crearFicheroBBDDActualizada("Create [VentasFactura].[DtoEspecial]:CURRENCY")
-                psConecta = ("ALTER TABLE VentasFactura ADD DtoEspecial CURRENCY")
+                psSQL = ("ALTER TABLE VentasFactura ADD DtoEspecial CURRENCY")
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
 
@@ -590,9 +590,9 @@ Partial Public Class DL_ComprobarBBDD_pre
         Try
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "VentasFact_archivo", "DtoEspecial") Then
                 crearFicheroBBDDActualizada("Create [VentasFact_archivo].[DtoEspecial]:CURRENCY")
-                psConecta = ("ALTER TABLE VentasFact_archivo ADD DtoEspecial CURRENCY")
+                psSQL = ("ALTER TABLE VentasFact_archivo ADD DtoEspecial CURRENCY")
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -606,9 +606,9 @@ Partial Public Class DL_ComprobarBBDD_pre
         Try
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "VentasLineFact_archivo", "PrecioNETOCD") Then
                 crearFicheroBBDDActualizada("Alter Table VentasLineFact_archivo Drop Column PrecioNETOCD;")
-                psConecta = ("ALTER TABLE VentasLineFact_archivo DROP COLUMN PrecioNETOCD")
+                psSQL = ("ALTER TABLE VentasLineFact_archivo DROP COLUMN PrecioNETOCD")
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -620,9 +620,9 @@ Partial Public Class DL_ComprobarBBDD_pre
         Try
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "VentasLineFact", "PorcCD") Then
                 crearFicheroBBDDActualizada("Alter Table VentasLineFact_archivo Drop Column PorcCD;")
-                psConecta = ("ALTER TABLE VentasLineFact_archivo DROP COLUMN PorcCD")
+                psSQL = ("ALTER TABLE VentasLineFact_archivo DROP COLUMN PorcCD")
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -634,9 +634,9 @@ Partial Public Class DL_ComprobarBBDD_pre
         Try
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "VentasLineFact", "TotalNETOCD") Then
                 crearFicheroBBDDActualizada("Alter Table VentasLineFact_archivo Drop Column TotalNETOCD;")
-                psConecta = ("ALTER TABLE VentasLineFact_archivo DROP COLUMN TotalNETOCD")
+                psSQL = ("ALTER TABLE VentasLineFact_archivo DROP COLUMN TotalNETOCD")
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -648,9 +648,9 @@ Partial Public Class DL_ComprobarBBDD_pre
         Try
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "VentasLineFact", "ImporteCD") Then
                 crearFicheroBBDDActualizada("Alter Table VentasLineFact_archivo Drop Column ImporteCD;")
-                psConecta = ("ALTER TABLE VentasLineFact_archivo DROP COLUMN ImporteCD")
+                psSQL = ("ALTER TABLE VentasLineFact_archivo DROP COLUMN ImporteCD")
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
             End If
@@ -665,9 +665,9 @@ Partial Public Class DL_ComprobarBBDD_pre
         Try
             If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "Visitas", "ColGraf_Visita") Then
                 crearFicheroBBDDActualizada("Alter Table Visitas With name='ColGraf_Visita' As numeric;")
-                psConecta = "Alter Table Visitas Add ColGraf_Visita Numeric;"
+                psSQL = "Alter Table Visitas Add ColGraf_Visita Numeric;"
                 CurrentCommand = cnLanneRix.CreateCommand
-                CurrentCommand.CommandText = psConecta
+                CurrentCommand.CommandText = psSQL
 
                 If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                 CurrentCommand.ExecuteNonQuery()
