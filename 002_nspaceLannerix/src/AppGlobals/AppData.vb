@@ -241,7 +241,7 @@ Partial Public Class AppData
     Public Declare Function DesconectarFtp Lib "FTP_LORROLIO.dll" Alias "DesconectarFtp" () As Boolean
     Public Declare Function GetCurrentDirectory Lib "FTP_LORROLIO.dll" Alias "getCurrentDirectory" () As IntPtr
     Public Declare Function SetCurrentDirectory Lib "FTP_LORROLIO.dll" Alias "setCurrentDirectory" (ByVal ruta As String) As Boolean
-    Public Declare Function GetFile Lib "FTP_LORROLIO.dll" Alias "getFile" (ByVal valor1 As String, ByVal valor2 As String, ByVal valor3 As String) As Boolean
+    Public Declare Function GetFile Lib "FTP_LORROLIO.dll" Alias "getFile" (ByVal ruta As String, ByVal fichero As String, ByVal destino As String) As Boolean
     Public Declare Function GetGroupsAndElements Lib "C_M_LORROLIO.dll" Alias "GetGroupsAndElements" (ByVal ruta As String) As IntPtr
     Public Declare Function GetSize Lib "C_M_LORROLIO.dll" Alias "GetSize" (ByVal ruta As String, ByVal posicion As Integer, ByVal opcion As Integer) As IntPtr
     Public Declare Function GetCalculaMedicion Lib "C_M_LORROLIO.dll" Alias "GetCalculaMedicion" (ByVal codigo As String) As Double
