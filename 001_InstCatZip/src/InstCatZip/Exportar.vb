@@ -50,11 +50,11 @@ Public Class Exportar
     ''' </summary>
     Public Shared Sub espera(ByVal p_tiempo As Integer) 'en segundos
         Try
-            Dim a = Now
+            Dim inicio = Now
             Do
-                Dim b = Now
-                Dim contador = b.Subtract(a)
-                If contador.TotalSeconds > p_tiempo Then
+                Dim ahora = Now
+                Dim transcurrido = ahora.Subtract(inicio)
+                If transcurrido.TotalSeconds > p_tiempo Then
                     Exit Do
                 End If
             Loop
