@@ -782,8 +782,8 @@ Public Class frmExportacionCatalogo
                                     Dim dsFormNumForma As New DataSet()
 
                                     daFormNumForma.Fill(dsFormNumForma, "1644472974")
-                                    ' When consecutive rows share the value in the column read at
-                                    ' 894, the inner loop advances row_index1 through all of them,
+                                    ' When consecutive rows share the value in the column compared
+                                    ' below, the inner loop advances row_index1 through all of them,
                                     ' and the For step then moves past the group. For example,
                                     ' with keys A, A, B, the first pass consumes rows 0 and 1, and
                                     ' the next pass starts at row 2. Rows must arrive grouped by
@@ -796,7 +796,7 @@ Public Class frmExportacionCatalogo
                                         Dim cmPromoForma As New OleDbCommand("1644472911" & rowFormNumForma("1644472910"), g_cnCatalogo)
                                         If g_cnCatalogo.State = ConnectionState.Closed Then g_cnCatalogo.Open()
                                         ' tipoDireForma is overwritten for each row, so the value
-                                        ' read at 821 only governs the first block of the text.
+                                        ' read above only governs the first block of the text.
                                         tipoDireForma = cmPromoForma.ExecuteScalar
 
                                         If (tipoDireForma = 2) Then
