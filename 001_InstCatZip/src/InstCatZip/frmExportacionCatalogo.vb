@@ -43,7 +43,7 @@ Public Class frmExportacionCatalogo
     ''' Closing is refused while the thread held in thrdP is still running. When thrdP is Nothing,
     ''' the form closes normally.
     ''' </summary>
-    Private Sub frmProgreso_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub frmExportacionCatalogo_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Try
             If thrdP IsNot Nothing Then
                 If thrdP.IsAlive Then e.Cancel = True
@@ -84,7 +84,7 @@ Public Class frmExportacionCatalogo
 
         Dim espacioOptimo As Boolean = True
         Dim espacio_unidad As String = "1644473058"
-        Dim espaciosDMV As Long = 0
+        Dim espacioRequerido As Long = 0
 
         Try
             ' obtener catalogos del servidor para crear los catalogos necesarios
@@ -121,7 +121,7 @@ Public Class frmExportacionCatalogo
 
             espacioOptimo = verificarEspacio(memoriaTotal, memoriaAsignada, espacio_unidad)
             ' This is the same sum that verificarEspacio compared against the free space.
-            espaciosDMV = (memoriaTotal + memoriaAsignada)
+            espacioRequerido = (memoriaTotal + memoriaAsignada)
             If espacioOptimo = False Then
                 ExportProgressBar.Visible = False
                 InfoLabel.Text = "El espacio en disco de la unidad " & espacio_unidad & " es insuficiente, espacio requerido para el proceso..."
@@ -130,11 +130,11 @@ Public Class frmExportacionCatalogo
                 ' figure has more than three digits. For example, 2,621,440,000 bytes give 2500
                 ' MB, which is shown as "Máximo 2.4 Gb." in the current culture's number format.
                 ' 52,428,800 bytes give "Máximo 50 Mb."
-                espaciosDMV = espaciosDMV / 1024 / 1024
-                If CStr(espaciosDMV).Length > 3 Then
-                    DetailLabel.Text = "Máximo " & Math.Round(espaciosDMV / 1024, 1) & " Gb."
+                espacioRequerido = espacioRequerido / 1024 / 1024
+                If CStr(espacioRequerido).Length > 3 Then
+                    DetailLabel.Text = "Máximo " & Math.Round(espacioRequerido / 1024, 1) & " Gb."
                 Else
-                    DetailLabel.Text = "Máximo " & CInt(espaciosDMV) & " Mb."
+                    DetailLabel.Text = "Máximo " & CInt(espacioRequerido) & " Mb."
                 End If
                 Exit Sub
             Else
@@ -403,7 +403,7 @@ Public Class frmExportacionCatalogo
 
                 For Each rowZip As DataRow In dsQuery.Tables("1644472974").Rows
                     '** verificar  si el zip existe. No compactar
-                    Dim exist As Boolean = False
+                    Dim claveNueva As Boolean = False
 
                     ' Only the first row for each key in column 1 is written; later rows with the
                     ' same key are skipped. The ContainsKey test is needed because Hashtable.Add
@@ -411,14 +411,14 @@ Public Class frmExportacionCatalogo
                     If dtbClaves.Count Then
                         If dtbClaves.ContainsKey(rowZip(1)) = False Then
                             dtbClaves.Add(rowZip(1), "1644473058")
-                            exist = True
+                            claveNueva = True
                         End If
                     Else
                         dtbClaves.Add(rowZip(1), "1644473058")
-                        exist = True
+                        claveNueva = True
                     End If
 
-                    If exist = True Then
+                    If claveNueva = True Then
                         Dim Data As Byte() = descomprimir(rowZip(0))
                         If Data Is Nothing Then Data = rowZip(0)
 
@@ -466,19 +466,19 @@ Public Class frmExportacionCatalogo
 
                 For Each rowZip As DataRow In dsQuery.Tables("1644472974").Rows
                     '** verificar  si el zip existe. No compactar
-                    Dim exist As Boolean = False
+                    Dim claveNueva As Boolean = False
 
                     If dtbClaves.Count Then
                         If dtbClaves.ContainsKey(rowZip(1)) = False Then
                             dtbClaves.Add(rowZip(1), "1644473058")
-                            exist = True
+                            claveNueva = True
                         End If
                     Else
                         dtbClaves.Add(rowZip(1), "1644473058")
-                        exist = True
+                        claveNueva = True
                     End If
 
-                    If exist = True Then
+                    If claveNueva = True Then
                         Dim Data As Byte() = descomprimir(rowZip(0))
                         If Data Is Nothing Then Data = rowZip(0)
 
@@ -697,8 +697,8 @@ Public Class frmExportacionCatalogo
                             ' The stored-text query is attempted only when the schema lookup
                             ' returns rows for the named table. Otherwise each form's text is
                             ' assembled from the queries below.
-                            Dim dossiers As DataTable = g_cnCatalogo.GetOleDbSchemaTable(OleDbSchemaGuid.Columns, New Object() {Nothing, Nothing, "1644472957", Nothing})
-                            If dossiers.Rows.Count > 0 Then
+                            Dim columnas_tabla As DataTable = g_cnCatalogo.GetOleDbSchemaTable(OleDbSchemaGuid.Columns, New Object() {Nothing, Nothing, "1644472957", Nothing})
+                            If columnas_tabla.Rows.Count > 0 Then
                                 Dim arch_cmd As New OleDbCommand("1644472956" & dsCveForma.Tables("1644472974").Rows(row_index)(0), g_cnCatalogo)
                                 Dim varAux As Object = arch_cmd.ExecuteScalar
 
@@ -712,16 +712,16 @@ Public Class frmExportacionCatalogo
                             End If
 
                             If archivo_bdd = True Then
-                                Dim dirGz As New OleDbCommand("1644472959" & dsCveForma.Tables("1644472974").Rows(row_index)(0) & "1644472958", g_cnCatalogo)
-                                Dim azGz As String = dirGz.ExecuteScalar
+                                Dim cmNomArchivo As New OleDbCommand("1644472959" & dsCveForma.Tables("1644472974").Rows(row_index)(0) & "1644472958", g_cnCatalogo)
+                                Dim nomArchivo As String = cmNomArchivo.ExecuteScalar
                                 ' The text is encoded with the named code page and written byte by
                                 ' byte. FileMode.Create replaces any existing file.
-                                Dim legths As Byte() = System.Text.Encoding.GetEncoding("1644472897").GetBytes(cadArchivo)
+                                Dim bytes_texto As Byte() = System.Text.Encoding.GetEncoding("1644472897").GetBytes(cadArchivo)
 
-                                Dim streamG As New FileStream(ruta_catalogos_cve + "1644473002" + azGz + "1644472896", FileMode.Create)
+                                Dim streamG As New FileStream(ruta_catalogos_cve + "1644473002" + nomArchivo + "1644472896", FileMode.Create)
 
-                                For cont As Integer = 0 To legths.Length - 1
-                                    streamG.WriteByte(legths(cont))
+                                For cont As Integer = 0 To bytes_texto.Length - 1
+                                    streamG.WriteByte(bytes_texto(cont))
                                 Next
 
                                 streamG.Close()
@@ -837,11 +837,11 @@ Public Class frmExportacionCatalogo
                                     Next
                                 End If
 
-                                Dim legths As Byte() = System.Text.Encoding.GetEncoding("1644472897").GetBytes(strForma.Text)
+                                Dim bytes_forma As Byte() = System.Text.Encoding.GetEncoding("1644472897").GetBytes(strForma.Text)
                                 Dim streamG As New FileStream(ruta_catalogos_cve + "1644473002" + NomArchFormCom, FileMode.Create)
 
-                                For cont As Integer = 0 To legths.Length - 1
-                                    streamG.WriteByte(legths(cont))
+                                For cont As Integer = 0 To bytes_forma.Length - 1
+                                    streamG.WriteByte(bytes_forma(cont))
                                 Next
 
                                 streamG.Close()
@@ -965,11 +965,11 @@ Public Class frmExportacionCatalogo
                     Next
 
                     rich_txt_ref.Text = rich_txt_ref.Text.Replace("1644472885", "1644473065")
-                    Dim legths_ref As Byte() = System.Text.Encoding.GetEncoding("1644472897").GetBytes(rich_txt_ref.Text)
+                    Dim bytes_ref As Byte() = System.Text.Encoding.GetEncoding("1644472897").GetBytes(rich_txt_ref.Text)
                     Dim streamR As New FileStream(ruta_catalogos_cve + "1644472918", FileMode.Create)
 
-                    For cont As Integer = 0 To legths_ref.Length - 1
-                        streamR.WriteByte(legths_ref(cont))
+                    For cont As Integer = 0 To bytes_ref.Length - 1
+                        streamR.WriteByte(bytes_ref(cont))
                     Next
 
                     streamR.Close()
