@@ -58,41 +58,41 @@ Public Class Mensaje
                 ' The Name set here is what btnRespuesta switches on, so a button's text and name
                 ' must change together. Codes outside 0 to 5 keep the designer names, which match
                 ' no answer.
-                Case 0
+                Case Actualizar.botones.OKCancel
                     FirstButton.Text = "Ok"
                     FirstButton.Name = "btnOk"
                     ' Overrides the designer's No, so the first button returns Cancel.
                     FirstButton.DialogResult = Windows.Forms.DialogResult.Cancel
                     SecondButton.Text = "Cancelar"
                     SecondButton.Name = "btnCancelar"
-                Case 1
+                Case Actualizar.botones.OKOnly
                     ' 1 Boton
                     FirstButton.Text = "Ok"
                     FirstButton.Name = "btnOk"
                     SecondButton.Visible = False
-                Case 2
+                Case Actualizar.botones.YesNo
                     FirstButton.Text = "No"
                     FirstButton.Name = "btnNo"
                     SecondButton.Text = "Si"
                     SecondButton.Name = "btnSi"
-                Case 3
+                Case Actualizar.botones.RetryCancel
                     FirstButton.Text = "Cancelar"
                     FirstButton.Name = "btnCancelar"
                     SecondButton.Text = "Reintentar"
                     SecondButton.Name = "btnReintentar"
-                Case 4
+                Case Actualizar.botones.ActualizarCancelar
                     FirstButton.Text = "Cancelar"
                     FirstButton.Name = "btnCancelar"
                     SecondButton.Text = "Actualizar"
                     SecondButton.Name = "btnActualizar"
-                Case 5
+                Case Actualizar.botones.Ninguno
                     ' With no buttons the dialog can only be closed from its window frame.
                     FirstButton.Visible = False
                     SecondButton.Visible = False
             End Select
 
             Select Case g_tipoMsg
-                Case 0
+                Case Actualizar.tipoMsg.msgGeneral
                     InfoTextBox.Visible = False
                     MessageLabel.Font = New Font("Tahoma", 9)
                     ' A height of zero or less falls back to the default for the message type.
@@ -102,7 +102,7 @@ Public Class Mensaje
                         Me.Height = 165
                     End If
 
-                Case 1
+                Case Actualizar.tipoMsg.msgConCajaInfo
                     InfoTextBox.Visible = True
                     If g_AltoForm > 0 Then
                         Me.Height = g_AltoForm
