@@ -51,8 +51,8 @@ Public Class Actualizar
             escribirFicheroLog(Resources.SIN_TRADUCCION_obteniendoDatosReg)
             'abrimos la ruta del registro
             escribirFicheroLog(Resources.SIN_TRADUCCION_abriendolaRutaReg)
-            Dim rk1 As Microsoft.Win32.RegistryKey
-            Dim rk2 As Microsoft.Win32.RegistryKey
+            Dim rkCatalogosSky As Microsoft.Win32.RegistryKey
+            Dim rkCatalogosDeco As Microsoft.Win32.RegistryKey
             Dim rkCarpetas As Microsoft.Win32.RegistryKey
 
             '**********************************
@@ -129,8 +129,8 @@ Public Class Actualizar
             Try
                 CARPETA = Resources.SIN_TRADUCCION_carpetaCatalogosDeco
                 'obtenemos las claves necesarias de registro
-                rk2 = Registry.LocalMachine.OpenSubKey(Resources.SIN_TRADUCCION_catalogosDecoPath, Microsoft.Win32.RegistryKeyPermissionCheck.ReadSubTree, System.Security.AccessControl.RegistryRights.ExecuteKey)
-                If rk2 Is Nothing Then
+                rkCatalogosDeco = Registry.LocalMachine.OpenSubKey(Resources.SIN_TRADUCCION_catalogosDecoPath, Microsoft.Win32.RegistryKeyPermissionCheck.ReadSubTree, System.Security.AccessControl.RegistryRights.ExecuteKey)
+                If rkCatalogosDeco Is Nothing Then
                     Msg(Resources.SIN_TRADUCCION_errorAbrirClavesReg2, Resources.LABEL_ERROR_TITULO, botones.OKOnly, iconos.Exclamacion, tipoMsg.msgGeneral, Resources.SIN_TRADUCCION_cadenaVacia)
                     escribirFicheroLog(Resources.SIN_TRADUCCION_errorObteniendoCarpetasIntercambioActualizacion1)
                     Return False
@@ -142,7 +142,7 @@ Public Class Actualizar
 
 
             Try
-                gg_rutaCatalogosDeco = rk2.GetValue(Resources.SIN_TRADUCCION_rutaCatalogosDeco, Resources.SIN_TRADUCCION_cadenaVacia)
+                gg_rutaCatalogosDeco = rkCatalogosDeco.GetValue(Resources.SIN_TRADUCCION_rutaCatalogosDeco, Resources.SIN_TRADUCCION_cadenaVacia)
 
                 If gg_rutaCatalogosDeco.Trim.Length > 0 Then
                     If Not Directory.Exists(gg_rutaCatalogosDeco.Trim) Then
@@ -168,7 +168,7 @@ Public Class Actualizar
             ' VALOR DE LA CLAVE DE CATÁLOGOS AUTORIZADOS
             '**********************************
             Try
-                gg_catalogosAutorizados = rk2.GetValue(Resources.SIN_TRADUCCION_catalogosAutorizados)
+                gg_catalogosAutorizados = rkCatalogosDeco.GetValue(Resources.SIN_TRADUCCION_catalogosAutorizados)
             Catch ex As Exception
                 escribirFicheroLog(Resources.SIN_TRADUCCION_errorCatalogosAutorizados)
                 Return False
@@ -178,12 +178,12 @@ Public Class Actualizar
             ' COMPROBAMOS LAS CARPETAS DE CATALOGOS SKY
             '*****************************************
             Try
-                rk1 = Registry.LocalMachine.OpenSubKey(Resources.SIN_TRADUCCION_catalogosSkyPath, Microsoft.Win32.RegistryKeyPermissionCheck.ReadSubTree, System.Security.AccessControl.RegistryRights.ExecuteKey)
-                If rk1 Is Nothing Then
+                rkCatalogosSky = Registry.LocalMachine.OpenSubKey(Resources.SIN_TRADUCCION_catalogosSkyPath, Microsoft.Win32.RegistryKeyPermissionCheck.ReadSubTree, System.Security.AccessControl.RegistryRights.ExecuteKey)
+                If rkCatalogosSky Is Nothing Then
                     Msg(Resources.SIN_TRADUCCION_errorAbrirClavesReg3, Resources.LABEL_ERROR_TITULO, botones.OKOnly, iconos.Exclamacion, tipoMsg.msgGeneral, Resources.SIN_TRADUCCION_cadenaVacia)
                     Return False
                 Else
-                    gg_rutaCatalogos = rk1.GetValue(Resources.SIN_TRADUCCION_rutaCatalogosSky, Resources.SIN_TRADUCCION_cadenaVacia)
+                    gg_rutaCatalogos = rkCatalogosSky.GetValue(Resources.SIN_TRADUCCION_rutaCatalogosSky, Resources.SIN_TRADUCCION_cadenaVacia)
                     If gg_rutaCatalogos.Trim.Length > 0 Then
                         If Not Directory.Exists(gg_rutaCatalogos.Trim) Then
                             Msg(Resources.SIN_TRADUCCION_errorCarpetaCatalogosSky & gg_rutaCatalogos & Resources.SIN_TRADUCCION_puntoCarpetaSky, Resources.LABEL_ERROR_TITULO, botones.OKOnly, iconos.Exclamacion, tipoMsg.msgGeneral, Resources.SIN_TRADUCCION_cadenaVacia)
@@ -500,7 +500,7 @@ Public Class Actualizar
         Dim reader As StreamReader = Nothing
         Dim cadena_des As String = String.Empty
         Dim cad_versiones As String
-        Dim asuntos() As String = Nothing
+        Dim datos_configuracion() As String = Nothing
         Dim servidor_ftp As String = String.Empty
         Dim ruta_interes As String = String.Empty
         Dim usuario_ftp As String = String.Empty
@@ -558,16 +558,16 @@ Public Class Actualizar
             '*************************************************************************
             '-- OBTENER LOS DATOS PARA CONECTAR POR INTERNET
             '*************************************************************************
-            asuntos = cadena_des.Split(ControlChars.Lf)
-            For i As Integer = 0 To asuntos.Length - 1
-                If asuntos(i).StartsWith(Resources.SIN_TRADUCCION_servidor_ftp_1) Then
-                    servidor_ftp = asuntos(i).Substring(asuntos(i).IndexOf(Resources.SIN_TRADUCCION_separador) + 1)
-                ElseIf asuntos(i).StartsWith(Resources.SIN_TRADUCCION_ruta_fichero_interes) Then
-                    ruta_interes = asuntos(i).Substring(asuntos(i).IndexOf(Resources.SIN_TRADUCCION_separador) + 1)
-                ElseIf asuntos(i).StartsWith(Resources.SIN_TRADUCCION_usuario_ftp_3) Then
-                    usuario_ftp = asuntos(i).Substring(asuntos(i).IndexOf(Resources.SIN_TRADUCCION_separador) + 1)
-                ElseIf asuntos(i).StartsWith(Resources.SIN_TRADUCCION_clave_ftp_1) Then
-                    clave_ftp = asuntos(i).Substring(asuntos(i).IndexOf(Resources.SIN_TRADUCCION_separador) + 1)
+            datos_configuracion = cadena_des.Split(ControlChars.Lf)
+            For i As Integer = 0 To datos_configuracion.Length - 1
+                If datos_configuracion(i).StartsWith(Resources.SIN_TRADUCCION_servidor_ftp_1) Then
+                    servidor_ftp = datos_configuracion(i).Substring(datos_configuracion(i).IndexOf(Resources.SIN_TRADUCCION_separador) + 1)
+                ElseIf datos_configuracion(i).StartsWith(Resources.SIN_TRADUCCION_ruta_fichero_interes) Then
+                    ruta_interes = datos_configuracion(i).Substring(datos_configuracion(i).IndexOf(Resources.SIN_TRADUCCION_separador) + 1)
+                ElseIf datos_configuracion(i).StartsWith(Resources.SIN_TRADUCCION_usuario_ftp_3) Then
+                    usuario_ftp = datos_configuracion(i).Substring(datos_configuracion(i).IndexOf(Resources.SIN_TRADUCCION_separador) + 1)
+                ElseIf datos_configuracion(i).StartsWith(Resources.SIN_TRADUCCION_clave_ftp_1) Then
+                    clave_ftp = datos_configuracion(i).Substring(datos_configuracion(i).IndexOf(Resources.SIN_TRADUCCION_separador) + 1)
                 End If
             Next
 
@@ -749,14 +749,14 @@ Public Class Actualizar
             If Not (fileName = String.Empty) Then
 
                 count = 2048
-                Dim data2(2048) As Byte
+                Dim buffer(2048) As Byte
                 Dim finproceso As Boolean = False
 
                 While Not finproceso
-                    count = streamDescompreso.Read(data2, 0, data2.Length)
+                    count = streamDescompreso.Read(buffer, 0, buffer.Length)
                     If count > 0 Then
                         size = size + count
-                        memoryFinal.Write(data2, 0, count)
+                        memoryFinal.Write(buffer, 0, count)
                     Else
                         finproceso = True
                     End If
@@ -1390,7 +1390,7 @@ Public Class Actualizar
     '--COMPROBAMOS QUE HAYA ESPACIO PARA ACTUALIZAR
     '****************************************************************
     Public Shared Function tieneTamanoParaActualizar(ByVal p_datosCatalogos As ArrayList, ByRef tamTotalDlsActualizacion As Long) As Boolean
-        Dim Path As String = Resources.SIN_TRADUCCION_cadenaVacia
+        Dim unidad As String = Resources.SIN_TRADUCCION_cadenaVacia
         Dim nombre_catalogo As String
         Dim datos_catalogo() As String
         Dim tam_libre As Long = 0
@@ -1399,10 +1399,10 @@ Public Class Actualizar
         Try
             dir_catalogos = New DirectoryInfo(gg_rutaCatalogos)
             'obtenemos el path del disco donde se alamcena el catalogo
-            Path = dir_catalogos.FullName.Substring(0, 1) & Resources.SIN_TRADUCCION_punto2
+            unidad = dir_catalogos.FullName.Substring(0, 1) & Resources.SIN_TRADUCCION_punto2
 
             tamTotalDlsActualizacion = 0
-            tam_libre = GetDiskSpace(Path)
+            tam_libre = GetDiskSpace(unidad)
             '*********************************************************************
             '-- obtenemos el tamaño de cada catalogo DLS
             '*********************************************************************
@@ -1433,8 +1433,8 @@ Public Class Actualizar
             Dim discos_info As System.Management.ManagementObjectCollection = discos.GetInstances()
             For Each disco In discos_info
                 If CType(disco(Resources.SIN_TRADUCCION_name), String) = unidad Then
-                    Dim tamdisco As Long = CType(disco(Resources.SIN_TRADUCCION_freespace), ULong)
-                    Return tamdisco
+                    Dim espacio_libre As Long = CType(disco(Resources.SIN_TRADUCCION_freespace), ULong)
+                    Return espacio_libre
                 End If
             Next
 
