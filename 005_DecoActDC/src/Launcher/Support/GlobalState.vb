@@ -50,7 +50,7 @@ Friend Module GlobalState
     Public gg_catalogos_error_actualizacion As New ArrayList
 
     'Librerias usadas
-    Public Declare Function GenMod Lib "LORROLIO_Inc.dll" Alias "GenMod" (ByVal valor1 As String, ByVal valor2 As String, ByVal valor3 As String) As Boolean
+    Public Declare Function GenMod Lib "LORROLIO_Inc.dll" Alias "GenMod" (ByVal ficheroOrigen As String, ByVal ficheroActualizacion As String, ByVal ficheroDestino As String) As Boolean
     Public Declare Function DesencriptaFichero Lib "EncriptaLorrolio.dll" Alias "DesencriptaFichero" (ByVal ficheroOrigen As String, ByVal ficheroDestino As String, ByVal clave As String) As Boolean
     ''' <summary>
     ''' Declare passes strings as ANSI. The returned pointer must be converted by the caller, for
@@ -70,11 +70,11 @@ Friend Module GlobalState
     Public Declare Function GetCurrentDirectory Lib "FTP_LORROLIO.dll" Alias "getCurrentDirectory" () As IntPtr
     Public Declare Function GetFiles Lib "FTP_LORROLIO.dll" Alias "getFiles" (ByVal ruta As String) As IntPtr
     Public Declare Function SetCurrentDirectory Lib "FTP_LORROLIO.dll" Alias "setCurrentDirectory" (ByVal ruta As String) As Boolean
-    Public Declare Function GetFile Lib "FTP_LORROLIO.dll" Alias "getFile" (ByVal valor1 As String, ByVal valor2 As String, ByVal valor3 As String) As Boolean
+    Public Declare Function GetFile Lib "FTP_LORROLIO.dll" Alias "getFile" (ByVal ruta As String, ByVal fichero As String, ByVal destino As String) As Boolean
     ''' <summary>
     ''' UInteger limits the reported size to 4,294,967,295 bytes, just under 4 GiB.
     ''' </summary>
-    Public Declare Function GetLength Lib "FTP_LORROLIO.dll" Alias "getLength" (ByVal valor1 As String, ByVal valor2 As String) As UInteger
+    Public Declare Function GetLength Lib "FTP_LORROLIO.dll" Alias "getLength" (ByVal ruta As String, ByVal fichero As String) As UInteger
     Public Declare Function IsConnectionOpen Lib "FTP_LORROLIO.dll" Alias "isConnectionOpen" () As Boolean
 
 #Region "Variables Descargas Catalogos"
