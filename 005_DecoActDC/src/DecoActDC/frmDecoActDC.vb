@@ -190,7 +190,7 @@ Public Class frmDecoActDC
 
                             Else
 
-                                Dim tam_decompilado As String = ""
+                                Dim tam_texto As String = ""
                                 Dim mensaje_error As Boolean = True
 
                                 Dim tam_reducido As Long = 0
@@ -200,16 +200,16 @@ Public Class frmDecoActDC
                                 tam_reducido = tam_actualizar / 1024 / 1024
 
                                 If CStr(tam_reducido).Length > 3 Then
-                                    tam_decompilado = Math.Round(tam_reducido / 1024, 1) & " GBs"
+                                    tam_texto = Math.Round(tam_reducido / 1024, 1) & " GBs"
                                 Else
-                                    tam_decompilado = CInt(tam_reducido) & " MBs"
+                                    tam_texto = CInt(tam_reducido) & " MBs"
                                 End If
 
                                 ' mensaje_error is never cleared, so the prompt repeats until
                                 ' there is enough space or the user cancels.
                                 Do While mensaje_error
 
-                                    If Msg("Se van a cargar los catalogos del fabricante " & datos(0) & ". Para continuar con la misma debes de liberar" & tam_decompilado & ". ¿Deseas reintentar la actualización?", "Confirmación", botones.RetryCancel, iconos.Descarga, tipoMsg.msgGeneral, "", 0) = Mensaje.respuesta.reintentar Then
+                                    If Msg("Se van a cargar los catalogos del fabricante " & datos(0) & ". Para continuar con la misma debes de liberar" & tam_texto & ". ¿Deseas reintentar la actualización?", "Confirmación", botones.RetryCancel, iconos.Descarga, tipoMsg.msgGeneral, "", 0) = Mensaje.respuesta.reintentar Then
 
                                         confirmar = tieneTamanoParaActualizar(catalogos_servidor, tam_actualizar)
 
@@ -245,21 +245,21 @@ Public Class frmDecoActDC
                                 End If
                             Else
 
-                                Dim tam_decompilado As String = ""
+                                Dim tam_texto As String = ""
                                 Dim mensaje_error As Boolean = True
 
                                 Dim tam_reducido As Long = 0
                                 tam_reducido = tam_actualizar / 1024 / 1024
 
                                 If CStr(tam_reducido).Length > 3 Then
-                                    tam_decompilado = Math.Round(tam_reducido / 1024, 1) & " GBs"
+                                    tam_texto = Math.Round(tam_reducido / 1024, 1) & " GBs"
                                 Else
-                                    tam_decompilado = CInt(tam_reducido) & " MBs"
+                                    tam_texto = CInt(tam_reducido) & " MBs"
                                 End If
 
                                 Do While mensaje_error
 
-                                    If Msg("No tienes suficiente espacio en el ordenador para continuar con la actualizacion de los catálogos de los fabricantes " & fabricante & ". Para continuar con la misma debes de liberar " & tam_decompilado & ". ¿Deseas reintentar la actualización?", "Confirmación", botones.RetryCancel, iconos.Descarga, tipoMsg.msgGeneral, "", 180) = Mensaje.respuesta.reintentar Then
+                                    If Msg("No tienes suficiente espacio en el ordenador para continuar con la actualizacion de los catálogos de los fabricantes " & fabricante & ". Para continuar con la misma debes de liberar " & tam_texto & ". ¿Deseas reintentar la actualización?", "Confirmación", botones.RetryCancel, iconos.Descarga, tipoMsg.msgGeneral, "", 180) = Mensaje.respuesta.reintentar Then
 
                                         confirmar = tieneTamanoParaActualizar(catalogos_servidor, tam_actualizar)
 
@@ -558,7 +558,7 @@ Public Class frmDecoActDC
 
                             Else
 
-                                Dim decompilado As String = ""
+                                Dim tam_texto As String = ""
                                 Dim mensaje_error As Boolean = True
 
                                 ' Here tam_actualizar itself is overwritten with the MB figure,
@@ -566,14 +566,14 @@ Public Class frmDecoActDC
                                 tam_actualizar = tam_actualizar / 1024 / 1024
 
                                 If CStr(tam_actualizar).Length > 3 Then
-                                    decompilado = Math.Round(tam_actualizar / 1024, 1) & " GBs"
+                                    tam_texto = Math.Round(tam_actualizar / 1024, 1) & " GBs"
                                 Else
-                                    decompilado = CInt(tam_actualizar) & " MBs"
+                                    tam_texto = CInt(tam_actualizar) & " MBs"
                                 End If
 
                                 Do While mensaje_error
 
-                                    If Msg("Se van a cargar los catalogos del fabricante " & datos(6) & ". Para continuar con la misma debes de liberar " & decompilado & ". ¿Deseas reintentar la actualización?", "Confirmación", botones.RetryCancel, iconos.Descarga, tipoMsg.msgGeneral, "", 0) = Mensaje.respuesta.reintentar Then
+                                    If Msg("Se van a cargar los catalogos del fabricante " & datos(6) & ". Para continuar con la misma debes de liberar " & tam_texto & ". ¿Deseas reintentar la actualización?", "Confirmación", botones.RetryCancel, iconos.Descarga, tipoMsg.msgGeneral, "", 0) = Mensaje.respuesta.reintentar Then
 
                                         confirmar = tieneTamanoParaActualizar(catalogos_servidor, tam_actualizar)
 
@@ -611,20 +611,20 @@ Public Class frmDecoActDC
 
                             Else
 
-                                Dim decompilado As String = ""
+                                Dim tam_texto As String = ""
                                 Dim mensaje_error As Boolean = True
 
                                 tam_actualizar = tam_actualizar / 1024 / 1024
 
                                 If CStr(tam_actualizar).Length > 3 Then
-                                    decompilado = Math.Round(tam_actualizar / 1024, 1) & " GBs"
+                                    tam_texto = Math.Round(tam_actualizar / 1024, 1) & " GBs"
                                 Else
-                                    decompilado = CInt(tam_actualizar) & " MBs"
+                                    tam_texto = CInt(tam_actualizar) & " MBs"
                                 End If
 
                                 Do While mensaje_error
 
-                                    If Msg("No tienes suficiente espacio en el ordenador para continuar con la actualizacion de los catálogos de los fabricantes " & fabricante & ". Para continuar con la misma debes de liberar " & decompilado & ". ¿Deseas reintentar la actualización?", "Confirmación", botones.RetryCancel, iconos.Descarga, tipoMsg.msgGeneral, "", 200) = Mensaje.respuesta.reintentar Then
+                                    If Msg("No tienes suficiente espacio en el ordenador para continuar con la actualizacion de los catálogos de los fabricantes " & fabricante & ". Para continuar con la misma debes de liberar " & tam_texto & ". ¿Deseas reintentar la actualización?", "Confirmación", botones.RetryCancel, iconos.Descarga, tipoMsg.msgGeneral, "", 200) = Mensaje.respuesta.reintentar Then
 
                                         confirmar = tieneTamanoParaActualizar(catalogos_servidor, tam_actualizar)
 
@@ -1005,8 +1005,8 @@ Public Class frmDecoActDC
     Private Sub actualizarCategoriasDEPURAR()
         Dim fabricante As String = String.Empty
         Dim catalogo_fab As String = String.Empty
-        Dim alfa As String = String.Empty
-        Dim cd As String = ""
+        Dim nombre_catalogo As String = String.Empty
+        Dim extension As String = ""
         Dim tam_fichero As Decimal = 0
         Dim tam_actual As Long
         Dim version_actualizar_max As Integer
@@ -1039,12 +1039,12 @@ Public Class frmDecoActDC
                 datos_codigo = datos(0).Split("_"c)
                 fabricante = datos_codigo(0)
                 catalogo_fab = datos_codigo(1)
-                alfa = datos(6)
+                nombre_catalogo = datos(6)
 
                 'recuperamos los datos
                 descripcion = datos(4)
 
-                InfoLabel1.Text = traducir("Actualizando Fabricante: ") & " " & alfa
+                InfoLabel1.Text = traducir("Actualizando Fabricante: ") & " " & nombre_catalogo
 
                 InfoLabel2.Text = traducir("Actualizando")
 
@@ -1084,12 +1084,12 @@ Public Class frmDecoActDC
                     ' Version 1 is a complete catalog and keeps the .dls extension. Higher
                     ' versions are copied without an extension as merge inputs.
                     If i = 1 Then
-                        cd = ".dls"
+                        extension = ".dls"
                     Else
-                        cd = ""
+                        extension = ""
                     End If
 
-                    nombre_fichero_destino = (datos(0) & "_" & i).ToLower() & cd
+                    nombre_fichero_destino = (datos(0) & "_" & i).ToLower() & extension
                     fichero_destino = (datos(0) & "_" & i & ".dls").ToLower()
                     ' The complete version 1 is the first merge's origin.
                     If i = 1 Then nombre_fichero_origen = fichero_destino
@@ -1171,7 +1171,7 @@ Public Class frmDecoActDC
                 Else
 
                     'exportamos los datos del catalogo
-                    actualizarCatalogo(fabricante, catalogo_fab, descripcion, datos(0), version_actualizar, version_actualizar_max, alfa)
+                    actualizarCatalogo(fabricante, catalogo_fab, descripcion, datos(0), version_actualizar, version_actualizar_max, nombre_catalogo)
 
                     ' The catalog file is closed before the next catalog is processed.
                     gg_cnCatalogo.Close()
@@ -1211,14 +1211,14 @@ Public Class frmDecoActDC
         Dim datos_ftp As String = String.Empty
         Dim fabricante As String = String.Empty
         Dim catalogo_fab As String = String.Empty
-        Dim alfa As String = String.Empty
+        Dim nombre_catalogo As String = String.Empty
         Dim descripcion As String = String.Empty
         Dim intentos As Integer = 0
         Dim descargado As Boolean = False
         Dim nombre_fichero_origen As String = String.Empty
         Dim version_actualizar As Integer = 0
         Dim version_actualizar_max As Integer = 0
-        Dim cd As String = String.Empty
+        Dim extension As String = String.Empty
         Dim nombre_fichero_destino As String = String.Empty
         Dim fichero_destino As String = String.Empty
         Dim ruta_ftp As String = String.Empty
@@ -1268,13 +1268,13 @@ Public Class frmDecoActDC
                 datos_codigo = datos(0).Split("_"c)
                 fabricante = datos_codigo(0)
                 catalogo_fab = datos_codigo(1)
-                alfa = datos(6)
+                nombre_catalogo = datos(6)
                 descripcion = datos(4)
 
                 ' Here the backup is made for every catalog, including those with version 0.
                 crearCopiaCatalogoDLS(fabricante, catalogo_fab, CStr(version_actualizar))
 
-                InfoLabel1.Text = traducir("Descargando Fabricante: ") & " " & alfa
+                InfoLabel1.Text = traducir("Descargando Fabricante: ") & " " & nombre_catalogo
 
                 InfoLabel2.Text = traducir("Actualizando")
 
@@ -1302,12 +1302,12 @@ Public Class frmDecoActDC
                 For i As Integer = datos(1) + 1 To datos(2)
 
                     If i = 1 Then
-                        cd = ".dls"
+                        extension = ".dls"
                     Else
-                        cd = ""
+                        extension = ""
                     End If
 
-                    nombre_fichero_destino = (datos(0) & "_" & i).ToLower() & cd
+                    nombre_fichero_destino = (datos(0) & "_" & i).ToLower() & extension
                     fichero_destino = (datos(0) & "_" & i & ".dls").ToLower()
                     ' The complete version 1 is the first merge's origin.
                     If i = 1 Then nombre_fichero_origen = fichero_destino
@@ -1347,7 +1347,7 @@ Public Class frmDecoActDC
                     If Not descargado Then
                         escribirFicheroLog("No se ha podido descargar el fichero " & nombre_fichero_destino & " no existe en el directorio.")
                         File.Delete(gg_rutaCatalogos & nombre_fichero_destino)
-                        Msg("No se ha podido descargar el catálogo " & alfa & " [fichero " & i & "]", traducir("Error en la descarga del catálogo") & " " & fabricante & "-" & catalogo_fab & ".", botones.OKOnly, iconos.Informacion, tipoMsg.msgGeneral, "", 0)
+                        Msg("No se ha podido descargar el catálogo " & nombre_catalogo & " [fichero " & i & "]", traducir("Error en la descarga del catálogo") & " " & fabricante & "-" & catalogo_fab & ".", botones.OKOnly, iconos.Informacion, tipoMsg.msgGeneral, "", 0)
                         Exit For
                     End If
 
@@ -1358,7 +1358,7 @@ Public Class frmDecoActDC
 
                     If i > 1 Then
 
-                        InfoLabel1.Text = alfa & "-" & traducir("Descomprimiendo A Partir Del Fichero ")
+                        InfoLabel1.Text = nombre_catalogo & "-" & traducir("Descomprimiendo A Partir Del Fichero ")
 
                         datosFichero.Item("cad") = gg_rutaCatalogos & fichero_destino
 
@@ -1385,7 +1385,7 @@ Public Class frmDecoActDC
                 Else
                     ' The export runs only when the merged file for the target version can be
                     ' opened.
-                    actualizarCatalogo(fabricante, catalogo_fab, descripcion, datos(0), version_actualizar, version_actualizar_max, alfa)
+                    actualizarCatalogo(fabricante, catalogo_fab, descripcion, datos(0), version_actualizar, version_actualizar_max, nombre_catalogo)
                 End If
 
             Next
@@ -1509,7 +1509,7 @@ Public Class frmDecoActDC
 
 #Region "Exportamos los datos del catalogo a las carpetas del decodificador"
 
-    Private Sub actualizarCatalogo(ByVal fabricante As String, ByVal catalogo As String, ByVal descripcion As String, ByVal codigo As String, ByVal version_actual As Integer, ByVal version_max As Integer, ByVal alfa As String)
+    Private Sub actualizarCatalogo(ByVal fabricante As String, ByVal catalogo As String, ByVal descripcion As String, ByVal codigo As String, ByVal version_actual As Integer, ByVal version_max As Integer, ByVal nombre_catalogo As String)
         Dim carpeta_catalogo As String = String.Empty
         Dim carpeta_fabricante As String = String.Empty
         Dim carpeta_imagenes As String = String.Empty
@@ -1534,7 +1534,7 @@ Public Class frmDecoActDC
         Dim activado As Boolean
 
         Try
-            InfoLabel1.Text = traducir("Actualizando catálogo") & " " & alfa.ToUpper
+            InfoLabel1.Text = traducir("Actualizando catálogo") & " " & nombre_catalogo.ToUpper
 
             UpdateProgressBar.Minimum = 0
             UpdateProgressBar.Maximum = CInt(contarRegistrosCatalogo())
@@ -1565,7 +1565,7 @@ Public Class frmDecoActDC
                 Return
             End Try
 
-            InfoLabel1.Text = traducir("Exportando el catálogo " & alfa)
+            InfoLabel1.Text = traducir("Exportando el catálogo " & nombre_catalogo)
 
             'creamos las carpetas del catalogo
             Try
