@@ -189,8 +189,8 @@ Public Class frmExportarCatalogos
         Dim proveedorDeco As String = String.Empty
         Dim versionDeco As String = String.Empty
         Dim reader As StreamReader = Nothing
-        Dim versionDeFichero As String = String.Empty
-        Dim versionDeDecoAct As String = String.Empty
+        Dim datosFtp As String = String.Empty
+        Dim rutaFtp As String = String.Empty
         Dim ftpServidor As String = String.Empty
         Dim ftpUsuario As String = String.Empty
         Dim ftpClave As String = String.Empty
@@ -224,16 +224,16 @@ Public Class frmExportarCatalogos
                     escribirFicheroLog("No se puede des-encriptar el fichero" + gg_fichero_ftp_catalogos_des)
                 End If
                 reader = New StreamReader(Path.Combine(gg_rutaPrograma, gg_fichero_ftp_catalogos_des))
-                versionDeFichero = reader.ReadToEnd
+                datosFtp = reader.ReadToEnd
                 reader.Close()
                 File.Delete(Path.Combine(gg_rutaPrograma, gg_fichero_ftp_catalogos_des))
             Catch ex As Exception
                 escribirFicheroLog("No se puede des-encriptar el fichero" + ex.ToString)
             End Try
 
-            conexionFTP(versionDeFichero, ftpServidor, ftpUsuario, ftpClave, ftpCarpeta, String.Empty)
-            versionDeDecoAct = System.Runtime.InteropServices.Marshal.PtrToStringAnsi(GlobalState.GetCurrentDirectory())
-            obtenerDescripcionFabricanteCatalogo(versionDeDecoAct, False)
+            conexionFTP(datosFtp, ftpServidor, ftpUsuario, ftpClave, ftpCarpeta, String.Empty)
+            rutaFtp = System.Runtime.InteropServices.Marshal.PtrToStringAnsi(GlobalState.GetCurrentDirectory())
+            obtenerDescripcionFabricanteCatalogo(rutaFtp, False)
 
             'obtenemos todos los catalogos descargados
             Dim tableCatalogos As New Hashtable()
@@ -307,32 +307,32 @@ Public Class frmExportarCatalogos
                 'Obtenemos el proveedor de catalogo en la Tabla temporal de fabricantes y catalogos
                 Dim catalogo_proveedor() As String = objEntry.Key.Split("_")
 
-                Dim versionFabricante As String = String.Empty
-                Dim versionCatalogo As String = String.Empty
+                Dim nombreFabricante As String = String.Empty
+                Dim nombreCatalogo As String = String.Empty
                 Dim catalogoOrigen As String = String.Empty
 
                 If catalogo_proveedor.Length = 2 Then
                     Dim tbCatalogos As New Hashtable
 
-                    If gg_fabricantes.ContainsKey(CType(catalogo_proveedor(0), String).Trim.ToUpper) Then
-                        versionFabricante = gg_fabricantes(CType(catalogo_proveedor(0), String).Trim.ToUpper)
-                        If versionFabricante.Trim.Length = 0 Then versionFabricante = catalogo_proveedor(0).Trim.ToUpper
+                    If gg_fabricantes.ContainsKey(catalogo_proveedor(0).Trim.ToUpper) Then
+                        nombreFabricante = gg_fabricantes(catalogo_proveedor(0).Trim.ToUpper)
+                        If nombreFabricante.Trim.Length = 0 Then nombreFabricante = catalogo_proveedor(0).Trim.ToUpper
                     Else
-                        versionFabricante = catalogo_proveedor(0).Trim.ToUpper
+                        nombreFabricante = catalogo_proveedor(0).Trim.ToUpper
                     End If
 
-                    If gg_fabricantes_catalogos.ContainsKey(CType(catalogo_proveedor(0), String).Trim.ToUpper) Then
-                        tbCatalogos = gg_fabricantes_catalogos(CType(catalogo_proveedor(0), String).Trim.ToUpper)
-                        If tbCatalogos.ContainsKey(CType(catalogo_proveedor(1), String).Trim.ToUpper) Then
-                            versionCatalogo = tbCatalogos(CType(catalogo_proveedor(1), String).Trim.ToUpper)
-                            If versionCatalogo.Trim.Length = 0 Then versionCatalogo = catalogo_proveedor(1).Trim.ToUpper
+                    If gg_fabricantes_catalogos.ContainsKey(catalogo_proveedor(0).Trim.ToUpper) Then
+                        tbCatalogos = gg_fabricantes_catalogos(catalogo_proveedor(0).Trim.ToUpper)
+                        If tbCatalogos.ContainsKey(catalogo_proveedor(1).Trim.ToUpper) Then
+                            nombreCatalogo = tbCatalogos(catalogo_proveedor(1).Trim.ToUpper)
+                            If nombreCatalogo.Trim.Length = 0 Then nombreCatalogo = catalogo_proveedor(1).Trim.ToUpper
                         Else
-                            versionCatalogo = catalogo_proveedor(1).Trim.ToUpper
+                            nombreCatalogo = catalogo_proveedor(1).Trim.ToUpper
                         End If
                     Else
-                        versionCatalogo = catalogo_proveedor(1).Trim.ToUpper
+                        nombreCatalogo = catalogo_proveedor(1).Trim.ToUpper
                     End If
-                    catalogoOrigen = versionFabricante & "\" & versionCatalogo
+                    catalogoOrigen = nombreFabricante & "\" & nombreCatalogo
                 Else
                     catalogoOrigen = proveedorDeco
                 End If
