@@ -36,12 +36,12 @@ Partial Public Class Lannerix
         Dim pedidoFabrica As Object
         Dim idPresupuestoPedido As Integer
         Dim arr_pedidos As ArrayList
-        Dim importe2 As Double
-        Dim valorDecimal1 As Decimal
-        Dim importe3 As Double
+        Dim importe As Double
+        Dim importeEspecial As Decimal
+        Dim importeNeto As Double
         Dim importeInicial3, importeInicial2 As Decimal
         Dim valorDoble2, valorDoble3 As Double
-        Dim valorDecimal2 As Decimal
+        Dim incrementoEspecialMoneda As Decimal
         Dim importeInicial As Double
         Dim medidaB, cantidadTexto, datoLinea2 As String
         Dim numeroPedido As String = String.Empty
@@ -50,8 +50,8 @@ Partial Public Class Lannerix
         Dim datoExtra1, datoExtra2, numeroOrden, medidaAOriginal, medidaCOriginal, medidaBOriginal, tipoMedida As String
         Dim imagenLinea As Byte()
         Dim textoCalculo As String
-        Dim importe1, precio2, precio1, valorDoble1, precioBase As Double
-        Dim datoLinea3, datoLinea4, datoLinea5 As String
+        Dim precio, puntoMaximo, puntoMinimo, valorDoble1, precioBase As Double
+        Dim referencia, datoLinea4, datoLinea5 As String
         Dim descripcionPedido As String = String.Empty
 
         estadoPedido = String.Empty
@@ -61,7 +61,7 @@ Partial Public Class Lannerix
         datoLinea1 = String.Empty
         codArt = String.Empty
         datoLinea2 = String.Empty
-        datoLinea3 = String.Empty
+        referencia = String.Empty
         datoLinea4 = String.Empty
         datoLinea5 = String.Empty
         Dim datoLinea6 As String = String.Empty
@@ -78,11 +78,11 @@ Partial Public Class Lannerix
         idLinea = String.Empty
         Dim codigoA, codigoB As String
         Dim datoLinea9 As String = String.Empty
-        importe1 = 0
-        precio1 = 0
-        precio2 = 0
-        importe2 = 0
-        importe3 = 0
+        precio = 0
+        puntoMinimo = 0
+        puntoMaximo = 0
+        importe = 0
+        importeNeto = 0
         precioBase = 0
         textoCalculo = TitleTexts.GetString(741581151)
         cantidadTexto = PromptTexts.GetString(741581133)
@@ -90,7 +90,7 @@ Partial Public Class Lannerix
         codigoB = QueryTexts.GetString(741581146)
         coeficiente = MessageTexts.GetString(741581141)
         Dim idAuxiliar2 As Integer
-        Dim datoLinea10 As String = String.Empty
+        Dim unidad As String = String.Empty
         textoNotas = String.Empty
         tipoMedida = MessageTexts.GetString(741581149)
         textoMedidas = LabelTexts.GetString(741581126)
@@ -374,7 +374,7 @@ Partial Public Class Lannerix
                 codArt = dr(ConfigTexts.GetString(741581210)).ToString
                 datoLinea2 = dr(MiscTexts.GetString(741581250)).ToString
                 numeroLinea = CInt(dr(QueryTexts.GetString(741581304)))
-                datoLinea3 = dr(TitleTexts.GetString(741581192)).ToString
+                referencia = dr(TitleTexts.GetString(741581192)).ToString
                 datoLinea4 = dr(ErrorTexts.GetString(741581200)).ToString
                 datoLinea5 = dr(MessageTexts.GetString(741581154)).ToString
                 datoLinea6 = dr(PromptTexts.GetString(741581276)).ToString
@@ -448,14 +448,14 @@ Partial Public Class Lannerix
                     valorDoble2 = CDbl(dr(TitleTexts.GetString(741581065)))
                 End If
                 If dr(ErrorTexts.GetString(741581219)) Is DBNull.Value Then
-                    precio1 = 0
+                    puntoMinimo = 0
                 Else
-                    precio1 = CDbl(dr(QueryTexts.GetString(741581191)))
+                    puntoMinimo = CDbl(dr(QueryTexts.GetString(741581191)))
                 End If
                 If dr(TitleTexts.GetString(741581070)) Is DBNull.Value Then
-                    precio2 = 0
+                    puntoMaximo = 0
                 Else
-                    precio2 = CDbl(dr(MiscTexts.GetString(741581099)))
+                    puntoMaximo = CDbl(dr(MiscTexts.GetString(741581099)))
                 End If
                 If dr(QueryTexts.GetString(741581268)) Is DBNull.Value Then
                     valorDoble3 = 0
@@ -486,14 +486,14 @@ Partial Public Class Lannerix
                 End If
 
                 If dr(MiscTexts.GetString(741581081)) Is DBNull.Value Then
-                    valorDecimal1 = 0
+                    importeEspecial = 0
                 Else
-                    valorDecimal1 = CDec(dr(QueryTexts.GetString(741581106)))
+                    importeEspecial = CDec(dr(QueryTexts.GetString(741581106)))
                 End If
                 If dr(TitleTexts.GetString(741581175)) Is DBNull.Value Then
-                    valorDecimal2 = 0
+                    incrementoEspecialMoneda = 0
                 Else
-                    valorDecimal2 = CDec(dr(ErrorTexts.GetString(741581270)))
+                    incrementoEspecialMoneda = CDec(dr(ErrorTexts.GetString(741581270)))
                 End If
                 If dr(MessageTexts.GetString(741581173)) Is DBNull.Value Then
                     codTipo = LabelTexts.GetString(741581137)
@@ -526,9 +526,9 @@ Partial Public Class Lannerix
                     textoCalculo = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(dr(MessageTexts.GetString(741581075)))))
                 End If
                 If dr(PromptTexts.GetString(741581209)) Is DBNull.Value Then
-                    datoLinea10 = SqlTexts.GetString(741581131)
+                    unidad = SqlTexts.GetString(741581131)
                 Else
-                    datoLinea10 = CStr(dr(LabelTexts.GetString(741581211)))
+                    unidad = CStr(dr(LabelTexts.GetString(741581211)))
                 End If
                 If dr(SqlTexts.GetString(741581308)) Is DBNull.Value Then
                     textoNotas = QueryTexts.GetString(741581135)
@@ -548,9 +548,9 @@ Partial Public Class Lannerix
                 End If
 
                 ' Besides the starting zero and the rounding below, only this call can change
-                ' importe1, importe2 and importe3 before they are stored. The measure change flags
+                ' precio, importe and importeNeto before they are stored. The measure change flags
                 ' worked out above are passed in here.
-                DataLayer.DL_General.aplicaParametros(codArt, datoLinea3, precioBase, textoCalculo, precio1, precio2, importe1, importe2, importe3, activo, cambioB, cambioA, cambioC, True, cantidadTexto, MessageTexts.GetString(741581141), coeficiente, codTipo, datoLinea10, ErrorTexts.GetString(741581247), valorDecimal1, valorDecimal2, True, True)
+                DataLayer.DL_General.aplicaParametros(codArt, referencia, precioBase, textoCalculo, puntoMinimo, puntoMaximo, precio, importe, importeNeto, activo, cambioB, cambioA, cambioC, True, cantidadTexto, MessageTexts.GetString(741581141), coeficiente, codTipo, unidad, ErrorTexts.GetString(741581247), importeEspecial, incrementoEspecialMoneda, True, True)
 
                 If dr(PromptTexts.GetString(741581056)) Is DBNull.Value Then
                     codigoA = SqlTexts.GetString(741581164)
@@ -595,7 +595,7 @@ Partial Public Class Lannerix
                 AppData.CurrentCommand.Parameters.Add(New OleDbParameter(QueryTexts.GetString(741581211), OleDbType.VarChar)).Value = datoLinea1
                 AppData.CurrentCommand.Parameters.Add(New OleDbParameter(MessageTexts.GetString(741581213), OleDbType.VarChar)).Value = codArt
                 AppData.CurrentCommand.Parameters.Add(New OleDbParameter(LabelTexts.GetString(741581207), OleDbType.Integer)).Value = numeroLinea
-                AppData.CurrentCommand.Parameters.Add(New OleDbParameter(ConfigTexts.GetString(741581224), OleDbType.VarChar)).Value = datoLinea3
+                AppData.CurrentCommand.Parameters.Add(New OleDbParameter(ConfigTexts.GetString(741581224), OleDbType.VarChar)).Value = referencia
                 AppData.CurrentCommand.Parameters.Add(New OleDbParameter(TitleTexts.GetString(741581200), OleDbType.VarChar)).Value = datoLinea4
                 AppData.CurrentCommand.Parameters.Add(New OleDbParameter(PromptTexts.GetString(741581201), OleDbType.VarChar)).Value = datoLinea5
                 AppData.CurrentCommand.Parameters.Add(New OleDbParameter(SqlTexts.GetString(741581213), OleDbType.VarChar)).Value = datoLinea6
@@ -636,9 +636,9 @@ Partial Public Class Lannerix
 
                 ' Amounts and prices are rounded to gg_decimales_importes decimals before they are
                 ' stored. The order totals are then summed from these stored values.
-                importe1 = DataLayer.DL_General.redondeo(CDec(importe1), AppData.gg_decimales_importes)
-                importe2 = DataLayer.DL_General.redondeo(CDec(importe2), AppData.gg_decimales_importes)
-                importe3 = DataLayer.DL_General.redondeo(CDec(importe3), AppData.gg_decimales_importes)
+                precio = DataLayer.DL_General.redondeo(CDec(precio), AppData.gg_decimales_importes)
+                importe = DataLayer.DL_General.redondeo(CDec(importe), AppData.gg_decimales_importes)
+                importeNeto = DataLayer.DL_General.redondeo(CDec(importeNeto), AppData.gg_decimales_importes)
                 precioBase = DataLayer.DL_General.redondeo(CDec(precioBase), AppData.gg_decimales_importes)
                 valorDoble1 = DataLayer.DL_General.redondeo(CDec(valorDoble1), AppData.gg_decimales_importes)
                 valorDoble2 = DataLayer.DL_General.redondeo(CDec(valorDoble2), AppData.gg_decimales_importes)
@@ -658,17 +658,17 @@ Partial Public Class Lannerix
                 ' CStr writes the number with the current culture's decimal separator. For
                 ' example, 12.5 becomes "12,5" under a comma culture. The text goes through
                 ' cambioSeparadorDec before it is bound as a Double.
-                AppData.CurrentCommand.Parameters.Add(New OleDbParameter(TitleTexts.GetString(741581227), OleDbType.Double)).Value = DataLayer.DL_General.cambioSeparadorDec(CStr(importe1))
-                AppData.CurrentCommand.Parameters.Add(New OleDbParameter(MessageTexts.GetString(741581211), OleDbType.Double)).Value = DataLayer.DL_General.cambioSeparadorDec(CStr(importe2))
-                AppData.CurrentCommand.Parameters.Add(New OleDbParameter(CaptionTexts.GetString(741581202), OleDbType.Double)).Value = DataLayer.DL_General.cambioSeparadorDec(CStr(importe3))
-                AppData.CurrentCommand.Parameters.Add(New OleDbParameter(SqlTexts.GetString(741581207), OleDbType.Double)).Value = DataLayer.DL_General.cambioSeparadorDec(CStr(valorDecimal1))
+                AppData.CurrentCommand.Parameters.Add(New OleDbParameter(TitleTexts.GetString(741581227), OleDbType.Double)).Value = DataLayer.DL_General.cambioSeparadorDec(CStr(precio))
+                AppData.CurrentCommand.Parameters.Add(New OleDbParameter(MessageTexts.GetString(741581211), OleDbType.Double)).Value = DataLayer.DL_General.cambioSeparadorDec(CStr(importe))
+                AppData.CurrentCommand.Parameters.Add(New OleDbParameter(CaptionTexts.GetString(741581202), OleDbType.Double)).Value = DataLayer.DL_General.cambioSeparadorDec(CStr(importeNeto))
+                AppData.CurrentCommand.Parameters.Add(New OleDbParameter(SqlTexts.GetString(741581207), OleDbType.Double)).Value = DataLayer.DL_General.cambioSeparadorDec(CStr(importeEspecial))
                 AppData.CurrentCommand.Parameters.Add(New OleDbParameter(MiscTexts.GetString(741581209), OleDbType.Double)).Value = DataLayer.DL_General.cambioSeparadorDec(CStr(precioBase))
                 AppData.CurrentCommand.Parameters.Add(New OleDbParameter(TitleTexts.GetString(741581224), OleDbType.VarChar)).Value = DataLayer.DL_General.cambioSeparadorDec(textoCalculo)
                 AppData.CurrentCommand.Parameters.Add(New OleDbParameter(PromptTexts.GetString(741581226), OleDbType.VarChar)).Value = cantidadTexto
                 AppData.CurrentCommand.Parameters.Add(New OleDbParameter(SqlTexts.GetString(741581205), OleDbType.Integer)).Value = codigoA
                 AppData.CurrentCommand.Parameters.Add(New OleDbParameter(PromptTexts.GetString(741581227), OleDbType.Integer)).Value = codigoB
                 AppData.CurrentCommand.Parameters.Add(New OleDbParameter(TitleTexts.GetString(741581222), OleDbType.Double)).Value = DataLayer.DL_General.cambioSeparadorDec(coeficiente)
-                AppData.CurrentCommand.Parameters.Add(New OleDbParameter(ConfigTexts.GetString(741581217), OleDbType.VarChar)).Value = datoLinea10
+                AppData.CurrentCommand.Parameters.Add(New OleDbParameter(ConfigTexts.GetString(741581217), OleDbType.VarChar)).Value = unidad
                 AppData.CurrentCommand.Parameters.Add(New OleDbParameter(TitleTexts.GetString(741581223), OleDbType.LongVarChar)).Value = textoNotas
                 ' With no picture, a NULL of size 0 is bound. Otherwise the size is the picture's
                 ' byte length.
@@ -682,8 +682,8 @@ Partial Public Class Lannerix
                 AppData.CurrentCommand.Parameters.Add(New OleDbParameter(MessageTexts.GetString(741581206), OleDbType.Double)).Value = DataLayer.DL_General.cambioSeparadorDec(CStr(valorDoble1))
                 AppData.CurrentCommand.Parameters.Add(New OleDbParameter(CaptionTexts.GetString(741581222), OleDbType.Double)).Value = DataLayer.DL_General.cambioSeparadorDec(CStr(valorDoble2))
                 AppData.CurrentCommand.Parameters.Add(New OleDbParameter(SqlTexts.GetString(741581230), OleDbType.Double)).Value = DataLayer.DL_General.cambioSeparadorDec(CStr(valorDoble3))
-                AppData.CurrentCommand.Parameters.Add(New OleDbParameter(MiscTexts.GetString(741581207), OleDbType.Double)).Value = DataLayer.DL_General.cambioSeparadorDec(CStr(precio1))
-                AppData.CurrentCommand.Parameters.Add(New OleDbParameter(TitleTexts.GetString(741581219), OleDbType.Double)).Value = DataLayer.DL_General.cambioSeparadorDec(CStr(precio2))
+                AppData.CurrentCommand.Parameters.Add(New OleDbParameter(MiscTexts.GetString(741581207), OleDbType.Double)).Value = DataLayer.DL_General.cambioSeparadorDec(CStr(puntoMinimo))
+                AppData.CurrentCommand.Parameters.Add(New OleDbParameter(TitleTexts.GetString(741581219), OleDbType.Double)).Value = DataLayer.DL_General.cambioSeparadorDec(CStr(puntoMaximo))
                 AppData.CurrentCommand.Parameters.Add(New OleDbParameter(MessageTexts.GetString(741581207), OleDbType.VarChar)).Value = datoExtra2.Trim
                 AppData.CurrentCommand.Parameters.Add(New OleDbParameter(TitleTexts.GetString(741581216), OleDbType.VarChar)).Value = datoExtra1
                 AppData.CurrentCommand.Parameters.Add(New OleDbParameter(PromptTexts.GetString(741581224), OleDbType.VarChar)).Value = datoLinea2
