@@ -59,7 +59,7 @@ Namespace nspaceLannerix.Lannerix
             nivel2 = 0
             nivel3 = 0
             grupo = String.Empty
-            Dim opcion1, opcion2, gruposTexto, elementosTexto As String
+            Dim simX, simZ, gruposTexto, elementosTexto As String
             Dim tablaDeco As DataTable
             Dim catalogoValido, aplicarAlto, aplicarFondo, aplicarLargo, esManual As Boolean
             Dim tipoFila As Integer = 0
@@ -69,8 +69,8 @@ Namespace nspaceLannerix.Lannerix
             cambiaFondo = False
             gruposTexto = String.Empty
             elementosTexto = String.Empty
-            opcion1 = ResourceStrings.Delimiters.GetText(741581167)
-            opcion2 = Global.AppGlobals.LookupTables2.GetText(741581166)
+            simX = ResourceStrings.Delimiters.GetText(741581167)
+            simZ = Global.AppGlobals.LookupTables2.GetText(741581166)
             medicion = 0
             precio = 0
             puntos = 0
@@ -462,10 +462,10 @@ Namespace nspaceLannerix.Lannerix
                     End If
                     elementosTexto = Global.AppGlobals.LookupTables2.GetText(741581151)
                     If fila(Global.AppGlobals.Tables.GetText(741581295)) IsNot DBNull.Value Then
-                        opcion1 = CStr(fila(Global.AppGlobals.SymbolTable.GetText(741581276)))
+                        simX = CStr(fila(Global.AppGlobals.SymbolTable.GetText(741581276)))
                     End If
                     If fila(Global.AppGlobals.LookupTables.GetText(741581277)) IsNot DBNull.Value Then
-                        opcion2 = CStr(fila(Global.AppGlobals.TextTables.GetText(741581097)))
+                        simZ = CStr(fila(Global.AppGlobals.TextTables.GetText(741581097)))
                     End If
                     If fila(Global.AppGlobals.Lexicon.GetText(741581277)) IsNot DBNull.Value Then
                         formulaMedicion = CStr(fila(ResourceStrings.DelimiterTable.GetText(741581294)))
@@ -686,7 +686,7 @@ Namespace nspaceLannerix.Lannerix
                                 elementosTexto = (elementosTexto & Global.AppGlobals.LookupTables3.GetText(741581278) & textoE).Trim()
                             Next
                             funcionCalculo = DL_General.getFuncion(CStr(idArticulo), prefijoCatalogo & ResourceStrings.Delimiters.GetText(741581292) & codigoCatalogo)
-                            datosDls = DL_General.getDatosDLSSimple(archivoCatalogo, prefijoCatalogo, codigoCatalogo, codigoArticulo, elementosTexto, opcion1, opcion2, alto, largo, fondo, altoOriginal, largoOriginal, fondoOriginal, codigoGrupo, esEspecial, Global.AppGlobals.Lexicon.GetText(741581284), catalogoValido, codigosFuncion, listaCodigos, cambiaAlto, cambiaLargo, cambiaFondo)
+                            datosDls = DL_General.getDatosDLSSimple(archivoCatalogo, prefijoCatalogo, codigoCatalogo, codigoArticulo, elementosTexto, simX, simZ, alto, largo, fondo, altoOriginal, largoOriginal, fondoOriginal, codigoGrupo, esEspecial, Global.AppGlobals.Lexicon.GetText(741581284), catalogoValido, codigosFuncion, listaCodigos, cambiaAlto, cambiaLargo, cambiaFondo)
                             ignoraIncrementoEspecial = datosDls.GetIgnoresSpecialIncrement()
                             funcionAux = datosDls.GetAuxFunction()
                             funcionCalculo = datosDls.GetCalculateFunction()
@@ -778,7 +778,7 @@ Namespace nspaceLannerix.Lannerix
                                 End If
                             End If
                         Else
-                            datosDls = DL_General.getDatosDLSSimple(archivoCatalogo, prefijoCatalogo, codigoCatalogo, codigoArticulo, gruposTexto, opcion1, opcion2, alto, largo, fondo, altoOriginal, largoOriginal, fondoOriginal, formulaMedicion, esEspecial, Global.AppGlobals.LookupTables.GetText(741581196), catalogoValido, textoMedicion, textoMedicion, cambiaAlto, cambiaLargo, cambiaFondo)
+                            datosDls = DL_General.getDatosDLSSimple(archivoCatalogo, prefijoCatalogo, codigoCatalogo, codigoArticulo, gruposTexto, simX, simZ, alto, largo, fondo, altoOriginal, largoOriginal, fondoOriginal, formulaMedicion, esEspecial, Global.AppGlobals.LookupTables.GetText(741581196), catalogoValido, textoMedicion, textoMedicion, cambiaAlto, cambiaLargo, cambiaFondo)
                             If datosDls.GetSummary().Trim().Length > 0 Then
                                 resumen = datosDls.GetSummary()
                                 notaMedidas = ResourceStrings.Delimiters.GetText(741581135)
@@ -950,8 +950,8 @@ Namespace nspaceLannerix.Lannerix
                             nuevaFila(Global.AppGlobals.LookupTables3.GetText(741581091)) = precio
                             nuevaFila(Global.AppGlobals.LookupTables2.GetText(741581075)) = codigoPrecio
                             nuevaFila(ResourceStrings.DelimiterTable.GetText(741581102)) = codigoAux
-                            nuevaFila(Global.AppGlobals.SymbolTable.GetText(741581276)) = opcion1
-                            nuevaFila(ResourceStrings.LookupTables.GetText(741581076)) = opcion2
+                            nuevaFila(Global.AppGlobals.SymbolTable.GetText(741581276)) = simX
+                            nuevaFila(ResourceStrings.LookupTables.GetText(741581076)) = simZ
                             nuevaFila(Global.AppGlobals.TextTables.GetText(741581230)) = IIf(imagen Is Nothing, DBNull.Value, imagen)
                             nuevaFila(Global.AppGlobals.LookupTables2.GetText(741581206)) = unidad
                             nuevaFila(ResourceStrings.DelimiterTable.GetText(741581308)) = origenDatos
