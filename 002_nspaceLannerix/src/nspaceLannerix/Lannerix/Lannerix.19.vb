@@ -272,8 +272,8 @@ Partial Public Class Lannerix
 
         Dim updateSql As String
         updateSql = String.Empty
-        Dim name2 As String
-        name2 = String.Empty
+        Dim cachedText As String
+        cachedText = String.Empty
 
         Try
 
@@ -284,15 +284,15 @@ Partial Public Class Lannerix
             Select Case tx.Name
                 Case "_txtComercialNom"
                     updateSql = "NOMBRECOMERCIAL = ?"
-                    name2 = _cachedField8
+                    cachedText = _cachedField8
                 Case "_txtComercial"
                     updateSql = "NCOMCOM = ?"
-                    name2 = _cachedDescription
+                    cachedText = _cachedDescription
 
             End Select
 
             ' The save happens only when the text differs from the cached value for that field.
-            If name2 <> tx.Text Then
+            If cachedText <> tx.Text Then
                 Try
                     If gg_cnLanneRix.State = ConnectionState.Closed Then gg_cnLanneRix.Open()
                     CurrentCommand = New OleDbCommand("UPDATE PE_PRESUPUESTOS SET " & updateSql & " WHERE IDPRESUP = " & g_id_presupuesto, gg_cnLanneRix)
