@@ -18,15 +18,15 @@ Partial Public Class Lannerix
     ''' </summary>
     Friend Sub OnAmountFieldLeave(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim txtb As System.Windows.Forms.TextBox
-        Dim objct As LineaEntregaCuenta
+        Dim lineaEntrega As LineaEntregaCuenta
         Dim strName As String
         Dim txt As Windows.Forms.TextBox
 
-        objct = Nothing
+        lineaEntrega = Nothing
         Try
 
             txtb = sender
-            objct = txtb.Parent
+            lineaEntrega = txtb.Parent
             strName = sender.GetType().Name
             If strName = Cons.tTextBox Then
                 txt = sender
@@ -37,7 +37,7 @@ Partial Public Class Lannerix
                     If CDbl(OriginalAmountText) = 0 Then
                         Exit Sub
                     End If
-                    SaveEntryLine(objct)
+                    SaveEntryLine(lineaEntrega)
                     Exit Sub
                 End If
                 If IsNumeric(txt.Text) Then
@@ -49,7 +49,7 @@ Partial Public Class Lannerix
                     txt.Text = txt.Text
                 End If
 
-                If OriginalAmountText <> txt.Text Then SaveEntryLine(objct)
+                If OriginalAmountText <> txt.Text Then SaveEntryLine(lineaEntrega)
             End If
         Catch ex As Exception
             DataLayer.DL_General.escribirFicheroLog("Error en txtEntrega_LostFocus, Error: " & ex.TargetSite.Name & ", " & ex.ToString)
