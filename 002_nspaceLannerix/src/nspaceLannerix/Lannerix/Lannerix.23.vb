@@ -236,7 +236,7 @@ Partial Public Class Lannerix
                                 ' and Substring throws. The outer Catch then ends the load with
                                 ' both panels still hidden.
                                 Dim compo As String = columna(ResourceStrings.Delimiters.GetString(741581248)).ToString().Substring(0, columna(LookupTables3.GetString(741581111)).ToString().IndexOf(SharedState.gg_separador_compo))
-                                Dim d1 As New IO.DirectoryInfo(SharedState.gg_rutaCatalogosLanneRix)
+                                Dim dirCatalogos As New IO.DirectoryInfo(SharedState.gg_rutaCatalogosLanneRix)
                                 Dim nombre_catalogo_grupo As String = rowComponentes(LookupTables.GetString(741581259)).ToString().Trim()
 
                                 ' Catalog connection files are found by name: the lower-cased
@@ -245,7 +245,7 @@ Partial Public Class Lannerix
                                 ' rejoined with other delimiters into the path given to Conexion,
                                 ' and the first two become the names used in the query below. If
                                 ' several files match, the last one listed wins.
-                                Dim files As System.IO.FileInfo() = d1.GetFiles(nombre_catalogo_grupo.ToLower() & SymbolTable.GetString(741581254))
+                                Dim files As System.IO.FileInfo() = dirCatalogos.GetFiles(nombre_catalogo_grupo.ToLower() & SymbolTable.GetString(741581254))
                                 Dim bdfiles() As String = Nothing
                                 Dim nombre_catalogo_padre As String = String.Empty
                                 Dim nombre_bbdd_padre_grupo_hijo As String = String.Empty
@@ -281,8 +281,8 @@ Partial Public Class Lannerix
                                     ' MemoryStream is left undisposed.
                                     Dim buffer As Byte() = getImagenElementoGrupo(directorio_padre_grupo, compo, 0)
                                     buffer = descomprimir(buffer)
-                                    Dim str As New System.IO.MemoryStream(buffer)
-                                    Dim imagen As Image = Image.FromStream(str)
+                                    Dim mstream As New System.IO.MemoryStream(buffer)
+                                    Dim imagen As Image = Image.FromStream(mstream)
                                     SharedState.gg_ldCompo.imagen = imagen
                                 Else
                                     SharedState.gg_ldCompo.res = compo
@@ -427,11 +427,11 @@ Partial Public Class Lannerix
                             ' both clear tabla_nombre_catalogo, so a cache hit clears it as well.
                             If Not ht.ContainsKey(id.Trim().ToUpper()) Then
                                 'localizamos los ficheros de conexión del catalogo general del grupo que esta insertado
-                                Dim d1 As New IO.DirectoryInfo(SharedState.gg_rutaCatalogosLanneRix)
+                                Dim dirCatalogos As New IO.DirectoryInfo(SharedState.gg_rutaCatalogosLanneRix)
                                 ' Same file rule as for compositions: only three-part names build
                                 ' a path. A catalog with no such file reuses whatever
                                 ' directorio_padre_grupo already holds.
-                                Dim files As System.IO.FileInfo() = d1.GetFiles(id.Trim().ToLower() & LookupTables.GetString(741581275))
+                                Dim files As System.IO.FileInfo() = dirCatalogos.GetFiles(id.Trim().ToLower() & LookupTables.GetString(741581275))
                                 Dim bdfiles() As String = Nothing
                                 For Each fich As System.IO.FileInfo In files
                                     bdfiles = fich.Name.Split("_"c)
