@@ -919,13 +919,13 @@ Partial Public Class Lannerix
 
                         Case "LineaDetalleComposicion"
                             gg_ldCompo = CType(sender, TextBox).Parent
-                            ' _cachedFirstText holds the text the clicked TextBox had at the
+                            ' _clickedBoxText holds the text the clicked TextBox had at the
                             ' moment of the click.
-                            _cachedFirstText = CType(sender, TextBox).Text
+                            _clickedBoxText = CType(sender, TextBox).Text
 
                         Case "LineaDetalleElementos"
                             gg_ldElementos = CType(sender, TextBox).Parent
-                            _cachedFirstText = CType(sender, TextBox).Text
+                            _clickedBoxText = CType(sender, TextBox).Text
 
                         Case "LineaDetalleGrupos"
                             gg_ldGrupos = CType(sender, TextBox).Parent
@@ -984,7 +984,7 @@ Partial Public Class Lannerix
                             If CType(sender, TextBox).Parent.Parent.GetType().Name = "LineaDetalleElementos" Then
 
                                 gg_ldElementos = CType(sender, TextBox).Parent.Parent
-                                _cachedFirstText = CType(sender, TextBox).Text
+                                _clickedBoxText = CType(sender, TextBox).Text
 
                             ElseIf CType(sender, TextBox).Parent.Parent.GetType().Name = "LineaDetalleGrupos" Then
 

@@ -152,27 +152,27 @@ Partial Public Class Lannerix
     ''' the boxes again.
     ''' </summary>
     Private Sub CacheSurchargeText(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        _cachedText1 = SurchargeTextBox.Text
+        _cachedSurchargeText = SurchargeTextBox.Text
     End Sub
 
     Private Sub CacheInputText(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        _cachedFourthText = InputBox.Text
+        _cachedInputText = InputBox.Text
     End Sub
 
     Private Sub CacheAddressText(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        _cachedFifthText = AddressTextBox.Text
+        _cachedAddressText = AddressTextBox.Text
     End Sub
 
     Private Sub CacheCountryText(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        _cachedSixthText = CountryTextBox.Text
+        _cachedCountryText = CountryTextBox.Text
     End Sub
 
     Private Sub CacheStateText(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        _cachedSeventhText = StateTextBox.Text
+        _cachedStateText = StateTextBox.Text
     End Sub
 
     Private Sub CacheZipText(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        _cachedEighthText = ZipTextBox.Text
+        _cachedZipText = ZipTextBox.Text
     End Sub
 
     ''' <summary>

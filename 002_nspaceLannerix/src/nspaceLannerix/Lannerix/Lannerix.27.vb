@@ -74,9 +74,9 @@ Namespace nspaceLannerix.Lannerix
                         ' skipped.
                         Select Case p_sender.GetType.Name
                             Case gc_CTL_TEXTBOX
-                                ' Saves only when the text differs from _cachedFirstText, so an
+                                ' Saves only when the text differs from _clickedBoxText, so an
                                 ' unchanged field writes nothing.
-                                If (_cachedFirstText <> DirectCast(p_sender, System.Windows.Forms.TextBox).Text) Then
+                                If (_clickedBoxText <> DirectCast(p_sender, System.Windows.Forms.TextBox).Text) Then
                                     ' Supplier number, supplier code and tariff description edits
                                     ' set _isLoading before the save. It is not reset in this
                                     ' method.
@@ -94,7 +94,7 @@ Namespace nspaceLannerix.Lannerix
 
                         Select Case p_sender.GetType.Name
                             Case gc_CTL_TEXTBOX
-                                If (_cachedFirstText <> DirectCast(p_sender, System.Windows.Forms.TextBox).Text) Then
+                                If (_clickedBoxText <> DirectCast(p_sender, System.Windows.Forms.TextBox).Text) Then
                                     SaveLineChanges(AppGlobals.AppData.gg_ldGrupos, False, True, True, True, False)
                                 End If
                         End Select

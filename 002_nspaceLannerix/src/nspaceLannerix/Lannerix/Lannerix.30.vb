@@ -173,7 +173,7 @@ Partial Public Class Lannerix
                 If g_id_presupuesto <> -1 Then
                     ' The name is stored in a field before the thread starts because
                     ' SavePlansInBackground takes no parameters.
-                    _cachedSecondText = nombreFichero
+                    _decoFileName = nombreFichero
                     ' btBuscar is disabled before the background work begins.
                     btBuscar.Enabled = False
                     Dim t As New System.Threading.Thread(AddressOf SavePlansInBackground)

@@ -101,7 +101,7 @@ Partial Public Class Lannerix
                     If g_id_presupuesto <> -1 Then
                         ' Set before the thread starts, because SavePlansInBackground reads this
                         ' field for the file name.
-                        _cachedSecondText = strDecoFile
+                        _decoFileName = strDecoFile
                         thGuardarPlanos = New Thread(AddressOf SavePlansInBackground)
                         thGuardarPlanos.Start()
                     End If
@@ -424,7 +424,7 @@ Partial Public Class Lannerix
             Select Case guardaPlanos
                 Case 0 : Exit Do
                 Case 1
-                    guardarPlanos(_cachedSecondText, g_id_presupuesto, Me.CreateGraphics)
+                    guardarPlanos(_decoFileName, g_id_presupuesto, Me.CreateGraphics)
                     If gg_cargandoPlanos Then
                         guardaPlanos = 0
                     Else

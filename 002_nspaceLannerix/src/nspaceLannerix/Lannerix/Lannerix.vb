@@ -338,15 +338,15 @@ Partial Public Class Lannerix
     ''' These two are read from ClUtilidades.g_n and ClUtilidades.g_s once, at construction. A later
     ''' reassignment of those members is not seen by this form.
     ''' </summary>
-    Dim _cachedFirstText As String = ClUtilidades.g_n
-    Dim _cachedSecondText As String = ClUtilidades.g_s
+    Dim _clickedBoxText As String = ClUtilidades.g_n
+    Dim _decoFileName As String = ClUtilidades.g_s
     'Fichero configuración
-    Dim _cachedText1 As String
-    Dim _cachedFourthText As String
-    Dim _cachedFifthText As String
-    Dim _cachedSixthText As String
-    Dim _cachedSeventhText As String
-    Dim _cachedEighthText As String
+    Dim _cachedSurchargeText As String
+    Dim _cachedInputText As String
+    Dim _cachedAddressText As String
+    Dim _cachedCountryText As String
+    Dim _cachedStateText As String
+    Dim _cachedZipText As String
     ''' <summary>
     ''' 256 is &amp;H100, the Win32 WM_KEYDOWN message number.
     ''' </summary>
