@@ -938,12 +938,12 @@ Partial Public Class Lannerix
                             If CType(sender, TextBox).Name = "" Then
                                 If CType(sender, TextBox).Text.Trim.Length > 0 Then
                                     If IsNumeric(CType(sender, TextBox).Text) Then
-                                        _pendingRowCount = CInt(CType(sender, TextBox).Text)
+                                        _lastGroupQuantity = CInt(CType(sender, TextBox).Text)
                                     Else
-                                        _pendingRowCount = 0
+                                        _lastGroupQuantity = 0
                                     End If
                                 Else
-                                    _pendingRowCount = 0
+                                    _lastGroupQuantity = 0
                                 End If
                             End If
 
@@ -952,12 +952,12 @@ Partial Public Class Lannerix
                             If CType(sender, TextBox).Name = "" Then
                                 If CType(sender, TextBox).Text.Trim.Length > 0 Then
                                     If IsNumeric(CType(sender, TextBox).Text) Then
-                                        _extraAmount = CDbl(CType(sender, TextBox).Text)
+                                        _lastGroupPrice = CDbl(CType(sender, TextBox).Text)
                                     Else
-                                        _extraAmount = 0
+                                        _lastGroupPrice = 0
                                     End If
                                 Else
-                                    _extraAmount = 0
+                                    _lastGroupPrice = 0
                                 End If
                             End If
 
@@ -966,12 +966,12 @@ Partial Public Class Lannerix
                             If CType(sender, TextBox).Name = "" Then
                                 If CType(sender, TextBox).Text.Trim.Length > 0 Then
                                     If IsNumeric(CType(sender, TextBox).Text) Then
-                                        _pendingIndex = CInt(CType(sender, TextBox).Text)
+                                        _lastGroupDiscount = CInt(CType(sender, TextBox).Text)
                                     Else
-                                        _pendingIndex = 0
+                                        _lastGroupDiscount = 0
                                     End If
                                 Else
-                                    _pendingIndex = 0
+                                    _lastGroupDiscount = 0
                                 End If
                             End If
 
@@ -996,36 +996,36 @@ Partial Public Class Lannerix
                                 If CType(sender, TextBox).Name = "" Then
                                     If CType(sender, TextBox).Text.Trim.Length > 0 Then
                                         If IsNumeric(CType(sender, TextBox).Text) Then
-                                            _pendingRowCount = CInt(CType(sender, TextBox).Text)
+                                            _lastGroupQuantity = CInt(CType(sender, TextBox).Text)
                                         Else
-                                            _pendingRowCount = 0
+                                            _lastGroupQuantity = 0
                                         End If
                                     Else
-                                        _pendingRowCount = 0
+                                        _lastGroupQuantity = 0
                                     End If
                                 End If
 
                                 If CType(sender, TextBox).Name = "" Then
                                     If CType(sender, TextBox).Text.Trim.Length > 0 Then
                                         If IsNumeric(CType(sender, TextBox).Text) Then
-                                            _extraAmount = CDbl(CType(sender, TextBox).Text)
+                                            _lastGroupPrice = CDbl(CType(sender, TextBox).Text)
                                         Else
-                                            _extraAmount = 0
+                                            _lastGroupPrice = 0
                                         End If
                                     Else
-                                        _extraAmount = 0
+                                        _lastGroupPrice = 0
                                     End If
                                 End If
 
                                 If CType(sender, TextBox).Name = "" Then
                                     If CType(sender, TextBox).Text.Trim.Length > 0 Then
                                         If IsNumeric(CType(sender, TextBox).Text) Then
-                                            _pendingIndex = CInt(CType(sender, TextBox).Text)
+                                            _lastGroupDiscount = CInt(CType(sender, TextBox).Text)
                                         Else
-                                            _pendingIndex = 0
+                                            _lastGroupDiscount = 0
                                         End If
                                     Else
-                                        _pendingIndex = 0
+                                        _lastGroupDiscount = 0
                                     End If
                                 End If
 

@@ -382,16 +382,16 @@ Namespace nspaceLannerix.Lannerix
                         especialFondo = gg_ldGrupos.especialFondo
                         ignora_incremento_especial = gg_ldGrupos.ignora_incremento_especial
                         ' A non-numeric group quantity puts the previous quantity
-                        ' (_pendingRowCount) back in the box and leaves without saving.
+                        ' (_lastGroupQuantity) back in the box and leaves without saving.
                         If IsNumeric(gg_ldGrupos.GetLineaCantidadTextBox.Text) Then
                             cant = gg_ldGrupos.GetLineaCantidadTextBox.Text
                             gg_ldGrupos.cantidad = cant
                             If Not IsNumeric(cant) Then
-                                gg_ldGrupos.GetLineaCantidadTextBox.Text = _pendingRowCount
+                                gg_ldGrupos.GetLineaCantidadTextBox.Text = _lastGroupQuantity
                                 Exit Sub
                             End If
                         Else
-                            gg_ldGrupos.GetLineaCantidadTextBox.Text = _pendingRowCount
+                            gg_ldGrupos.GetLineaCantidadTextBox.Text = _lastGroupQuantity
                             Exit Sub
                         End If
                         ' Same 0-to-100 discount rule as element lines. A non-numeric entry is
@@ -443,10 +443,10 @@ Namespace nspaceLannerix.Lannerix
                         gg_ldGrupos.incremento_especial_moneda = gg_ldGrupos.GetLineaIncrementoEspecialMonedaTextBox.Text
                         gg_ldGrupos.importe_punto = gg_ldGrupos.GetLineaImportePuntoTextBox.Text
 
-                        ' _pendingRowCount holds the group quantity from the last cascade.
+                        ' _lastGroupQuantity holds the group quantity from the last cascade.
                         ' Elements are rescaled only when it is positive and differs from the new
                         ' quantity, so a value of 0 never triggers a cascade.
-                        If _pendingRowCount > 0 And _pendingRowCount <> CDbl(cant) Then
+                        If _lastGroupQuantity > 0 And _lastGroupQuantity <> CDbl(cant) Then
                             'Cuando cambia la cantidad del grupo ajusta las cantidades de los elementos
                             For Each ctrlHijo As Control In gg_ldGrupos.GetTableLayoutPanel2.Controls
                                 ' Only children whose type name matches are adjusted. Any other
@@ -460,7 +460,7 @@ Namespace nspaceLannerix.Lannerix
                                         ' becomes 4 * 3 / 2 = 6. With element 3 the quotient is
                                         ' 4.5; the box keeps "4.5", but CInt rounds half to even,
                                         ' so the amount below is priced on 4.
-                                        lineaelementos.GetLineQuantityBox.Text = cantidadElemento * cant / _pendingRowCount
+                                        lineaelementos.GetLineQuantityBox.Text = cantidadElemento * cant / _lastGroupQuantity
                                         cantElem = CInt(lineaelementos.GetLineQuantityBox.Text)
                                         ' The element amount is price times the integer quantity.
                                         ' The net amount then applies the group discount, not a
@@ -490,7 +490,7 @@ Namespace nspaceLannerix.Lannerix
                                 ' Each element is updated in the database first, then its new
                                 ' stored value is read back with ExecuteScalar. That value drives
                                 ' the data set amounts below, so the read must follow the update.
-                                gg_cm.CommandText = SqlTexts.GetString(741581185) & cant & MessageTexts.GetString(741581184) & _pendingRowCount & MiscTexts.GetString(741581185) & g_id_presupuesto & LabelTexts.GetString(741581212) & lineaDeco
+                                gg_cm.CommandText = SqlTexts.GetString(741581185) & cant & MessageTexts.GetString(741581184) & _lastGroupQuantity & MiscTexts.GetString(741581185) & g_id_presupuesto & LabelTexts.GetString(741581212) & lineaDeco
                                 gg_cm.ExecuteNonQuery()
                                 gg_cm.CommandText = LabelTexts.GetString(741581213) & lineaDeco
                                 importecuan = gg_cm.ExecuteScalar
@@ -518,13 +518,13 @@ Namespace nspaceLannerix.Lannerix
                             ' Records the quantity just cascaded. The next save compares against
                             ' it, which makes repeating a save with the same quantity a no-op for
                             ' the elements.
-                            _pendingRowCount = CInt(cant)
+                            _lastGroupQuantity = CInt(cant)
                         End If
 
-                        ' _pendingIndex holds the last cascaded group discount. It is stored
+                        ' _lastGroupDiscount holds the last cascaded group discount. It is stored
                         ' through CInt, so a fractional discount such as 12.5 is kept as 12. Every
                         ' later save then sees 12 <> 12.5 and cascades the discount again.
-                        If _pendingIndex <> dto Then
+                        If _lastGroupDiscount <> dto Then
                             'Cuando cambia el dto del grupo ajusta el dto de los elementos
                             For Each ctrlHijo As Control In gg_ldGrupos.GetTableLayoutPanel2.Controls
                                 If ctrlHijo.GetType.Name = TitleTexts.GetString(741581271) Then
@@ -564,13 +564,13 @@ Namespace nspaceLannerix.Lannerix
                                 gg_cm.ExecuteNonQuery()
                             Next
                             gg_cm.Parameters.Clear()
-                            _pendingIndex = CInt(dto)
+                            _lastGroupDiscount = CInt(dto)
                         End If
 
-                        ' _extraAmount holds the last cascaded group price. A new positive price
+                        ' _lastGroupPrice holds the last cascaded group price. A new positive price
                         ' that differs zeroes price, amount and net amount for every element on
                         ' screen, in the data set and in the database.
-                        If _extraAmount > 0 And _extraAmount <> precio Then
+                        If _lastGroupPrice > 0 And _lastGroupPrice <> precio Then
                             For Each ctrlHijo As Control In gg_ldGrupos.GetTableLayoutPanel2.Controls
                                 If ctrlHijo.GetType.Name = SqlTexts.GetString(741581248) Then
                                     lineaelementos = CType(ctrlHijo, LineaDetalleElementosGrupos)
@@ -602,7 +602,7 @@ Namespace nspaceLannerix.Lannerix
                             Next
                             ' Stores the new group price so the next save with the same price
                             ' leaves the elements alone.
-                            _extraAmount = precio
+                            _lastGroupPrice = precio
                         End If
 
                         ' For a group the special currency increment is added to the unit price
