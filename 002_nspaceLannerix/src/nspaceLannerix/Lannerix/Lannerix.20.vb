@@ -66,8 +66,8 @@ Partial Public Class Lannerix
 
                     Else
                         'BUSCAR PERSONA DE CONTACTO
-                        CustomerCodeTextBox.Text = CStr(cs_cadenaVacia)
-                        txtNombreCliente.Text = CStr(cs_cadenaVacia)
+                        CustomerCodeTextBox.Text = cs_cadenaVacia
+                        txtNombreCliente.Text = cs_cadenaVacia
 
                     End If
 
@@ -77,11 +77,11 @@ Partial Public Class Lannerix
                     If txtNombreCliente.Text.Trim.Length > 0 Then
 
                         Dim resp As Mensaje.respuesta
-                        resp = DL_General.Msg(cs_pregunta_no_existe & CStr(vbNewLine) & CStr(vbNewLine) & cs_mensaje, cs_form_aviso, DL_General.botones.YesNo, DL_General.iconos.Pregunta, _
+                        resp = DL_General.Msg(cs_pregunta_no_existe & vbNewLine & vbNewLine & cs_mensaje, cs_form_aviso, DL_General.botones.YesNo, DL_General.iconos.Pregunta, _
                                 DL_General.tipoMsg.msgGeneral, cs_mensaje, 0, True)
                         If resp <> Mensaje.respuesta.si Then 'BotOn No
                             gg_id_cliente = -1
-                            txtNombreCliente.Text = CStr(cs_cadenaVacia)
+                            txtNombreCliente.Text = cs_cadenaVacia
                             AgreeCheck.Checked = False
                             AgreeCheck.Enabled = False
                         Else
@@ -171,14 +171,14 @@ Partial Public Class Lannerix
                     RemoveHandler txtInformeComComercial.LostFocus, AddressOf SellerCodeLeave
 
                     Dim resp As Mensaje.respuesta
-                    resp = DL_General.Msg(cs_pregunta_no_comercial_nombre & CStr(vbNewLine) & CStr(vbNewLine) & cs_mensaje_2, cs_no_existe, DL_General.botones.YesNo, DL_General.iconos.Pregunta, _
+                    resp = DL_General.Msg(cs_pregunta_no_comercial_nombre & vbNewLine & vbNewLine & cs_mensaje_2, cs_no_existe, DL_General.botones.YesNo, DL_General.iconos.Pregunta, _
                             DL_General.tipoMsg.msgGeneral, cs_mensaje, 0, True)
 
 
                     If resp <> Mensaje.respuesta.si Then 'BotOn No
                         gg_id_comercial = -1
                         NotesTextBox.Text = cs_no_existe
-                        txtInformeComComercial.Text = CStr(cs_cadenaVacia)
+                        txtInformeComComercial.Text = cs_cadenaVacia
                     Else        'BOTÓN SI
                         'Ańadir comercial
                         Dim frm_agregarComercial As New frmAgregarComercial
@@ -187,7 +187,7 @@ Partial Public Class Lannerix
                         If frm_agregarComercial.ShowDialog = Windows.Forms.DialogResult.Cancel Then
                             gg_id_comercial = -1
                             NotesTextBox.Text = cs_no_existe
-                            txtInformeComComercial.Text = CStr(cs_cadenaVacia)
+                            txtInformeComComercial.Text = cs_cadenaVacia
                         Else
 
                             NotesTextBox.Text = frm_agregarComercial.CodeTextBox.Text
@@ -275,14 +275,14 @@ Partial Public Class Lannerix
                     RemoveHandler txtInformeComComercial.LostFocus, AddressOf SellerCodeLeave
 
                     Dim resp As Mensaje.respuesta
-                    resp = DL_General.Msg(cs_pregunta_no_comercial_nombre & CStr(vbNewLine) & CStr(vbNewLine) & cs_mensaje_2, cs_no_existe, DL_General.botones.YesNo, DL_General.iconos.Pregunta, _
+                    resp = DL_General.Msg(cs_pregunta_no_comercial_nombre & vbNewLine & vbNewLine & cs_mensaje_2, cs_no_existe, DL_General.botones.YesNo, DL_General.iconos.Pregunta, _
                             DL_General.tipoMsg.msgGeneral, cs_mensaje, 0, True)
 
 
                     If resp <> Mensaje.respuesta.si Then 'BotOn No
                         gg_id_comercial = -1
                         NotesTextBox.Text = cs_no_existe
-                        txtInformeComComercial.Text = CStr(cs_cadenaVacia)
+                        txtInformeComComercial.Text = cs_cadenaVacia
                     Else        'BOTÓN SI
                         'Ańadir comercial
                         Dim frm_agregarComercial As New frmAgregarComercial
@@ -291,7 +291,7 @@ Partial Public Class Lannerix
                         If frm_agregarComercial.ShowDialog = Windows.Forms.DialogResult.Cancel Then
                             gg_id_comercial = -1
                             NotesTextBox.Text = cs_no_existe
-                            txtInformeComComercial.Text = CStr(cs_cadenaVacia)
+                            txtInformeComComercial.Text = cs_cadenaVacia
                         Else
 
                             NotesTextBox.Text = frm_agregarComercial.CodeTextBox.Text
