@@ -123,14 +123,14 @@ Partial Public Class frmGestionCatalogos
     ''' has a catalogue file.
     ''' </summary>
     Private Sub LoadCatalogRows(ByVal objDGVCat As panelTarifasCatalogos, ByVal nombre_fabricante As String, ByVal clave As Integer)
-        Dim cont As Integer = 0
+        Dim tipoTarifaAnterior As Integer = 0
         Dim columnaPrecioOrdenCompra, columnaCambioOrdenCompra As String
-        Dim contadorArchivosCatalogo As DirectoryInfo
+        Dim carpetaCatalogos As DirectoryInfo
 
 
-        Dim x() As DataRow
+        Dim filasReferencia() As DataRow
         Dim dsDatosCatalogosToSort As DataSet
-        Dim Xframerowd As DataTable
+        Dim tablaCatalogo As DataTable
 
         columnaPrecioOrdenCompra = String.Empty : columnaCambioOrdenCompra = String.Empty
         Dim hayLineasDeCatalogoConCambioDeTipoTarifa As Boolean = False
@@ -138,19 +138,19 @@ Partial Public Class frmGestionCatalogos
         Try
             ' If the catalogue folder is missing, the method returns before touching the dataset,
             ' so the rows of the previous manufacturer stay in place.
-            contadorArchivosCatalogo = New DirectoryInfo(gg_rutaCatalogosLanneRix)
-            If Not contadorArchivosCatalogo.Exists Then
+            carpetaCatalogos = New DirectoryInfo(gg_rutaCatalogosLanneRix)
+            If Not carpetaCatalogos.Exists Then
                 Exit Sub
             End If
             'desconecto el evento de cambio de celda para que  no lance en cada linea el currentcellchangedevent
             RemoveHandler objDGVCat.GetCatalogGrid().CurrentCellChanged, AddressOf OnCurrentCellChanged
 
-            Dim files As FileInfo() = contadorArchivosCatalogo.GetFiles(constantes.ACATALOGO & constantes.ARTICULOS & constantes.FILE_XLS_EXT)
+            Dim files As FileInfo() = carpetaCatalogos.GetFiles(constantes.ACATALOGO & constantes.ARTICULOS & constantes.FILE_XLS_EXT)
             Dim nombrecatalogo As String
             Dim arrcatalogos As New ArrayList
             Dim arrcadnombre() As String
 
-            For Each file As FileInfo In contadorArchivosCatalogo.GetFiles(constantes.ACATALOGO & constantes.ARTICULOS & constantes.FILE_XLS_EXT)
+            For Each file As FileInfo In carpetaCatalogos.GetFiles(constantes.ACATALOGO & constantes.ARTICULOS & constantes.FILE_XLS_EXT)
                 ' The file name without its extension is split on "_". Only names with exactly
                 ' three parts count, and the middle part, trimmed and uppercased, becomes the
                 ' manufacturer key. For example, "cat_ abc _01" gives "ABC".
@@ -167,13 +167,13 @@ Partial Public Class frmGestionCatalogos
             Next
 
             dsDatosCatalogosToSort = New DataSet
-            Xframerowd = New DataTable(constantes.TablaTarifasCatalogo)
+            tablaCatalogo = New DataTable(constantes.TablaTarifasCatalogo)
             gg_ad = New OleDbDataAdapter(constantes.SELECCIONAR_TODO_DE & clave & constantes.ARTICULOS_PRECIOS, gg_cnLanneRix)
             gg_ad.Fill(dsDatosCatalogosToSort, constantes.TablaTarifasCatalogo)
 
-            Xframerowd.Columns.Add(New DataColumn(constantes.ID, Type.GetType(constantes.SystemInt32)))
-            Xframerowd.Columns.Add(New DataColumn(constantes.FABRICANTE, Type.GetType(constantes.SystemString)))
-            Xframerowd.Columns.Add(New DataColumn(constantes.REF, Type.GetType(constantes.SystemString)))
+            tablaCatalogo.Columns.Add(New DataColumn(constantes.ID, Type.GetType(constantes.SystemInt32)))
+            tablaCatalogo.Columns.Add(New DataColumn(constantes.FABRICANTE, Type.GetType(constantes.SystemString)))
+            tablaCatalogo.Columns.Add(New DataColumn(constantes.REF, Type.GetType(constantes.SystemString)))
 
             For Each registrovieo As DataRow In dsDatosCatalogosToSort.Tables(constantes.A_TABLA).Rows
                 Dim cadfab As String
@@ -188,28 +188,28 @@ Partial Public Class frmGestionCatalogos
                 Next
                 If encontrado Then
                     'si el diccionario contiene una tarifa con articulos para este fabricante ( es fabricante de articulos) lo proceso
-                    'introduzco el contenido del catalogo en el Xframerowd
-                    Dim registrorowd As DataRow = Xframerowd.NewRow()
+                    'introduzco el contenido del catalogo en la tablaCatalogo
+                    Dim registroNuevo As DataRow = tablaCatalogo.NewRow()
                     'proceso hasta que encuentre una linea de catalogo con tarifa diferente a la anterior.
                     'cuando tenga una tarifa diferente pondré la que yo quiera para el campo
-                    registrorowd(constantes.ID) = registrovieo(constantes.ID)
-                    registrorowd(constantes.A_FABRICANTE) = registrovieo(constantes.A_FABRICANTE)
+                    registroNuevo(constantes.ID) = registrovieo(constantes.ID)
+                    registroNuevo(constantes.A_FABRICANTE) = registrovieo(constantes.A_FABRICANTE)
                     If Not IsNothing(registrovieo(constantes.TARIFA)) Then
                         If Not IsDBNull(registrovieo(constantes.TARIFA)) Then
                             'si la tarifa esta vacia, pondré la tarifa 1
 
                             'la línea tiene asignada una tarifa
                             If registrovieo(constantes.TARIFA).ToString.Trim.Length > 0 Then
-                                registrorowd(constantes.A_REFERENCIA) = registrovieo(constantes.T_REFERENCIA)
+                                registroNuevo(constantes.A_REFERENCIA) = registrovieo(constantes.T_REFERENCIA)
                             Else
-                                registrorowd(constantes.A_FABRICANTE) = registrovieo(constantes.T_FABRICANTE)
+                                registroNuevo(constantes.A_FABRICANTE) = registrovieo(constantes.T_FABRICANTE)
                             End If
 
                         Else
-                            registrorowd(constantes.REF) = registrovieo(constantes.FU_REALREF)
+                            registroNuevo(constantes.REF) = registrovieo(constantes.FU_REALREF)
                         End If
                     Else
-                        registrorowd(constantes.T_REF) = registrovieo(constantes.A_REFERENCIA)
+                        registroNuevo(constantes.T_REF) = registrovieo(constantes.A_REFERENCIA)
                     End If
 
 
@@ -217,31 +217,31 @@ Partial Public Class frmGestionCatalogos
                     ' row's, so the query must return rows grouped by ID_TIPO_TARIFA. A type seen
                     ' again later would add a column name that already exists,
                     ' DataColumnCollection.Add would throw, and the load would end in the catch
-                    ' below. Because cont starts at 0, a first type id of 0 opens no columns.
-                    If registrovieo(constantes.ID_TIPO_TARIFA) <> cont Then
-                        Xframerowd.Columns.Add(New DataColumn(CType(registrovieo(constantes.TIPO_TARIFA), String), Type.GetType(constantes.SystemDateTime)))
-                        Xframerowd.Columns.Add(New DataColumn(CType(constantes.FU & registrovieo(constantes.TIPO_TARIFA), String), Type.GetType(constantes.SystemDouble)))
+                    ' below. Because tipoTarifaAnterior starts at 0, a first type id of 0 opens no columns.
+                    If registrovieo(constantes.ID_TIPO_TARIFA) <> tipoTarifaAnterior Then
+                        tablaCatalogo.Columns.Add(New DataColumn(CType(registrovieo(constantes.TIPO_TARIFA), String), Type.GetType(constantes.SystemDateTime)))
+                        tablaCatalogo.Columns.Add(New DataColumn(CType(constantes.FU & registrovieo(constantes.TIPO_TARIFA), String), Type.GetType(constantes.SystemDouble)))
                         columnaPrecioOrdenCompra = registrovieo(constantes.A_PRECIO)
                         columnaCambioOrdenCompra = constantes.FU & registrovieo(constantes.A_PRECIO)
-                        cont = CInt(registrovieo(constantes.ID_TIPO_TARIFA))
+                        tipoTarifaAnterior = CInt(registrovieo(constantes.ID_TIPO_TARIFA))
                     End If
 
                     'ahora para la columna que elija buscare el precio de orden de compra en el otro ficheros'
-                    x = Xframerowd.Select(constantes.FILTRO_REF & registrovieo(constantes.FU_REALREF))
+                    filasReferencia = tablaCatalogo.Select(constantes.FILTRO_REF & registrovieo(constantes.FU_REALREF))
 
                     ' Each reference gets one table row. The first line for a reference adds the
                     ' new row. Later lines for the same reference, under other tariff types, only
-                    ' fill that type's column pair on the existing row, and registrorowd is
+                    ' fill that type's column pair on the existing row, and registroNuevo is
                     ' dropped.
-                    If x.Length = 0 Then
+                    If filasReferencia.Length = 0 Then
                         ' The column names written here are the ones set at the last tariff type
                         ' change, so every line of one type group writes to the same pair.
-                        registrorowd(columnaPrecioOrdenCompra) = registrovieo(constantes.A_PRECIO)
-                        registrorowd(columnaCambioOrdenCompra) = registrovieo(constantes.DEVOLVERAPRECIO)
-                        Xframerowd.Rows.Add(registrorowd)
+                        registroNuevo(columnaPrecioOrdenCompra) = registrovieo(constantes.A_PRECIO)
+                        registroNuevo(columnaCambioOrdenCompra) = registrovieo(constantes.DEVOLVERAPRECIO)
+                        tablaCatalogo.Rows.Add(registroNuevo)
                     Else
-                        x(0)(columnaPrecioOrdenCompra) = registrovieo(constantes.TARIFA)
-                        x(0)(columnaCambioOrdenCompra) = registrovieo(constantes.DEVOLVERAPRECIO)
+                        filasReferencia(0)(columnaPrecioOrdenCompra) = registrovieo(constantes.TARIFA)
+                        filasReferencia(0)(columnaCambioOrdenCompra) = registrovieo(constantes.DEVOLVERAPRECIO)
                     End If
                     If _catalogItems.Contains((Trim(nombre_fabricante.ToUpper) & constantes.CARACTER_RAYA_BAJO & CType(registrovieo(constantes.A_REFERENCIA), String).ToUpper)) Then
                         hayLineasDeCatalogoConCambioDeTipoTarifa = True
@@ -260,18 +260,18 @@ Partial Public Class frmGestionCatalogos
             If CatalogDataSet.Tables(constantes.TablaTarifasCatalogo) Is Nothing = False Then
 
                 CatalogDataSet.Tables(constantes.TablaTarifasCatalogoFiltrada).Clear()
-                Dim dv As New DataView(Xframerowd)
+                Dim dv As New DataView(tablaCatalogo)
                 dv.Sort = constantes.FABRICANTE & constantes.REF
                 ' ToTable returns the rows in the view's sort order, which is how the result ends
                 ' up ordered by the FABRICANTE and REF columns.
                 Dim dt As DataTable = dv.ToTable()
-                For Each x1 As DataRow In dt.Rows
-                    CatalogDataSet.Tables(constantes.TablaTarifasCatalogoFiltrada).ImportRow(x1)
+                For Each fila As DataRow In dt.Rows
+                    CatalogDataSet.Tables(constantes.TablaTarifasCatalogoFiltrada).ImportRow(fila)
                 Next
 
             Else
 
-                Dim dv1 As New DataView(Xframerowd)
+                Dim dv1 As New DataView(tablaCatalogo)
                 dv1.Sort = constantes.FABRICANTE & constantes.REF
                 Dim dt1 As DataTable = dv1.ToTable()
                 CatalogDataSet.Tables.Add(dt1)
