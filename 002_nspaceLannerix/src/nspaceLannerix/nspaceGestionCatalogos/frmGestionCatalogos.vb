@@ -229,7 +229,7 @@ Namespace nspaceLannerix.nspaceGestionCatalogos
         ''' folder, with one grid row per manufacturer.
         ''' </summary>
         Private Sub LoadManufacturerTariffs(ByVal v_pnlFabricantes As panelTarifasFabricantes)
-            Dim v_sSelect1() As DataRow
+            Dim v_drFilasFabricante() As DataRow
 
             Dim v_sCodigo As String = String.Empty
             Dim v_sCodigoOculto As String = String.Empty
@@ -322,15 +322,15 @@ Namespace nspaceLannerix.nspaceGestionCatalogos
 
                         ' The first row for a manufacturer creates its grid row; later rows for
                         ' the same manufacturer only fill their code columns on that existing row.
-                        v_sSelect1 = v_tblTemp.Select(CStr("Fabricante = " & Registro(1)))
-                        If v_sSelect1.Length = 0 Then
+                        v_drFilasFabricante = v_tblTemp.Select(CStr("Fabricante = " & Registro(1)))
+                        If v_drFilasFabricante.Length = 0 Then
                             drFila(v_sCodigo) = Registro(7)
                             drFila(v_sCodigoOculto) = Registro(catOrden)
 
                             v_tblTemp.Rows.Add(drFila)
                         Else
-                            v_sSelect1(0)(v_sCodigo) = Registro(5)
-                            v_sSelect1(0)(v_sCodigoOculto) = Registro(catOrden)
+                            v_drFilasFabricante(0)(v_sCodigo) = Registro(5)
+                            v_drFilasFabricante(0)(v_sCodigoOculto) = Registro(catOrden)
                         End If
                     End If
                 Next
@@ -354,22 +354,22 @@ Namespace nspaceLannerix.nspaceGestionCatalogos
         ''' message box. Any exception counts as no data.
         ''' </summary>
         Private Function HasLoadedData() As Boolean
-            Dim SeRealizoConexion As Boolean = True
+            Dim HayDatos As Boolean = True
 
             Try
                 If CatalogDataSet.Tables.Count = 0 Then
-                    SeRealizoConexion = False
+                    HayDatos = False
                 ElseIf CatalogDataSet.Tables.Item(tblFabricantes) Is Nothing Then
-                    SeRealizoConexion = False
+                    HayDatos = False
                 ElseIf CatalogDataSet.Tables(tblFabricantes).Rows.Count = 0 Then
-                    SeRealizoConexion = False
+                    HayDatos = False
                 End If
 
-                If SeRealizoConexion = False Then
+                If HayDatos = False Then
                     Msg("No se han encontrado catálogos de tarifas en la siguiente ruta: ", cteAdvertenciaTitulo, botones.OKOnly, iconos.Alerta, tipoMsg.msgGeneral, "", 0, True)
                 End If
 
-                Return SeRealizoConexion
+                Return HayDatos
             Catch ex As Exception
                 escribirFicheroLog("MODULO -> " & "Sub cargarListaFabricantesCatalogosEntidades" & " PROCEDIMIENTO -> " & ex.TargetSite.Name & vbTab & ex.ToString)
                 Return False
