@@ -85,14 +85,14 @@ Partial Public Class frmGestionCatalogos
     ''' </summary>
     Private Function CreateComboColumn(ByVal dataPropertyName As String) As DataGridViewComboBoxColumn
 
-        Dim colText As New DataGridViewComboBoxColumn()
-        colText.DataPropertyName = dataPropertyName
-        colText.Name = dataPropertyName
-        colText.HeaderText = dataPropertyName
-        colText.DropDownWidth() = 50
-        colText.Width = 50
-        colText.FlatStyle = FlatStyle.Flat
-        Return colText
+        Dim comboColumn As New DataGridViewComboBoxColumn()
+        comboColumn.DataPropertyName = dataPropertyName
+        comboColumn.Name = dataPropertyName
+        comboColumn.HeaderText = dataPropertyName
+        comboColumn.DropDownWidth() = 50
+        comboColumn.Width = 50
+        comboColumn.FlatStyle = FlatStyle.Flat
+        Return comboColumn
     End Function
 
     ''' <summary>
@@ -239,7 +239,7 @@ Partial Public Class frmGestionCatalogos
     End Sub
 
 
-    Private _isDirty As Boolean
+    Private _isMouseDown As Boolean
     Private _isDragging As Boolean
     Private _dragStartX As Integer
     Private _dragStartY As Integer
@@ -249,13 +249,13 @@ Partial Public Class frmGestionCatalogos
     ''' </summary>
     Private Sub HandlePanelMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel7.MouseDown
 
-        _isDirty = True
+        _isMouseDown = True
 
     End Sub
 
     Private Sub HandlePanelMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel7.MouseUp
 
-        _isDirty = False
+        _isMouseDown = False
         _isDragging = False
 
     End Sub
@@ -264,7 +264,7 @@ Partial Public Class frmGestionCatalogos
     Private Sub HandlePanelMouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel7.MouseMove
 
 
-        If _isDirty = True Then
+        If _isMouseDown = True Then
             ' The origin is captured once per press and cleared again by mouse up.
             If Not _isDragging Then
                 _isDragging = True
