@@ -167,7 +167,7 @@ Namespace nspaceLannerix.nspaceGestionCatalogos
                     ' before the new one is inserted, so only one record is left.
                     Case Else
                         borrarRegistroTablaPreferencias(cteGG_tarifa)
-                        insertarRegistroTablaPreferencias(cteGG_tarifa, "1")
+                        insertarRegistroTablaPreferencias(cteGG_tarifa, constantes.PREFERENCIAS_TARIFA1)
                         gg_tarifa = 1
                         DirectCast(DirectCast(Me.TableLayoutPanel1.Controls.Item(0), panelTarifasFabricantes).ManufacturerGrid.Controls.Item(sqlTF_sMox), CheckBox).Checked = True
                         _pageIndex = 1
