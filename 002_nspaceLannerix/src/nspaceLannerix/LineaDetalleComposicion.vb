@@ -16,7 +16,7 @@ Public Class LineaDetalleComposicion
 
     Private Sub Despliegue(sender As Object, e As EventArgs) Handles PictureBox12.Click
         Try
-            Dim contoleado As Boolean = False
+            Dim expandido As Boolean = False
             ' The row height is multiplied by the number of sub-lines, so a 27-pixel row with 3
             ' sub-lines becomes 27 + 27*3 = 108 pixels.
             If PictureBox12.Tag = "CONTRAER" Then
@@ -25,7 +25,7 @@ Public Class LineaDetalleComposicion
 
                 PictureBox12.Image = ImageList12.Images(1)
                 PictureBox12.Tag = "EXPANDIR"
-                contoleado = True
+                expandido = True
 
             Else
                 'Resize
@@ -50,7 +50,7 @@ Public Class LineaDetalleComposicion
 
                 PictureBox12.Image = ImageList12.Images(0)
                 PictureBox12.Tag = "EXPANDIR"
-                contoleado = False
+                expandido = False
 
             End If
         Catch ex As Exception

@@ -16,7 +16,7 @@ Public Class LineaDetalleComposicionPedidos
 
     Private Sub PictureBox1_Click(sender As Object, e As EventArgs) Handles PictureBox1.Click
         Dim ld As LineaDetalleGruposPedidos
-        Dim wrapped As Boolean = False
+        Dim expanded As Boolean = False
 
         Try
             If PictureBox1.Tag = "min" Then
@@ -25,7 +25,7 @@ Public Class LineaDetalleComposicionPedidos
                 Me.Height += Me.Height * TableLayoutPanel2.Controls.Count
                 PictureBox1.Image = ImageList1.Images.Item(1)
                 PictureBox1.Tag = "max"
-                wrapped = True
+                expanded = True
             Else
                 ' 27 is the designer height of one row, so only the main line stays visible.
                 Me.Height = 27
@@ -46,7 +46,7 @@ Public Class LineaDetalleComposicionPedidos
                 PictureBox1.Image = ImageList1.Images.Item(0)
                 PictureBox1.Tag = "min"
 
-                wrapped = False
+                expanded = False
             End If
         Catch ex As Exception
         End Try
