@@ -42,7 +42,7 @@ Public Class LineaDetalleElementosGrupos
         End If
     End Sub
 
-    Private Sub txtLines_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtLineaCantidad.KeyPress
+    Private Sub txtLineaCantidad_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtLineaCantidad.KeyPress
 
         ' Accepts '/' through ':' (the digits plus '/' and ':') and backspace; every other key is
         ' swallowed.
@@ -54,7 +54,7 @@ Public Class LineaDetalleElementosGrupos
 
     End Sub
 
-    Private Sub txtPrecio_Dto_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtLineaPrecio.KeyPress
+    Private Sub txtLineaPrecio_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtLineaPrecio.KeyPress
 
         Try
 
@@ -88,7 +88,7 @@ Public Class LineaDetalleElementosGrupos
 
     End Sub
 
-    Private Sub txtMedicion_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtLineaDto.KeyPress
+    Private Sub txtLineaDto_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtLineaDto.KeyPress
 
         ' '+' through ':' covers + , - . / the digits and ':'; the separate "+" and "/" tests fall
         ' inside that range.
