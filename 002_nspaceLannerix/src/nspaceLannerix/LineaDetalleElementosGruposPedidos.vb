@@ -5,7 +5,7 @@ Namespace nspaceLannerix
 ''' </summary>
 Public Class LineaDetalleElementosGruposPedidos
 
-    Private seleccionada As Boolean = False
+    Private solo_lectura As Boolean = False
 
     ''' <summary>
     ''' Each field starts out holding its own name as text until the owner assigns a value.
@@ -62,7 +62,7 @@ Public Class LineaDetalleElementosGruposPedidos
     ''' unlock the row again.
     ''' </summary>
     Private Sub LineaDetalleElementosGruposPedidos_Load(sender As Object, e As EventArgs) Handles Me.Load
-        If seleccionada = True Then
+        If solo_lectura = True Then
             Me.ChkEspecial.Enabled = False
             Me.TxtLineaRes.ReadOnly = True
             Me.TxtLineaCantidad.ReadOnly = True
