@@ -4,7 +4,7 @@ Public Class LineaDetalleElementosPedidos
     ''' <summary>
     ''' When True, the Load handler makes the row read-only.
     ''' </summary>
-    Dim lg_modiEspecial As Boolean = False
+    Dim solo_lectura As Boolean = False
 
     Public id As String = ""
     Public codigo_fabricante As String = ""
@@ -73,7 +73,7 @@ Public Class LineaDetalleElementosPedidos
     Public orden_linea As Integer = 0
     Private Sub LineaDetalleElementosPedidos_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' The lock is applied only once, on Load, so the flag must be set before the row is shown.
-        If lg_modiEspecial Then
+        If solo_lectura Then
             Me.BorrarCheckBox.Enabled = False
             Me.EspecialCheckBox.Enabled = False
             Me.RefTextBox.ReadOnly = True
@@ -150,7 +150,7 @@ Public Class LineaDetalleElementosPedidos
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub CtrRef(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DtoTextBox.KeyPress
+    Private Sub DtoTextBox_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DtoTextBox.KeyPress
         ' The range "+" to ":" already covers + , - . / the digits and ":", so the extra "+" and
         ' "/" tests admit nothing new; Backspace is the only control key let through.
         If (e.KeyChar >= "+"c And e.KeyChar <= ":"c) Or e.KeyChar = ControlChars.Back Or e.KeyChar = "+"c Or e.KeyChar = "/"c Then
