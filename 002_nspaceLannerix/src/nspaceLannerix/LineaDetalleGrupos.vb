@@ -9,7 +9,7 @@ Namespace nspaceLannerix
 ''' for numElem sub-lines.
 ''' </summary>
 Public Class LineaDetalleGrupos
-    Dim _modelo_sl As Boolean = False
+    Dim solo_lectura As Boolean = False
 
     'Atributos
     Public numElem As Integer = 0
@@ -90,14 +90,14 @@ Public Class LineaDetalleGrupos
     ''' </summary>
     Public Sub New(ByVal p_solo_lectura As Boolean)
         InitializeComponent()
-        Me._modelo_sl = p_solo_lectura
+        Me.solo_lectura = p_solo_lectura
     End Sub
 
     Private Sub LineaDetalleGrupos_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' This replaces the designer tooltip with the translated text.
         ToolTip1.SetToolTip(btnNoActualizar, traducir("Volver a calcular precio ejecutando la fórmula de la ref."))
 
-        If Me._modelo_sl Then
+        If Me.solo_lectura Then
             chkBorrar.Enabled = False
             chkEspecial.Enabled = False
             txtLineaRef.ReadOnly = True
