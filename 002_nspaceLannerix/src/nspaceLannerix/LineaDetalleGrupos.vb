@@ -205,7 +205,7 @@ Public Class LineaDetalleGrupos
     Private Sub txtLineaDto_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtLineaDto.KeyPress
         Select Case e.KeyChar
             ' Both comma and dot are accepted so either decimal separator can be typed.
-            Case Microsoft.VisualBasic.ChrW(48) To Microsoft.VisualBasic.ChrW(57), Microsoft.VisualBasic.ChrW(8), ","c, "."c
+            Case Microsoft.VisualBasic.ChrW(48) To Microsoft.VisualBasic.ChrW(57), ControlChars.Back, ","c, "."c
                 e.Handled = False
                 Exit Select
             Case Else
@@ -216,7 +216,7 @@ Public Class LineaDetalleGrupos
     Private Sub txtLineaIncrementoEspecial_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtLineaIncrementoEspecial.KeyPress
         Select Case e.KeyChar
             ' The minus sign is allowed so a negative increment can be entered.
-            Case Microsoft.VisualBasic.ChrW(48) To Microsoft.VisualBasic.ChrW(57), Microsoft.VisualBasic.ChrW(8), ","c, "."c, "-"c
+            Case Microsoft.VisualBasic.ChrW(48) To Microsoft.VisualBasic.ChrW(57), ControlChars.Back, ","c, "."c, "-"c
                 e.Handled = False
                 Exit Select
             Case Else
@@ -226,7 +226,7 @@ Public Class LineaDetalleGrupos
     End Sub
     Private Sub txtLineaIncrementoEspecialMoneda_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtLineaIncrementoEspecialMoneda.KeyPress
         Select Case e.KeyChar
-            Case Microsoft.VisualBasic.ChrW(48) To Microsoft.VisualBasic.ChrW(57), Microsoft.VisualBasic.ChrW(8), ","c, "."c, "-"c
+            Case Microsoft.VisualBasic.ChrW(48) To Microsoft.VisualBasic.ChrW(57), ControlChars.Back, ","c, "."c, "-"c
                 e.Handled = False
                 Exit Select
             Case Else
@@ -236,7 +236,7 @@ Public Class LineaDetalleGrupos
     End Sub
     Private Sub txtLineaImportePunto_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtLineaImportePunto.KeyPress
         Select Case e.KeyChar
-            Case Microsoft.VisualBasic.ChrW(48) To Microsoft.VisualBasic.ChrW(57), Microsoft.VisualBasic.ChrW(8), ","c, "."c
+            Case Microsoft.VisualBasic.ChrW(48) To Microsoft.VisualBasic.ChrW(57), ControlChars.Back, ","c, "."c
                 e.Handled = False
                 Exit Select
             Case Else
@@ -246,7 +246,7 @@ Public Class LineaDetalleGrupos
     End Sub
     Private Sub txtLineaPrecio_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtLineaPrecio.KeyPress
         Select Case e.KeyChar
-            Case Microsoft.VisualBasic.ChrW(48) To Microsoft.VisualBasic.ChrW(57), Microsoft.VisualBasic.ChrW(8), ","c, "."c
+            Case Microsoft.VisualBasic.ChrW(48) To Microsoft.VisualBasic.ChrW(57), ControlChars.Back, ","c, "."c
                 e.Handled = False
                 Exit Select
             Case Else

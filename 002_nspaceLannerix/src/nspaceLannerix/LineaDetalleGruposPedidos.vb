@@ -116,8 +116,8 @@ Public Class LineaDetalleGruposPedidos
 
 	End Sub
 	Private Sub txtLineaCantidad_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles LineaCantidad.KeyPress
-		' Chr(8) is backspace, so deleting still works.
-		If (e.KeyChar >= "/" And e.KeyChar <= ":") Or e.KeyChar = Chr(8) Then
+		' Backspace is accepted too, so deleting still works.
+		If (e.KeyChar >= "/" And e.KeyChar <= ":") Or e.KeyChar = ControlChars.Back Then
 			e.Handled = False
 		Else
 			e.Handled = True
@@ -127,7 +127,7 @@ Public Class LineaDetalleGruposPedidos
 		Try
 			' gg_soloEnteros switches the price field to digits only, with no separator.
 			If gg_soloEnteros Then
-				If (e.KeyChar >= "0" And e.KeyChar <= "9") Or e.KeyChar = Chr(8) Then
+				If (e.KeyChar >= "0" And e.KeyChar <= "9") Or e.KeyChar = ControlChars.Back Then
 					e.Handled = False
 				Else
 					e.Handled = True
@@ -137,7 +137,7 @@ Public Class LineaDetalleGruposPedidos
 				If e.KeyChar = gg_separadorDecimal And LineaPrecio.Text.IndexOf(gg_separadorDecimal) > 0 Then
 					e.Handled = True
 				Else
-					If (e.KeyChar >= "0" And e.KeyChar <= "9") Or e.KeyChar = Chr(8) Or e.KeyChar = gg_separadorDecimal Then
+					If (e.KeyChar >= "0" And e.KeyChar <= "9") Or e.KeyChar = ControlChars.Back Or e.KeyChar = gg_separadorDecimal Then
 						e.Handled = False
 					Else
 						e.Handled = True
@@ -146,12 +146,12 @@ Public Class LineaDetalleGruposPedidos
 			End If
 		Catch ex As Exception
 			' The error is only logged; if it happens before Handled is set, the key is accepted.
-			DataLayer.DL_General.escribirFicheroLog("LineaDetalleGruposPedidos.vb." & ex.TargetSite.Name & Chr(13) & ex.ToString)
+			DataLayer.DL_General.escribirFicheroLog("LineaDetalleGruposPedidos.vb." & ex.TargetSite.Name & ControlChars.Cr & ex.ToString)
 		End Try
 	End Sub
 	Private Sub txtLineaDto_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles LineaDto.KeyPress
 		' The range + to : admits + , - . / the digits and :.
-		If (e.KeyChar >= "+" And e.KeyChar <= ":") Or e.KeyChar = Chr(8) Or e.KeyChar = Chr(43) Or e.KeyChar = Chr(47) Then
+		If (e.KeyChar >= "+" And e.KeyChar <= ":") Or e.KeyChar = ControlChars.Back Or e.KeyChar = Chr(43) Or e.KeyChar = Chr(47) Then
 			e.Handled = False
 		Else
 			e.Handled = True

@@ -6,13 +6,13 @@ Public Class LineaEntregaCuenta
     Public g_id_promocion As Integer = 0
 
     ''' <summary>
-    ''' Backspace (Chr(8)) is always let through. In integer mode only digits are accepted.
+    ''' Backspace is always let through. In integer mode only digits are accepted.
     ''' Otherwise digits and a single decimal separator are accepted.
     ''' </summary>
     Private Sub campoNumerico_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtLineaImporte.KeyPress
         If AppGlobals.AppData.gg_soloEnteros Then
             ' "And" binds tighter than "Or", so this reads as (digit) Or backspace.
-            If e.KeyChar >= "0"c And e.KeyChar <= "9"c Or e.KeyChar = Chr(8) Then
+            If e.KeyChar >= "0"c And e.KeyChar <= "9"c Or e.KeyChar = ControlChars.Back Then
                 e.Handled = False
             Else
                 e.Handled = True
@@ -22,7 +22,7 @@ Public Class LineaEntregaCuenta
             ' separator.
             If e.KeyChar = AppGlobals.AppData.gg_separadorDecimal And txtLineaImporte.Text.IndexOf(AppGlobals.AppData.gg_separadorDecimal) >= 0 Then
                 e.Handled = True
-            ElseIf e.KeyChar >= "0"c And e.KeyChar <= "9"c Or e.KeyChar = Chr(8) Or e.KeyChar = AppGlobals.AppData.gg_separadorDecimal Then
+            ElseIf e.KeyChar >= "0"c And e.KeyChar <= "9"c Or e.KeyChar = ControlChars.Back Or e.KeyChar = AppGlobals.AppData.gg_separadorDecimal Then
                 e.Handled = False
             Else
                 e.Handled = True

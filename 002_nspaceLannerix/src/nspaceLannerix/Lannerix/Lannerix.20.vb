@@ -23,7 +23,7 @@ Partial Public Class Lannerix
 
         Try
 
-            If e.KeyChar = Chr(13) Then
+            If e.KeyChar = ControlChars.Cr Then
                 ' creamos un dataset
                 Dim dt_cliente As New DataSet
 
@@ -120,7 +120,7 @@ Partial Public Class Lannerix
 
         Try
 
-            If e.KeyChar = Chr(13) Then
+            If e.KeyChar = ControlChars.Cr Then
                 ' creamos un dataset
                 Dim dt_informeComercial As New DataSet
                 ' fijamos sobre que tabla se van a realizar los cambios
@@ -220,7 +220,7 @@ Partial Public Class Lannerix
 
         Try
 
-            If e.KeyChar = Chr(13) Then
+            If e.KeyChar = ControlChars.Cr Then
 
 
                 Dim dt_comercial As New DataSet
@@ -320,7 +320,7 @@ Partial Public Class Lannerix
     ' DESCRIPCIÓN: Evento lanzado cuando se pulsa una tecla. Este evento se controla para que solo se puedan introducir numeros, barra, dos puntos y la tecla borrar hacia atrás.
     '--------------------------------------------------------------------------------------------------------------------------------------
     Private Sub DigitsAndSlashKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
-        If Not (e.KeyChar >= Chr(47) And e.KeyChar <= Chr(58) Or e.KeyChar = Chr(8)) Then
+        If Not (e.KeyChar >= Chr(47) And e.KeyChar <= Chr(58) Or e.KeyChar = ControlChars.Back) Then
             e.Handled = True
             Return
         End If
@@ -335,7 +335,7 @@ Partial Public Class Lannerix
     '--------------------------------------------------------------------------------------------------------------------------------------
     Private Sub NumberKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
 
-        If Not (e.KeyChar >= Chr(43) And e.KeyChar <= Chr(58) Or e.KeyChar = Chr(8) _
+        If Not (e.KeyChar >= Chr(43) And e.KeyChar <= Chr(58) Or e.KeyChar = ControlChars.Back _
             Or e.KeyChar = Chr(43) Or e.KeyChar = Chr(47)) Then
             e.Handled = True
             Return
@@ -351,7 +351,7 @@ Partial Public Class Lannerix
     '--------------------------------------------------------------------------------------------------------------------------------------
     Private Sub NumberFilterKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
 
-        If Not (e.KeyChar >= Chr(43) And e.KeyChar <= Chr(58) Or e.KeyChar = Chr(8) _
+        If Not (e.KeyChar >= Chr(43) And e.KeyChar <= Chr(58) Or e.KeyChar = ControlChars.Back _
             Or e.KeyChar = Chr(43) Or e.KeyChar = Chr(47)) Then
             e.Handled = True
             Return
