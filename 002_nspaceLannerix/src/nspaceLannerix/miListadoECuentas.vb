@@ -11,7 +11,7 @@ Public Class miListadoECuentas
     ''' 0x100 is WM_KEYDOWN, so only key-down messages are handled here and all other messages pass
     ''' straight through.
     ''' </summary>
-    Private m_msgWParam As Integer = &H100
+    Private m_keyDownMessage As Integer = &H100
 
     Protected Overrides Function ProcessCmdKey(ByRef p_msg As Message, ByVal keydata As Keys) As Boolean
         Try
@@ -19,7 +19,7 @@ Public Class miListadoECuentas
             ' gets normal handling.
             If frmEntregasCuenta.LockOwner.Trim.Length > 0 Then Exit Function
 
-            If p_msg.Msg = m_msgWParam Then
+            If p_msg.Msg = m_keyDownMessage Then
                 If keydata = Keys.Return Then
                     If frmEntregasCuenta.ActiveInstance.Owner IsNot Nothing AndAlso frmEntregasCuenta.ActiveInstance.Owner.GetType.Name.Trim.ToUpper = "LANNERIX" AndAlso gg_id_cliente <> -1 Then
                         ' Stored one-based: SelectedIndex 0 becomes 1, and no selection (-1)
