@@ -1,14 +1,14 @@
 Namespace nspaceLannerix
 Public Class panelTarifasFabricantes
-    Dim mnuForma As Boolean = False
+    Dim enterPulsado As Boolean = False
     Private Sub dgFabricantes_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles dgFabricantes.EditingControlShowing
 
         If dgFabricantes.CurrentCell.ColumnIndex = 3 And e.Control IsNot Nothing Then
 
             ' The cast throws unless column 3 edits with a TextBox.
-            Dim Entero As TextBox = CType(e.Control, TextBox)
-            AddHandler Entero.KeyDown, AddressOf ComprobarForma
-            AddHandler Entero.KeyPress, AddressOf SoloForma
+            Dim txtEdicion As TextBox = CType(e.Control, TextBox)
+            AddHandler txtEdicion.KeyDown, AddressOf ComprobarForma
+            AddHandler txtEdicion.KeyPress, AddressOf SoloForma
         End If
 
     End Sub
@@ -16,7 +16,7 @@ Public Class panelTarifasFabricantes
 
     Private Sub ComprobarForma(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
 
-        If e.KeyCode = Keys.Enter Then mnuForma = True
+        If e.KeyCode = Keys.Enter Then enterPulsado = True
 
     End Sub
 
@@ -25,8 +25,8 @@ Public Class panelTarifasFabricantes
 
         ' KeyDown precedes KeyPress, so only the character right after Enter is swallowed, then
         ' the flag resets.
-        e.Handled = mnuForma
-        mnuForma = False
+        e.Handled = enterPulsado
+        enterPulsado = False
 
     End Sub
 
