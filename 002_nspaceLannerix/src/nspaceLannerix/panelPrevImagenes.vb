@@ -60,13 +60,13 @@ Public Class panelPrevImagenes
                 gg_cnLanneRix.Open()
             End If
 
-            Dim cmd1 As OleDb.OleDbCommand
+            Dim cmd As OleDb.OleDbCommand
             Dim entrada As Integer
-            cmd1 = gg_cnLanneRix.CreateCommand
+            cmd = gg_cnLanneRix.CreateCommand
             ' A Nothing name is sent as an empty string.
-            cmd1.Parameters.Add(New OleDb.OleDbParameter("@nombre", OleDb.OleDbType.VarChar)).Value = If(nombre, "")
-            cmd1.CommandText = "select count(*) from archivos where id_presupuesto=" & id_presupuesto & " and nombre=@nombre"
-            entrada = cmd1.ExecuteScalar
+            cmd.Parameters.Add(New OleDb.OleDbParameter("@nombre", OleDb.OleDbType.VarChar)).Value = If(nombre, "")
+            cmd.CommandText = "select count(*) from archivos where id_presupuesto=" & id_presupuesto & " and nombre=@nombre"
+            entrada = cmd.ExecuteScalar
             ' An image with no row for this budget and name is not saved yet, so there is nothing
             ' to update.
             If entrada = 0 Then
@@ -74,8 +74,8 @@ Public Class panelPrevImagenes
                 Exit Sub
             End If
 
-            cmd1.CommandText = "update archivos set imprimir=" & chkImprimir.Checked & " where id_presupuesto=" & id_presupuesto & " and nombre=@nombre"
-            cmd1.ExecuteNonQuery()
+            cmd.CommandText = "update archivos set imprimir=" & chkImprimir.Checked & " where id_presupuesto=" & id_presupuesto & " and nombre=@nombre"
+            cmd.ExecuteNonQuery()
 
         Catch ex As Exception
             DataLayer.DL_General.escribirFicheroLog("Error en " & ex.TargetSite.Name & vbTab & ex.ToString)
