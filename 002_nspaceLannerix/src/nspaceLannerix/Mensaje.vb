@@ -63,7 +63,7 @@ Public Class Mensaje
         Try
             'Botones:
             Select Case botonesMsg
-                Case 0
+                Case DL_General.botones.OKCancel
                     btn1.Text = "Cancelar"
                     btn1.Name = "Cancelar"
                     ' Only case 0 changes DialogResult. In the other cases btn1 returns No and
@@ -71,31 +71,31 @@ Public Class Mensaje
                     btn1.DialogResult = Windows.Forms.DialogResult.Cancel
                     btn2.Text = "OK"
                     btn2.Name = "Ok"
-                Case 1
+                Case DL_General.botones.OKOnly
                     btn1.Text = "OK"
                     btn1.Name = "Ok"
                     btn2.Visible = False
-                Case 2
+                Case DL_General.botones.YesNo
                     btn1.Text = "Cancelar"
                     btn1.Name = "Cancelar"
                     btn2.Text = "Si"
-                Case 3 'Cuando se producen distintos fallos. En el formulario de error de programa
+                Case DL_General.botones.RetryCancel 'Cuando se producen distintos fallos. En el formulario de error de programa
                     btn1.Text = "Enviar error"
                     btn1.Name = "EnviarError"
                     btn2.Text = "Reintentar"
                     btn2.Name = "Reintentar"
-                Case 4 'Cuando se ha actualizado distintos elementos y se necesita reiniciar el programa.
+                Case DL_General.botones.ActualizarCancelar 'Cuando se ha actualizado distintos elementos y se necesita reiniciar el programa.
                     btn1.Text = "Actualizar"
                     btn1.Name = "Actualizar"
                     btn2.Text = "Cancelar"
                     btn2.Name = "Cancelar"
-                Case 5
+                Case DL_General.botones.Ninguno
                     btn1.Visible = False
                     btn2.Visible = False
             End Select
 
             Select Case tipoMsg
-                Case 0
+                Case DL_General.tipoMsg.msgGeneral
                     txtInfo.Visible = False            'CON ICONO
                     lblTextoMsg.Font = New Font("Calibri", 9)
                     If altoForm > 0 Then
@@ -103,7 +103,7 @@ Public Class Mensaje
                     Else
                         Me.Height = 140
                     End If
-                Case 1
+                Case DL_General.tipoMsg.msgConCajaInfo
                     txtInfo.Visible = True             'CON INFORMACION
                     If altoForm > 0 Then
                         Me.Height = altoForm
@@ -133,12 +133,12 @@ Public Class Mensaje
             ' Nothing textoinfo throws here and only gets logged.
             If textoinfo.IndexOf("$") <> -1 Then
                 Dim informacion() As String = textoinfo.Split("·")
-                Dim items As String
-                For Each items In informacion
-                    If items.IndexOf("^") <> -1 Then
-                        txtInfo.InsertLink(items)
+                Dim parte As String
+                For Each parte In informacion
+                    If parte.IndexOf("^") <> -1 Then
+                        txtInfo.InsertLink(parte)
                     Else
-                        txtInfo.SelectedText = items
+                        txtInfo.SelectedText = parte
                     End If
                 Next
                 ' Moves the caret back to the start after the inserts.
@@ -207,24 +207,24 @@ Public Class Mensaje
     Private Sub mostrarVentanaCarpeta(ByVal sender As Object, ByVal _
                                       e As System.Windows.Forms.
                                           LinkClickedEventArgs) Handles txtInfo.LinkClicked
-        Dim patch As String = ""
+        Dim ruta As String = ""
         Try
             If e IsNot Nothing Then
-                patch = e.LinkText
+                ruta = e.LinkText
                 ' The file picked in the dialog is not used.
-                If IO.Directory.Exists(patch) Then
-                    OpenFileDialog1.InitialDirectory = patch
+                If IO.Directory.Exists(ruta) Then
+                    OpenFileDialog1.InitialDirectory = ruta
                     OpenFileDialog1.Filter = "Archivos xls|*.xls?|mdb|*.mdb"
                     OpenFileDialog1.FileName = ""
                     OpenFileDialog1.ShowDialog()
                 Else 'Si el numero del link es de una subfuncion de error
-                    Dim x As New frmMostrarFuncionError
+                    Dim frmFuncionError As New frmMostrarFuncionError
                     ' Any link that is not an existing folder must read "Info=N", with N counted
                     ' from 1. For example "Info=3" shows gg_funciones_error(2). A non-numeric or
                     ' out-of-range N throws, the empty Catch swallows it, and nothing is shown.
-                    Dim a As String = patch.Replace("Info=", "").Trim
-                    x.rtbFuncion.Text = AppGlobals.AppData.gg_funciones_error(CInt(a) - 1)
-                    x.ShowDialog()
+                    Dim numeroFuncion As String = ruta.Replace("Info=", "").Trim
+                    frmFuncionError.rtbFuncion.Text = AppGlobals.AppData.gg_funciones_error(CInt(numeroFuncion) - 1)
+                    frmFuncionError.ShowDialog()
                 End If
             End If
 
