@@ -641,7 +641,7 @@ Partial Public Class Lannerix
                                 AddHandler SharedState.gg_ldElementos.ChkEspecial.CheckedChanged, AddressOf chkControl_CheckStateChanged
                                 AddHandler SharedState.gg_ldElementos.ChkBorrar.CheckStateChanged, AddressOf chkControl_CheckStateChanged
 
-                                AddHandler SharedState.gg_ldElementos.KeyPress, AddressOf OnLineKeyPress2
+                                AddHandler SharedState.gg_ldElementos.KeyPress, AddressOf OnElementLineKeyPress
 
                                 ' Incremented before the Add, so the first nested line goes to row
                                 ' 1.
@@ -678,7 +678,7 @@ Partial Public Class Lannerix
                                 AddHandler SharedState.gg_ldElementos.ChkEspecial.CheckedChanged, AddressOf chkControl_CheckStateChanged
                                 AddHandler SharedState.gg_ldElementos.ChkBorrar.CheckStateChanged, AddressOf chkControl_CheckStateChanged
 
-                                AddHandler SharedState.gg_ldElementos.KeyPress, AddressOf OnLineKeyPress2
+                                AddHandler SharedState.gg_ldElementos.KeyPress, AddressOf OnElementLineKeyPress
                                 ' The 3-pixel bottom margin spaces consecutive rows in LayoutGrid.
                                 ' Groups and compositions use the same margin.
                                 SharedState.gg_ldElementos.Margin = New Padding(0, 0, 0, 3)
@@ -1163,7 +1163,7 @@ Partial Public Class Lannerix
                             AddHandler SharedState.gg_ldElementos.ChkEspecial.CheckedChanged, AddressOf chkControl_CheckStateChanged
                             AddHandler SharedState.gg_ldElementos.ChkBorrar.CheckStateChanged, AddressOf chkControl_CheckStateChanged
 
-                            AddHandler SharedState.gg_ldElementos.KeyPress, AddressOf OnLineKeyPress2
+                            AddHandler SharedState.gg_ldElementos.KeyPress, AddressOf OnElementLineKeyPress
                             SharedState.gg_ldElementos.Margin = New Padding(0, 0, 0, 3)
                             controles(controles.Length - 1) = SharedState.gg_ldElementos
                             ReDim Preserve controles(controles.Length)

@@ -220,7 +220,7 @@ Partial Public Class Lannerix
     ''' <summary>
     ''' Enter on a line asks for confirmation, and answering no leaves the line untouched.
     ''' </summary>
-    Friend Sub OnLineKeyPress2(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Friend Sub OnElementLineKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Try
             If e.KeyChar = Chr(Keys.Enter) Then
                 '-------------------------------------------------------------------------

@@ -457,7 +457,7 @@ Partial Public Class Lannerix
             AddHandler gg_ldElementos.ChkEspecial.CheckedChanged, AddressOf chkControl_CheckStateChanged
             AddHandler gg_ldElementos.ChkBorrar.CheckStateChanged, AddressOf chkControl_CheckStateChanged
             ' KeyPress is attached to the line control itself, not to a text box.
-            AddHandler gg_ldElementos.KeyPress, AddressOf OnLineKeyPress2
+            AddHandler gg_ldElementos.KeyPress, AddressOf OnElementLineKeyPress
 
 
             ' Handlers are attached once because the control is newly created on every call.
