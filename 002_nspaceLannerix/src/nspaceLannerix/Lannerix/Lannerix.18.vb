@@ -312,47 +312,47 @@ Partial Public Class Lannerix
         _selectedGroupId = cbEjecucion.SelectedValue.ToString()
     End Sub
 
-    Private Sub OnField3TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        _cachedField3 = NotesTextBox.Text
+    Private Sub CacheNotesText(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        _cachedNotesText = NotesTextBox.Text
     End Sub
 
-    Private Sub OnField4TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CachePlanPresText(ByVal sender As System.Object, ByVal e As System.EventArgs)
         _cachedClient = txtPlanPres.Text
     End Sub
 
-    Private Sub OnField5TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        _cachedField5 = dtpFechaPresup.Text
+    Private Sub CacheFechaPresupText(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        _cachedFechaPresupText = dtpFechaPresup.Text
     End Sub
 
-    Private Sub OnField6TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        _cachedField6 = SearchTextBox.Text
+    Private Sub CacheSearchText(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        _cachedSearchText = SearchTextBox.Text
     End Sub
 
-    Private Sub OnField7TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CachePhoneText(ByVal sender As System.Object, ByVal e As System.EventArgs)
         BudgetCode = PhoneTextBox.Text
     End Sub
 
-    Private Sub OnField8TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        _cachedField8 = txtPieInformacion2.Text
+    Private Sub CachePieInformacion2Text(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        _cachedPieInformacion2Text = txtPieInformacion2.Text
     End Sub
 
-    Private Sub OnField9TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CachePieConcepExtra2Text(ByVal sender As System.Object, ByVal e As System.EventArgs)
         _cachedDescription = txtPieConcepExtra2.Text
     End Sub
 
-    Private Sub OnField10TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        _cachedField10 = NameTextBox.Text
+    Private Sub CacheNameText(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        _cachedNameText = NameTextBox.Text
     End Sub
 
-    Private Sub OnField11TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        _cachedField11 = DatePicker.Text
+    Private Sub CacheDatePickerText(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        _cachedDatePickerText = DatePicker.Text
     End Sub
 
-    Private Sub OnField14TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CacheCodeBoxText(ByVal sender As System.Object, ByVal e As System.EventArgs)
         _cachedCatalog = CodeBox.Text
     End Sub
 
-    Private Sub OnField15TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CacheValueBoxText(ByVal sender As System.Object, ByVal e As System.EventArgs)
         PreviousDiscount = ValueBox.Text
     End Sub
 

@@ -89,8 +89,8 @@ Partial Public Class Lannerix
 
             Dim dsComercial As New DataSet
 
-            ' The lookup and the save are skipped while the code still equals _cachedField3.
-            If _cachedField3 = NotesTextBox.Text Then Exit Sub
+            ' The lookup and the save are skipped while the code still equals _cachedNotesText.
+            If _cachedNotesText = NotesTextBox.Text Then Exit Sub
 
 
             gg_ad = New OleDbDataAdapter("SELECT * FROM PE_COMERCIALES WHERE IDCOMERCIAL = ?", gg_cnLanneRix)
@@ -212,7 +212,7 @@ Partial Public Class Lannerix
             ' Detaching both handlers stops the text reset or the message box below from firing
             ' this handler again while it runs. The Finally block reattaches them on every exit,
             ' including each Exit Sub inside the Try.
-            RemoveHandler PhoneTextBox.GotFocus, AddressOf OnField7TextChanged
+            RemoveHandler PhoneTextBox.GotFocus, AddressOf CachePhoneText
             RemoveHandler PhoneTextBox.LostFocus, AddressOf UserNameLeave
 
             ' -1 means no budget is loaded, so there is nothing to save against.
@@ -258,7 +258,7 @@ Partial Public Class Lannerix
             DL_General.escribirFicheroLog("Error en " & e1.TargetSite.Name & ": " & e1.ToString)
             Exit Sub
         Finally
-            AddHandler PhoneTextBox.GotFocus, AddressOf OnField7TextChanged
+            AddHandler PhoneTextBox.GotFocus, AddressOf CachePhoneText
             AddHandler PhoneTextBox.LostFocus, AddressOf UserNameLeave
         End Try
 
@@ -284,7 +284,7 @@ Partial Public Class Lannerix
             Select Case tx.Name
                 Case "_txtComercialNom"
                     updateSql = "NOMBRECOMERCIAL = ?"
-                    cachedText = _cachedField8
+                    cachedText = _cachedPieInformacion2Text
                 Case "_txtComercial"
                     updateSql = "NCOMCOM = ?"
                     cachedText = _cachedDescription
@@ -316,8 +316,8 @@ Partial Public Class Lannerix
 
         Try
 
-            ' Nothing is saved while the payment terms still equal _cachedField10.
-            If _cachedField10 = NameTextBox.Text Then Exit Sub
+            ' Nothing is saved while the payment terms still equal _cachedNameText.
+            If _cachedNameText = NameTextBox.Text Then Exit Sub
 
 
             If NameTextBox.Text.Trim.Length = 0 Then

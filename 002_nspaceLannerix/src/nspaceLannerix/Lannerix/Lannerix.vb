@@ -299,16 +299,16 @@ Partial Public Class Lannerix
 
     Dim _cachedClientName As String
     Dim _cachedClientDetail As String
-    Dim _cachedField3 As String
+    Dim _cachedNotesText As String
     Dim _cachedClient As String
-    Dim _cachedField5 As String
-    Dim _cachedField6 As String
+    Dim _cachedFechaPresupText As String
+    Dim _cachedSearchText As String
     Dim BudgetCode As String
-    Dim _cachedField8 As String
+    Dim _cachedPieInformacion2Text As String
 
     Dim _cachedDescription As String
-    Dim _cachedField10 As String
-    Dim _cachedField11 As String
+    Dim _cachedNameText As String
+    Dim _cachedDatePickerText As String
     Dim _lineCounter As Integer
     Dim _selectedGroupId As Integer
     Dim _cachedCatalog As String
