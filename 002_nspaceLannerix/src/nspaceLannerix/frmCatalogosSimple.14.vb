@@ -14,22 +14,22 @@ Partial Public Class frmCatalogosSimple
 	''' </summary>
 	Friend Sub LoadRecord(Optional ByVal row As System.Data.DataRow = Nothing)
 		Dim intValue1, intValue2, intValue3, intValue4 As Integer
-		Dim reference, lineRef, lineRef2, secondaryId, discountText, globalOrder As String
+		Dim manufacturerCatalog, lineRef, lineRef2, secondaryId, discountText, globalOrder As String
 		Dim text1, text2, text3, text4, text5, text6, text7, text8, text9, text10 As String
-		Dim text11, text12, text13, text14, text15, text16, text17, text18, text19, text20 As String
-		Dim text21, text22, text23, text24, text25, text26, text27, text28, text29, text30 As String
+		Dim text11, quantity, text13, text14, text15, plus, measurement, text18, text19, unit As String
+		Dim text21, text22, text23, text24, text25, text26, minimumPoints, maximumPoints, text29, text30 As String
 		Dim text31 As String
 		Dim command As OleDbCommand
-		Dim flag1, flag2, flag3, flag4, flag5, flag6 As Boolean
-		Dim newId, lineLevel, copyId As Integer
+		Dim isSpecial, specialWidth, specialHeight, specialDepth, ignoreSpecialIncrement, flag6 As Boolean
+		Dim newId, lineLevel, budgetId As Integer
 		Dim lineType As Integer
 		Dim imageData() As Byte
-		Dim amount As Double = 0
-		Dim costA As Double = 0
-		Dim costB As Double = 0
 		Dim price As Double = 0
-		Dim netPrice As Double = 0
-		Dim quantity As Double = 0
+		Dim specialAmount As Double = 0
+		Dim specialIncrementAmount As Double = 0
+		Dim grossAmount As Double = 0
+		Dim netAmount As Double = 0
+		Dim points As Double = 0
 		Dim text32 As String = AppStrings.ConfigTexts.GetText(741581135)
 		Dim text33 As String = AppGlobals.TitleTexts.GetText(741581151)
 		' Overwritten in both branches before use.
@@ -48,9 +48,9 @@ Partial Public Class frmCatalogosSimple
 		Try
 			newId = DataLayer.DL_General.getMaxID(AppGlobals.LabelTexts.GetText(741581180), AppGlobals.TitleTexts.GetText(741581085), AppGlobals.AppData.gg_cnLanneRix)
 			If row Is Nothing Then
-				copyId = _catalogId
+				budgetId = _catalogId
 				text1 = AppGlobals.LabelTexts.GetText(741581126)
-				reference = AppStrings.MiscTexts.GetText(741581125)
+				manufacturerCatalog = AppStrings.MiscTexts.GetText(741581125)
 				lineLevel = 0
 				lineRef = AppGlobals.AppData.gg_refLineaTexto
 				lineRef2 = AppGlobals.AppData.gg_refLineaTexto
@@ -64,7 +64,7 @@ Partial Public Class frmCatalogosSimple
 				text9 = AppGlobals.LabelTexts.GetText(741581137)
 				text10 = AppStrings.MiscTexts.GetText(741581142)
 				text11 = AppGlobals.ErrorTexts.GetText(741581156)
-				text12 = AppGlobals.CaptionTexts.GetText(741581157)
+				quantity = AppGlobals.CaptionTexts.GetText(741581157)
 				intValue1 = 0
 				intValue2 = 0
 				intValue3 = 0
@@ -72,29 +72,29 @@ Partial Public Class frmCatalogosSimple
 				' The next id is kept as text and later written to two columns of the new row.
 				secondaryId = CStr(DataLayer.DL_General.getMaxID(AppStrings.MiscTexts.GetText(741581136), AppGlobals.PromptTexts.GetText(741581246), AppGlobals.AppData.gg_cnLanneRix))
 				lineType = 2
-				flag1 = False
-				flag2 = False
-				flag3 = False
-				flag4 = False
-				flag5 = False
+				isSpecial = False
+				specialWidth = False
+				specialHeight = False
+				specialDepth = False
+				ignoreSpecialIncrement = False
 				flag6 = False
 				text13 = AppGlobals.TitleTexts.GetText(741581151)
 				text14 = AppGlobals.PromptTexts.GetText(741581147)
 				text15 = AppStrings.SqlTexts.GetText(741581131)
 				' These defaults are parsed from resource text with CDbl under the current
 				' culture. Text that does not parse throws, and the line is not added.
-				amount = CDbl(AppGlobals.QueryTexts.GetText(741581146))
-				costA = CDbl(AppStrings.ConfigTexts.GetText(741581167))
-				costB = CDbl(AppGlobals.LabelTexts.GetText(741581137))
-				price = CDbl(AppGlobals.PromptTexts.GetText(741581133))
-				netPrice = CDbl(AppGlobals.ErrorTexts.GetText(741581156))
-				quantity = CDbl(AppGlobals.QueryTexts.GetText(741581146))
-				text16 = AppStrings.ConfigTexts.GetText(741581135)
-				text17 = AppGlobals.TitleTexts.GetText(741581166)
+				price = CDbl(AppGlobals.QueryTexts.GetText(741581146))
+				specialAmount = CDbl(AppStrings.ConfigTexts.GetText(741581167))
+				specialIncrementAmount = CDbl(AppGlobals.LabelTexts.GetText(741581137))
+				grossAmount = CDbl(AppGlobals.PromptTexts.GetText(741581133))
+				netAmount = CDbl(AppGlobals.ErrorTexts.GetText(741581156))
+				points = CDbl(AppGlobals.QueryTexts.GetText(741581146))
+				plus = AppStrings.ConfigTexts.GetText(741581135)
+				measurement = AppGlobals.TitleTexts.GetText(741581166)
 				text18 = AppGlobals.PromptTexts.GetText(741581133)
 				text19 = AppStrings.SqlTexts.GetText(741581164)
 				discountText = AppGlobals.QueryTexts.GetText(741581146)
-				text20 = AppGlobals.MessageTexts.GetText(741581583)
+				unit = AppGlobals.MessageTexts.GetText(741581583)
 				text21 = AppGlobals.LabelTexts.GetText(741581126)
 				imageData = Nothing
 				text22 = AppStrings.SqlTexts.GetText(741581131)
@@ -102,8 +102,8 @@ Partial Public Class frmCatalogosSimple
 				text24 = AppGlobals.MessageTexts.GetText(741581141)
 				text25 = AppGlobals.LabelTexts.GetText(741581137)
 				text26 = AppStrings.MiscTexts.GetText(741581142)
-				text27 = AppGlobals.ErrorTexts.GetText(741581156)
-				text28 = AppGlobals.CaptionTexts.GetText(741581166)
+				minimumPoints = AppGlobals.ErrorTexts.GetText(741581156)
+				maximumPoints = AppGlobals.CaptionTexts.GetText(741581166)
 				' A blank line's global order comes from the budget and its line reference. A
 				' copied line keeps the value stored in the source row.
 				globalOrder = DataLayer.DL_General.getOrdenGlobal(_catalogId, lineRef)
@@ -116,13 +116,13 @@ Partial Public Class frmCatalogosSimple
 				text34 = AppGlobals.CaptionTexts.GetText(741581123)
 				' Owner must be a Lannerix form, or the cast throws. The order is taken relative
 				' to the row currently marked in the owner.
-				nextOrder = CType(Owner, Lannerix.Lannerix).recuperarOrdenacionSiguiente(copyId, CType(Owner, Lannerix.Lannerix).g_idFilaMarcada, 1)
+				nextOrder = CType(Owner, Lannerix.Lannerix).recuperarOrdenacionSiguiente(budgetId, CType(Owner, Lannerix.Lannerix).g_idFilaMarcada, 1)
 			Else
 				' When copying, this replaces the getMaxID value, so only a blank line uses the
 				' computed id.
 				newId = CInt(row(AppGlobals.CaptionTexts.GetText(741581155)))
 				text1 = CStr(row(AppStrings.SqlTexts.GetText(741581189)))
-				reference = CStr(row(AppStrings.MiscTexts.GetText(741581180)))
+				manufacturerCatalog = CStr(row(AppStrings.MiscTexts.GetText(741581180)))
 				text29 = CStr(row(AppGlobals.TitleTexts.GetText(741581088)))
 				lineLevel = CInt(row(AppGlobals.MessageTexts.GetText(741581180)))
 				lineRef = CStr(row(AppGlobals.CaptionTexts.GetText(741581178)))
@@ -137,59 +137,59 @@ Partial Public Class frmCatalogosSimple
 				text9 = CStr(row(AppGlobals.MessageTexts.GetText(741581273)))
 				text10 = CStr(row(AppGlobals.CaptionTexts.GetText(741581068)))
 				text11 = CStr(row(AppStrings.SqlTexts.GetText(741581290)))
-				text12 = CStr(row(AppStrings.MiscTexts.GetText(741581288)))
-				' copyId is _catalogId in both branches, so a copied record always lands in the
+				quantity = CStr(row(AppStrings.MiscTexts.GetText(741581288)))
+				' budgetId is _catalogId in both branches, so a copied record always lands in the
 				' current budget, whatever budget it came from.
-				copyId = _catalogId
+				budgetId = _catalogId
 				intValue1 = CInt(row(AppGlobals.MessageTexts.GetText(741581310)))
 				intValue2 = CInt(row(AppGlobals.CaptionTexts.GetText(741581086)))
 				intValue3 = CInt(row(AppStrings.ConfigTexts.GetText(741581427)))
 				intValue4 = CInt(row(AppGlobals.TitleTexts.GetText(741581064)))
 				secondaryId = CStr(row(AppGlobals.PromptTexts.GetText(741581246)))
 				lineType = CInt(row(AppGlobals.LabelTexts.GetText(741581110)))
-				flag1 = CBool(row(AppStrings.ConfigTexts.GetText(741581213)))
-				flag2 = CBool(row(AppGlobals.QueryTexts.GetText(741581259)))
-				flag3 = CBool(row(AppGlobals.ErrorTexts.GetText(741580879)))
-				flag4 = CBool(row(AppGlobals.PromptTexts.GetText(741581292)))
-				flag5 = CBool(row(AppGlobals.LabelTexts.GetText(741581276)))
+				isSpecial = CBool(row(AppStrings.ConfigTexts.GetText(741581213)))
+				specialWidth = CBool(row(AppGlobals.QueryTexts.GetText(741581259)))
+				specialHeight = CBool(row(AppGlobals.ErrorTexts.GetText(741580879)))
+				specialDepth = CBool(row(AppGlobals.PromptTexts.GetText(741581292)))
+				ignoreSpecialIncrement = CBool(row(AppGlobals.LabelTexts.GetText(741581276)))
 				flag6 = CBool(row(AppStrings.ConfigTexts.GetText(741581377)))
 				text13 = CStr(row(AppGlobals.QueryTexts.GetText(741581398)))
 				text14 = CStr(row(AppGlobals.ErrorTexts.GetText(741581345)))
 				text15 = CStr(row(AppGlobals.PromptTexts.GetText(741581175)))
-				amount = CDbl(row(AppGlobals.LabelTexts.GetText(741580891)))
-				costA = CDbl(row(AppStrings.ConfigTexts.GetText(741581060)))
-				costB = CDbl(row(AppGlobals.QueryTexts.GetText(741581107)))
-				price = CDbl(row(AppGlobals.ErrorTexts.GetText(741581057)))
+				price = CDbl(row(AppGlobals.LabelTexts.GetText(741580891)))
+				specialAmount = CDbl(row(AppStrings.ConfigTexts.GetText(741581060)))
+				specialIncrementAmount = CDbl(row(AppGlobals.QueryTexts.GetText(741581107)))
+				grossAmount = CDbl(row(AppGlobals.ErrorTexts.GetText(741581057)))
 				' Only copied lines take the discount typed in the owner's box. A blank line takes
 				' its discount text from a fixed resource instead.
 				discountText = CType(Owner, Lannerix.Lannerix).ValueBox.Text
 				If IsNumeric(discountText) Then
-					' Worked example: price 200 with "15" typed gives 200 - 200 * 0.15 = 170. A
-					' blank or non-numeric box keeps the full price. "-10" gives 220, and a value
-					' over 100 gives a negative net price.
-					netPrice = price - price * (CDbl(discountText) / 100)
+					' Worked example: a gross amount of 200 with "15" typed gives 200 - 200 * 0.15 = 170. A
+					' blank or non-numeric box keeps the full gross amount. "-10" gives 220, and a value
+					' over 100 gives a negative net amount.
+					netAmount = grossAmount - grossAmount * (CDbl(discountText) / 100)
 				Else
-					netPrice = price
+					netAmount = grossAmount
 				End If
 				' CStr, CInt, CDbl and CBool throw on DBNull, so every column read without an IIf
 				' guard must be non-null. Otherwise the whole add is abandoned and only logged.
-				quantity = CDbl(row(AppStrings.MiscTexts.GetText(741581087)))
-				text16 = row(AppGlobals.TitleTexts.GetText(741581202)).ToString()
-				text17 = CStr(row(AppGlobals.MessageTexts.GetText(741581087)))
+				points = CDbl(row(AppStrings.MiscTexts.GetText(741581087)))
+				plus = row(AppGlobals.TitleTexts.GetText(741581202)).ToString()
+				measurement = CStr(row(AppGlobals.MessageTexts.GetText(741581087)))
 				text18 = CStr(row(AppGlobals.CaptionTexts.GetText(741581066)))
 				text19 = CStr(row(AppStrings.SqlTexts.GetText(741581072)))
 				' A null image becomes Nothing and is written back as DBNull when the row is
 				' built.
 				imageData = CType(IIf(row(AppStrings.MiscTexts.GetText(741581098)) Is DBNull.Value, Nothing, row(AppGlobals.QueryTexts.GetText(741581210))), Byte())
-				text20 = CStr(row(AppGlobals.ErrorTexts.GetText(741580915)))
+				unit = CStr(row(AppGlobals.ErrorTexts.GetText(741580915)))
 				text21 = CStr(row(AppGlobals.PromptTexts.GetText(741581281)))
 				text22 = CStr(row(AppStrings.SqlTexts.GetText(741581090)))
 				text23 = CStr(row(AppStrings.MiscTexts.GetText(741581058)))
 				text24 = CStr(row(AppGlobals.TitleTexts.GetText(741581260)))
 				text25 = CStr(row(AppGlobals.MessageTexts.GetText(741581288)))
 				text26 = CStr(row(AppGlobals.CaptionTexts.GetText(741581096)))
-				text27 = CStr(row(AppStrings.SqlTexts.GetText(741581118)))
-				text28 = CStr(row(AppStrings.MiscTexts.GetText(741581099)))
+				minimumPoints = CStr(row(AppStrings.SqlTexts.GetText(741581118)))
+				maximumPoints = CStr(row(AppStrings.MiscTexts.GetText(741581099)))
 				globalOrder = CStr(row(AppGlobals.TitleTexts.GetText(741581745)))
 				text30 = CStr(row(AppGlobals.MessageTexts.GetText(741581099)))
 				' A null source column gets a fixed default here instead of failing the
@@ -199,22 +199,22 @@ Partial Public Class frmCatalogosSimple
 				text33 = CStr(row(AppGlobals.LabelTexts.GetText(741581428)))
 				flag9 = CBool(IIf(row(AppStrings.ConfigTexts.GetText(741581682)) Is DBNull.Value, False, row(AppGlobals.PromptTexts.GetText(741581648))))
 				text34 = CStr(IIf(row(AppGlobals.LabelTexts.GetText(741581656)) Is DBNull.Value, AppStrings.MiscTexts.GetText(741581125), row(AppGlobals.MessageTexts.GetText(741580893))))
-				nextOrder = CType(Owner, Lannerix.Lannerix).recuperarOrdenacionSiguiente(copyId, CType(Owner, Lannerix.Lannerix).g_idFilaMarcada, 1)
+				nextOrder = CType(Owner, Lannerix.Lannerix).recuperarOrdenacionSiguiente(budgetId, CType(Owner, Lannerix.Lannerix).g_idFilaMarcada, 1)
 			End If
 
 			' Runs after both branches and before the row is filled, so blank and copied lines go
-			' through the same pricing step. text27 and text28 must hold numeric text, or CDbl
+			' through the same pricing step. minimumPoints and maximumPoints must hold numeric text, or CDbl
 			' throws.
-			DataLayer.DL_General.aplicaParametros(reference, lineRef, quantity, text16, CDbl(text27), CDbl(text28), amount, price, netPrice, flag1, flag2, flag3, flag4, flag5, text17, CStr(0), discountText, text12, text20, AppStrings.SqlTexts.GetText(741581067), costA, costB, True, True)
+			DataLayer.DL_General.aplicaParametros(manufacturerCatalog, lineRef, points, plus, CDbl(minimumPoints), CDbl(maximumPoints), price, grossAmount, netAmount, isSpecial, specialWidth, specialHeight, specialDepth, ignoreSpecialIncrement, measurement, CStr(0), discountText, quantity, unit, AppStrings.SqlTexts.GetText(741581067), specialAmount, specialIncrementAmount, True, True)
 
 			ds = New DataSet
-			' copyId is an Integer, so only digits are joined into this query text.
-			adapter = New OleDbDataAdapter(AppStrings.ConfigTexts.GetText(741581203) & CStr(copyId) & AppGlobals.LabelTexts.GetText(741581429), AppGlobals.AppData.gg_cnLanneRix)
+			' budgetId is an Integer, so only digits are joined into this query text.
+			adapter = New OleDbDataAdapter(AppStrings.ConfigTexts.GetText(741581203) & CStr(budgetId) & AppGlobals.LabelTexts.GetText(741581429), AppGlobals.AppData.gg_cnLanneRix)
 			adapter.Fill(ds, AppGlobals.QueryTexts.GetText(741581143))
 			newRow = ds.Tables(AppGlobals.ErrorTexts.GetText(741581152)).NewRow()
 			newRow(AppGlobals.MessageTexts.GetText(741581146)) = newId
 			newRow(AppGlobals.PromptTexts.GetText(741581754)) = text1
-			newRow(AppGlobals.QueryTexts.GetText(741581272)) = reference
+			newRow(AppGlobals.QueryTexts.GetText(741581272)) = manufacturerCatalog
 			newRow(AppGlobals.LabelTexts.GetText(741580881)) = text29
 			newRow(AppGlobals.ErrorTexts.GetText(741581267)) = lineLevel
 			newRow(AppGlobals.MessageTexts.GetText(741581248)) = lineRef
@@ -230,43 +230,43 @@ Partial Public Class frmCatalogosSimple
 			newRow(AppGlobals.MessageTexts.GetText(741581273)) = text9
 			newRow(AppStrings.MiscTexts.GetText(741581177)) = text10
 			newRow(AppGlobals.CaptionTexts.GetText(741581203)) = text11
-			newRow(AppGlobals.TitleTexts.GetText(741581183)) = text12
-			newRow(AppStrings.SqlTexts.GetText(741581403)) = copyId
+			newRow(AppGlobals.TitleTexts.GetText(741581183)) = quantity
+			newRow(AppStrings.SqlTexts.GetText(741581403)) = budgetId
 			newRow(AppStrings.ConfigTexts.GetText(741581290)) = intValue1
 			newRow(AppStrings.MiscTexts.GetText(741581066)) = intValue2
 			newRow(AppGlobals.TitleTexts.GetText(741581717)) = intValue3
 			newRow(AppGlobals.MessageTexts.GetText(741581168)) = intValue4
 			newRow(AppGlobals.CaptionTexts.GetText(741581305)) = secondaryId
 			newRow(AppGlobals.TitleTexts.GetText(741581136)) = lineType
-			newRow(AppGlobals.ErrorTexts.GetText(741581260)) = flag1
-			newRow(AppGlobals.MessageTexts.GetText(741581068)) = flag3
-			newRow(AppGlobals.PromptTexts.GetText(741581264)) = flag2
-			newRow(AppGlobals.CaptionTexts.GetText(741581267)) = flag4
-			newRow(AppGlobals.LabelTexts.GetText(741581276)) = flag5
+			newRow(AppGlobals.ErrorTexts.GetText(741581260)) = isSpecial
+			newRow(AppGlobals.MessageTexts.GetText(741581068)) = specialHeight
+			newRow(AppGlobals.PromptTexts.GetText(741581264)) = specialWidth
+			newRow(AppGlobals.CaptionTexts.GetText(741581267)) = specialDepth
+			newRow(AppGlobals.LabelTexts.GetText(741581276)) = ignoreSpecialIncrement
 			newRow(AppStrings.SqlTexts.GetText(741581755)) = flag6
 			newRow(AppStrings.ConfigTexts.GetText(741581287)) = text13
 			newRow(AppGlobals.PromptTexts.GetText(741581750)) = text14
 			newRow(AppGlobals.QueryTexts.GetText(741581118)) = text15
-			newRow(AppGlobals.LabelTexts.GetText(741580891)) = amount
+			newRow(AppGlobals.LabelTexts.GetText(741580891)) = price
 			newRow(AppStrings.SqlTexts.GetText(741581102)) = discountText
-			newRow(AppGlobals.MessageTexts.GetText(741581258)) = costA
-			newRow(AppGlobals.PromptTexts.GetText(741581263)) = price
-			newRow(AppGlobals.CaptionTexts.GetText(741581272)) = netPrice
-			newRow(AppGlobals.LabelTexts.GetText(741581057)) = quantity
-			newRow(AppStrings.SqlTexts.GetText(741581101)) = text16
-			newRow(AppGlobals.MessageTexts.GetText(741581087)) = text17
+			newRow(AppGlobals.MessageTexts.GetText(741581258)) = specialAmount
+			newRow(AppGlobals.PromptTexts.GetText(741581263)) = grossAmount
+			newRow(AppGlobals.CaptionTexts.GetText(741581272)) = netAmount
+			newRow(AppGlobals.LabelTexts.GetText(741581057)) = points
+			newRow(AppStrings.SqlTexts.GetText(741581101)) = plus
+			newRow(AppGlobals.MessageTexts.GetText(741581087)) = measurement
 			newRow(AppStrings.MiscTexts.GetText(741581295)) = text18
 			newRow(AppGlobals.CaptionTexts.GetText(741581097)) = text19
 			newRow(AppGlobals.TitleTexts.GetText(741581080)) = IIf(imageData Is Nothing, DBNull.Value, imageData)
-			newRow(AppStrings.SqlTexts.GetText(741581096)) = text20
+			newRow(AppStrings.SqlTexts.GetText(741581096)) = unit
 			newRow(AppGlobals.MessageTexts.GetText(741581291)) = text21
 			newRow(AppGlobals.QueryTexts.GetText(741581249)) = text22
 			newRow(AppGlobals.LabelTexts.GetText(741581075)) = text23
 			newRow(AppGlobals.ErrorTexts.GetText(741581300)) = text24
 			newRow(AppStrings.ConfigTexts.GetText(741581226)) = text25
 			newRow(AppGlobals.PromptTexts.GetText(741580843)) = text26
-			newRow(AppGlobals.QueryTexts.GetText(741581191)) = text27
-			newRow(AppGlobals.LabelTexts.GetText(741581424)) = text28
+			newRow(AppGlobals.QueryTexts.GetText(741581191)) = minimumPoints
+			newRow(AppGlobals.LabelTexts.GetText(741581424)) = maximumPoints
 			newRow(AppGlobals.ErrorTexts.GetText(741581242)) = globalOrder
 			newRow(AppStrings.ConfigTexts.GetText(741581273)) = text30
 			newRow(AppGlobals.PromptTexts.GetText(741581247)) = text31
@@ -309,7 +309,7 @@ Partial Public Class frmCatalogosSimple
 			' The shared detail dataset is replaced with a fresh load for this budget, so it
 			' includes the new line and the new numbering.
 			AppGlobals.AppData.gg_dsLineasDetalle = New DataSet
-			AppGlobals.AppData.gg_ad = New OleDbDataAdapter(AppGlobals.QueryTexts.GetText(741581425) & CStr(copyId) & AppStrings.ConfigTexts.GetText(741580854), AppGlobals.AppData.gg_cnLanneRix)
+			AppGlobals.AppData.gg_ad = New OleDbDataAdapter(AppGlobals.QueryTexts.GetText(741581425) & CStr(budgetId) & AppStrings.ConfigTexts.GetText(741580854), AppGlobals.AppData.gg_cnLanneRix)
 			AppGlobals.AppData.gg_ad.Fill(AppGlobals.AppData.gg_dsLineasDetalle, AppGlobals.MessageTexts.GetText(741581195))
 			' The owner's marked row is saved before the reload and written back after the totals,
 			' so it ends as it was before the refresh. CInt throws on a non-numeric value, and by
