@@ -27,20 +27,20 @@ Partial Public Class frmCatalogosSimple
         Dim colorText As String
         Dim finishesByIndex As SortedList
         Dim isFirst As Boolean
-        Dim labelText, catalogText As String
+        Dim quantity, catalogText As String
         Dim command As OleDbCommand
         Dim unusedObject As Object
         Dim unusedCounter, suffixCounter As Integer
         Dim maxEntity, firstMaxEntity, kindText As String
         Dim dataSet As DataSet
-        Dim unitText As String
-        Dim flagF, flagA, flagC, flagB, flagD As Boolean
+        Dim discountText As String
+        Dim flagF, isSpecial, specialHeight, specialWidth, specialDepth As Boolean
         Dim sizeText, captionText, promptText, sqlText, emptyCode As String
         Dim maxId, catalogIdFromName, parentEntity As Integer
-        Dim flagE As Boolean
-        Dim lengthValue, decimalValue1, heightValue As Double
-        Dim titleText, promptText2 As String
-        Dim decimalValue2 As Double
+        Dim ignoreSpecialIncrement As Boolean
+        Dim grossAmount, specialAmount, netAmount As Double
+        Dim titleText, measurement As String
+        Dim specialIncrementAmount As Double
         Dim index As Integer
         Dim materialText, measureText As String
         Dim activeFlag As Boolean
@@ -53,18 +53,18 @@ Partial Public Class frmCatalogosSimple
         Dim order As Integer
         Dim colorText2, sizeText2, materialText2, errorText As String
         Dim imageBytes As Byte()
-        Dim miscText As String
+        Dim plus As String
         Dim unusedNumber As Integer
         Dim positionsText, allPositions As String
-        Dim baseValue As Double = 0
-        lengthValue = 0
-        heightValue = 0
-        Dim queryText, sqlText2, configText As String
-        Dim totalValue As Double = 0
-        miscText = AppStrings.MiscTexts.GetText(741581125)
+        Dim price As Double = 0
+        grossAmount = 0
+        netAmount = 0
+        Dim maximumPoints, minimumPoints, configText As String
+        Dim points As Double = 0
+        plus = AppStrings.MiscTexts.GetText(741581125)
         trailingText = AppGlobals.ErrorTexts.GetString(741581146)
-        decimalValue1 = 0
-        decimalValue2 = 0
+        specialAmount = 0
+        specialIncrementAmount = 0
         hiddenFlag = False
         unusedObject = Nothing
         Dim reference, label, reference2, summary As String
@@ -86,7 +86,7 @@ Partial Public Class frmCatalogosSimple
         visibleFlag = True
         activeFlag = True
         Dim level As Integer
-        Dim promptText3, parentId As String
+        Dim unit, parentId As String
         Dim categoryNode, childNode As TreeNode
         Dim childEntry As DictionaryEntry
         Dim childParts As String()
@@ -183,7 +183,7 @@ Partial Public Class frmCatalogosSimple
                 colorText2 = CStr(IIf(CType(entry.Value, Acabados).Color() Is Nothing, 0, CType(entry.Value, Acabados).Color()))
                 materialText2 = CStr(IIf(CType(entry.Value, Acabados).Material() Is Nothing, 0, CType(entry.Value, Acabados).Material()))
                 sizeText2 = CStr(IIf(CType(entry.Value, Acabados).Size() Is Nothing, 0, CType(entry.Value, Acabados).Size()))
-                labelText = AppGlobals.LabelTexts.GetString(741581299)
+                quantity = AppGlobals.LabelTexts.GetString(741581299)
                 lineCatalogId = _catalogId
                 indentValue = 0
                 extraValue = 0
@@ -212,21 +212,21 @@ Partial Public Class frmCatalogosSimple
                     codeText = baseCode & AppGlobals.CaptionTexts.GetString(741581215) & CStr(suffixCounter).PadLeft(3, "0"c)
                     suffixCounter += 1
                 End If
-                flagA = False
-                flagB = False
-                flagC = False
-                flagD = False
-                flagE = False
+                isSpecial = False
+                specialWidth = False
+                specialHeight = False
+                specialDepth = False
+                ignoreSpecialIncrement = False
                 flagF = False
                 promptText = AppGlobals.PromptTexts.GetString(741581147)
                 sqlText = AppStrings.SqlTexts.GetString(741581131)
                 ' Notes() must hold a number. An empty or non-numeric value makes CDbl throw and
                 ' aborts the whole save.
-                baseValue = CDbl(CType(entry.Value, Acabados).Notes())
-                lengthValue = CDbl(CType(entry.Value, Acabados).Notes())
-                heightValue = CDbl(CType(entry.Value, Acabados).Notes())
-                totalValue = CDbl(CType(entry.Value, Acabados).Notes())
-                promptText2 = AppGlobals.PromptTexts.GetString(741581133)
+                price = CDbl(CType(entry.Value, Acabados).Notes())
+                grossAmount = CDbl(CType(entry.Value, Acabados).Notes())
+                netAmount = CDbl(CType(entry.Value, Acabados).Notes())
+                points = CDbl(CType(entry.Value, Acabados).Notes())
+                measurement = AppGlobals.PromptTexts.GetString(741581133)
                 sqlText3 = AppStrings.SqlTexts.GetString(741581164)
                 queryText2 = AppGlobals.QueryTexts.GetString(741581146)
                 imageStream = New MemoryStream()
@@ -234,7 +234,7 @@ Partial Public Class frmCatalogosSimple
                 ' finish the line is for. A missing image throws here.
                 _currentEntity.Image().Save(imageStream, System.Drawing.Imaging.ImageFormat.Jpeg)
                 imageBytes = imageStream.ToArray()
-                promptText3 = AppGlobals.PromptTexts.GetString(741581756)
+                unit = AppGlobals.PromptTexts.GetString(741581756)
                 ' The parent's finish text starts from its style and a child's starts from a fixed
                 ' text. Selected finish values are appended each followed by a separator, then the
                 ' text is trimmed.
@@ -259,14 +259,14 @@ Partial Public Class frmCatalogosSimple
                 configText = AppStrings.ConfigTexts.GetString(741581167)
                 titleText = AppGlobals.TitleTexts.GetString(741581166)
                 measureText = AppGlobals.PromptTexts.GetString(741581133)
-                sqlText2 = AppStrings.SqlTexts.GetString(741581164)
-                queryText = AppGlobals.QueryTexts.GetString(741581146)
-                unitText = AppGlobals.MessageTexts.GetString(741581141)
+                minimumPoints = AppStrings.SqlTexts.GetString(741581164)
+                maximumPoints = AppGlobals.QueryTexts.GetString(741581146)
+                discountText = AppGlobals.MessageTexts.GetString(741581141)
                 labelText2 = AppGlobals.LabelTexts.GetString(741581137)
 
-                ' sqlText2 and queryText are converted to numbers here, so they must parse as
+                ' minimumPoints and maximumPoints are converted to numbers here, so they must parse as
                 ' numbers.
-                DL_General.aplicaParametros(catalogText, reference, totalValue, miscText, CDbl(sqlText2), CDbl(queryText), baseValue, lengthValue, heightValue, flagA, flagB, flagC, flagD, flagE, promptText2, CStr(0), unitText, labelText, promptText3, AppStrings.SqlTexts.GetString(741581067), decimalValue1, decimalValue2, True, True)
+                DL_General.aplicaParametros(catalogText, reference, points, plus, CDbl(minimumPoints), CDbl(maximumPoints), price, grossAmount, netAmount, isSpecial, specialWidth, specialHeight, specialDepth, ignoreSpecialIncrement, measurement, CStr(0), discountText, quantity, unit, AppStrings.SqlTexts.GetString(741581067), specialAmount, specialIncrementAmount, True, True)
 
                 newRow(AppGlobals.MessageTexts.GetString(741581146)) = maxId
                 newRow(AppGlobals.PromptTexts.GetString(741581754)) = emptyCode
@@ -296,7 +296,7 @@ Partial Public Class frmCatalogosSimple
                 newRow(AppGlobals.MessageTexts.GetString(741581273)) = colorText2
                 newRow(AppStrings.MiscTexts.GetText(741581177)) = materialText2
                 newRow(AppGlobals.CaptionTexts.GetString(741581203)) = sizeText2
-                newRow(AppGlobals.TitleTexts.GetString(741581183)) = labelText
+                newRow(AppGlobals.TitleTexts.GetString(741581183)) = quantity
                 newRow(AppStrings.SqlTexts.GetString(741581403)) = _catalogId
                 newRow(AppGlobals.PromptTexts.GetString(741581070)) = parentEntity
                 newRow(AppGlobals.CaptionTexts.GetString(741581086)) = indentValue
@@ -304,25 +304,25 @@ Partial Public Class frmCatalogosSimple
                 newRow(AppStrings.MiscTexts.GetText(741581191)) = marginValue
                 newRow(AppGlobals.TitleTexts.GetString(741581068)) = maxEntity
                 newRow(AppStrings.SqlTexts.GetString(741581087)) = level
-                newRow(AppStrings.ConfigTexts.GetString(741581213)) = flagA
-                newRow(AppStrings.MiscTexts.GetText(741581436)) = flagC
-                newRow(AppGlobals.QueryTexts.GetString(741581259)) = flagB
-                newRow(AppGlobals.TitleTexts.GetString(741581062)) = flagD
-                newRow(AppGlobals.ErrorTexts.GetString(741581223)) = flagE
+                newRow(AppStrings.ConfigTexts.GetString(741581213)) = isSpecial
+                newRow(AppStrings.MiscTexts.GetText(741581436)) = specialHeight
+                newRow(AppGlobals.QueryTexts.GetString(741581259)) = specialWidth
+                newRow(AppGlobals.TitleTexts.GetString(741581062)) = specialDepth
+                newRow(AppGlobals.ErrorTexts.GetString(741581223)) = ignoreSpecialIncrement
                 newRow(AppGlobals.MessageTexts.GetString(741581227)) = flagF
                 newRow(AppGlobals.PromptTexts.GetString(741581341)) = promptText
                 newRow(AppGlobals.QueryTexts.GetString(741581169)) = sqlText
                 newRow(AppGlobals.LabelTexts.GetString(741581105)) = finishesText.Trim()
-                newRow(AppStrings.SqlTexts.GetString(741581103)) = baseValue
-                newRow(AppStrings.ConfigTexts.GetString(741581057)) = unitText
-                newRow(AppGlobals.PromptTexts.GetString(741581263)) = lengthValue
-                newRow(AppGlobals.CaptionTexts.GetString(741581272)) = heightValue
-                newRow(AppGlobals.LabelTexts.GetString(741581057)) = totalValue
-                newRow(AppStrings.SqlTexts.GetString(741581066)) = promptText2
+                newRow(AppStrings.SqlTexts.GetString(741581103)) = price
+                newRow(AppStrings.ConfigTexts.GetString(741581057)) = discountText
+                newRow(AppGlobals.PromptTexts.GetString(741581263)) = grossAmount
+                newRow(AppGlobals.CaptionTexts.GetString(741581272)) = netAmount
+                newRow(AppGlobals.LabelTexts.GetString(741581057)) = points
+                newRow(AppStrings.SqlTexts.GetString(741581066)) = measurement
                 newRow(AppGlobals.MessageTexts.GetString(741581276)) = sqlText3
                 newRow(AppStrings.MiscTexts.GetText(741581076)) = queryText2
                 newRow(AppGlobals.CaptionTexts.GetString(741581230)) = IIf(imageBytes Is Nothing, DBNull.Value, imageBytes)
-                newRow(AppGlobals.TitleTexts.GetString(741581206)) = promptText3
+                newRow(AppGlobals.TitleTexts.GetString(741581206)) = unit
                 newRow(AppStrings.SqlTexts.GetString(741581308)) = trailingText
                 newRow(AppGlobals.PromptTexts.GetString(741581060)) = errorText
                 newRow(AppGlobals.QueryTexts.GetString(741581223)) = AppGlobals.CaptionTexts.GetString(741581123)
