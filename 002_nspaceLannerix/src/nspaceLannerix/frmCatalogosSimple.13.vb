@@ -11,21 +11,21 @@ Partial Public Class frmCatalogosSimple
 
     Private Sub SaveCurrentRow()
         'ACTUALIZA EL ESTILO DE ACABADO QUE SE HA CAMBIADO DEL COMBO COMPOSICION/ESTILO DE ACABADO
-        Dim finishesText, paramText, manufacturer, lineText As String
+        Dim finishesText, quantity, manufacturerCatalog, discountText As String
         Dim recalculate, heightChanged, widthChanged, depthChanged As Boolean
 
         Dim rows() As DataRow
         Dim lineId As String
 
-        Dim timeValue, adjustment1, priceValue, adjustment2 As Double
-        Dim codeText, finishesColumnText, entityName, positions As String
-        Dim extraValue, heightValue, widthValue, baseValue As Double
+        Dim grossAmount, specialAmount, netAmount, specialIncrementAmount As Double
+        Dim codeText, measurement, entityName, positions As String
+        Dim price, maximumPoints, minimumPoints, points As Double
 
         Dim styleText As String = AppGlobals.QueryTexts.GetText(741581135)
         finishesText = AppGlobals.MessageTexts.GetText(741581149)
         entityName = AppStrings.SqlTexts.GetText(741581131)
         positions = AppGlobals.QueryTexts.GetText(741581135)
-        Dim extraParam As String
+        Dim unit As String
         Dim panelControl As Control
         Dim parts() As String
 
@@ -131,34 +131,34 @@ Partial Public Class frmCatalogosSimple
                         End If
                     End If
 
-                    manufacturer = g_fabricante_catalogo
-                    baseValue = CDbl(_currentEntity.Thumbnail)
+                    manufacturerCatalog = g_fabricante_catalogo
+                    points = CDbl(_currentEntity.Thumbnail)
                     entityName = _currentEntity.Name
-                    widthValue = CDbl(_currentEntity.Thumbnail)
-                    heightValue = CDbl(_currentEntity.Thumbnail)
-                    extraValue = CDbl(_currentEntity.Thumbnail)
-                    timeValue = CDbl(AppGlobals.QueryTexts.GetText(741581146))
-                    priceValue = CDbl(AppStrings.ConfigTexts.GetText(741581167))
+                    minimumPoints = CDbl(_currentEntity.Thumbnail)
+                    maximumPoints = CDbl(_currentEntity.Thumbnail)
+                    price = CDbl(_currentEntity.Thumbnail)
+                    grossAmount = CDbl(AppGlobals.QueryTexts.GetText(741581146))
+                    netAmount = CDbl(AppStrings.ConfigTexts.GetText(741581167))
                     ' recalculate is read from the row at this point, after the dimension checks
                     ' above.
                     recalculate = CBool(rows(0)(AppGlobals.ErrorTexts.GetText(741581260)))
-                    finishesColumnText = CStr(rows(0)(AppGlobals.TitleTexts.GetText(741581075)))
+                    measurement = CStr(rows(0)(AppGlobals.TitleTexts.GetText(741581075)))
                     codeText = DirectCast(Owner, Lannerix.Lannerix).CodeBox.Text
-                    lineText = CStr(rows(0)(AppStrings.SqlTexts.GetText(741581102)))
-                    paramText = CStr(rows(0)(AppStrings.SqlTexts.GetText(741581272)))
-                    extraParam = CStr(rows(0)(AppStrings.SqlTexts.GetText(741581096)))
+                    discountText = CStr(rows(0)(AppStrings.SqlTexts.GetText(741581102)))
+                    quantity = CStr(rows(0)(AppStrings.SqlTexts.GetText(741581272)))
+                    unit = CStr(rows(0)(AppStrings.SqlTexts.GetText(741581096)))
 
                     ' The six measures passed here are copied into the row right after the call,
                     ' so any change the call makes to them reaches the row.
-                    DL_General.aplicaParametros(manufacturer, g_ref, baseValue, entityName, widthValue, heightValue, extraValue, timeValue, priceValue, recalculate, widthChanged, heightChanged, depthChanged, False, finishesColumnText, codeText, lineText, paramText, extraParam, AppGlobals.ErrorTexts.GetText(741581084), adjustment1, adjustment2, True, True)
+                    DL_General.aplicaParametros(manufacturerCatalog, g_ref, points, entityName, minimumPoints, maximumPoints, price, grossAmount, netAmount, recalculate, widthChanged, heightChanged, depthChanged, False, measurement, codeText, discountText, quantity, unit, AppGlobals.ErrorTexts.GetText(741581084), specialAmount, specialIncrementAmount, True, True)
 
                     'ACTUALIZAMOS LA LINEA DE SU ESTILO CON LOS TOTALES DE ACABADOS, TIEMPO...
-                    rows(0)(AppGlobals.LabelTexts.GetText(741581057)) = baseValue
-                    rows(0)(AppGlobals.CaptionTexts.GetText(741581057)) = widthValue
-                    rows(0)(AppGlobals.PromptTexts.GetText(741581308)) = heightValue
-                    rows(0)(AppGlobals.MessageTexts.GetText(741581171)) = extraValue
-                    rows(0)(AppGlobals.ErrorTexts.GetText(741581057)) = timeValue
-                    rows(0)(AppGlobals.TitleTexts.GetText(741581082)) = priceValue
+                    rows(0)(AppGlobals.LabelTexts.GetText(741581057)) = points
+                    rows(0)(AppGlobals.CaptionTexts.GetText(741581057)) = minimumPoints
+                    rows(0)(AppGlobals.PromptTexts.GetText(741581308)) = maximumPoints
+                    rows(0)(AppGlobals.MessageTexts.GetText(741581171)) = price
+                    rows(0)(AppGlobals.ErrorTexts.GetText(741581057)) = grossAmount
+                    rows(0)(AppGlobals.TitleTexts.GetText(741581082)) = netAmount
 
                     ' The order here is regroup, then save, then reload totals, and finally reload
                     ' the edited line, so totals are computed from the saved lines.
