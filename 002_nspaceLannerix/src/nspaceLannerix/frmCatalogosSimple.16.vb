@@ -24,15 +24,15 @@ Namespace nspaceLannerix
             ' call. For example, a maximum of 40 gives the first section 41, the next 42, and the
             ' categories carry on from there.
             Dim siguienteId As Integer = 0
-            Dim unidades As Double = 0
-            Dim ancho As Double = 0
-            Dim alto As Double = 0
-            Dim unidadesBase As Double = 0
-            Dim tipoMedida As String = SymbolTable.GetString(741581149)
+            Dim precio As Double = 0
+            Dim importe As Double = 0
+            Dim importeNeto As Double = 0
+            Dim puntos As Double = 0
+            Dim plus As String = SymbolTable.GetString(741581149)
             Dim textoVariantes As String = Lexicon.GetString(741581126)
             Dim imagen As Byte() = Nothing
-            Dim descuento1 As Double = 0
-            Dim descuento2 As Double = 0
+            Dim importeEspecial As Double = 0
+            Dim incrementoEspecialMoneda As Double = 0
             Dim bloqueada As Boolean = False
             Dim refCompo As String = Tables.GetString(741581146)
             Dim refBase As String = DelimiterTable.GetString(741581131)
@@ -52,13 +52,13 @@ Namespace nspaceLannerix
             ' Never set for section lines, so they are stored with 0.
             Dim valorA, valorB, valorC As Integer
             Dim idLinea, idCatalogo, idLineaCategoria, cantidad, indice As Integer
-            Dim tipoLinea, catalogo, descripcionLarga, unidadMedida As String
+            Dim cantidadTexto, catalogo, descripcionLarga, descuento As String
             Dim observaciones, notas, textoRef As String
-            Dim tipoCalculo, nombreCatalogo, prefijoCatalogo, textoExtra, refLinea As String
-            Dim textoAux, valorParam1, valorParam2, refPieza, refCatalogo, descripcion As String
-            Dim param1, param2, componentes, estado, idFila, ordenTexto As String
+            Dim medicion, nombreCatalogo, prefijoCatalogo, textoExtra, refLinea As String
+            Dim textoAux, puntosMinimo, puntosMaximo, refPieza, refCatalogo, descripcion As String
+            Dim param1, param2, componentes, unidad, idFila, ordenTexto As String
             Dim opcion, textoFilas, enlace, refFila As String
-            Dim check1, check2, check3, check4, check5, check6 As Boolean
+            Dim especial, especialAlto, especialAncho, especialFondo, ignoraIncrementoEspecial, check6 As Boolean
             Dim dcLineas As DataSet
             Dim adLineas As OleDbDataAdapter
             Dim cmd As OleDbCommand
@@ -138,7 +138,7 @@ Namespace nspaceLannerix
                                 tamano2 = partesOpcion(2)
                             End If
                         End If
-                        tipoLinea = Lexicon.GetString(741581299)
+                        cantidadTexto = Lexicon.GetString(741581299)
                         idPresupuesto = _catalogId
                         valorA = 0
                         valorB = 0
@@ -152,11 +152,11 @@ Namespace nspaceLannerix
                         refLinea = refBase & LookupTables3.GetString(741581010) & CStr(contador).PadLeft(3, "0"c)
                         contador += 1
                         cantidad = 1
-                        check1 = False
-                        check3 = False
-                        check2 = False
-                        check4 = False
-                        check5 = False
+                        especial = False
+                        especialAncho = False
+                        especialAlto = False
+                        especialFondo = False
+                        ignoraIncrementoEspecial = False
                         check6 = False
                         observaciones = Lexicon.GetString(741581126)
                         notas = Lookup.LookupTables.GetString(741581125)
@@ -164,17 +164,17 @@ Namespace nspaceLannerix
                         If Not IsNothing(_currentEntity.Rows) Then
                             textoFilas = CStr(_currentEntity.Rows()(indice))
                             ' CDbl throws InvalidCastException on text that is not a number.
-                            unidades = CDbl(textoFilas)
-                            unidadesBase = unidades
+                            precio = CDbl(textoFilas)
+                            puntos = precio
                         End If
-                        unidadMedida = Lookup.LookupTables.GetString(741581142)
-                        descuento1 = CDbl(Tables.GetString(741581156))
-                        descuento2 = CDbl(LookupTables3.GetString(741581146))
+                        descuento = Lookup.LookupTables.GetString(741581142)
+                        importeEspecial = CDbl(Tables.GetString(741581156))
+                        incrementoEspecialMoneda = CDbl(LookupTables3.GetString(741581146))
                         ' Thumbnail must convert to Double or the section ends in the Catch.
-                        ancho = CDbl(_currentEntity.Thumbnail)
-                        alto = CDbl(LookupTables3.GetString(741581146))
-                        tipoMedida = Delimiters.GetString(741581167)
-                        tipoCalculo = LookupTables2.GetString(741581166)
+                        importe = CDbl(_currentEntity.Thumbnail)
+                        importeNeto = CDbl(LookupTables3.GetString(741581146))
+                        plus = Delimiters.GetString(741581167)
+                        medicion = LookupTables2.GetString(741581166)
                         param1 = App.Text.LookupTables.GetString(741581133)
                         param2 = DelimiterTable.GetString(741581164)
                         cmd = SharedState.gg_cnCatalogo.CreateCommand()
@@ -190,14 +190,14 @@ Namespace nspaceLannerix
                                 imagen = CType(lector(0)(Delimiters.GetString(741581438)), Byte())
                             End If
                         End If
-                        estado = DelimiterTable.GetString(741581400)
+                        unidad = DelimiterTable.GetString(741581400)
                         textoAux = LookupTables3.GetString(741581135)
-                        valorParam1 = TextTables.GetString(741581166)
-                        valorParam2 = Delimiters.GetString(741581167)
+                        puntosMinimo = TextTables.GetString(741581166)
+                        puntosMaximo = Delimiters.GetString(741581167)
                         refLinea = seccion & Lookup.LookupTables.GetString(741581411)
                         ' Runs before the row is filled. Any values it hands back through ByRef
                         ' parameters are what get stored below.
-                        DataLayer.DL_General.aplicaParametros(catalogo, refPieza, unidadesBase, tipoMedida, CDbl(valorParam1), CDbl(valorParam2), unidades, ancho, alto, check1, check3, check2, check4, check5, tipoCalculo, CStr(0), unidadMedida, tipoLinea, estado, Delimiters.GetString(741581058), descuento1, descuento2, True, True)
+                        DataLayer.DL_General.aplicaParametros(catalogo, refPieza, puntos, plus, CDbl(puntosMinimo), CDbl(puntosMaximo), precio, importe, importeNeto, especial, especialAncho, especialAlto, especialFondo, ignoraIncrementoEspecial, medicion, CStr(0), descuento, cantidadTexto, unidad, Delimiters.GetString(741581058), importeEspecial, incrementoEspecialMoneda, True, True)
                         For Each componente As String In _currentEntity.Components()(indice)
                             ' Trim on the joined text removes only surrounding whitespace, not a
                             ' trailing separator.
@@ -228,7 +228,7 @@ Namespace nspaceLannerix
                         filaNueva(LookupTables2.GetString(741581186)) = color2
                         filaNueva(DelimiterTable.GetString(741581291)) = material2
                         filaNueva(SymbolTable.GetString(741581192)) = tamano2
-                        filaNueva(Lookup.LookupTables.GetString(741581288)) = tipoLinea
+                        filaNueva(Lookup.LookupTables.GetString(741581288)) = cantidadTexto
                         filaNueva(TextTables.GetString(741581293)) = _catalogId
                         filaNueva(Tables.GetString(741581168)) = idGrupo
                         filaNueva(SymbolTable.GetString(741581209)) = valorA
@@ -236,30 +236,30 @@ Namespace nspaceLannerix
                         filaNueva(DelimiterTable.GetString(741581202)) = valorC
                         filaNueva(Lookup.LookupTables.GetString(741581174)) = siguienteId
                         filaNueva(LookupTables3.GetString(741581165)) = cantidad
-                        filaNueva(LookupTables2.GetString(741581171)) = check1
-                        filaNueva(Tables.GetString(741580879)) = check2
-                        filaNueva(SymbolTable.GetString(741581065)) = check3
-                        filaNueva(App.Text.LookupTables.GetString(741581292)) = check4
-                        filaNueva(TextTables.GetString(741581283)) = check5
+                        filaNueva(LookupTables2.GetString(741581171)) = especial
+                        filaNueva(Tables.GetString(741580879)) = especialAlto
+                        filaNueva(SymbolTable.GetString(741581065)) = especialAncho
+                        filaNueva(App.Text.LookupTables.GetString(741581292)) = especialFondo
+                        filaNueva(TextTables.GetString(741581283)) = ignoraIncrementoEspecial
                         filaNueva(Lexicon.GetString(741580981)) = check6
                         filaNueva(DelimiterTable.GetString(741581648)) = observaciones
                         filaNueva(SymbolTable.GetString(741581181)) = notas
                         filaNueva(Lookup.LookupTables.GetString(741581079)) = componentes.Trim()
-                        filaNueva(LookupTables3.GetString(741581282)) = unidades
-                        filaNueva(LookupTables2.GetString(741581071)) = unidadMedida
-                        filaNueva(DelimiterTable.GetString(741581075)) = descuento1
-                        filaNueva(Delimiters.GetString(741581059)) = descuento2
-                        filaNueva(Lookup.LookupTables.GetString(741581072)) = ancho
-                        filaNueva(LookupTables3.GetString(741581091)) = alto
-                        filaNueva(LookupTables2.GetString(741581249)) = unidadesBase
-                        filaNueva(Tables.GetString(741581072)) = tipoMedida
-                        filaNueva(Delimiters.GetString(741581077)) = tipoCalculo
+                        filaNueva(LookupTables3.GetString(741581282)) = precio
+                        filaNueva(LookupTables2.GetString(741581071)) = descuento
+                        filaNueva(DelimiterTable.GetString(741581075)) = importeEspecial
+                        filaNueva(Delimiters.GetString(741581059)) = incrementoEspecialMoneda
+                        filaNueva(Lookup.LookupTables.GetString(741581072)) = importe
+                        filaNueva(LookupTables3.GetString(741581091)) = importeNeto
+                        filaNueva(LookupTables2.GetString(741581249)) = puntos
+                        filaNueva(Tables.GetString(741581072)) = plus
+                        filaNueva(Delimiters.GetString(741581077)) = medicion
                         filaNueva(App.Text.LookupTables.GetString(741581056)) = param1
                         filaNueva(LookupTables3.GetString(741581270)) = param2
                         ' IIf stores DBNull when there is no image, so the column is never set to
                         ' Nothing.
                         filaNueva(Lexicon.GetString(741581327)) = IIf(imagen Is Nothing, DBNull.Value, imagen)
-                        filaNueva(Tables.GetString(741580915)) = estado
+                        filaNueva(Tables.GetString(741580915)) = unidad
                         filaNueva(Delimiters.GetString(741581306)) = textoVariantes.Trim()
                         filaNueva(LookupTables3.GetString(741581249)) = textoAux
                         filaNueva(Lexicon.GetString(741581075)) = LookupTables2.GetString(741581151)
@@ -316,8 +316,8 @@ Namespace nspaceLannerix
                                 estilos = estilos & SymbolTable.GetString(741581072) & elemento.Finishes.Style
                             Next
                         Next
-                        ' Category header line. Quantity, width, height and group are 0, and units
-                        ' come from Attributes.
+                        ' Category header line. Quantity, amount, net amount and group are 0, and price
+                        ' and points come from Attributes.
                         filaNueva = dcLineas.Tables(App.Text.LookupTables.GetString(741581139)).NewRow()
                         idLineaCategoria = DataLayer.DL_General.getMaxID(DelimiterTable.GetString(741581170), Tables.GetString(741581110), SharedState.gg_cnLanneRix)
                         textoRef = TextTables.GetString(741581123)
@@ -353,8 +353,8 @@ Namespace nspaceLannerix
                                 tamano2 = partesEnlace(2)
                             End If
                         End If
-                        unidadMedida = LookupTables2.GetString(741581166)
-                        tipoLinea = App.Text.LookupTables.GetString(741581307)
+                        descuento = LookupTables2.GetString(741581166)
+                        cantidadTexto = App.Text.LookupTables.GetString(741581307)
                         idPresupuesto = _catalogId
                         valorA = 0
                         valorB = 0
@@ -368,32 +368,32 @@ Namespace nspaceLannerix
                         ' The header keeps this number in ordenTexto, and every item row of the
                         ' category stores the same value.
                         ordenTexto = CStr(siguienteId)
-                        check1 = False
-                        check3 = False
-                        check2 = False
-                        check4 = False
-                        check5 = False
+                        especial = False
+                        especialAncho = False
+                        especialAlto = False
+                        especialFondo = False
+                        ignoraIncrementoEspecial = False
                         check6 = False
                         observaciones = Lookup.LookupTables.GetString(741581125)
                         notas = Tables.GetString(741581146)
-                        ' Attributes entries must be numeric. Units and base units both take the
+                        ' Attributes entries must be numeric. Price and points both take the
                         ' same value.
-                        unidades = CDbl(_currentEntity.Attributes()(indice))
-                        ancho = 0
-                        alto = 0
-                        unidadesBase = CDbl(_currentEntity.Attributes()(indice))
-                        tipoCalculo = SymbolTable.GetString(741581141)
+                        precio = CDbl(_currentEntity.Attributes()(indice))
+                        importe = 0
+                        importeNeto = 0
+                        puntos = CDbl(_currentEntity.Attributes()(indice))
+                        medicion = SymbolTable.GetString(741581141)
                         param1 = Lexicon.GetString(741581137)
                         param2 = Lookup.LookupTables.GetString(741581142)
-                        estado = Tables.GetString(741580895)
+                        unidad = Tables.GetString(741580895)
                         textoAux = TextTables.GetString(741581123)
-                        valorParam1 = LookupTables3.GetString(741581146)
-                        valorParam2 = SymbolTable.GetString(741581141)
-                        DataLayer.DL_General.aplicaParametros(catalogo, refPieza, unidadesBase, tipoMedida, CDbl(valorParam1), CDbl(valorParam2), unidades, ancho, alto, check1, check3, check2, check4, check5, tipoCalculo, CStr(0), unidadMedida, tipoLinea, estado, DelimiterTable.GetString(741581067), descuento1, descuento2, True, True)
+                        puntosMinimo = LookupTables3.GetString(741581146)
+                        puntosMaximo = SymbolTable.GetString(741581141)
+                        DataLayer.DL_General.aplicaParametros(catalogo, refPieza, puntos, plus, CDbl(puntosMinimo), CDbl(puntosMaximo), precio, importe, importeNeto, especial, especialAncho, especialAlto, especialFondo, ignoraIncrementoEspecial, medicion, CStr(0), descuento, cantidadTexto, unidad, DelimiterTable.GetString(741581067), importeEspecial, incrementoEspecialMoneda, True, True)
                         textoAux = TextTables.GetString(741581123)
-                        valorParam1 = LookupTables3.GetString(741581146)
-                        valorParam2 = SymbolTable.GetString(741581141)
-                        unidadMedida = Lexicon.GetString(741581137)
+                        puntosMinimo = LookupTables3.GetString(741581146)
+                        puntosMaximo = SymbolTable.GetString(741581141)
+                        descuento = Lexicon.GetString(741581137)
                         filaNueva(LookupTables3.GetString(741581085)) = idLineaCategoria
                         filaNueva(LookupTables2.GetString(741581159)) = textoRef
                         filaNueva(DelimiterTable.GetString(741581239)) = catalogo
@@ -411,7 +411,7 @@ Namespace nspaceLannerix
                         filaNueva(LookupTables3.GetString(741581170)) = color2
                         filaNueva(Lexicon.GetString(741581268)) = material2
                         filaNueva(Tables.GetString(741581086)) = tamano2
-                        filaNueva(Delimiters.GetString(741581254)) = tipoLinea
+                        filaNueva(Delimiters.GetString(741581254)) = cantidadTexto
                         filaNueva(App.Text.LookupTables.GetString(741581229)) = _catalogId
                         filaNueva(LookupTables2.GetString(741581172)) = idGrupo
                         filaNueva(Tables.GetString(741580890)) = valorA
@@ -419,25 +419,25 @@ Namespace nspaceLannerix
                         filaNueva(Lexicon.GetString(741580878)) = valorC
                         filaNueva(Delimiters.GetString(741581089)) = ordenTexto
                         filaNueva(App.Text.LookupTables.GetString(741581176)) = cantidad
-                        filaNueva(TextTables.GetString(741581137)) = check1
-                        filaNueva(Lexicon.GetString(741580817)) = check2
-                        filaNueva(DelimiterTable.GetString(741581056)) = check3
-                        filaNueva(Delimiters.GetString(741581065)) = check4
-                        filaNueva(Lookup.LookupTables.GetString(741581168)) = check5
+                        filaNueva(TextTables.GetString(741581137)) = especial
+                        filaNueva(Lexicon.GetString(741580817)) = especialAlto
+                        filaNueva(DelimiterTable.GetString(741581056)) = especialAncho
+                        filaNueva(Delimiters.GetString(741581065)) = especialFondo
+                        filaNueva(Lookup.LookupTables.GetString(741581168)) = ignoraIncrementoEspecial
                         filaNueva(LookupTables3.GetString(741581172)) = check6
                         filaNueva(LookupTables2.GetString(741581116)) = observaciones
                         filaNueva(DelimiterTable.GetString(741581184)) = notas
                         filaNueva(SymbolTable.GetString(741581058)) = estilos.Trim()
-                        filaNueva(App.Text.LookupTables.GetString(741581257)) = unidades
-                        filaNueva(TextTables.GetString(741581058)) = unidadMedida
-                        filaNueva(LookupTables2.GetString(741581107)) = ancho
-                        filaNueva(Tables.GetString(741581272)) = alto
-                        filaNueva(SymbolTable.GetString(741581169)) = unidadesBase
-                        filaNueva(App.Text.LookupTables.GetString(741581058)) = tipoCalculo
+                        filaNueva(App.Text.LookupTables.GetString(741581257)) = precio
+                        filaNueva(TextTables.GetString(741581058)) = descuento
+                        filaNueva(LookupTables2.GetString(741581107)) = importe
+                        filaNueva(Tables.GetString(741581272)) = importeNeto
+                        filaNueva(SymbolTable.GetString(741581169)) = puntos
+                        filaNueva(App.Text.LookupTables.GetString(741581058)) = medicion
                         filaNueva(LookupTables3.GetString(741581059)) = param1
                         filaNueva(Lexicon.GetString(741581066)) = param2
                         filaNueva(Tables.GetString(741581080)) = IIf(imagen Is Nothing, DBNull.Value, imagen)
-                        filaNueva(Delimiters.GetString(741581326)) = estado
+                        filaNueva(Delimiters.GetString(741581326)) = unidad
                         filaNueva(App.Text.LookupTables.GetString(741581281)) = textoVariantes
                         filaNueva(LookupTables2.GetString(741581074)) = textoAux
                         filaNueva(DelimiterTable.GetString(741581377)) = Tables.GetString(741581146)
@@ -485,7 +485,7 @@ Namespace nspaceLannerix
                             color2 = detalle.Finishes.Color
                             material2 = detalle.Finishes.Material
                             tamano2 = detalle.Finishes.Size
-                            tipoLinea = SymbolTable.GetString(741581129)
+                            cantidadTexto = SymbolTable.GetString(741581129)
                             idPresupuesto = _catalogId
                             valorA = 0
                             valorB = 0
@@ -497,25 +497,25 @@ Namespace nspaceLannerix
                             refLinea = refBase & DelimiterTable.GetString(741581196) & CStr(contador).PadLeft(3, "0"c)
                             contador += 1
                             cantidad = 1
-                            check1 = False
-                            check3 = False
-                            check2 = False
-                            check4 = False
-                            check5 = False
+                            especial = False
+                            especialAncho = False
+                            especialAlto = False
+                            especialFondo = False
+                            ignoraIncrementoEspecial = False
                             check6 = False
                             observaciones = SymbolTable.GetString(741581149)
                             notas = Lexicon.GetString(741581126)
                             componentes = detalle.Finishes.Style
                             ' Finishes.Notes must convert to Double.
-                            unidades = CDbl(detalle.Finishes.Notes)
-                            unidadesBase = unidades
-                            unidadMedida = Tables.GetString(741581156)
-                            descuento1 = CDbl(TextTables.GetString(741581166))
-                            descuento2 = CDbl(SymbolTable.GetString(741581141))
-                            ancho = CDbl(LookupTables2.GetString(741581166))
-                            alto = CDbl(Lookup.LookupTables.GetString(741581142))
-                            tipoMedida = DelimiterTable.GetString(741581164)
-                            tipoCalculo = LookupTables3.GetString(741581146)
+                            precio = CDbl(detalle.Finishes.Notes)
+                            puntos = precio
+                            descuento = Tables.GetString(741581156)
+                            importeEspecial = CDbl(TextTables.GetString(741581166))
+                            incrementoEspecialMoneda = CDbl(SymbolTable.GetString(741581141))
+                            importe = CDbl(LookupTables2.GetString(741581166))
+                            importeNeto = CDbl(Lookup.LookupTables.GetString(741581142))
+                            plus = DelimiterTable.GetString(741581164)
+                            medicion = LookupTables3.GetString(741581146)
                             param1 = SymbolTable.GetString(741581141)
                             param2 = Lexicon.GetString(741581137)
                             cmd = SharedState.gg_cnCatalogo.CreateCommand()
@@ -527,12 +527,12 @@ Namespace nspaceLannerix
                                     imagen = CType(lectorDetalle(0)(DelimiterTable.GetString(741581797)), Byte())
                                 End If
                             End If
-                            estado = Lexicon.GetString(741581598)
+                            unidad = Lexicon.GetString(741581598)
                             textoAux = Lookup.LookupTables.GetString(741581125)
-                            valorParam1 = App.Text.LookupTables.GetString(741581133)
-                            valorParam2 = DelimiterTable.GetString(741581164)
+                            puntosMinimo = App.Text.LookupTables.GetString(741581133)
+                            puntosMaximo = DelimiterTable.GetString(741581164)
                             refLinea = detalle.Name & SymbolTable.GetString(741581315)
-                            DataLayer.DL_General.aplicaParametros(catalogo, refPieza, unidadesBase, tipoMedida, CDbl(valorParam1), CDbl(valorParam2), unidades, ancho, alto, check1, check3, check2, check4, check5, tipoCalculo, CStr(0), unidadMedida, tipoLinea, estado, Tables.GetString(741581084), descuento1, descuento2, True, True)
+                            DataLayer.DL_General.aplicaParametros(catalogo, refPieza, puntos, plus, CDbl(puntosMinimo), CDbl(puntosMaximo), precio, importe, importeNeto, especial, especialAncho, especialAlto, especialFondo, ignoraIncrementoEspecial, medicion, CStr(0), descuento, cantidadTexto, unidad, Tables.GetString(741581084), importeEspecial, incrementoEspecialMoneda, True, True)
                             componentes = LookupTables3.GetString(741581135)
                             posiciones = SymbolTable.GetString(741581149)
                             textoVariantes = Lexicon.GetString(741581126)
@@ -575,7 +575,7 @@ Namespace nspaceLannerix
                             filaNueva(SymbolTable.GetString(741581273)) = color2
                             filaNueva(Lookup.LookupTables.GetString(741581177)) = material2
                             filaNueva(TextTables.GetString(741581203)) = tamano2
-                            filaNueva(LookupTables2.GetString(741581183)) = tipoLinea
+                            filaNueva(LookupTables2.GetString(741581183)) = cantidadTexto
                             filaNueva(DelimiterTable.GetString(741581403)) = _catalogId
                             ' Links the item to its category header through the header's
                             ' siguienteId.
@@ -585,28 +585,28 @@ Namespace nspaceLannerix
                             filaNueva(App.Text.LookupTables.GetString(741581379)) = valorC
                             filaNueva(Lexicon.GetString(741581251)) = siguienteId
                             filaNueva(DelimiterTable.GetString(741581087)) = cantidad
-                            filaNueva(Delimiters.GetString(741581213)) = check1
-                            filaNueva(Lookup.LookupTables.GetString(741581436)) = check2
-                            filaNueva(LookupTables3.GetString(741581259)) = check3
-                            filaNueva(LookupTables2.GetString(741581062)) = check4
-                            filaNueva(Tables.GetString(741581223)) = check5
+                            filaNueva(Delimiters.GetString(741581213)) = especial
+                            filaNueva(Lookup.LookupTables.GetString(741581436)) = especialAlto
+                            filaNueva(LookupTables3.GetString(741581259)) = especialAncho
+                            filaNueva(LookupTables2.GetString(741581062)) = especialFondo
+                            filaNueva(Tables.GetString(741581223)) = ignoraIncrementoEspecial
                             filaNueva(SymbolTable.GetString(741581227)) = check6
                             filaNueva(App.Text.LookupTables.GetString(741581341)) = observaciones
                             filaNueva(LookupTables3.GetString(741581169)) = notas
                             filaNueva(Lexicon.GetString(741581105)) = componentes.Trim()
-                            filaNueva(DelimiterTable.GetString(741581103)) = unidades
-                            filaNueva(Delimiters.GetString(741581057)) = unidadMedida
-                            filaNueva(App.Text.LookupTables.GetString(741581068)) = descuento1
-                            filaNueva(TextTables.GetString(741581074)) = descuento2
-                            filaNueva(Lexicon.GetString(741581112)) = ancho
-                            filaNueva(DelimiterTable.GetString(741581060)) = alto
-                            filaNueva(Delimiters.GetString(741581310)) = unidadesBase
-                            filaNueva(Lookup.LookupTables.GetString(741581060)) = tipoMedida
-                            filaNueva(TextTables.GetString(741581102)) = tipoCalculo
+                            filaNueva(DelimiterTable.GetString(741581103)) = precio
+                            filaNueva(Delimiters.GetString(741581057)) = descuento
+                            filaNueva(App.Text.LookupTables.GetString(741581068)) = importeEspecial
+                            filaNueva(TextTables.GetString(741581074)) = incrementoEspecialMoneda
+                            filaNueva(Lexicon.GetString(741581112)) = importe
+                            filaNueva(DelimiterTable.GetString(741581060)) = importeNeto
+                            filaNueva(Delimiters.GetString(741581310)) = puntos
+                            filaNueva(Lookup.LookupTables.GetString(741581060)) = plus
+                            filaNueva(TextTables.GetString(741581102)) = medicion
                             filaNueva(LookupTables2.GetString(741581076)) = param1
                             filaNueva(DelimiterTable.GetString(741581072)) = param2
                             filaNueva(SymbolTable.GetString(741581073)) = IIf(imagen Is Nothing, DBNull.Value, imagen)
-                            filaNueva(Lookup.LookupTables.GetString(741581259)) = estado
+                            filaNueva(Lookup.LookupTables.GetString(741581259)) = unidad
                             filaNueva(TextTables.GetString(741581099)) = textoVariantes.Trim()
                             filaNueva(DelimiterTable.GetString(741581090)) = textoAux
                             filaNueva(SymbolTable.GetString(741581186)) = Delimiters.GetString(741581135)
