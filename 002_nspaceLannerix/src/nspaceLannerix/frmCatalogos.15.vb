@@ -448,7 +448,7 @@ Partial Public Class frmCatalogos
             Else
                 ' An id of -1 means the catalogue cannot be edited, so the user is warned and
                 ' nothing is saved.
-                If Me._catalogId = -1 Then
+                If Me._budgetId = -1 Then
                     DataLayer.DL_General.Msg("El " & nombreTipo & " no puede ser modificado directamente." _
                     , "g_cbo_estilos_SelectedIndexChanged", DataLayer.DL_General.botones.OKOnly, DataLayer.DL_General.iconos.Exclamacion _
                     , DataLayer.DL_General.tipoMsg.msgGeneral, "", 0, True)

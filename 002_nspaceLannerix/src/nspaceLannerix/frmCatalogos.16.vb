@@ -197,7 +197,7 @@ Partial Public Class frmCatalogos
                     ' the grouped line is refreshed, and finishes are read back from the row last.
                     Agrupar(gg_dsLineasDetalle.Tables(TABLA_LINEAS_CATALOGO))
 
-                    gg_frm_lannerix.LoadBudget(_catalogId, True, g_control, False, True)
+                    gg_frm_lannerix.LoadBudget(_budgetId, True, g_control, False, True)
 
                     gg_frm_lannerix.LoadBudgetTotals(False)
 
@@ -302,7 +302,7 @@ Partial Public Class frmCatalogos
                             For j = 0 To cantidad - 1
                                 If _finishItems(idx) <> row("") Then
                                     If cantidad > 1 Then
-                                        nuevaFila = BuildDetailRow(row, g_nombre_catalogo, _catalogId)
+                                        nuevaFila = BuildDetailRow(row, g_nombre_catalogo, _budgetId)
                                         If nuevaFila IsNot Nothing Then
                                             nuevaFila("") = _catalogItems(idx)
                                             nuevaFila("") = _finishItems(idx)
@@ -339,13 +339,13 @@ Partial Public Class frmCatalogos
                             gg_cnLanneRix.Open()
                         End If
                         CurrentCommand = gg_cnLanneRix.CreateCommand()
-                        CurrentCommand.CommandText = "" & CStr(_catalogId)
+                        CurrentCommand.CommandText = "" & CStr(_budgetId)
                         CurrentCommand.ExecuteNonQuery()
-                        CurrentCommand.CommandText = "" & CStr(_catalogId)
+                        CurrentCommand.CommandText = "" & CStr(_budgetId)
                         CurrentCommand.ExecuteNonQuery()
 
                         Agrupar(gg_dsLineasDetalle.Tables(TABLA_LINEAS_CATALOGO))
-                        gg_frm_lannerix.LoadBudget(_catalogId, True, g_control, False, True)
+                        gg_frm_lannerix.LoadBudget(_budgetId, True, g_control, False, True)
                         gg_frm_lannerix.LoadBudgetTotals(False)
 
                         ' Stored only after the database update and regrouping have run.

@@ -13,7 +13,7 @@ Partial Public Class frmCatalogos
     ''' it. Each row.Item value is converted to the declared type of its variable. A DBNull in a
     ''' column read as String, Integer or Boolean throws, and the function then returns Nothing.
     ''' </summary>
-    Friend Shared Function BuildDetailRow(ByVal row As DataRow, ByVal g_nombre_catalogo As String, ByVal _catalogId As Integer) As DataRow
+    Friend Shared Function BuildDetailRow(ByVal row As DataRow, ByVal g_nombre_catalogo As String, ByVal _budgetId As Integer) As DataRow
         Try
             Dim dt_NuevaLinea As DataRow
             ' NewRow only gives the row this table's schema. The row is not in the table until the
@@ -178,9 +178,9 @@ Partial Public Class frmCatalogos
             dt_NuevaLinea(AppGlobals.ErrorTexts.GetString(741581228)) = lv_punto_comedor
             dt_NuevaLinea(AppStrings.ConfigTexts.GetString(741581063)) = lv_punto_living
             dt_NuevaLinea(AppGlobals.PromptTexts.GetString(741581113)) = lv_punto_dormitorio
-            ' This column receives the form's _catalogId rather than a value read from the source
+            ' This column receives the form's _budgetId rather than a value read from the source
             ' row.
-            dt_NuevaLinea(AppGlobals.QueryTexts.GetString(741581083)) = _catalogId
+            dt_NuevaLinea(AppGlobals.QueryTexts.GetString(741581083)) = _budgetId
             dt_NuevaLinea(AppStrings.SqlTexts.GetString(741581167)) = lv_punto_hogar
             dt_NuevaLinea(AppStrings.ConfigTexts.GetString(741581757)) = lv_punto_ninos
             dt_NuevaLinea(AppGlobals.QueryTexts.GetString(741581403)) = lv_punto_cocina
@@ -254,7 +254,7 @@ Partial Public Class frmCatalogos
         Dim lv_id_familia As Integer
         Dim id_catalogo_aux As Integer
         Dim lv_consecutivo_linea_padre_presupuesto As Integer
-        Dim lv_id_catalogo_actual As Integer
+        Dim lv_id_presupuesto_actual As Integer
         Dim lv_hay_kit As Boolean
         Dim lv_precio_bst As String
         Dim lv_precio_puntofrances As String
@@ -347,11 +347,11 @@ Partial Public Class frmCatalogos
             If Not AppGlobals.AppData.gg_dsLineasDetalle.Tables(AppGlobals.CaptionTexts.GetString(741581136)) Is Nothing Then
                 ' Fill adds to whatever rows the table already holds, so the rows are cleared
                 ' first. Otherwise lines loaded for an earlier catalogue would stay next to those
-                ' of _catalogId.
+                ' of _budgetId.
                 AppGlobals.AppData.gg_dsLineasDetalle.Tables(AppGlobals.MessageTexts.GetString(741581137)).Clear()
-                ' _catalogId is an Integer, so only digits are concatenated into the query text.
+                ' _budgetId is an Integer, so only digits are concatenated into the query text.
                 ' The new adapter replaces the shared gg_ad on every call.
-                AppGlobals.AppData.gg_ad = New OleDbDataAdapter(AppStrings.ConfigTexts.GetString(741580870) & _catalogId & AppGlobals.ErrorTexts.GetString(741580894), AppGlobals.AppData.gg_cnLanneRix)
+                AppGlobals.AppData.gg_ad = New OleDbDataAdapter(AppStrings.ConfigTexts.GetString(741580870) & _budgetId & AppGlobals.ErrorTexts.GetString(741580894), AppGlobals.AppData.gg_cnLanneRix)
                 AppGlobals.AppData.gg_ad.Fill(AppGlobals.AppData.gg_dsLineasDetalle, AppStrings.SqlTexts.GetString(741581159))
             End If
 
@@ -400,7 +400,7 @@ Partial Public Class frmCatalogos
             lv_ancho_original = lv_ancho
             lv_fondo_original = lv_fondo
             lv_anagrama_pais = AppGlobals.TitleTexts.GetString(741581199)
-            lv_id_catalogo_actual = _catalogId
+            lv_id_presupuesto_actual = _budgetId
             lv_consecutivo_linea_padre_presupuesto = 0
             lv_id_estado = 0
             lv_orden_linea = 0
@@ -511,7 +511,7 @@ Partial Public Class frmCatalogos
             dr_nuevaLinea(AppGlobals.CaptionTexts.GetString(741581068)) = DataLayer.DL_General.cambioSeparadorDec(lv_ancho_original)
             dr_nuevaLinea(AppGlobals.TitleTexts.GetString(741581266)) = DataLayer.DL_General.cambioSeparadorDec(lv_fondo_original)
             dr_nuevaLinea(AppStrings.SqlTexts.GetString(741581272)) = lv_anagrama_pais
-            dr_nuevaLinea(AppGlobals.MessageTexts.GetString(741581174)) = _catalogId
+            dr_nuevaLinea(AppGlobals.MessageTexts.GetString(741581174)) = _budgetId
             dr_nuevaLinea(AppGlobals.QueryTexts.GetString(741581229)) = lv_consecutivo_linea_padre_presupuesto
             dr_nuevaLinea(AppGlobals.TitleTexts.GetString(741581711)) = lv_id_estado
             dr_nuevaLinea(AppGlobals.MessageTexts.GetString(741581070)) = lv_orden_linea

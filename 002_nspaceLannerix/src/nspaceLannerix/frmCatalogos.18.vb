@@ -5,7 +5,7 @@ Namespace nspaceLannerix
         Inherits System.Windows.Forms.Form
 
         ''' <summary>
-        ''' Adds one line to the catalog identified by _catalogId. With no sourceRow every field
+        ''' Adds one line to the budget identified by _budgetId. With no sourceRow every field
         ''' takes a default; otherwise the fields are copied from sourceRow. Any exception is
         ''' written to the log file and swallowed, so the caller gets no sign of failure and no
         ''' confirmation is shown.
@@ -62,7 +62,7 @@ Namespace nspaceLannerix
                 ' maximum id is only kept for default entries.
                 newId = DataLayer.DL_General.getMaxID(AppStrings.MiscTexts.GetString(741581136), AppGlobals.PromptTexts.GetString(741581141), AppGlobals.AppData.gg_cnLanneRix)
                 If sourceRow Is Nothing Then
-                    budgetId = _catalogId
+                    budgetId = _budgetId
                     newId = newId
                     code = AppStrings.MiscTexts.GetString(741581125)
                     manufacturerCatalog = AppGlobals.ErrorTexts.GetString(741581146)
@@ -124,7 +124,7 @@ Namespace nspaceLannerix
                     maximumPoints = AppGlobals.LabelTexts.GetString(741581137)
                     ' Global ordering for a default entry comes from the catalog and the text-line
                     ' reference. A copied entry keeps the value stored in sourceRow.
-                    globalOrder = DataLayer.DL_General.getOrdenGlobal(_catalogId, lineReference)
+                    globalOrder = DataLayer.DL_General.getOrdenGlobal(_budgetId, lineReference)
                     text14 = AppGlobals.PromptTexts.GetString(741581147)
                     text16 = AppStrings.SqlTexts.GetString(741581164)
                     text21 = AppGlobals.QueryTexts.GetString(741581146)
@@ -157,7 +157,7 @@ Namespace nspaceLannerix
                     text19 = CStr(sourceRow(AppStrings.SqlTexts.GetString(741581291)))
                     text18 = CStr(sourceRow(AppStrings.MiscTexts.GetString(741581192)))
                     quantity = CStr(sourceRow(AppGlobals.TitleTexts.GetString(741581183)))
-                    budgetId = _catalogId
+                    budgetId = _budgetId
                     value1 = CInt(sourceRow(AppGlobals.CaptionTexts.GetString(741581259)))
                     value2 = CInt(sourceRow(AppStrings.SqlTexts.GetString(741581061)))
                     value3 = CInt(sourceRow(AppGlobals.QueryTexts.GetString(741581403)))
@@ -308,7 +308,7 @@ Namespace nspaceLannerix
                 AppGlobals.AppData.gg_ad = New OleDbDataAdapter(AppStrings.MiscTexts.GetString(741581208) & CStr(budgetId) & AppStrings.SqlTexts.GetString(741581717), AppGlobals.AppData.gg_cnLanneRix)
                 AppGlobals.AppData.gg_ad.Fill(AppGlobals.AppData.gg_dsLineasDetalle, AppGlobals.ErrorTexts.GetString(741581152))
                 ' Totals are recalculated only after the detail lines have been reloaded.
-                AppGlobals.AppData.gg_frm_lannerix.LoadDetailLines(_catalogId, True, g_control, False)
+                AppGlobals.AppData.gg_frm_lannerix.LoadDetailLines(_budgetId, True, g_control, False)
                 AppGlobals.AppData.gg_frm_lannerix.LoadBudgetTotals(False)
                 ' The confirmation text includes a column value from sourceRow.
                 DataLayer.DL_General.Msg(AppGlobals.QueryTexts.GetString(741581429) & sourceRow(AppGlobals.PromptTexts.GetString(741581251)) & AppStrings.MiscTexts.GetString(741581380),

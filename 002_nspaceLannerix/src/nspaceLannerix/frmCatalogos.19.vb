@@ -111,7 +111,7 @@ Partial Public Class frmCatalogos
             ' Loaded so that NewRow gets the table's column schema; existing rows come back
             ' ordered by orden.
             adAux = New OleDbDataAdapter("select * from tbl_pedido_cli_det where " & _
-                                         "id_pedido_li_det=" & _catalogId & " order by orden;", gg_cnLanneRix)
+                                         "id_pedido_li_det=" & _budgetId & " order by orden;", gg_cnLanneRix)
             adAux.Fill(dsLineasAux, "tbl_pedido_cli_det")
             nElem = New SortedList
             acabadoGrupo = New Acabados(idEntidad)
@@ -283,7 +283,7 @@ Partial Public Class frmCatalogos
                 ancho = CType(de.Value, Acabados).Unit
                 fondo = CType(de.Value, Acabados).Notes
                 coloresPintados = ""
-                idPedido = _catalogId
+                idPedido = _budgetId
                 plazo = 0
                 tipoEntrada = 0
                 marcaLinea = 0
@@ -314,7 +314,7 @@ Partial Public Class frmCatalogos
 
                     ' Positions run on from getMaxOrdenacionLineas. A result of 7 gives the group
                     ' 7 and its pieces 8, 9 and so on.
-                    posicion = getMaxOrdenacionLineas(_catalogId)
+                    posicion = getMaxOrdenacionLineas(_budgetId)
 
                     posicionLinea = posicion
                     posicion += 1
@@ -442,7 +442,7 @@ Partial Public Class frmCatalogos
                 fila("ancho_calc") = ancho
                 fila("fondo_calc") = fondo
                 fila("colores_pintados") = coloresPintados
-                fila("id_pedido_li_det") = _catalogId
+                fila("id_pedido_li_det") = _budgetId
                 fila("orden_conf") = ordenConf
                 fila("plazo") = plazo
                 fila("tipoentrada") = tipoEntrada
@@ -495,7 +495,7 @@ Partial Public Class frmCatalogos
             If CDbl(gg_frm_lannerix.g_idFilaMarcada) <> 0 Then
                 cm = gg_cnLanneRix.CreateCommand()
                 cm.CommandText = "select tbl_pedido_cli_det.servido from tbl_pedido_cli_det where " & _
-                                "tbl_pedido_cli_det.id_pedido_li_det=" & _catalogId & _
+                                "tbl_pedido_cli_det.id_pedido_li_det=" & _budgetId & _
                                 " and tbl_pedido_cli_det.id_pedido_cli_det=?"
                 cm.Parameters.AddWithValue("@id_pedido_cli_det", gg_frm_lannerix.g_idFilaMarcada)
                 servido = CStr(cm.ExecuteScalar())
@@ -508,7 +508,7 @@ Partial Public Class frmCatalogos
                     cm = gg_cnLanneRix.CreateCommand()
                     ' This sets servido on every line of the order, not only on the lines just
                     ' built.
-                    cm.CommandText = "update tbl_pedido_cli_det set servido=? where id_pedido_li_det=" & _catalogId
+                    cm.CommandText = "update tbl_pedido_cli_det set servido=? where id_pedido_li_det=" & _budgetId
                     cm.Parameters.AddWithValue("@servido", servido)
                     Dim resultado As String = CStr(cm.ExecuteScalar())
                     ' Clears the parameter so the reused command runs the concatenated renumbering
@@ -516,14 +516,14 @@ Partial Public Class frmCatalogos
                     cm.Parameters.Clear()
 
                     dsLineasAux = New DataSet()
-                    adAux = New OleDbDataAdapter("select * from tbl_pedido_cli_det where id_pedido_li_det=" & _catalogId & " order by orden;", gg_cnLanneRix)
+                    adAux = New OleDbDataAdapter("select * from tbl_pedido_cli_det where id_pedido_li_det=" & _budgetId & " order by orden;", gg_cnLanneRix)
                     adAux.Fill(dsLineasAux, "tbl_pedido_cli_det")
 
                     ' Renumbers every line of the order in orden sequence, starting from the last
                     ' position handed out above. With the last new line at 9, the lines become 9,
                     ' 10, 11 and so on.
                     For Each dr As DataRow In dsLineasAux.Tables("tbl_pedido_cli_det").Rows
-                        cm.CommandText = "update tbl_pedido_cli_det set posicion=" & posicionLinea & " where id_pedido_li_det=" & _catalogId & " and id_pedido_cli_det=" & dr("id_pedido_cli_det")
+                        cm.CommandText = "update tbl_pedido_cli_det set posicion=" & posicionLinea & " where id_pedido_li_det=" & _budgetId & " and id_pedido_cli_det=" & dr("id_pedido_cli_det")
                         cm.ExecuteNonQuery()
                         posicionLinea += 1
                     Next
@@ -531,14 +531,14 @@ Partial Public Class frmCatalogos
             End If
 
             ' idPedido is set inside the loop, which always runs at least once for the group
-            ' entry, so it equals _catalogId here.
+            ' entry, so it equals _budgetId here.
             gg_dsLineasDetalle = New DataSet()
             gg_ad = New OleDbDataAdapter("select * from tbl_pedido_cli_det where id_pedido_li_det=" & _
                                          idPedido & _
                                          " order by orden;", gg_cnLanneRix)
             gg_ad.Fill(gg_dsLineasDetalle, "tbl_pedido_cli_det")
 
-            gg_frm_lannerix.LoadBudget(_catalogId, True, g_control, False, True)
+            gg_frm_lannerix.LoadBudget(_budgetId, True, g_control, False, True)
             gg_frm_lannerix.LoadBudgetTotals(False)
 
             Msg("Las líneas de deco para el producto " & c_acabados.codigo & " se han añadido al presupuesto.", "Añadir acabado", botones.OKOnly, iconos.AñadirAlPre, tipoMsg.msgGeneral, "", 0, True)

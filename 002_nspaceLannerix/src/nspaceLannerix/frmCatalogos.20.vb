@@ -863,11 +863,11 @@ Partial Public Class frmCatalogos
             End If
 
             AppGlobals.AppData.CurrentCommand = AppGlobals.AppData.gg_cnLanneRix.CreateCommand()
-            ' Both deletes for _catalogId run before any insert, so a new run of Agrupar replaces
+            ' Both deletes for _budgetId run before any insert, so a new run of Agrupar replaces
             ' the stored header and lines instead of adding to them.
-            AppGlobals.AppData.CurrentCommand.CommandText = AppStrings.SqlTexts.GetText(741581438) & CStr(_catalogId)
+            AppGlobals.AppData.CurrentCommand.CommandText = AppStrings.SqlTexts.GetText(741581438) & CStr(_budgetId)
             AppGlobals.AppData.CurrentCommand.ExecuteNonQuery()
-            AppGlobals.AppData.CurrentCommand.CommandText = AppGlobals.CaptionTexts.GetText(741580817) & CStr(_catalogId)
+            AppGlobals.AppData.CurrentCommand.CommandText = AppGlobals.CaptionTexts.GetText(741580817) & CStr(_budgetId)
             AppGlobals.AppData.CurrentCommand.ExecuteNonQuery()
 
             ' Rows are saved in tablaAgrupada order: merged parents, then children, then C
@@ -958,10 +958,10 @@ Partial Public Class frmCatalogos
                 ' Only type 1 lines save finishes. The returned code replaces the one read from
                 ' the row and is passed to the insert.
                 If tipoLinea = 1 Then
-                    codAcabado = DataLayer.DL_General.guardarAcabados(idDetalle, _catalogId, codProv.Trim(), udComp, decodpMod, observaciones1, observaciones2, anchocms, anchoML, altoML, alcms, poreunidades, dimensionesMM, FiltroTipoTobre, True)
+                    codAcabado = DataLayer.DL_General.guardarAcabados(idDetalle, _budgetId, codProv.Trim(), udComp, decodpMod, observaciones1, observaciones2, anchocms, anchoML, altoML, alcms, poreunidades, dimensionesMM, FiltroTipoTobre, True)
                 End If
 
-                DataLayer.DL_General.insertarLineasDetalle(_catalogId, idDetalle, codProv, idLinea, descripcion, udComp, udComp_1, precioUnitario, importe, codDp, codprov2, anchocms, anchoML, altoML, alcms, poreunidades, dimensionesMM, CStr(unidades), unidadesNodo, valorP, valorE, valorM, referencia, tipoLinea, incluirL, IncluirP, IncluirA, ajuste1, ajuste2, aplica_convenio, introCantManual, udconvenio, udCoste, decodpMod, udMedida, importeLinea, codParametrico, desparametrico, costeLinea, codsParametrico, PrecioNeto, precioRedondeado, observaciones1, observaciones2, descuento, codigoFamilia, codAcabado, imagen, textoFiltro, colorAcabado, material, textura, acabado, notas1, notas2, modelo, serie, familia, codigoProveedor2, FiltroTipoTobre, tipoGrupo, codigoPadre, AplicarPrecioNeto, coddpComp, mantenerDescripcion, idReferencia, coddpCompAdaptador, esVisible, codigoGrupo)
+                DataLayer.DL_General.insertarLineasDetalle(_budgetId, idDetalle, codProv, idLinea, descripcion, udComp, udComp_1, precioUnitario, importe, codDp, codprov2, anchocms, anchoML, altoML, alcms, poreunidades, dimensionesMM, CStr(unidades), unidadesNodo, valorP, valorE, valorM, referencia, tipoLinea, incluirL, IncluirP, IncluirA, ajuste1, ajuste2, aplica_convenio, introCantManual, udconvenio, udCoste, decodpMod, udMedida, importeLinea, codParametrico, desparametrico, costeLinea, codsParametrico, PrecioNeto, precioRedondeado, observaciones1, observaciones2, descuento, codigoFamilia, codAcabado, imagen, textoFiltro, colorAcabado, material, textura, acabado, notas1, notas2, modelo, serie, familia, codigoProveedor2, FiltroTipoTobre, tipoGrupo, codigoPadre, AplicarPrecioNeto, coddpComp, mantenerDescripcion, idReferencia, coddpCompAdaptador, esVisible, codigoGrupo)
 
                 codAcabado = AppGlobals.MessageTexts.GetText(741581149)
 

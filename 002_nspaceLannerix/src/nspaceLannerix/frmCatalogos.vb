@@ -97,7 +97,7 @@ Partial Public Class frmCatalogos
     ''' Holds the budget id passed to the constructors; it stays 0 with the parameterless
     ''' constructor.
     ''' </summary>
-    Private _catalogId As Integer
+    Private _budgetId As Integer
     ''' <summary>
     ''' Set only by the add-mode constructor from the preferences table; Nothing in the other
     ''' constructors.
@@ -200,7 +200,7 @@ Partial Public Class frmCatalogos
     Private _isInitialized As Boolean = False
 
     ''' <summary>
-    ''' Parameterless constructor needed by the designer. It leaves _catalogId at 0, both preference
+    ''' Parameterless constructor needed by the designer. It leaves _budgetId at 0, both preference
     ''' records at Nothing and _blockAdding False.
     ''' </summary>
     Public Sub New()
@@ -218,7 +218,7 @@ Partial Public Class frmCatalogos
         InitializeComponent()
         ' Add cualquier inicialización después de la llamada a InitializeComponent().
 
-        _catalogId = p_id_Presupuesto
+        _budgetId = p_id_Presupuesto
 
         ' Hides nothing itself; it is only stored for the rest of the window to read. When omitted
         ' it is False, so adding stays allowed.
@@ -271,7 +271,7 @@ Partial Public Class frmCatalogos
         End Select
 
         ' Assigned from the budget id argument, as in the add-mode constructor.
-        _catalogId = p_id_Presupuesto
+        _budgetId = p_id_Presupuesto
         ' The combined value is built from the supplier and catalogue names, so it must be rebuilt
         ' whenever either of them changes.
         g_fabricante_catalogo = p_fabricante & "" & p_catalogo

@@ -280,7 +280,7 @@ Partial Public Class frmCatalogosSimple
             Else
                 ' A value of -1 means no catalog is open. The early Return skips the
                 ' DL_General.Conexion call at the end.
-                If _catalogId = -1 Then
+                If _budgetId = -1 Then
                     DL_General.Msg("Para añadir una descripción de captura, a un " & sTexto & " es necesario abrir el catalogo, dar click en ella y posteriormente en nuevo(+) ", AppGlobals.QueryTexts.Ⴍ(741581130), DL_General.botones.OKOnly, DL_General.iconos.Exclamacion, DL_General.tipoMsg.msgGeneral, AppGlobals.ErrorTexts.Ⴍ(741581146), 0, True)
                     Return
                 Else

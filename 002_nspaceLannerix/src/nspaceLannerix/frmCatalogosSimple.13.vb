@@ -164,7 +164,7 @@ Partial Public Class frmCatalogosSimple
                     ' the edited line, so totals are computed from the saved lines.
                     Agrupar(AppGlobals.AppData.gg_dsLineasDetalle.Tables(AppGlobals.MessageTexts.GetText(741581137)))
 
-                    DirectCast(Owner, Lannerix.Lannerix).LoadBudget(_catalogId, True, g_control, False, True) 'YA GUARDAMOS EN BASE DE DATOS.
+                    DirectCast(Owner, Lannerix.Lannerix).LoadBudget(_budgetId, True, g_control, False, True) 'YA GUARDAMOS EN BASE DE DATOS.
 
                     DirectCast(Owner, Lannerix.Lannerix).LoadBudgetTotals(False)
 
@@ -291,7 +291,7 @@ Partial Public Class frmCatalogosSimple
 
                                     If count > 1 Then
 
-                                        newRow = frmCatalogos.BuildDetailRow(lineRow, g_nombre_catalogo, _catalogId)
+                                        newRow = frmCatalogos.BuildDetailRow(lineRow, g_nombre_catalogo, _budgetId)
 
                                         If newRow IsNot Nothing Then
 
@@ -346,15 +346,15 @@ Partial Public Class frmCatalogosSimple
                         ' Both commands share the gg_cm command object and replace whatever it
                         ' held before. They run before regrouping and saving.
                         AppGlobals.AppData.gg_cm = AppGlobals.AppData.gg_cnLanneRix.CreateCommand
-                        AppGlobals.AppData.gg_cm.CommandText = AppStrings.MiscTexts.GetText(741581412) & _catalogId
+                        AppGlobals.AppData.gg_cm.CommandText = AppStrings.MiscTexts.GetText(741581412) & _budgetId
                         AppGlobals.AppData.gg_cm.ExecuteNonQuery()
 
-                        AppGlobals.AppData.gg_cm.CommandText = AppStrings.SqlTexts.GetText(741581407) & _catalogId
+                        AppGlobals.AppData.gg_cm.CommandText = AppStrings.SqlTexts.GetText(741581407) & _budgetId
                         AppGlobals.AppData.gg_cm.ExecuteNonQuery()
 
                         Agrupar(AppGlobals.AppData.gg_dsLineasDetalle.Tables(AppStrings.MiscTexts.GetText(741581155)))
 
-                        DirectCast(Owner, Lannerix.Lannerix).LoadBudget(_catalogId, True, g_control, False, True) 'YA GUARDAMOS EN BASE DE DATOS.
+                        DirectCast(Owner, Lannerix.Lannerix).LoadBudget(_budgetId, True, g_control, False, True) 'YA GUARDAMOS EN BASE DE DATOS.
 
                         DirectCast(Owner, Lannerix.Lannerix).LoadBudgetTotals(False)
 

@@ -48,7 +48,7 @@ Partial Public Class frmCatalogosSimple
 		Try
 			newId = DataLayer.DL_General.getMaxID(AppGlobals.LabelTexts.GetText(741581180), AppGlobals.TitleTexts.GetText(741581085), AppGlobals.AppData.gg_cnLanneRix)
 			If row Is Nothing Then
-				budgetId = _catalogId
+				budgetId = _budgetId
 				text1 = AppGlobals.LabelTexts.GetText(741581126)
 				manufacturerCatalog = AppStrings.MiscTexts.GetText(741581125)
 				lineLevel = 0
@@ -106,7 +106,7 @@ Partial Public Class frmCatalogosSimple
 				maximumPoints = AppGlobals.CaptionTexts.GetText(741581166)
 				' A blank line's global order comes from the budget and its line reference. A
 				' copied line keeps the value stored in the source row.
-				globalOrder = DataLayer.DL_General.getOrdenGlobal(_catalogId, lineRef)
+				globalOrder = DataLayer.DL_General.getOrdenGlobal(_budgetId, lineRef)
 				text29 = AppGlobals.MessageTexts.GetText(741581149)
 				text30 = AppGlobals.LabelTexts.GetText(741581137)
 				text31 = AppStrings.MiscTexts.GetText(741581142)
@@ -138,9 +138,9 @@ Partial Public Class frmCatalogosSimple
 				text10 = CStr(row(AppGlobals.CaptionTexts.GetText(741581068)))
 				text11 = CStr(row(AppStrings.SqlTexts.GetText(741581290)))
 				quantity = CStr(row(AppStrings.MiscTexts.GetText(741581288)))
-				' budgetId is _catalogId in both branches, so a copied record always lands in the
+				' budgetId is _budgetId in both branches, so a copied record always lands in the
 				' current budget, whatever budget it came from.
-				budgetId = _catalogId
+				budgetId = _budgetId
 				intValue1 = CInt(row(AppGlobals.MessageTexts.GetText(741581310)))
 				intValue2 = CInt(row(AppGlobals.CaptionTexts.GetText(741581086)))
 				intValue3 = CInt(row(AppStrings.ConfigTexts.GetText(741581427)))
@@ -287,7 +287,7 @@ Partial Public Class frmCatalogosSimple
 			Agrupar(ds.Tables(AppStrings.SqlTexts.GetText(741581170)))
 
 			ds = New DataSet
-			adapter = New OleDbDataAdapter(AppGlobals.CaptionTexts.GetText(741581147) & CStr(_catalogId) & AppStrings.MiscTexts.GetText(741581437), AppGlobals.AppData.gg_cnLanneRix)
+			adapter = New OleDbDataAdapter(AppGlobals.CaptionTexts.GetText(741581147) & CStr(_budgetId) & AppStrings.MiscTexts.GetText(741581437), AppGlobals.AppData.gg_cnLanneRix)
 			adapter.Fill(ds, AppGlobals.MessageTexts.GetText(741581137))
 			lineCounter = 0
 			command = AppGlobals.AppData.gg_cnLanneRix.CreateCommand()
@@ -302,7 +302,7 @@ Partial Public Class frmCatalogosSimple
 				' updated. There is no transaction, so a failure partway leaves the earlier lines
 				' already renumbered.
 				lineCounter = lineCounter + 1
-				command.CommandText = AppGlobals.TitleTexts.GetText(741581385) & CStr(lineCounter) & AppGlobals.PromptTexts.GetText(741581331) & CStr(_catalogId) & AppStrings.ConfigTexts.GetText(741581319) & lineRow(AppGlobals.LabelTexts.GetText(741580836))
+				command.CommandText = AppGlobals.TitleTexts.GetText(741581385) & CStr(lineCounter) & AppGlobals.PromptTexts.GetText(741581331) & CStr(_budgetId) & AppStrings.ConfigTexts.GetText(741581319) & lineRow(AppGlobals.LabelTexts.GetText(741580836))
 				command.ExecuteNonQuery()
 			Next
 
@@ -315,7 +315,7 @@ Partial Public Class frmCatalogosSimple
 			' so it ends as it was before the refresh. CInt throws on a non-numeric value, and by
 			' then the new line and the renumbering are already done.
 			markedRow = CInt(CType(Owner, Lannerix.Lannerix).g_idFilaMarcada)
-			CType(Owner, Lannerix.Lannerix).LoadBudget(_catalogId, True, g_control, False, True)
+			CType(Owner, Lannerix.Lannerix).LoadBudget(_budgetId, True, g_control, False, True)
 			CType(Owner, Lannerix.Lannerix).LoadBudgetTotals(False)
 			CType(Owner, Lannerix.Lannerix).g_idFilaMarcada = CStr(markedRow)
 		Catch ex As Exception

@@ -13,13 +13,13 @@ Partial Public Class frmCatalogosSimple
 
 #Region "Métodos"
     ''' <summary>
-    ''' Turns the tree in SecondaryTree into budget lines for catalogue _catalogId: one parent line
+    ''' Turns the tree in SecondaryTree into budget lines for budget _budgetId: one parent line
     ''' for the root item, then one child line for each leaf. It then renumbers the line order and
     ''' reloads the owner window. Any exception ends the method and is only written to the log.
     ''' Statements already executed against the database stay applied.
     ''' </summary>
     Private Sub SaveCatalogEntry()
-        Dim lineCatalogId As Integer
+        Dim lineBudgetId As Integer
         Dim extraValue, marginValue, indentValue As Integer
         Dim trailingText As String
         Dim firstFinish As Acabados
@@ -101,7 +101,7 @@ Partial Public Class frmCatalogosSimple
 
         Try
             dataSet = New DataSet()
-            adapter = New OleDbDataAdapter(AppGlobals.MessageTexts.GetString(741581418) & CStr(_catalogId) & AppStrings.SqlTexts.GetString(741581404), AppGlobals.AppData.gg_cnLanneRix)
+            adapter = New OleDbDataAdapter(AppGlobals.MessageTexts.GetString(741581418) & CStr(_budgetId) & AppStrings.SqlTexts.GetString(741581404), AppGlobals.AppData.gg_cnLanneRix)
             adapter.Fill(dataSet, AppGlobals.TitleTexts.GetString(741581140))
             finishesByIndex = New SortedList()
             ' Key 1 always holds the root node's item. Keys are integers in a SortedList, so rows
@@ -184,7 +184,7 @@ Partial Public Class frmCatalogosSimple
                 materialText2 = CStr(IIf(CType(entry.Value, Acabados).Material() Is Nothing, 0, CType(entry.Value, Acabados).Material()))
                 sizeText2 = CStr(IIf(CType(entry.Value, Acabados).Size() Is Nothing, 0, CType(entry.Value, Acabados).Size()))
                 quantity = AppGlobals.LabelTexts.GetString(741581299)
-                lineCatalogId = _catalogId
+                lineBudgetId = _budgetId
                 indentValue = 0
                 extraValue = 0
                 marginValue = 0
@@ -194,7 +194,7 @@ Partial Public Class frmCatalogosSimple
                     ' The parent's entity value is read from the database alone. Later passes pass
                     ' the in-memory table as well. firstMaxEntity keeps the parent's value so
                     ' every child points back to it.
-                    maxEntity = CStr(DL_General.getMaxDecoentity(_catalogId))
+                    maxEntity = CStr(DL_General.getMaxDecoentity(_budgetId))
                     level = 0
                     codeText = _currentEntity.Code() & AppStrings.MiscTexts.GetText(741581411)
                     baseCode = codeText
@@ -204,7 +204,7 @@ Partial Public Class frmCatalogosSimple
                     isFirst = False
                 Else
                     parentEntity = CInt(firstMaxEntity)
-                    maxEntity = CStr(DL_General.getMaxDecoentity(_catalogId, dataSet.Tables(AppStrings.MiscTexts.GetText(741581136))))
+                    maxEntity = CStr(DL_General.getMaxDecoentity(_budgetId, dataSet.Tables(AppStrings.MiscTexts.GetText(741581136))))
                     finishesText = AppStrings.SqlTexts.GetString(741581131)
                     level = 1
                     ' Child codes are the parent code, a separator and a three-digit counter, for
@@ -297,7 +297,7 @@ Partial Public Class frmCatalogosSimple
                 newRow(AppStrings.MiscTexts.GetText(741581177)) = materialText2
                 newRow(AppGlobals.CaptionTexts.GetString(741581203)) = sizeText2
                 newRow(AppGlobals.TitleTexts.GetString(741581183)) = quantity
-                newRow(AppStrings.SqlTexts.GetString(741581403)) = _catalogId
+                newRow(AppStrings.SqlTexts.GetString(741581403)) = _budgetId
                 newRow(AppGlobals.PromptTexts.GetString(741581070)) = parentEntity
                 newRow(AppGlobals.CaptionTexts.GetString(741581086)) = indentValue
                 newRow(AppStrings.SqlTexts.GetString(741581063)) = extraValue
@@ -350,30 +350,30 @@ Partial Public Class frmCatalogosSimple
             ' Looks up the parent of the row marked in the owner window. Owner must be a
             ' Lannerix.Lannerix or the cast throws. No matching row gives Nothing and leads to the
             ' append branch below.
-            command.CommandText = AppGlobals.CaptionTexts.GetString(741581415) & CStr(_catalogId) & AppStrings.MiscTexts.GetText(741581213) & CType(Owner, Lannerix.Lannerix).g_idFilaMarcada
+            command.CommandText = AppGlobals.CaptionTexts.GetString(741581415) & CStr(_budgetId) & AppStrings.MiscTexts.GetText(741581213) & CType(Owner, Lannerix.Lannerix).g_idFilaMarcada
             parentId = CStr(command.ExecuteScalar())
             ' Agrupar runs on the built table before any order numbers are rewritten.
             Agrupar(dataSet.Tables(AppGlobals.LabelTexts.GetString(741581180)))
             If parentId IsNot Nothing Then
                 command = AppGlobals.AppData.gg_cnLanneRix.CreateCommand()
-                command.CommandText = AppGlobals.QueryTexts.GetString(741581375) & CStr(_catalogId) & AppGlobals.PromptTexts.GetString(741581328) & parentId
+                command.CommandText = AppGlobals.QueryTexts.GetString(741581375) & CStr(_budgetId) & AppGlobals.PromptTexts.GetString(741581328) & parentId
                 parentCode = CStr(command.ExecuteScalar())
                 ' The new lines are placed right after the parent's existing position. The count
                 ' passed is one line per top-level category plus one for the root.
-                order = CType(Owner, Lannerix.Lannerix).recuperarOrdenacionSiguiente(_catalogId, parentCode, SecondaryTree.Nodes(0).Nodes.Count + 1)
+                order = CType(Owner, Lannerix.Lannerix).recuperarOrdenacionSiguiente(_budgetId, parentCode, SecondaryTree.Nodes(0).Nodes.Count + 1)
                 dataSet = New DataSet()
-                adapter = New OleDbDataAdapter(AppGlobals.TitleTexts.GetString(741581382) & CStr(_catalogId) & AppGlobals.CaptionTexts.GetString(741581410), AppGlobals.AppData.gg_cnLanneRix)
+                adapter = New OleDbDataAdapter(AppGlobals.TitleTexts.GetString(741581382) & CStr(_budgetId) & AppGlobals.CaptionTexts.GetString(741581410), AppGlobals.AppData.gg_cnLanneRix)
                 adapter.Fill(dataSet, AppStrings.MiscTexts.GetText(741581136))
                 For Each orderRow In dataSet.Tables(AppGlobals.TitleTexts.GetString(741581191)).Rows
                     ' The command from the parent-code lookup is reused. Each line read is given
                     ' the next consecutive order number, starting at the value returned above.
-                    command.CommandText = CStr(AppGlobals.TitleTexts.GetString(741581380) & CStr(order) & AppGlobals.PromptTexts.GetString(741581081) & CStr(_catalogId) & AppStrings.ConfigTexts.GetString(741580908) & orderRow(AppGlobals.LabelTexts.GetString(741581087)))
+                    command.CommandText = CStr(AppGlobals.TitleTexts.GetString(741581380) & CStr(order) & AppGlobals.PromptTexts.GetString(741581081) & CStr(_budgetId) & AppStrings.ConfigTexts.GetString(741580908) & orderRow(AppGlobals.LabelTexts.GetString(741581087)))
                     command.ExecuteNonQuery()
                     order += 1
                 Next
             Else
                 command = AppGlobals.AppData.gg_cnLanneRix.CreateCommand()
-                command.CommandText = AppGlobals.ErrorTexts.GetString(741581367) & CStr(_catalogId)
+                command.CommandText = AppGlobals.ErrorTexts.GetString(741581367) & CStr(_budgetId)
                 ' No existing lines gives 0, so numbering starts at 1. Otherwise it continues
                 ' after the current highest, for example 7 becomes 8. A null result makes CInt
                 ' throw.
@@ -384,10 +384,10 @@ Partial Public Class frmCatalogosSimple
                     order += 1
                 End If
                 dataSet = New DataSet()
-                adapter = New OleDbDataAdapter(AppStrings.MiscTexts.GetText(741581208) & CStr(_catalogId) & AppGlobals.MessageTexts.GetString(741581409), AppGlobals.AppData.gg_cnLanneRix)
+                adapter = New OleDbDataAdapter(AppStrings.MiscTexts.GetText(741581208) & CStr(_budgetId) & AppGlobals.MessageTexts.GetString(741581409), AppGlobals.AppData.gg_cnLanneRix)
                 adapter.Fill(dataSet, AppStrings.SqlTexts.GetString(741581170))
                 For Each lineRow In dataSet.Tables(AppStrings.MiscTexts.GetText(741581136)).Rows
-                    command.CommandText = CStr(AppStrings.MiscTexts.GetText(741581430) & CStr(order) & AppGlobals.ErrorTexts.GetString(741580922) & CStr(_catalogId) & AppGlobals.LabelTexts.GetString(741581212) & lineRow(AppGlobals.PromptTexts.GetString(741581141)))
+                    command.CommandText = CStr(AppStrings.MiscTexts.GetText(741581430) & CStr(order) & AppGlobals.ErrorTexts.GetString(741580922) & CStr(_budgetId) & AppGlobals.LabelTexts.GetString(741581212) & lineRow(AppGlobals.PromptTexts.GetString(741581141)))
                     command.ExecuteNonQuery()
                     order += 1
                 Next
@@ -395,11 +395,11 @@ Partial Public Class frmCatalogosSimple
 
             ' The shared detail dataset and adapter are replaced and refilled before the owner
             ' window redraws lines and totals. The window then shows the renumbered order.
-            ' lineCatalogId always equals _catalogId at this point.
+            ' lineBudgetId always equals _budgetId at this point.
             AppGlobals.AppData.gg_dsLineasDetalle = New DataSet()
-            AppGlobals.AppData.gg_adLineasDetalle = New OleDbDataAdapter(AppGlobals.ErrorTexts.GetString(741581252) & CStr(lineCatalogId) & AppGlobals.QueryTexts.GetString(741581369), AppGlobals.AppData.gg_cnLanneRix)
+            AppGlobals.AppData.gg_adLineasDetalle = New OleDbDataAdapter(AppGlobals.ErrorTexts.GetString(741581252) & CStr(lineBudgetId) & AppGlobals.QueryTexts.GetString(741581369), AppGlobals.AppData.gg_cnLanneRix)
             AppGlobals.AppData.gg_adLineasDetalle.Fill(AppGlobals.AppData.gg_dsLineasDetalle, AppGlobals.CaptionTexts.GetString(741581177))
-            CType(Owner, Lannerix.Lannerix).RefreshLines(_catalogId, True, g_control, False, True)
+            CType(Owner, Lannerix.Lannerix).RefreshLines(_budgetId, True, g_control, False, True)
             CType(Owner, Lannerix.Lannerix).LoadBudgetTotals(False)
         Catch ex As Exception
             ' Failures are only logged, and the form gives the user no message.

@@ -80,11 +80,11 @@ Namespace nspaceLannerix
                 dcLineas = New DataSet()
                 ' Every column name assigned to filaNueva below must exist in the table this query
                 ' fills. Assigning an unknown column throws ArgumentException.
-                adLineas = New OleDbDataAdapter(LookupTables3.GetString(741581084) & _catalogId & App.Text.LookupTables.GetString(741581342), SharedState.gg_cnLanneRix)
+                adLineas = New OleDbDataAdapter(LookupTables3.GetString(741581084) & _budgetId & App.Text.LookupTables.GetString(741581342), SharedState.gg_cnLanneRix)
                 adLineas.Fill(dcLineas, Delimiters.GetString(741581178))
                 indice = 0
                 siguienteId = DataLayer.DL_General.getMaxID(App.Text.LookupTables.GetString(741581092), Lookup.LookupTables.GetString(741581174), SharedState.gg_cnLanneRix)
-                refCompo = DataLayer.DL_General.getRefCompo(_currentEntity.Note.Trim().ToUpper(), _catalogId)
+                refCompo = DataLayer.DL_General.getRefCompo(_currentEntity.Note.Trim().ToUpper(), _budgetId)
 
                 ' Options, Rows, Components, Variants and Layers are read by the same indice as
                 ' Sections. Each must hold at least as many entries as Sections, or the index
@@ -139,7 +139,7 @@ Namespace nspaceLannerix
                             End If
                         End If
                         cantidadTexto = Lexicon.GetString(741581299)
-                        idPresupuesto = _catalogId
+                        idPresupuesto = _budgetId
                         valorA = 0
                         valorB = 0
                         valorC = 0
@@ -229,7 +229,7 @@ Namespace nspaceLannerix
                         filaNueva(DelimiterTable.GetString(741581291)) = material2
                         filaNueva(SymbolTable.GetString(741581192)) = tamano2
                         filaNueva(Lookup.LookupTables.GetString(741581288)) = cantidadTexto
-                        filaNueva(TextTables.GetString(741581293)) = _catalogId
+                        filaNueva(TextTables.GetString(741581293)) = _budgetId
                         filaNueva(Tables.GetString(741581168)) = idGrupo
                         filaNueva(SymbolTable.GetString(741581209)) = valorA
                         filaNueva(TextTables.GetString(741581059)) = valorB
@@ -355,7 +355,7 @@ Namespace nspaceLannerix
                         End If
                         descuento = LookupTables2.GetString(741581166)
                         cantidadTexto = App.Text.LookupTables.GetString(741581307)
-                        idPresupuesto = _catalogId
+                        idPresupuesto = _budgetId
                         valorA = 0
                         valorB = 0
                         valorC = 0
@@ -412,7 +412,7 @@ Namespace nspaceLannerix
                         filaNueva(Lexicon.GetString(741581268)) = material2
                         filaNueva(Tables.GetString(741581086)) = tamano2
                         filaNueva(Delimiters.GetString(741581254)) = cantidadTexto
-                        filaNueva(App.Text.LookupTables.GetString(741581229)) = _catalogId
+                        filaNueva(App.Text.LookupTables.GetString(741581229)) = _budgetId
                         filaNueva(LookupTables2.GetString(741581172)) = idGrupo
                         filaNueva(Tables.GetString(741580890)) = valorA
                         filaNueva(App.Text.LookupTables.GetString(741580875)) = valorB
@@ -486,7 +486,7 @@ Namespace nspaceLannerix
                             material2 = detalle.Finishes.Material
                             tamano2 = detalle.Finishes.Size
                             cantidadTexto = SymbolTable.GetString(741581129)
-                            idPresupuesto = _catalogId
+                            idPresupuesto = _budgetId
                             valorA = 0
                             valorB = 0
                             valorC = 0
@@ -576,7 +576,7 @@ Namespace nspaceLannerix
                             filaNueva(Lookup.LookupTables.GetString(741581177)) = material2
                             filaNueva(TextTables.GetString(741581203)) = tamano2
                             filaNueva(LookupTables2.GetString(741581183)) = cantidadTexto
-                            filaNueva(DelimiterTable.GetString(741581403)) = _catalogId
+                            filaNueva(DelimiterTable.GetString(741581403)) = _budgetId
                             ' Links the item to its category header through the header's
                             ' siguienteId.
                             filaNueva(App.Text.LookupTables.GetString(741581070)) = ordenTexto
@@ -637,14 +637,14 @@ Namespace nspaceLannerix
                 ' g_idFilaMarcada, exactly one of the two lookups runs, so idFila is always
                 ' overwritten.
                 If IsNumeric(CType(Owner, nspaceLannerix.Lannerix.Lannerix).g_idFilaMarcada) Then
-                    cmd.CommandText = Lexicon.GetString(741581360) & _catalogId & LookupTables3.GetString(741581058) & CType(Owner, nspaceLannerix.Lannerix.Lannerix).g_idFilaMarcada
+                    cmd.CommandText = Lexicon.GetString(741581360) & _budgetId & LookupTables3.GetString(741581058) & CType(Owner, nspaceLannerix.Lannerix.Lannerix).g_idFilaMarcada
                     idFila = CStr(cmd.ExecuteScalar())
                 End If
                 ' Runs after every new row is in the table, and before the non-numeric lookup that
                 ' may depend on its result.
                 Agrupar(dcLineas.Tables(DelimiterTable.GetString(741581170)))
                 If Not IsNumeric(CType(Owner, nspaceLannerix.Lannerix.Lannerix).g_idFilaMarcada) Then
-                    cmd.CommandText = Lexicon.GetString(741581360) & _catalogId & Tables.GetString(741581555) & _catalogId & Delimiters.GetString(741581515) & Replace(CType(Owner, nspaceLannerix.Lannerix.Lannerix).g_idFilaMarcada, "'", "''") & Lookup.LookupTables.GetString(741580827)
+                    cmd.CommandText = Lexicon.GetString(741581360) & _budgetId & Tables.GetString(741581555) & _budgetId & Delimiters.GetString(741581515) & Replace(CType(Owner, nspaceLannerix.Lannerix.Lannerix).g_idFilaMarcada, "'", "''") & Lookup.LookupTables.GetString(741580827)
                     idFila = CStr(cmd.ExecuteScalar())
                 End If
 
@@ -652,25 +652,25 @@ Namespace nspaceLannerix
                 ' Nothing. That case falls through to numbering after the last line.
                 If idFila IsNot Nothing Then
                     cmd = SharedState.gg_cnLanneRix.CreateCommand()
-                    cmd.CommandText = Lexicon.GetString(741581516) & _catalogId & LookupTables3.GetString(741581057) & Replace(idFila, "'", "''")
+                    cmd.CommandText = Lexicon.GetString(741581516) & _budgetId & LookupTables3.GetString(741581057) & Replace(idFila, "'", "''")
                     refFila = CStr(cmd.ExecuteScalar())
                     SharedState.gg_ldCompo = Nothing
                     ' Starts at the order after the marked row, sized by the number of sections.
-                    orden = CType(Owner, nspaceLannerix.Lannerix.Lannerix).recuperarOrdenacionSiguiente(_catalogId, refFila, _currentEntity.Sections.Count)
+                    orden = CType(Owner, nspaceLannerix.Lannerix.Lannerix).recuperarOrdenacionSiguiente(_budgetId, refFila, _currentEntity.Sections.Count)
                     dcLineas = New DataSet()
-                    adLineas = New OleDbDataAdapter(App.Text.LookupTables.GetString(741581077) & _catalogId & Delimiters.GetString(741581510), SharedState.gg_cnLanneRix)
+                    adLineas = New OleDbDataAdapter(App.Text.LookupTables.GetString(741581077) & _budgetId & Delimiters.GetString(741581510), SharedState.gg_cnLanneRix)
                     adLineas.Fill(dcLineas, Tables.GetString(741581152))
                     For Each filaOrden As DataRow In dcLineas.Tables(App.Text.LookupTables.GetString(741581092)).Rows
                         ' The same command is reused with new text per row. Rows get consecutive
                         ' values in the query's order, so a start of 5 with three rows gives 5, 6
                         ' and 7.
-                        cmd.CommandText = App.Text.LookupTables.GetString(741581531) & orden & DelimiterTable.GetString(741580883) & _catalogId & LookupTables2.GetString(741581221) & filaOrden(Lookup.LookupTables.GetString(741581159))
+                        cmd.CommandText = App.Text.LookupTables.GetString(741581531) & orden & DelimiterTable.GetString(741580883) & _budgetId & LookupTables2.GetString(741581221) & filaOrden(Lookup.LookupTables.GetString(741581159))
                         cmd.ExecuteNonQuery()
                         orden += 1
                     Next
                 Else
                     cmd = SharedState.gg_cnLanneRix.CreateCommand()
-                    cmd.CommandText = TextTables.GetString(741581330) & _catalogId
+                    cmd.CommandText = TextTables.GetString(741581330) & _budgetId
                     orden = CInt(cmd.ExecuteScalar())
                     ' A stored maximum of 0 starts at 1. Otherwise numbering continues after it,
                     ' so 12 gives 13, 14, and so on.
@@ -680,23 +680,23 @@ Namespace nspaceLannerix
                         orden += 1
                     End If
                     dcLineas = New DataSet()
-                    adLineas = New OleDbDataAdapter(Tables.GetString(741581252) & _catalogId & Lexicon.GetString(741581512), SharedState.gg_cnLanneRix)
+                    adLineas = New OleDbDataAdapter(Tables.GetString(741581252) & _budgetId & Lexicon.GetString(741581512), SharedState.gg_cnLanneRix)
                     adLineas.Fill(dcLineas, LookupTables3.GetString(741581143))
                     For Each filaOrden As DataRow In dcLineas.Tables(Tables.GetString(741581152)).Rows
-                        cmd.CommandText = Tables.GetString(741581455) & orden & TextTables.GetString(741581235) & _catalogId & Lookup.LookupTables.GetString(741581213) & filaOrden(DelimiterTable.GetString(741581154))
+                        cmd.CommandText = Tables.GetString(741581455) & orden & TextTables.GetString(741581235) & _budgetId & Lookup.LookupTables.GetString(741581213) & filaOrden(DelimiterTable.GetString(741581154))
                         cmd.ExecuteNonQuery()
                         orden += 1
                     Next
                 End If
 
                 ' idPresupuesto is set only inside the loops. With no sections and no categories
-                ' it stays 0 rather than _catalogId.
+                ' it stays 0 rather than _budgetId.
                 SharedState.gg_dsLineasDetalle = New DataSet()
                 ' Reloaded after renumbering so the shared detail set holds the final order.
                 SharedState.gg_adLineasDetalle = New OleDbDataAdapter(TextTables.GetString(741581210) & idPresupuesto & SymbolTable.GetString(741581358), SharedState.gg_cnLanneRix)
                 SharedState.gg_adLineasDetalle.Fill(SharedState.gg_dsLineasDetalle, Delimiters.GetString(741581182))
                 ' Lines are refreshed before the totals, which are recalculated last.
-                CType(Owner, nspaceLannerix.Lannerix.Lannerix).LoadBudget(_catalogId, True, g_control, False, True)
+                CType(Owner, nspaceLannerix.Lannerix.Lannerix).LoadBudget(_budgetId, True, g_control, False, True)
                 CType(Owner, nspaceLannerix.Lannerix.Lannerix).LoadBudgetTotals(False)
             Catch ex As Exception
                 ' The exception is only logged. The caller gets no signal and the form stays as it

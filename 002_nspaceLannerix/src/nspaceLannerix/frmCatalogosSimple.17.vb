@@ -7,7 +7,7 @@ Partial Public Class frmCatalogosSimple
     ''' <summary>
     ''' Merges the rows of tablaOrig into tablaAux, numbers items and references and their
     ''' sub-lines, then rewrites the catalogue's stored lines from tablaAux. Everything up to the
-    ''' two statements keyed on _catalogId works only on in-memory tables. An exception anywhere
+    ''' two statements keyed on _budgetId works only on in-memory tables. An exception anywhere
     ''' before them ends the method in the catch with the database untouched.
     ''' </summary>
     Public Sub Agrupar(ByVal tablaOrig As DataTable)
@@ -828,13 +828,13 @@ Partial Public Class frmCatalogosSimple
                 App.Text.SharedState.gg_cnLanneRix.Open()
             End If
 
-            ' Both statements are keyed on _catalogId and run before any insert. Nothing in this
+            ' Both statements are keyed on _budgetId and run before any insert. Nothing in this
             ' method reverses them, so a failure in the loop below leaves only the lines inserted
             ' up to that point.
             App.Text.SharedState.CurrentCommand = App.Text.SharedState.gg_cnLanneRix.CreateCommand
-            App.Text.SharedState.CurrentCommand.CommandText = Lookup.LookupTables.GetString(741581412) & _catalogId
+            App.Text.SharedState.CurrentCommand.CommandText = Lookup.LookupTables.GetString(741581412) & _budgetId
             App.Text.SharedState.CurrentCommand.ExecuteNonQuery()
-            App.Text.SharedState.CurrentCommand.CommandText = Lookup.DelimiterTable.GetString(741581407) & _catalogId
+            App.Text.SharedState.CurrentCommand.CommandText = Lookup.DelimiterTable.GetString(741581407) & _budgetId
             App.Text.SharedState.CurrentCommand.ExecuteNonQuery()
             ' Rows are written in tablaAux order, which is the order they were imported.
             For Each row2 As DataRow In tablaAux.Rows
@@ -917,10 +917,10 @@ Partial Public Class frmCatalogosSimple
                 If tipoLinea = 1 Then
                     ' Only tipoLinea 1 rows get finishes saved, and the clase returned replaces
                     ' the row's own clase for this insert.
-                    clase = DL_General.guardarAcabados(idLinea, _catalogId, item.Trim, anchoplano, valorAux, acabadoExtra, detalleExtra, del, al, ancho, area, largo, numcolores, formato, True)
+                    clase = DL_General.guardarAcabados(idLinea, _budgetId, item.Trim, anchoplano, valorAux, acabadoExtra, detalleExtra, del, al, ancho, area, largo, numcolores, formato, True)
                 End If
 
-                DL_General.insertarLineasDetalle(_catalogId, idLinea, item, cantidad, tipoimp, anchoplano, largoplano, paginas, posdecoracion, refinterna, nombreij,
+                DL_General.insertarLineasDetalle(_budgetId, idLinea, item, cantidad, tipoimp, anchoplano, largoplano, paginas, posdecoracion, refinterna, nombreij,
                                                  del, al, ancho, area, largo, numcolores, CStr(col), orden, numColoresB, numPaginas, importe, grupo, tipoLinea,
                                                  montada, soloDentro, rematado, soloFuera, marcado, ok, seleccionado, montaje, repeticion, valorAux, descripcion,
                                                  pliegosTexto, tarifa, modoCalculo, importeTexto, dimensionRef, acabado, importeOriginal, acabadoExtra, detalleExtra,

@@ -91,7 +91,7 @@ Partial Public Class frmCatalogosSimple
     ''' Holds the id passed in as p_id_Presupuesto. It stays 0 when the parameterless constructor is
     ''' used.
     ''' </summary>
-    Dim _catalogId As Integer
+    Dim _budgetId As Integer
     Dim _selectedTag As Object
     Dim _lastSelectedCatalog As Object
     ''' <summary>
@@ -188,7 +188,7 @@ Partial Public Class frmCatalogosSimple
     ''' </summary>
     Public Sub New(ByVal p_id_Presupuesto As Integer, Optional p_bloquear_añadir As Boolean = False)
         InitializeComponent()
-        _catalogId = p_id_Presupuesto
+        _budgetId = p_id_Presupuesto
         _isReadOnly = p_bloquear_añadir
         ' The last-chosen manufacturer and catalogue are read from the preferences table once,
         ' here. Later changes to the preferences are not seen by this instance.
@@ -234,7 +234,7 @@ Partial Public Class frmCatalogosSimple
 
         ' The form fields are assigned only after the layout step, and all of them before
         ' SelectCatalogNode at the end. That way the call sees every value this constructor sets.
-        _catalogId = p_id_Presupuesto
+        _budgetId = p_id_Presupuesto
         g_nombre_fabricante = p_fabricante
         g_nombre_catalogo = p_catalogo
         ' The combined key is manufacturer, separator, catalogue. For example, manufacturer "A"
