@@ -10,7 +10,7 @@ Partial Public Class frmCatalogos
             Dim datos As OleDbDataAdapter
             Dim st As System.IO.MemoryStream
 
-            Dim tmp As DataSet = New DataSet ' nuevo DataSet temporal
+            Dim ds_acabados As DataSet = New DataSet ' nuevo DataSet temporal
             If ShowAllParts = True Then
                 ' OleDb parameters are positional, so the order of AddWithValue calls must match
                 ' the order of the ? marks. The parameter names play no part.
@@ -23,16 +23,16 @@ Partial Public Class frmCatalogos
                 datos.SelectCommand.Parameters.AddWithValue("@ide_catalogo", p_fila.Item("ide_catalogo"))
             End If
 
-            datos.Fill(tmp, "ade_acabado_adap")
+            datos.Fill(ds_acabados, "ade_acabado_adap")
 
             Dim cont_acabados As Integer
 
             ' The info panel gets the full query result, while the panels are built from the
             ' filtered copy.
-            p_ucPanelInfoElemento.tabla_acabados = tmp.Tables("ade_acabado_adap")
+            p_ucPanelInfoElemento.tabla_acabados = ds_acabados.Tables("ade_acabado_adap")
 
             ' Clone copies only the schema, so the filtered table starts empty.
-            Dim dt_acabados As DataTable = tmp.Tables("ade_acabado_adap").Clone
+            Dim dt_acabados As DataTable = ds_acabados.Tables("ade_acabado_adap").Clone
 
 
             ' DATOS
@@ -41,7 +41,7 @@ Partial Public Class frmCatalogos
             ' example, "3|1 5|0" gives two entries, and the first yields indice 3 and posicion 1.
             Dim array_posiciones() As String = g_posiciones.Trim.Split(" ")
 
-            For Each rs_datos As DataRow In tmp.Tables("ade_acabado_adap").Rows
+            For Each rs_datos As DataRow In ds_acabados.Tables("ade_acabado_adap").Rows
                 Dim bl_No_Tiene_Opciones As Boolean = False
                 ' comprobar si el acabado no tiene opciones
                 Dim rowo_tmp() As DataRow = Me._catalogDataSet.Tables("ade_opcion").Select("ide_ade_acabado = " & rs_datos.Item("ide_ade_acabado"))
@@ -53,7 +53,7 @@ Partial Public Class frmCatalogos
                     Dim rows() As DataRow = dt_acabados.Select("indice_grupo_bloque = " & rs_datos.Item("indice_grupo_bloque") & "")
                     If rows.Length = 0 Then
                         Dim item() As String = array_posiciones(cont_acabados).Split("|")
-                        Dim rowAcabadosPosicion() As DataRow = tmp.Tables("ade_elemento_acabado").Select("idade_element_adap_acab = " & rs_datos.Item("idade_acabado_adap") & "")
+                        Dim rowAcabadosPosicion() As DataRow = ds_acabados.Tables("ade_elemento_acabado").Select("idade_element_adap_acab = " & rs_datos.Item("idade_acabado_adap") & "")
                         ' The second field of the position entry is a zero-based index into the
                         ' ade_elemento_acabado rows matched for this finish, so it picks which of
                         ' those rows is imported.
@@ -162,9 +162,9 @@ Partial Public Class frmCatalogos
 
             ' llevo a cabo el tema de los acabados condicionados
 
-            Dim array3(,) As String
-            Dim stringout As String = "key"
-            Dim array4 As New ArrayList
+            Dim array_acabados(,) As String
+            Dim style As String = "key"
+            Dim array_acabados_style As New ArrayList
 
             Dim indice As Integer = 0
             ' Both lists are replaced, not appended to, and are filled in panel order.
@@ -175,42 +175,42 @@ Partial Public Class frmCatalogos
                 ' ReDim Preserve can only grow the last dimension, so each panel adds one column:
                 ' row 0 holds the finish id and row 1 the finish type. After three panels the
                 ' array is 2 by 3.
-                ReDim Preserve array3(1, indice)
+                ReDim Preserve array_acabados(1, indice)
 
-                Dim st1 As String = CType(CType(ctrl_acabado, PanelAcabadoSel).m_indice, String)
-                Dim st2 As String = CType(CType(ctrl_acabado, PanelAcabadoSel).m_posicion, String)
-                acabados_sel.Add(st1 + "|" + st2)
+                Dim st_indice As String = CType(CType(ctrl_acabado, PanelAcabadoSel).m_indice, String)
+                Dim st_posicion As String = CType(CType(ctrl_acabado, PanelAcabadoSel).m_posicion, String)
+                acabados_sel.Add(st_indice + "|" + st_posicion)
                 array_partes_acabados_sel.Add(CType(ctrl_acabado, PanelAcabadoSel).lblParte.Text + "|" + CType(ctrl_acabado, PanelAcabadoSel).lblAcabado.Text)
 
                 ' For options 4 and 7 this builds "key4|7|".
-                stringout = stringout + CType(CType(ctrl_acabado, PanelAcabadoSel).m_posicion_opcion, String) + "|"
-                array4.Add(CType(ctrl_acabado, PanelAcabadoSel).m_acabado_style)
+                style = style + CType(CType(ctrl_acabado, PanelAcabadoSel).m_posicion_opcion, String) + "|"
+                array_acabados_style.Add(CType(ctrl_acabado, PanelAcabadoSel).m_acabado_style)
 
-                array3(0, indice) = CType(CType(ctrl_acabado, PanelAcabadoSel).m_ide_acabado, String)
-                array3(1, indice) = CType(ctrl_acabado, PanelAcabadoSel).m_tipo_acabado
+                array_acabados(0, indice) = CType(CType(ctrl_acabado, PanelAcabadoSel).m_ide_acabado, String)
+                array_acabados(1, indice) = CType(ctrl_acabado, PanelAcabadoSel).m_tipo_acabado
 
                 indice = indice + 1
             Next
 
-            Dim array1 As ArrayList
-            Dim array2 As ArrayList
+            Dim array_T_mostrar As ArrayList
+            Dim array_L_mostrar As ArrayList
 
-            array1 = New ArrayList
-            array2 = New ArrayList
+            array_T_mostrar = New ArrayList
+            array_L_mostrar = New ArrayList
 
             ' funciona el tema de no mostrar boton
-            If array4.Count > 0 Then DataLayer.DL_General.recuperarCondicionados(array3, array4, stringout, array1, array2)
+            If array_acabados_style.Count > 0 Then DataLayer.DL_General.recuperarCondicionados(array_acabados, array_acabados_style, style, array_T_mostrar, array_L_mostrar)
 
 
             For Each ctrl_acabado As Control In p_ucPanelInfoElemento.flPanelAcabadosSel.Controls
 
-                ' BASICO panels stay shown only if their style key is in array1, and ESPECIAL
-                ' panels only if it is in array2. Panels of any other type are not hidden by this
+                ' BASICO panels stay shown only if their style key is in array_T_mostrar, and ESPECIAL
+                ' panels only if it is in array_L_mostrar. Panels of any other type are not hidden by this
                 ' rule.
                 If CType(ctrl_acabado, PanelAcabadoSel).m_tipo_acabado = "BASICO" Then
-                    If Not array1.Contains(CType(ctrl_acabado, PanelAcabadoSel).m_acabado_style) Then CType(ctrl_acabado, PanelAcabadoSel).m_oculto_condicionado = True
+                    If Not array_T_mostrar.Contains(CType(ctrl_acabado, PanelAcabadoSel).m_acabado_style) Then CType(ctrl_acabado, PanelAcabadoSel).m_oculto_condicionado = True
                 ElseIf CType(ctrl_acabado, PanelAcabadoSel).m_tipo_acabado = "ESPECIAL" Then
-                    If Not array2.Contains(CType(ctrl_acabado, PanelAcabadoSel).m_acabado_style) Then CType(ctrl_acabado, PanelAcabadoSel).m_oculto_condicionado = True
+                    If Not array_L_mostrar.Contains(CType(ctrl_acabado, PanelAcabadoSel).m_acabado_style) Then CType(ctrl_acabado, PanelAcabadoSel).m_oculto_condicionado = True
                 End If
 
             Next
