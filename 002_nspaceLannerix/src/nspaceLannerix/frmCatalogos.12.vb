@@ -70,8 +70,8 @@ Partial Public Class frmCatalogos
                 ' built per variant.
                 num_ultima = CInt(dr_fila_despiece.Item("orden_variante_max") - 1)
             End If
-            Dim num1 As Integer
-            For num1 = 0 To num_ultima
+            Dim num_variante As Integer
+            For num_variante = 0 To num_ultima
 
 
                 ' The count restarts for each variant, so m_indice and the cond1 column both count
@@ -293,7 +293,7 @@ Partial Public Class frmCatalogos
                 If arr_acabados_no_cond_noadd.Count > 0 Then
                     Dim mi_item_partes = New ListViewItem
 
-                    mi_item_partes.Name = dr_fila_despiece.Item("cod_ref") & ":" & (num1 + 1)
+                    mi_item_partes.Name = dr_fila_despiece.Item("cod_ref") & ":" & (num_variante + 1)
                     mi_item_partes.Text = dr_fila_despiece.Item("cod_ref") & " [" & dr_fila_despiece.Item("resolucion") & "]"
                     mi_item_partes.Tag = arr_acabados_no_cond_noadd
                     mi_item_partes.SubItems.Add(dr_fila_despiece.Item("resolucion_original"))
@@ -307,7 +307,7 @@ Partial Public Class frmCatalogos
                         panel_grupo.LstPiezas.Items.Add(mi_item_partes)
                     End If
                 End If
-            Next num1
+            Next num_variante
 
 
         Catch excp As Exception
