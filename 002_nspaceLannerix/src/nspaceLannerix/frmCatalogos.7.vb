@@ -21,7 +21,7 @@ Partial Public Class frmCatalogos
         Dim lst_imgs As ArrayList = Nothing
         Dim bm_grupo As Bitmap = Nothing
         Dim cmponer As Boolean = False
-        Dim grupo As String = "GR"
+        Dim es_parametrico As String = "GR"
         Dim cod_ref_child As String
         Dim i As Integer
         Dim precio As Double = 0
@@ -98,13 +98,13 @@ Partial Public Class frmCatalogos
 
             p_cmd = gg_cnCatalogo.CreateCommand
             p_cmd.CommandText = gc_sql_comprobar_Existencia_Parametrico & p_fila.Item(gc_campo_panel_codigo)
-            grupo = p_cmd.ExecuteScalar
-            panel.parametrico = grupo
+            es_parametrico = p_cmd.ExecuteScalar
+            panel.parametrico = es_parametrico
 
-            Dim aux_res_orig, aux_resumen, aux_fondo_ruta, aux_alto_ruta, aux_ref_aux As String
-            aux_alto_ruta = gc_t_alto
-            aux_resumen = "Resumen"
-            aux_fondo_ruta = gc_t_fondo
+            Dim aux_res_orig, aux_alto, aux_fondo, aux_ancho, aux_ref_aux As String
+            aux_ancho = gc_t_alto
+            aux_alto = "Resumen"
+            aux_fondo = gc_t_fondo
             ant = gc_t_guion
             aux_res_orig = gc_t_res_orig
             aux_ref_aux = gc_t_ref_aux
@@ -124,14 +124,14 @@ Partial Public Class frmCatalogos
             Else
                 recuperarAcabadosGrupo(p_ds, p_fila, panel) 'Recuperar acabados, opciones y subopciones del grupo.
 
-                If grupo Then 'Si el grupo es parametrico.
+                If es_parametrico Then 'Si el grupo es parametrico.
                     p_cmd = gg_cnCatalogo.CreateCommand 'Recuperar resumen del mueble y mostrarlo.
                     p_cmd.CommandText = gc_sql_recupero_descripcion_grupo & p_fila.Item(gc_campo_panel_id_entidad) & gc_sql_recupero_descripcion_grupo_pt2
 
                     Dim ress As Object = p_cmd.ExecuteScalar
                     If CallByName(CallByName(ress, gc_campo_habituales_fot0, CallType.Get), gc_campo_habituales_fot1, CallType.Get) = 0 Then
-                        LoadCatalogData(p_fila.Item(gc_campo_panel_id_entidad), ant, aux_alto_ruta, aux_resumen, aux_fondo_ruta)
-                        aux_res_orig = gc_s_vacio & aux_alto_ruta & gc_t_guion & aux_resumen & gc_t_ruta_separar & aux_fondo_ruta & gc_s_punto_coma
+                        LoadCatalogData(p_fila.Item(gc_campo_panel_id_entidad), ant, aux_ancho, aux_alto, aux_fondo)
+                        aux_res_orig = gc_s_vacio & aux_ancho & gc_t_guion & aux_alto & gc_t_ruta_separar & aux_fondo & gc_s_punto_coma
                         aux_res_orig = aux_res_orig.Replace(gc_campo_bbdd_descripcion, gc_t_resumen)
                     Else
                         aux_res_orig = ress
@@ -143,9 +143,9 @@ Partial Public Class frmCatalogos
                     ImportCatalogFile(p_fila.Item(gc_campo_panel_codigo), gg_rutaTmpLanneRix, gc_t_res_orig & gc_t_otro_separador, resumen)
 
                     For Each itm As ListViewItem In panel.LstPiezas.Items
-                        For Each item3 As PanelAcabadoSel In itm.Tag
-                            ImportCatalogFile(item3.m_ide_enidad, gg_rutaTmpLanneRix, gc_t_resumen & gc_t_otro_separador, gc_t_vacio)
-                            ImportCatalogFile(item3.m_ide_enidad, gg_rutaTmpLanneRix, gc_t_res_orig & gc_t_otro_separador, gc_campo_bbdd_descripcion)
+                        For Each acabado_sel As PanelAcabadoSel In itm.Tag
+                            ImportCatalogFile(acabado_sel.m_ide_enidad, gg_rutaTmpLanneRix, gc_t_resumen & gc_t_otro_separador, gc_t_vacio)
+                            ImportCatalogFile(acabado_sel.m_ide_enidad, gg_rutaTmpLanneRix, gc_t_res_orig & gc_t_otro_separador, gc_campo_bbdd_descripcion)
                             Exit For
                         Next
                     Next
@@ -176,10 +176,10 @@ Partial Public Class frmCatalogos
                     If File.Exists(Path.Combine(gg_rutaTmpLanneRix, gg_archivo_parametrico)) Then
                         Dim lines1 As String()
                         lines1 = File.ReadAllLines(Path.Combine(gg_rutaTmpLanneRix, gg_archivo_parametrico), Encoding.UTF8)
-                        For Each item3 As ListViewItem In panel.LstPiezas.Items
-                            For Each item4 As PanelAcabadoSel In item3.Tag
+                        For Each itm As ListViewItem In panel.LstPiezas.Items
+                            For Each acabado_sel As PanelAcabadoSel In itm.Tag
                                 For Each line As String In lines1
-                                    If line.ToUpper.IndexOf(item4.m_ref.ToUpper) <> -1 Then
+                                    If line.ToUpper.IndexOf(acabado_sel.m_ref.ToUpper) <> -1 Then
                                         Dim split() As String
                                         split = line.Split(" "c)
                                         For Each separ As String In split
@@ -191,7 +191,7 @@ Partial Public Class frmCatalogos
                                                 If IsNumeric(cd_anch) Then
                                                     cd_anch = Math.Round(CDbl(cd_anch), 3)
                                                 End If
-                                                item4.m_ancho = cd_anch
+                                                acabado_sel.m_ancho = cd_anch
                                             ElseIf separ.Contains(gc_t_alto) Then
                                                 cd_alt = separ.Replace(gc_t_fondo, gc_s_guion)
                                                 cd_alt = cd_alt.Replace(gc_s_vacio, gc_t_vacio)
@@ -200,7 +200,7 @@ Partial Public Class frmCatalogos
                                                 If IsNumeric(cd_alt) Then
                                                     cd_alt = Math.Round(CDbl(cd_alt), 3)
                                                 End If
-                                                item4.m_alto = cd_alt
+                                                acabado_sel.m_alto = cd_alt
                                             ElseIf separ.Contains(gc_t_path) Then
                                                 cd_fondo = separ.Replace(gc_t_resumen, gc_campo_bbdd_descripcion)
                                                 cd_fondo = cd_fondo.Replace(gc_t_ruta_separar_min, gc_t_ruta_placas)
@@ -209,7 +209,7 @@ Partial Public Class frmCatalogos
                                                 If IsNumeric(cd_fondo) Then
                                                     cd_fondo = Math.Round(CDbl(cd_fondo), 3)
                                                 End If
-                                                item4.m_fondo = cd_fondo
+                                                acabado_sel.m_fondo = cd_fondo
                                             End If
                                         Next
                                     End If
@@ -222,30 +222,30 @@ Partial Public Class frmCatalogos
 
                     For Each ite As ListViewItem In panel.LstPiezas.Items
 
-                        For Each ite2 As PanelAcabadoSel In ite.Tag
-                            File.Delete(Path.Combine(gg_rutaTmpLanneRix, ite2.m_ref) & gc_t_cero_puntos)
-                            File.Delete(Path.Combine(gg_rutaTmpLanneRix, ite2.m_ref) & gc_t_falso_txt)
+                        For Each acabado_sel As PanelAcabadoSel In ite.Tag
+                            File.Delete(Path.Combine(gg_rutaTmpLanneRix, acabado_sel.m_ref) & gc_t_cero_puntos)
+                            File.Delete(Path.Combine(gg_rutaTmpLanneRix, acabado_sel.m_ref) & gc_t_falso_txt)
                             Exit For
                         Next
                     Next
 
                 Else ' si el grupo no es parametrico.
-                    LoadCatalogData(p_fila.Item(gc_campo_panel_id_entidad), ant, aux_alto_ruta, aux_resumen, aux_fondo_ruta)
-                    If IsNumeric(aux_alto_ruta) Then
-                        aux_alto_ruta = Math.Round(CDbl(aux_alto_ruta), 3)
+                    LoadCatalogData(p_fila.Item(gc_campo_panel_id_entidad), ant, aux_ancho, aux_alto, aux_fondo)
+                    If IsNumeric(aux_ancho) Then
+                        aux_ancho = Math.Round(CDbl(aux_ancho), 3)
                     End If
-                    If IsNumeric(aux_resumen) Then
-                        aux_resumen = Math.Round(CDbl(aux_resumen), 3)
+                    If IsNumeric(aux_alto) Then
+                        aux_alto = Math.Round(CDbl(aux_alto), 3)
                     End If
-                    If IsNumeric(aux_fondo_ruta) Then
-                        aux_fondo_ruta = Math.Round(CDbl(aux_fondo_ruta), 3)
+                    If IsNumeric(aux_fondo) Then
+                        aux_fondo = Math.Round(CDbl(aux_fondo), 3)
                     End If
-                    panel.LblAncho.Text = aux_alto_ruta
-                    panel.LblAlto.Text = aux_resumen
-                    panel.LblFondo.Text = aux_fondo_ruta
-                    panel.ancho = aux_alto_ruta
-                    panel.alto = aux_resumen
-                    panel.fondo = aux_fondo_ruta
+                    panel.LblAncho.Text = aux_ancho
+                    panel.LblAlto.Text = aux_alto
+                    panel.LblFondo.Text = aux_fondo
+                    panel.ancho = aux_ancho
+                    panel.alto = aux_alto
+                    panel.fondo = aux_fondo
                 End If
 
                 Dim lst_refcomp As New ArrayList
@@ -280,18 +280,18 @@ Partial Public Class frmCatalogos
                         lst_refcomp = New ArrayList
                         lst_refcomp_res = New ArrayList
 
-                        For Each ite2 As PanelAcabadoSel In ite.Tag
-                            id_acab = ite2.m_ide_enidad
-                            res_orig = ite2.m_ref
-                            resumen = ite2.m_res_orig
-                            cd_anch = ite2.m_ancho
-                            cd_alt = ite2.m_alto
-                            cd_fondo = ite2.m_fondo
+                        For Each acabado_sel As PanelAcabadoSel In ite.Tag
+                            id_acab = acabado_sel.m_ide_enidad
+                            res_orig = acabado_sel.m_ref
+                            resumen = acabado_sel.m_res_orig
+                            cd_anch = acabado_sel.m_ancho
+                            cd_alt = acabado_sel.m_alto
+                            cd_fondo = acabado_sel.m_fondo
 
-                            Dim indi As String = ite2.m_indice
-                            Dim post As String = ite2.m_posicion
+                            Dim indi As String = acabado_sel.m_indice
+                            Dim post As String = acabado_sel.m_posicion
                             lst_refcomp.Add(indi & gc_t_guion & post)
-                            lst_refcomp_res.Add(ite2.lblParte.Text & gc_t_diagonal_espacios & ite2.lblAcabado.Text)
+                            lst_refcomp_res.Add(acabado_sel.lblParte.Text & gc_t_diagonal_espacios & acabado_sel.lblAcabado.Text)
 
                         Next
 
@@ -300,17 +300,17 @@ Partial Public Class frmCatalogos
                         Dim lst_refcomp_ind_dep As New ArrayList
 
                         precioRef = DataLayer.DL_General.obtenerPrecio(id_acab, res_orig, resumen, gc_campo_bbdd_descripcion, 2, lst_refcomp, lst_refcomp_res, cd_anch, cd_fondo, cd_alt, p_cmd, lst_refcomp_ind_dep, g_catalogoDLS, Nothing)
-                        For Each ite3 As PanelAcabadoSel In ite.Tag
-                            ite3.m_precio = precioRef
-                            ite3.m_ref_aux = res_orig
-                            ite3.m_res = resumen
-                            ite3.m_alto = cd_alt
-                            ite3.m_ancho = cd_anch
-                            ite3.m_fondo = cd_fondo
-                            If ite3.m_ref_aux.Trim.Length > 0 Then
-                                ite.Text = ite3.m_res & gc_t_menos & ite3.m_ref_aux & gc_s_ceroA
+                        For Each acabado_sel As PanelAcabadoSel In ite.Tag
+                            acabado_sel.m_precio = precioRef
+                            acabado_sel.m_ref_aux = res_orig
+                            acabado_sel.m_res = resumen
+                            acabado_sel.m_alto = cd_alt
+                            acabado_sel.m_ancho = cd_anch
+                            acabado_sel.m_fondo = cd_fondo
+                            If acabado_sel.m_ref_aux.Trim.Length > 0 Then
+                                ite.Text = acabado_sel.m_res & gc_t_menos & acabado_sel.m_ref_aux & gc_s_ceroA
                             Else
-                                ite.Text = ite3.m_res & gc_t_menos_pt2 & ite3.m_ref & gc_s_ceroA
+                                ite.Text = acabado_sel.m_res & gc_t_menos_pt2 & acabado_sel.m_ref & gc_s_ceroA
                             End If
                         Next
 
@@ -337,34 +337,34 @@ Partial Public Class frmCatalogos
 
                         lst_refcomp = New ArrayList
                         lst_refcomp_res = New ArrayList
-                        For Each item3 As PanelAcabadoSel In itm.Tag
-                            id_acab = item3.m_ide_enidad
-                            res_orig = item3.m_ref
-                            resumen = item3.m_res_orig
-                            cd_anch = item3.m_ancho
-                            cd_alt = item3.m_alto
-                            cd_fondo = item3.m_fondo
-                            Dim indi As String = item3.m_indice
-                            Dim post As String = item3.m_posicion
+                        For Each acabado_sel As PanelAcabadoSel In itm.Tag
+                            id_acab = acabado_sel.m_ide_enidad
+                            res_orig = acabado_sel.m_ref
+                            resumen = acabado_sel.m_res_orig
+                            cd_anch = acabado_sel.m_ancho
+                            cd_alt = acabado_sel.m_alto
+                            cd_fondo = acabado_sel.m_fondo
+                            Dim indi As String = acabado_sel.m_indice
+                            Dim post As String = acabado_sel.m_posicion
                             lst_refcomp.Add(indi & gc_t_guion & post)
-                            lst_refcomp_res.Add(item3.lblParte.Text & gc_t_diagonal_espacios & item3.lblAcabado.Text)
+                            lst_refcomp_res.Add(acabado_sel.lblParte.Text & gc_t_diagonal_espacios & acabado_sel.lblAcabado.Text)
 
                         Next
                         ant = gc_t_res_orig
                         If Not panel.parametrico Then LoadCatalogData(id_acab, ant, cd_anch, cd_alt, cd_fondo)
                         Dim lst_refcomp_ind_dep As New ArrayList
                         precioRef = DataLayer.DL_General.obtenerPrecio(id_acab, res_orig, resumen, gc_campo_bbdd_descripcion, 2, lst_refcomp, lst_refcomp_res, cd_anch, cd_fondo, cd_alt, p_cmd, lst_refcomp_ind_dep, g_catalogoDLS, Nothing)
-                        For Each item3 As PanelAcabadoSel In itm.Tag
-                            item3.m_precio = precioRef
-                            item3.m_ref_aux = res_orig
-                            item3.m_res = resumen
-                            item3.m_alto = cd_alt
-                            item3.m_ancho = cd_anch
-                            item3.m_fondo = cd_fondo
-                            If item3.m_ref_aux.Trim.Length > 0 Then
-                                itm.Text = item3.m_res & gc_t_menos & item3.m_ref_aux & gc_s_ceroA
+                        For Each acabado_sel As PanelAcabadoSel In itm.Tag
+                            acabado_sel.m_precio = precioRef
+                            acabado_sel.m_ref_aux = res_orig
+                            acabado_sel.m_res = resumen
+                            acabado_sel.m_alto = cd_alt
+                            acabado_sel.m_ancho = cd_anch
+                            acabado_sel.m_fondo = cd_fondo
+                            If acabado_sel.m_ref_aux.Trim.Length > 0 Then
+                                itm.Text = acabado_sel.m_res & gc_t_menos & acabado_sel.m_ref_aux & gc_s_ceroA
                             Else
-                                itm.Text = item3.m_res & gc_t_menos_pt2 & item3.m_ref & gc_s_ceroA
+                                itm.Text = acabado_sel.m_res & gc_t_menos_pt2 & acabado_sel.m_ref & gc_s_ceroA
                             End If
                         Next
 
