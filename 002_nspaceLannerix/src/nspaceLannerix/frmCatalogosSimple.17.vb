@@ -11,69 +11,69 @@ Partial Public Class frmCatalogosSimple
     ''' before them ends the method in the catch with the database untouched.
     ''' </summary>
     Public Sub Agrupar(ByVal tablaOrig As DataTable)
-        ' numPaginas, importe and numColoresB are never assigned, so 0 goes into these columns for
+        ' aca_asp, aca_comb and aca_pri are never assigned, so 0 goes into these columns for
         ' every row.
-        Dim numPaginas, importe, numColoresB As Integer
-        Dim clase, del As String
-        Dim col As Integer
-        Dim item, codigoId, formato, grupo, refinterna, medida As String
-        Dim ok As Boolean
-        Dim montada As Boolean = False
-        Dim rematado As Boolean
-        Dim soloDentro As Boolean = False
-        rematado = False
-        Dim soloFuera As Boolean = False
-        Dim ancho, adicional, montaje, repeticion As String
-        Dim idLinea, cantidad As Integer
-        Dim calado As String
-        Dim orden As Integer
-        Dim marcado As Boolean = False
-        ok = False
-        Dim pliegosTexto, tarifa, importeTexto, unidad, refOtra, troquel, modoCalculo, al, importeOriginal As String
-        Dim ignorarColor As Boolean
-        Dim cara2 As String
-        Dim activo As Boolean
-        Dim nombreij As String
-        Dim seleccionado As Boolean = False
-        montaje = App.Text.LookupTables3.GetString(741581135)
-        repeticion = App.Text.SymbolTable.GetString(741581149)
-        Dim anchocara1, cara1, gramaje, area, numcolores, largo, codigo As String
+        Dim aca_asp, aca_comb, aca_pri As Integer
+        Dim acabados, alto As String
+        Dim cantidad As Integer
+        Dim catalogo, compo, cortes, decoentity, des, dto As String
+        Dim es_decodata As Boolean
+        Dim especial As Boolean = False
+        Dim especial_alto As Boolean
+        Dim especial_ancho As Boolean = False
+        especial_alto = False
+        Dim especial_fondo As Boolean = False
+        Dim fondo, formula_medicion, funcion_aux, funcion_calcula As String
+        Dim idLinea, id_catalogo As Integer
+        Dim id_entidades_deco As String
+        Dim id_padre As Integer
+        Dim ignora_incremento_especial As Boolean = False
+        es_decodata = False
+        Dim importe, importe_especial, importe_neto, importe_punto, importeGrupo, importeNetoGrupo, incremento_especial_moneda, largo, medicion As String
+        Dim no_actualizar As Boolean
+        Dim nombre_catalogo As String
+        Dim nuevo_elem_grupo As Boolean
+        Dim obs As String
+        Dim oculto As Boolean = False
+        funcion_aux = App.Text.LookupTables3.GetString(741581135)
+        funcion_calcula = App.Text.SymbolTable.GetString(741581149)
+        Dim orden_dls, orden_global, ordenacion_lineas, origalto, origfondo, origlargo, parametros As String
         Dim imagen As Byte()
-        Dim acabado, largocara1, papel, descripcion, notas, observaciones As String
-        Dim prodref, dimensionRef, tipoimp, anchoplano, largoplano, paginas, tipodecoracion, posdecoracion, acabadoExtra, detalleExtra As String
-        Dim valorAux As String = App.Text.Lexicon.GetString(741581126)
-        descripcion = Lookup.Delimiters.GetString(741581167)
-        observaciones = App.Text.LookupTables2.GetString(741581166)
-        notas = App.Text.LookupTables.GetString(741581133)
-        importeTexto = Lookup.DelimiterTable.GetString(741581164)
-        dimensionRef = App.Text.LookupTables3.GetString(741581146)
-        acabado = App.Text.SymbolTable.GetString(741581141)
-        importeOriginal = App.Text.Lexicon.GetString(741581137)
-        pliegosTexto = App.Text.Tables.GetString(741581156)
-        tarifa = App.Text.TextTables.GetString(741581166)
-        modoCalculo = Lookup.Delimiters.GetString(741581167)
-        unidad = App.Text.LookupTables2.GetString(741581166)
-        clase = App.Text.LookupTables.GetString(741581147)
-        formato = Lookup.Delimiters.GetString(741581135)
-        codigo = App.Text.LookupTables2.GetString(741581151)
-        adicional = App.Text.LookupTables.GetString(741581147)
-        prodref = Lookup.DelimiterTable.GetString(741581164)
-        refOtra = App.Text.LookupTables3.GetString(741581146)
-        troquel = App.Text.SymbolTable.GetString(741581141)
-        cara1 = App.Text.Lexicon.GetString(741581126)
-        cara2 = Lookup.LookupTables.GetString(741581125)
-        anchocara1 = App.Text.Tables.GetString(741581156)
-        largocara1 = App.Text.TextTables.GetString(741581166)
-        ignorarColor = False
-        papel = App.Text.TextTables.GetString(741581123)
-        gramaje = Lookup.Delimiters.GetString(741581135)
-        activo = True
-        Dim opcionExtra As Boolean = False
-        codigoId = App.Text.TextTables.GetString(741581123)
-        calado = Lookup.Delimiters.GetString(741581135)
+        Dim plus, posicion, posiciones, precio, precio_maximo, precio_minimo As String
+        Dim precioGrupo, punto, ref, refDBF, res, res_especial, res_original, res_parametrico, sim_x, sim_z As String
+        Dim style As String = App.Text.Lexicon.GetString(741581126)
+        precio = Lookup.Delimiters.GetString(741581167)
+        precio_minimo = App.Text.LookupTables2.GetString(741581166)
+        precio_maximo = App.Text.LookupTables.GetString(741581133)
+        importe_neto = Lookup.DelimiterTable.GetString(741581164)
+        punto = App.Text.LookupTables3.GetString(741581146)
+        plus = App.Text.SymbolTable.GetString(741581141)
+        medicion = App.Text.Lexicon.GetString(741581137)
+        importe = App.Text.Tables.GetString(741581156)
+        importe_especial = App.Text.TextTables.GetString(741581166)
+        incremento_especial_moneda = Lookup.Delimiters.GetString(741581167)
+        importe_punto = App.Text.LookupTables2.GetString(741581166)
+        acabados = App.Text.LookupTables.GetString(741581147)
+        cortes = Lookup.Delimiters.GetString(741581135)
+        parametros = App.Text.LookupTables2.GetString(741581151)
+        formula_medicion = App.Text.LookupTables.GetString(741581147)
+        precioGrupo = Lookup.DelimiterTable.GetString(741581164)
+        importeGrupo = App.Text.LookupTables3.GetString(741581146)
+        importeNetoGrupo = App.Text.SymbolTable.GetString(741581141)
+        orden_global = App.Text.Lexicon.GetString(741581126)
+        nombre_catalogo = Lookup.LookupTables.GetString(741581125)
+        orden_dls = App.Text.Tables.GetString(741581156)
+        posicion = App.Text.TextTables.GetString(741581166)
+        no_actualizar = False
+        posiciones = App.Text.TextTables.GetString(741581123)
+        ordenacion_lineas = Lookup.Delimiters.GetString(741581135)
+        nuevo_elem_grupo = True
+        Dim tieneRPL As Boolean = False
+        compo = App.Text.TextTables.GetString(741581123)
+        id_entidades_deco = Lookup.Delimiters.GetString(741581135)
 
         Dim tipoLinea As Integer
-        Dim idAcabado As String
+        Dim unidad As String
         Dim cantRef As Integer
         Dim rowsRef, rowsPendientes As DataRow()
         Dim cont As Integer
@@ -86,7 +86,7 @@ Partial Public Class frmCatalogosSimple
         Dim bCian, bMagenta, bNegro As Boolean
         Dim sColor As String
         Dim nuevaCantidad As Integer
-        Dim pliegosPrev, importePrev, importeOrigPrev As Double
+        Dim importePrev, importeNetoPrev, medicionPrev As Double
         Dim rowsGrupo As DataRow()
         Dim contSub As Integer
         Dim itemRef As String
@@ -113,101 +113,101 @@ Partial Public Class frmCatalogosSimple
             ' no-match branch.
             tablaAux = tablaOrig.Clone
             For Each row As DataRow In rowHechas
-                item = row(App.Text.LookupTables2.GetString(741581154)).ToString()
-                cantidad = row(App.Text.Tables.GetString(741581267))
-                tipoimp = row(App.Text.SymbolTable.GetString(741581248)).ToString()
-                anchoplano = row(App.Text.LookupTables.GetString(741581204)).ToString()
-                largoplano = row(App.Text.TextTables.GetString(741581183)).ToString()
-                paginas = row(App.Text.Lexicon.GetString(741581655)).ToString()
-                posdecoracion = row(Lookup.DelimiterTable.GetString(741581169)).ToString()
-                tipodecoracion = row(Lookup.Delimiters.GetString(741581391)).ToString()
-                refinterna = row(Lookup.LookupTables.GetString(741581179)).ToString()
-                nombreij = row(App.Text.LookupTables3.GetString(741580990)).ToString
+                catalogo = row(App.Text.LookupTables2.GetString(741581154)).ToString()
+                id_catalogo = row(App.Text.Tables.GetString(741581267))
+                ref = row(App.Text.SymbolTable.GetString(741581248)).ToString()
+                refDBF = row(App.Text.LookupTables.GetString(741581204)).ToString()
+                res = row(App.Text.TextTables.GetString(741581183)).ToString()
+                res_especial = row(App.Text.Lexicon.GetString(741581655)).ToString()
+                res_parametrico = row(Lookup.DelimiterTable.GetString(741581169)).ToString()
+                res_original = row(Lookup.Delimiters.GetString(741581391)).ToString()
+                des = row(Lookup.LookupTables.GetString(741581179)).ToString()
+                obs = row(App.Text.LookupTables3.GetString(741580990)).ToString
 
                 ' Unlike the ToString reads above, these direct assignments throw on DBNull and
                 ' end the method in the catch.
-                del = row(App.Text.LookupTables2.GetString(741581178))
-                al = row(App.Text.Tables.GetString(741581056))
-                ancho = row(App.Text.SymbolTable.GetString(741581182))
-                area = row(App.Text.LookupTables.GetString(741581171))
-                largo = row(App.Text.TextTables.GetString(741581068))
-                numcolores = row(App.Text.Lexicon.GetString(741581065))
-                col = row(Lookup.DelimiterTable.GetString(741581272))
-                orden = row(Lookup.Delimiters.GetString(741581290))
-                grupo = row(Lookup.LookupTables.GetString(741581174))
+                alto = row(App.Text.LookupTables2.GetString(741581178))
+                largo = row(App.Text.Tables.GetString(741581056))
+                fondo = row(App.Text.SymbolTable.GetString(741581182))
+                origalto = row(App.Text.LookupTables.GetString(741581171))
+                origlargo = row(App.Text.TextTables.GetString(741581068))
+                origfondo = row(App.Text.Lexicon.GetString(741581065))
+                cantidad = row(Lookup.DelimiterTable.GetString(741581272))
+                id_padre = row(Lookup.Delimiters.GetString(741581290))
+                decoentity = row(Lookup.LookupTables.GetString(741581174))
                 tipoLinea = row(App.Text.LookupTables3.GetString(741581165))
 
-                montada = row(App.Text.LookupTables2.GetString(741581171))
-                rematado = row(App.Text.Tables.GetString(741580879))
-                soloDentro = row(App.Text.SymbolTable.GetString(741581065))
-                soloFuera = row(App.Text.LookupTables.GetString(741581292))
-                marcado = row(App.Text.TextTables.GetString(741581283))
-                ok = row(App.Text.Lexicon.GetString(741580981))
-                seleccionado = row(Lookup.DelimiterTable.GetString(741581645))
+                especial = row(App.Text.LookupTables2.GetString(741581171))
+                especial_alto = row(App.Text.Tables.GetString(741580879))
+                especial_ancho = row(App.Text.SymbolTable.GetString(741581065))
+                especial_fondo = row(App.Text.LookupTables.GetString(741581292))
+                ignora_incremento_especial = row(App.Text.TextTables.GetString(741581283))
+                es_decodata = row(App.Text.Lexicon.GetString(741580981))
+                oculto = row(Lookup.DelimiterTable.GetString(741581645))
                 ' IIf evaluates both arguments, but only the chosen one is converted. A DBNull
                 ' column therefore yields the default instead of throwing.
-                montaje = IIf(row(Lookup.Delimiters.GetString(741581287)) Is DBNull.Value, App.Text.LookupTables2.GetString(741581151), row(App.Text.LookupTables.GetString(741581341)))
-                repeticion = IIf(row(App.Text.TextTables.GetString(741581280)) Is DBNull.Value, Lookup.Delimiters.GetString(741581135), row(App.Text.LookupTables2.GetString(741581240)))
-                valorAux = row(App.Text.Tables.GetString(741581085))
-                acabadoExtra = row(App.Text.SymbolTable.GetString(741581276))
-                detalleExtra = row(App.Text.LookupTables.GetString(741581277))
+                funcion_aux = IIf(row(Lookup.Delimiters.GetString(741581287)) Is DBNull.Value, App.Text.LookupTables2.GetString(741581151), row(App.Text.LookupTables.GetString(741581341)))
+                funcion_calcula = IIf(row(App.Text.TextTables.GetString(741581280)) Is DBNull.Value, Lookup.Delimiters.GetString(741581135), row(App.Text.LookupTables2.GetString(741581240)))
+                style = row(App.Text.Tables.GetString(741581085))
+                sim_x = row(App.Text.SymbolTable.GetString(741581276))
+                sim_z = row(App.Text.LookupTables.GetString(741581277))
                 ' CDbl throws on DBNull here, because this read has no IIf fallback.
-                importeOriginal = DL_General.redondeo(CDbl(row(App.Text.TextTables.GetString(741581102))), -1)
-                pliegosTexto = row(App.Text.LookupTables3.GetString(741581156))
-                tarifa = IIf(row(App.Text.LookupTables2.GetString(741581066)) Is DBNull.Value, App.Text.LookupTables.GetString(741581133), row(Lookup.DelimiterTable.GetString(741581075)))
-                modoCalculo = IIf(row(Lookup.Delimiters.GetString(741581059)) Is DBNull.Value, App.Text.LookupTables2.GetString(741581166), row(App.Text.LookupTables.GetString(741581066)))
-                unidad = IIf(row(App.Text.TextTables.GetString(741581072)) Is DBNull.Value, Lookup.Delimiters.GetString(741581167), row(App.Text.LookupTables2.GetString(741581168)))
-                importeTexto = row(App.Text.Tables.GetString(741581272))
-                descripcion = row(App.Text.SymbolTable.GetString(741581171))
-                observaciones = row(App.Text.LookupTables.GetString(741581332))
-                notas = row(App.Text.TextTables.GetString(741581056))
-                medida = row(App.Text.Lexicon.GetString(741581083))
+                medicion = DL_General.redondeo(CDbl(row(App.Text.TextTables.GetString(741581102))), -1)
+                importe = row(App.Text.LookupTables3.GetString(741581156))
+                importe_especial = IIf(row(App.Text.LookupTables2.GetString(741581066)) Is DBNull.Value, App.Text.LookupTables.GetString(741581133), row(Lookup.DelimiterTable.GetString(741581075)))
+                incremento_especial_moneda = IIf(row(Lookup.Delimiters.GetString(741581059)) Is DBNull.Value, App.Text.LookupTables2.GetString(741581166), row(App.Text.LookupTables.GetString(741581066)))
+                importe_punto = IIf(row(App.Text.TextTables.GetString(741581072)) Is DBNull.Value, Lookup.Delimiters.GetString(741581167), row(App.Text.LookupTables2.GetString(741581168)))
+                importe_neto = row(App.Text.Tables.GetString(741581272))
+                precio = row(App.Text.SymbolTable.GetString(741581171))
+                precio_minimo = row(App.Text.LookupTables.GetString(741581332))
+                precio_maximo = row(App.Text.TextTables.GetString(741581056))
+                dto = row(App.Text.Lexicon.GetString(741581083))
                 imagen = IIf(row(Lookup.DelimiterTable.GetString(741581098)) Is DBNull.Value, Nothing, row(Lookup.DelimiterTable.GetString(741581098)))
-                dimensionRef = IIf(row(Lookup.Delimiters.GetString(741581310)) Is DBNull.Value, App.Text.LookupTables2.GetString(741581151), row(App.Text.LookupTables.GetString(741581208)))
-                acabado = IIf(row(App.Text.TextTables.GetString(741581076)) Is DBNull.Value, Lookup.Delimiters.GetString(741581135), row(App.Text.LookupTables2.GetString(741581202)))
-                idAcabado = IIf(row(App.Text.Tables.GetString(741580915)) Is DBNull.Value, App.Text.TextTables.GetString(741581123), row(Lookup.Delimiters.GetString(741581326)))
-                clase = row(Lookup.LookupTables.GetString(741581075))
-                codigo = row(App.Text.LookupTables2.GetString(741581074))
-                adicional = row(App.Text.Tables.GetString(741581416))
+                punto = IIf(row(Lookup.Delimiters.GetString(741581310)) Is DBNull.Value, App.Text.LookupTables2.GetString(741581151), row(App.Text.LookupTables.GetString(741581208)))
+                plus = IIf(row(App.Text.TextTables.GetString(741581076)) Is DBNull.Value, Lookup.Delimiters.GetString(741581135), row(App.Text.LookupTables2.GetString(741581202)))
+                unidad = IIf(row(App.Text.Tables.GetString(741580915)) Is DBNull.Value, App.Text.TextTables.GetString(741581123), row(Lookup.Delimiters.GetString(741581326)))
+                acabados = row(Lookup.LookupTables.GetString(741581075))
+                parametros = row(App.Text.LookupTables2.GetString(741581074))
+                formula_medicion = row(App.Text.Tables.GetString(741581416))
 
-                prodref = row(App.Text.SymbolTable.GetString(741581098))
-                refOtra = row(App.Text.LookupTables.GetString(741581080))
-                troquel = row(App.Text.TextTables.GetString(741581096))
-                cara1 = row(App.Text.Lexicon.GetString(741581102))
-                cara2 = row(Lookup.DelimiterTable.GetString(741581267))
-                anchocara1 = row(Lookup.Delimiters.GetString(741581273))
-                largocara1 = IIf(row(Lookup.LookupTables.GetString(741581252)) Is DBNull.Value, App.Text.Tables.GetString(741581156), row(App.Text.TextTables.GetString(741581239)))
-                formato = IIf(row(App.Text.Lexicon.GetString(741581103)) Is DBNull.Value, Lookup.LookupTables.GetString(741581125), row(App.Text.Tables.GetString(741581113)))
-                papel = IIf(row(App.Text.SymbolTable.GetString(741581091)) Is DBNull.Value, App.Text.Lexicon.GetString(741581126), row(Lookup.LookupTables.GetString(741581101)))
-                gramaje = IIf(row(App.Text.LookupTables3.GetString(741581200)) Is DBNull.Value, App.Text.SymbolTable.GetString(741581149), row(App.Text.Lexicon.GetString(741581248)))
+                precioGrupo = row(App.Text.SymbolTable.GetString(741581098))
+                importeGrupo = row(App.Text.LookupTables.GetString(741581080))
+                importeNetoGrupo = row(App.Text.TextTables.GetString(741581096))
+                orden_global = row(App.Text.Lexicon.GetString(741581102))
+                nombre_catalogo = row(Lookup.DelimiterTable.GetString(741581267))
+                orden_dls = row(Lookup.Delimiters.GetString(741581273))
+                posicion = IIf(row(Lookup.LookupTables.GetString(741581252)) Is DBNull.Value, App.Text.Tables.GetString(741581156), row(App.Text.TextTables.GetString(741581239)))
+                cortes = IIf(row(App.Text.Lexicon.GetString(741581103)) Is DBNull.Value, Lookup.LookupTables.GetString(741581125), row(App.Text.Tables.GetString(741581113)))
+                posiciones = IIf(row(App.Text.SymbolTable.GetString(741581091)) Is DBNull.Value, App.Text.Lexicon.GetString(741581126), row(Lookup.LookupTables.GetString(741581101)))
+                ordenacion_lineas = IIf(row(App.Text.LookupTables3.GetString(741581200)) Is DBNull.Value, App.Text.SymbolTable.GetString(741581149), row(App.Text.Lexicon.GetString(741581248)))
 
-                activo = row(Lookup.DelimiterTable.GetString(741581402))
-                seleccionado = row(Lookup.Delimiters.GetString(741581111))
-                opcionExtra = IIf(row(Lookup.LookupTables.GetString(741581433)) Is DBNull.Value, False, row(App.Text.LookupTables.GetString(741581648)))
-                ignorarColor = IIf(row(App.Text.TextTables.GetString(741581395)) Is DBNull.Value, False, row(App.Text.LookupTables3.GetString(741581371)))
-                codigoId = IIf(row(App.Text.LookupTables2.GetString(741581119)) Is DBNull.Value, App.Text.LookupTables.GetString(741581147), row(Lookup.DelimiterTable.GetString(741581259)))
-                calado = IIf(row(Lookup.Delimiters.GetString(741581277)) Is DBNull.Value, App.Text.LookupTables2.GetString(741581151), row(App.Text.LookupTables.GetString(741581262)))
+                nuevo_elem_grupo = row(Lookup.DelimiterTable.GetString(741581402))
+                oculto = row(Lookup.Delimiters.GetString(741581111))
+                tieneRPL = IIf(row(Lookup.LookupTables.GetString(741581433)) Is DBNull.Value, False, row(App.Text.LookupTables.GetString(741581648)))
+                no_actualizar = IIf(row(App.Text.TextTables.GetString(741581395)) Is DBNull.Value, False, row(App.Text.LookupTables3.GetString(741581371)))
+                compo = IIf(row(App.Text.LookupTables2.GetString(741581119)) Is DBNull.Value, App.Text.LookupTables.GetString(741581147), row(Lookup.DelimiterTable.GetString(741581259)))
+                id_entidades_deco = IIf(row(Lookup.Delimiters.GetString(741581277)) Is DBNull.Value, App.Text.LookupTables2.GetString(741581151), row(App.Text.LookupTables.GetString(741581262)))
 
 
-                ' Rows with tipoLinea 0 get a fixed description regardless of the stored one.
+                ' Rows with tipoLinea 0 get a fixed precio regardless of the stored one.
                 If tipoLinea = 0 Then
-                    descripcion = App.Text.Tables.GetString(741581362)
+                    precio = App.Text.Tables.GetString(741581362)
                 End If
 
                 bMagenta = False
                 bCian = False
                 bNegro = False
-                If formato.Trim.Length > 0 And Not formato.Trim = App.Text.LookupTables.GetString(741581133) Then
-                    ' Only formato is upper-cased, so the searched texts match only if they are
+                If cortes.Trim.Length > 0 And Not cortes.Trim = App.Text.LookupTables.GetString(741581133) Then
+                    ' Only cortes is upper-cased, so the searched texts match only if they are
                     ' upper case themselves. bMagenta wins over bCian, and bNegro combines with
                     ' either or stands alone.
-                    If formato.ToUpper.IndexOf(Lookup.DelimiterTable.GetString(741581115)) >= 0 Then
+                    If cortes.ToUpper.IndexOf(Lookup.DelimiterTable.GetString(741581115)) >= 0 Then
                         bMagenta = True
-                    ElseIf formato.ToUpper.IndexOf(App.Text.Tables.GetString(741581310)) >= 0 Then
+                    ElseIf cortes.ToUpper.IndexOf(App.Text.Tables.GetString(741581310)) >= 0 Then
                         bCian = True
                     End If
 
-                    If formato.ToUpper.IndexOf(Lookup.LookupTables.GetString(741581088)) >= 0 Then
+                    If cortes.ToUpper.IndexOf(Lookup.LookupTables.GetString(741581088)) >= 0 Then
                         bNegro = True
                     End If
                 End If
@@ -227,148 +227,148 @@ Partial Public Class frmCatalogosSimple
                     sColor = App.Text.LookupTables.GetString(741581357)
                 End If
 
-                ' The tag is appended and committed on the tablaOrig row. largoplano is then read
+                ' The tag is appended and committed on the tablaOrig row. res is then read
                 ' again, so the key and the values written back below use the row as it now
                 ' stands.
-                If Not ignorarColor AndAlso sColor.Trim.Length > 0 Then
+                If Not no_actualizar AndAlso sColor.Trim.Length > 0 Then
                     row(App.Text.Lexicon.GetString(741581086)) = row(Lookup.LookupTables.GetString(741581082)) & sColor
                     row.AcceptChanges()
-                    largoplano = row(Lookup.Delimiters.GetString(741581268))
+                    res = row(Lookup.Delimiters.GetString(741581268))
                 End If
 
                 ' Only rows without a colour tag are merged. Tagged rows always become separate
-                ' lines in the Else branch, even when ignorarColor kept the tag off the row.
+                ' lines in the Else branch, even when no_actualizar kept the tag off the row.
                 If sColor.Trim.Length = 0 Then
-                    ' A non-empty codigo joins the match key, so rows that differ only in codigo
+                    ' A non-empty parametros joins the match key, so rows that differ only in parametros
                     ' stay separate.
-                    If codigo.Length > 0 Then
-                        rowIguales = tablaAux.Select(App.Text.Lexicon.GetString(741581439) & item & App.Text.LookupTables2.GetString(741581403) & tipoimp &
-                                                     App.Text.Lexicon.GetString(741581318) & largoplano & App.Text.LookupTables2.GetString(741581401) & del &
-                                                     App.Text.Lexicon.GetString(741581319) & al & Lookup.LookupTables.GetString(741581424) & ancho &
-                                                     App.Text.Tables.GetString(741581216) & valorAux & App.Text.TextTables.GetString(741581256) & acabadoExtra &
-                                                     Lookup.Delimiters.GetString(741581339) & detalleExtra & App.Text.LookupTables2.GetString(741581398) & paginas &
-                                                     App.Text.LookupTables.GetString(741581350) & montada & App.Text.Tables.GetString(741581517) & rematado &
-                                                     App.Text.LookupTables3.GetString(741581519) & soloDentro & Lookup.Delimiters.GetString(741581334) & soloFuera &
-                                                     App.Text.Lexicon.GetString(741581315) & codigo & Lookup.LookupTables.GetString(741581176))
+                    If parametros.Length > 0 Then
+                        rowIguales = tablaAux.Select(App.Text.Lexicon.GetString(741581439) & catalogo & App.Text.LookupTables2.GetString(741581403) & ref &
+                                                     App.Text.Lexicon.GetString(741581318) & res & App.Text.LookupTables2.GetString(741581401) & alto &
+                                                     App.Text.Lexicon.GetString(741581319) & largo & Lookup.LookupTables.GetString(741581424) & fondo &
+                                                     App.Text.Tables.GetString(741581216) & style & App.Text.TextTables.GetString(741581256) & sim_x &
+                                                     Lookup.Delimiters.GetString(741581339) & sim_z & App.Text.LookupTables2.GetString(741581398) & res_especial &
+                                                     App.Text.LookupTables.GetString(741581350) & especial & App.Text.Tables.GetString(741581517) & especial_alto &
+                                                     App.Text.LookupTables3.GetString(741581519) & especial_ancho & Lookup.Delimiters.GetString(741581334) & especial_fondo &
+                                                     App.Text.Lexicon.GetString(741581315) & parametros & Lookup.LookupTables.GetString(741581176))
                     Else
-                        rowIguales = tablaAux.Select(App.Text.LookupTables3.GetString(741581516) & item & App.Text.TextTables.GetString(741581433) & tipoimp &
-                                                     App.Text.LookupTables3.GetString(741581376) & largoplano & App.Text.TextTables.GetString(741581431) & del &
-                                                     App.Text.LookupTables3.GetString(741581099) & al & App.Text.SymbolTable.GetString(741581431) & ancho &
-                                                     App.Text.Lexicon.GetString(741581108) & valorAux & Lookup.LookupTables.GetString(741581322) & acabadoExtra &
-                                                     App.Text.Tables.GetString(741581515) & detalleExtra & App.Text.TextTables.GetString(741581429) & paginas &
-                                                     Lookup.Delimiters.GetString(741581330) & montada & App.Text.Lexicon.GetString(741581341) & rematado &
-                                                     App.Text.LookupTables.GetString(741581348) & soloDentro & App.Text.Tables.GetString(741581513) & soloFuera)
+                        rowIguales = tablaAux.Select(App.Text.LookupTables3.GetString(741581516) & catalogo & App.Text.TextTables.GetString(741581433) & ref &
+                                                     App.Text.LookupTables3.GetString(741581376) & res & App.Text.TextTables.GetString(741581431) & alto &
+                                                     App.Text.LookupTables3.GetString(741581099) & largo & App.Text.SymbolTable.GetString(741581431) & fondo &
+                                                     App.Text.Lexicon.GetString(741581108) & style & Lookup.LookupTables.GetString(741581322) & sim_x &
+                                                     App.Text.Tables.GetString(741581515) & sim_z & App.Text.TextTables.GetString(741581429) & res_especial &
+                                                     Lookup.Delimiters.GetString(741581330) & especial & App.Text.Lexicon.GetString(741581341) & especial_alto &
+                                                     App.Text.LookupTables.GetString(741581348) & especial_ancho & App.Text.Tables.GetString(741581513) & especial_fondo)
                     End If
 
 
                     ' With no match, the current values are written back to the row and ImportRow
                     ' copies it into tablaAux. These include the defaults chosen for nulls and the
-                    ' tipoLinea 0 description.
+                    ' tipoLinea 0 precio.
                     If rowIguales.Length = 0 Then
 
 
-                        row(Lookup.Delimiters.GetString(741581247)) = cantidad
-                        row(Lookup.LookupTables.GetString(741581180)) = item
-                        row(App.Text.TextTables.GetString(741581178)) = tipoimp
-                        row(App.Text.LookupTables2.GetString(741581203)) = anchoplano
-                        row(Lookup.DelimiterTable.GetString(741581077)) = largoplano
-                        row(App.Text.SymbolTable.GetString(741581159)) = paginas
-                        row(Lookup.LookupTables.GetString(741581170)) = posdecoracion
-                        row(App.Text.TextTables.GetString(741581670)) = tipodecoracion
-                        row(App.Text.LookupTables2.GetString(741581256)) = refinterna
-                        row(Lookup.DelimiterTable.GetString(741581171)) = nombreij
-                        row(App.Text.SymbolTable.GetString(741581152)) = del
-                        row(Lookup.LookupTables.GetString(741581279)) = al
-                        row(App.Text.TextTables.GetString(741581070)) = ancho
-                        row(App.Text.LookupTables2.GetString(741581186)) = area
-                        row(Lookup.DelimiterTable.GetString(741581291)) = largo
-                        row(App.Text.SymbolTable.GetString(741581192)) = numcolores
-                        row(Lookup.LookupTables.GetString(741581288)) = col
+                        row(Lookup.Delimiters.GetString(741581247)) = id_catalogo
+                        row(Lookup.LookupTables.GetString(741581180)) = catalogo
+                        row(App.Text.TextTables.GetString(741581178)) = ref
+                        row(App.Text.LookupTables2.GetString(741581203)) = refDBF
+                        row(Lookup.DelimiterTable.GetString(741581077)) = res
+                        row(App.Text.SymbolTable.GetString(741581159)) = res_especial
+                        row(Lookup.LookupTables.GetString(741581170)) = res_parametrico
+                        row(App.Text.TextTables.GetString(741581670)) = res_original
+                        row(App.Text.LookupTables2.GetString(741581256)) = des
+                        row(Lookup.DelimiterTable.GetString(741581171)) = obs
+                        row(App.Text.SymbolTable.GetString(741581152)) = alto
+                        row(Lookup.LookupTables.GetString(741581279)) = largo
+                        row(App.Text.TextTables.GetString(741581070)) = fondo
+                        row(App.Text.LookupTables2.GetString(741581186)) = origalto
+                        row(Lookup.DelimiterTable.GetString(741581291)) = origlargo
+                        row(App.Text.SymbolTable.GetString(741581192)) = origfondo
+                        row(Lookup.LookupTables.GetString(741581288)) = cantidad
 
-                        row(App.Text.LookupTables3.GetString(741581229)) = orden
-                        row(App.Text.LookupTables2.GetString(741581711)) = numColoresB
-                        row(App.Text.SymbolTable.GetString(741581070)) = numPaginas
-                        row(App.Text.TextTables.GetString(741581061)) = importe
-                        row(Lookup.DelimiterTable.GetString(741581141)) = grupo
+                        row(App.Text.LookupTables3.GetString(741581229)) = id_padre
+                        row(App.Text.LookupTables2.GetString(741581711)) = aca_pri
+                        row(App.Text.SymbolTable.GetString(741581070)) = aca_asp
+                        row(App.Text.TextTables.GetString(741581061)) = aca_comb
+                        row(Lookup.DelimiterTable.GetString(741581141)) = decoentity
                         row(App.Text.SymbolTable.GetString(741581259)) = tipoLinea
 
-                        row(App.Text.LookupTables.GetString(741581254)) = montada
-                        row(App.Text.TextTables.GetString(741581082)) = soloDentro
-                        row(App.Text.Lexicon.GetString(741580817)) = rematado
-                        row(Lookup.DelimiterTable.GetString(741581192)) = soloFuera
-                        row(Lookup.Delimiters.GetString(741581061)) = marcado
-                        row(Lookup.LookupTables.GetString(741581090)) = ok
+                        row(App.Text.LookupTables.GetString(741581254)) = especial
+                        row(App.Text.TextTables.GetString(741581082)) = especial_ancho
+                        row(App.Text.Lexicon.GetString(741580817)) = especial_alto
+                        row(Lookup.DelimiterTable.GetString(741581192)) = especial_fondo
+                        row(Lookup.Delimiters.GetString(741581061)) = ignora_incremento_especial
+                        row(Lookup.LookupTables.GetString(741581090)) = es_decodata
 
-                        row(App.Text.LookupTables3.GetString(741581190)) = seleccionado
-                        row(App.Text.LookupTables2.GetString(741581116)) = montaje
-                        row(Lookup.DelimiterTable.GetString(741581184)) = repeticion
-                        row(App.Text.SymbolTable.GetString(741581058)) = valorAux
+                        row(App.Text.LookupTables3.GetString(741581190)) = oculto
+                        row(App.Text.LookupTables2.GetString(741581116)) = funcion_aux
+                        row(Lookup.DelimiterTable.GetString(741581184)) = funcion_calcula
+                        row(App.Text.SymbolTable.GetString(741581058)) = style
 
-                        row(Lookup.LookupTables.GetString(741581080)) = descripcion
+                        row(Lookup.LookupTables.GetString(741581080)) = precio
 
 
-                        row(App.Text.TextTables.GetString(741581163)) = pliegosTexto
-                        row(App.Text.LookupTables2.GetString(741581066)) = tarifa
-                        row(Lookup.DelimiterTable.GetString(741581059)) = modoCalculo
-                        row(App.Text.SymbolTable.GetString(741581256)) = unidad
-                        row(Lookup.LookupTables.GetString(741581163)) = importeTexto
+                        row(App.Text.TextTables.GetString(741581163)) = importe
+                        row(App.Text.LookupTables2.GetString(741581066)) = importe_especial
+                        row(Lookup.DelimiterTable.GetString(741581059)) = incremento_especial_moneda
+                        row(App.Text.SymbolTable.GetString(741581256)) = importe_punto
+                        row(Lookup.LookupTables.GetString(741581163)) = importe_neto
 
-                        row(App.Text.TextTables.GetString(741581101)) = dimensionRef
-                        row(App.Text.LookupTables2.GetString(741581202)) = acabado
+                        row(App.Text.TextTables.GetString(741581101)) = punto
+                        row(App.Text.LookupTables2.GetString(741581202)) = plus
 
-                        row(Lookup.DelimiterTable.GetString(741581066)) = importeOriginal
+                        row(Lookup.DelimiterTable.GetString(741581066)) = medicion
 
-                        row(App.Text.SymbolTable.GetString(741581276)) = acabadoExtra
-                        row(Lookup.LookupTables.GetString(741581076)) = detalleExtra
-                        row(App.Text.TextTables.GetString(741581058)) = medida
-                        row(App.Text.LookupTables2.GetString(741581206)) = idAcabado
-                        row(Lookup.DelimiterTable.GetString(741581308)) = clase
-                        row(App.Text.LookupTables.GetString(741581060)) = codigo
-                        row(App.Text.LookupTables3.GetString(741581223)) = adicional
-                        row(App.Text.Lexicon.GetString(741581290)) = prodref
-                        row(App.Text.Tables.GetString(741581274)) = refOtra
-                        row(Lookup.Delimiters.GetString(741581202)) = troquel
-                        row(App.Text.LookupTables.GetString(741581332)) = observaciones
-                        row(App.Text.LookupTables3.GetString(741581269)) = notas
+                        row(App.Text.SymbolTable.GetString(741581276)) = sim_x
+                        row(Lookup.LookupTables.GetString(741581076)) = sim_z
+                        row(App.Text.TextTables.GetString(741581058)) = dto
+                        row(App.Text.LookupTables2.GetString(741581206)) = unidad
+                        row(Lookup.DelimiterTable.GetString(741581308)) = acabados
+                        row(App.Text.LookupTables.GetString(741581060)) = parametros
+                        row(App.Text.LookupTables3.GetString(741581223)) = formula_medicion
+                        row(App.Text.Lexicon.GetString(741581290)) = precioGrupo
+                        row(App.Text.Tables.GetString(741581274)) = importeGrupo
+                        row(Lookup.Delimiters.GetString(741581202)) = importeNetoGrupo
+                        row(App.Text.LookupTables.GetString(741581332)) = precio_minimo
+                        row(App.Text.LookupTables3.GetString(741581269)) = precio_maximo
 
-                        row(App.Text.Lexicon.GetString(741581102)) = cara1
-                        row(App.Text.Tables.GetString(741581507)) = cara2
-                        row(Lookup.Delimiters.GetString(741581273)) = anchocara1
-                        row(App.Text.LookupTables.GetString(741581247)) = largocara1
-                        row(App.Text.LookupTables3.GetString(741581260)) = formato
-                        row(App.Text.Lexicon.GetString(741581428)) = papel
+                        row(App.Text.Lexicon.GetString(741581102)) = orden_global
+                        row(App.Text.Tables.GetString(741581507)) = nombre_catalogo
+                        row(Lookup.Delimiters.GetString(741581273)) = orden_dls
+                        row(App.Text.LookupTables.GetString(741581247)) = posicion
+                        row(App.Text.LookupTables3.GetString(741581260)) = cortes
+                        row(App.Text.Lexicon.GetString(741581428)) = posiciones
 
-                        row(App.Text.Tables.GetString(741581116)) = gramaje
-                        row(Lookup.Delimiters.GetString(741581113)) = activo
-                        row(Lookup.LookupTables.GetString(741581402)) = seleccionado
-                        row(App.Text.LookupTables3.GetString(741581508)) = opcionExtra
+                        row(App.Text.Tables.GetString(741581116)) = ordenacion_lineas
+                        row(Lookup.Delimiters.GetString(741581113)) = nuevo_elem_grupo
+                        row(Lookup.LookupTables.GetString(741581402)) = oculto
+                        row(App.Text.LookupTables3.GetString(741581508)) = tieneRPL
 
-                        row(App.Text.LookupTables2.GetString(741581119)) = codigoId
-                        row(Lookup.DelimiterTable.GetString(741581232)) = calado
+                        row(App.Text.LookupTables2.GetString(741581119)) = compo
+                        row(Lookup.DelimiterTable.GetString(741581232)) = id_entidades_deco
 
                         tablaAux.ImportRow(row)
                     Else
                         rowIguales(0).BeginEdit()
-                        ' The kept row's quantity grows by col, and pliegos and both amounts grow
+                        ' The kept row's quantity grows by cantidad, and importe, importe_neto and medicion grow
                         ' by this row's figures. For example, 3 + 2 gives 5, and 1.5 + 2 gives
-                        ' 3.5. tarifa, modoCalculo and unidad take this row's values, so the last
+                        ' 3.5. importe_especial, incremento_especial_moneda and importe_punto take this row's values, so the last
                         ' merged row wins.
-                        nuevaCantidad = col + CInt(rowIguales(0)(App.Text.Lexicon.GetString(741581282)))
-                        pliegosPrev = rowIguales(0)(App.Text.LookupTables.GetString(741581263))
-                        importePrev = rowIguales(0)(App.Text.SymbolTable.GetString(741581063))
-                        importeOrigPrev = rowIguales(0)(App.Text.Tables.GetString(741581302))
+                        nuevaCantidad = cantidad + CInt(rowIguales(0)(App.Text.Lexicon.GetString(741581282)))
+                        importePrev = rowIguales(0)(App.Text.LookupTables.GetString(741581263))
+                        importeNetoPrev = rowIguales(0)(App.Text.SymbolTable.GetString(741581063))
+                        medicionPrev = rowIguales(0)(App.Text.Tables.GetString(741581302))
                         rowIguales(0)(App.Text.LookupTables2.GetString(741581183)) = nuevaCantidad
                         ' CDbl parses text with the current culture, and text it cannot parse
                         ' throws.
-                        rowIguales(0)(App.Text.LookupTables3.GetString(741581156)) = pliegosPrev + CDbl(pliegosTexto)
-                        rowIguales(0)(App.Text.LookupTables2.GetString(741581066)) = tarifa
-                        rowIguales(0)(App.Text.TextTables.GetString(741581074)) = modoCalculo
-                        rowIguales(0)(Lookup.LookupTables.GetString(741581113)) = unidad
-                        rowIguales(0)(App.Text.SymbolTable.GetString(741581063)) = importePrev + CDbl(importeTexto)
-                        rowIguales(0)(App.Text.LookupTables.GetString(741581058)) = importeOrigPrev + CDbl(importeOriginal)
-                        ' Each merge appends the separator and the merged row's grupo, so the kept
-                        ' row lists every grupo folded into it.
-                        rowIguales(0)(Lookup.DelimiterTable.GetString(741581232)) &= App.Text.Lexicon.GetString(741580932) & grupo
+                        rowIguales(0)(App.Text.LookupTables3.GetString(741581156)) = importePrev + CDbl(importe)
+                        rowIguales(0)(App.Text.LookupTables2.GetString(741581066)) = importe_especial
+                        rowIguales(0)(App.Text.TextTables.GetString(741581074)) = incremento_especial_moneda
+                        rowIguales(0)(Lookup.LookupTables.GetString(741581113)) = importe_punto
+                        rowIguales(0)(App.Text.SymbolTable.GetString(741581063)) = importeNetoPrev + CDbl(importe_neto)
+                        rowIguales(0)(App.Text.LookupTables.GetString(741581058)) = medicionPrev + CDbl(medicion)
+                        ' Each merge appends the separator and the merged row's decoentity, so the kept
+                        ' row lists every decoentity folded into it.
+                        rowIguales(0)(Lookup.DelimiterTable.GetString(741581232)) &= App.Text.Lexicon.GetString(741580932) & decoentity
 
                         ' AcceptChanges also ends the edit begun at 326.
                         rowIguales(0).AcceptChanges()
@@ -376,82 +376,82 @@ Partial Public Class frmCatalogosSimple
                 Else
                     ' This branch sets a shorter column list than the one above. Columns not set
                     ' here keep what the row already holds when it is copied.
-                    row(Lookup.Delimiters.GetString(741581247)) = cantidad
-                    row(Lookup.LookupTables.GetString(741581180)) = item
-                    row(App.Text.TextTables.GetString(741581178)) = tipoimp
-                    row(App.Text.LookupTables2.GetString(741581203)) = anchoplano
-                    row(Lookup.DelimiterTable.GetString(741581077)) = largoplano
-                    row(App.Text.SymbolTable.GetString(741581159)) = paginas
-                    row(Lookup.LookupTables.GetString(741581170)) = posdecoracion
-                    row(App.Text.TextTables.GetString(741581670)) = tipodecoracion
-                    row(App.Text.LookupTables2.GetString(741581256)) = refinterna
-                    row(Lookup.DelimiterTable.GetString(741581171)) = nombreij
-                    row(App.Text.SymbolTable.GetString(741581152)) = del
-                    row(Lookup.LookupTables.GetString(741581279)) = al
-                    row(App.Text.TextTables.GetString(741581070)) = ancho
-                    row(App.Text.LookupTables2.GetString(741581186)) = area
-                    row(Lookup.DelimiterTable.GetString(741581291)) = largo
-                    row(App.Text.SymbolTable.GetString(741581192)) = numcolores
-                    row(Lookup.LookupTables.GetString(741581288)) = col
+                    row(Lookup.Delimiters.GetString(741581247)) = id_catalogo
+                    row(Lookup.LookupTables.GetString(741581180)) = catalogo
+                    row(App.Text.TextTables.GetString(741581178)) = ref
+                    row(App.Text.LookupTables2.GetString(741581203)) = refDBF
+                    row(Lookup.DelimiterTable.GetString(741581077)) = res
+                    row(App.Text.SymbolTable.GetString(741581159)) = res_especial
+                    row(Lookup.LookupTables.GetString(741581170)) = res_parametrico
+                    row(App.Text.TextTables.GetString(741581670)) = res_original
+                    row(App.Text.LookupTables2.GetString(741581256)) = des
+                    row(Lookup.DelimiterTable.GetString(741581171)) = obs
+                    row(App.Text.SymbolTable.GetString(741581152)) = alto
+                    row(Lookup.LookupTables.GetString(741581279)) = largo
+                    row(App.Text.TextTables.GetString(741581070)) = fondo
+                    row(App.Text.LookupTables2.GetString(741581186)) = origalto
+                    row(Lookup.DelimiterTable.GetString(741581291)) = origlargo
+                    row(App.Text.SymbolTable.GetString(741581192)) = origfondo
+                    row(Lookup.LookupTables.GetString(741581288)) = cantidad
 
-                    row(App.Text.LookupTables3.GetString(741581229)) = orden
-                    row(App.Text.LookupTables2.GetString(741581711)) = numColoresB
-                    row(App.Text.SymbolTable.GetString(741581070)) = numPaginas
-                    row(App.Text.TextTables.GetString(741581061)) = importe
-                    row(Lookup.DelimiterTable.GetString(741581141)) = grupo
+                    row(App.Text.LookupTables3.GetString(741581229)) = id_padre
+                    row(App.Text.LookupTables2.GetString(741581711)) = aca_pri
+                    row(App.Text.SymbolTable.GetString(741581070)) = aca_asp
+                    row(App.Text.TextTables.GetString(741581061)) = aca_comb
+                    row(Lookup.DelimiterTable.GetString(741581141)) = decoentity
                     row(App.Text.SymbolTable.GetString(741581259)) = tipoLinea
 
-                    row(App.Text.LookupTables.GetString(741581254)) = montada
-                    row(App.Text.TextTables.GetString(741581082)) = soloDentro
-                    row(App.Text.Lexicon.GetString(741580817)) = rematado
-                    row(Lookup.DelimiterTable.GetString(741581192)) = soloFuera
-                    row(Lookup.Delimiters.GetString(741581061)) = marcado
-                    row(Lookup.LookupTables.GetString(741581090)) = ok
+                    row(App.Text.LookupTables.GetString(741581254)) = especial
+                    row(App.Text.TextTables.GetString(741581082)) = especial_ancho
+                    row(App.Text.Lexicon.GetString(741580817)) = especial_alto
+                    row(Lookup.DelimiterTable.GetString(741581192)) = especial_fondo
+                    row(Lookup.Delimiters.GetString(741581061)) = ignora_incremento_especial
+                    row(Lookup.LookupTables.GetString(741581090)) = es_decodata
 
-                    row(App.Text.LookupTables3.GetString(741581190)) = seleccionado
-                    row(App.Text.LookupTables2.GetString(741581116)) = montaje
-                    row(Lookup.DelimiterTable.GetString(741581184)) = repeticion
-                    row(App.Text.SymbolTable.GetString(741581058)) = valorAux
+                    row(App.Text.LookupTables3.GetString(741581190)) = oculto
+                    row(App.Text.LookupTables2.GetString(741581116)) = funcion_aux
+                    row(Lookup.DelimiterTable.GetString(741581184)) = funcion_calcula
+                    row(App.Text.SymbolTable.GetString(741581058)) = style
 
-                    row(Lookup.LookupTables.GetString(741581080)) = descripcion
+                    row(Lookup.LookupTables.GetString(741581080)) = precio
 
 
-                    row(App.Text.TextTables.GetString(741581163)) = pliegosTexto
-                    row(App.Text.LookupTables2.GetString(741581066)) = tarifa
-                    row(Lookup.DelimiterTable.GetString(741581059)) = modoCalculo
-                    row(App.Text.SymbolTable.GetString(741581256)) = unidad
-                    row(Lookup.LookupTables.GetString(741581163)) = importeTexto
+                    row(App.Text.TextTables.GetString(741581163)) = importe
+                    row(App.Text.LookupTables2.GetString(741581066)) = importe_especial
+                    row(Lookup.DelimiterTable.GetString(741581059)) = incremento_especial_moneda
+                    row(App.Text.SymbolTable.GetString(741581256)) = importe_punto
+                    row(Lookup.LookupTables.GetString(741581163)) = importe_neto
 
-                    row(App.Text.TextTables.GetString(741581101)) = dimensionRef
-                    row(App.Text.LookupTables2.GetString(741581202)) = acabado
+                    row(App.Text.TextTables.GetString(741581101)) = punto
+                    row(App.Text.LookupTables2.GetString(741581202)) = plus
 
-                    row(Lookup.DelimiterTable.GetString(741581066)) = importeOriginal
+                    row(Lookup.DelimiterTable.GetString(741581066)) = medicion
 
-                    row(App.Text.SymbolTable.GetString(741581276)) = acabadoExtra
-                    row(Lookup.LookupTables.GetString(741581076)) = detalleExtra
-                    row(App.Text.TextTables.GetString(741581058)) = medida
-                    row(App.Text.LookupTables2.GetString(741581206)) = idAcabado
-                    row(Lookup.DelimiterTable.GetString(741581308)) = clase
-                    row(App.Text.LookupTables.GetString(741581060)) = codigo
-                    row(App.Text.LookupTables3.GetString(741581223)) = adicional
-                    row(App.Text.Lexicon.GetString(741581290)) = prodref
-                    row(App.Text.Tables.GetString(741581274)) = refOtra
-                    row(Lookup.Delimiters.GetString(741581202)) = troquel
-                    row(App.Text.LookupTables.GetString(741581332)) = observaciones
-                    row(App.Text.LookupTables3.GetString(741581269)) = notas
+                    row(App.Text.SymbolTable.GetString(741581276)) = sim_x
+                    row(Lookup.LookupTables.GetString(741581076)) = sim_z
+                    row(App.Text.TextTables.GetString(741581058)) = dto
+                    row(App.Text.LookupTables2.GetString(741581206)) = unidad
+                    row(Lookup.DelimiterTable.GetString(741581308)) = acabados
+                    row(App.Text.LookupTables.GetString(741581060)) = parametros
+                    row(App.Text.LookupTables3.GetString(741581223)) = formula_medicion
+                    row(App.Text.Lexicon.GetString(741581290)) = precioGrupo
+                    row(App.Text.Tables.GetString(741581274)) = importeGrupo
+                    row(Lookup.Delimiters.GetString(741581202)) = importeNetoGrupo
+                    row(App.Text.LookupTables.GetString(741581332)) = precio_minimo
+                    row(App.Text.LookupTables3.GetString(741581269)) = precio_maximo
 
-                    row(App.Text.Lexicon.GetString(741581102)) = cara1
-                    row(App.Text.Tables.GetString(741581507)) = cara2
-                    row(Lookup.Delimiters.GetString(741581273)) = anchocara1
-                    row(App.Text.LookupTables.GetString(741581247)) = largocara1
-                    row(App.Text.LookupTables3.GetString(741581260)) = formato
-                    row(App.Text.Lexicon.GetString(741581428)) = papel
+                    row(App.Text.Lexicon.GetString(741581102)) = orden_global
+                    row(App.Text.Tables.GetString(741581507)) = nombre_catalogo
+                    row(Lookup.Delimiters.GetString(741581273)) = orden_dls
+                    row(App.Text.LookupTables.GetString(741581247)) = posicion
+                    row(App.Text.LookupTables3.GetString(741581260)) = cortes
+                    row(App.Text.Lexicon.GetString(741581428)) = posiciones
 
-                    row(App.Text.Tables.GetString(741581116)) = gramaje
-                    row(Lookup.Delimiters.GetString(741581113)) = activo
+                    row(App.Text.Tables.GetString(741581116)) = ordenacion_lineas
+                    row(Lookup.Delimiters.GetString(741581113)) = nuevo_elem_grupo
 
-                    row(Lookup.LookupTables.GetString(741581212)) = codigoId
-                    row(App.Text.TextTables.GetString(741581088)) = grupo
+                    row(Lookup.LookupTables.GetString(741581212)) = compo
+                    row(App.Text.TextTables.GetString(741581088)) = decoentity
 
                     tablaAux.ImportRow(row)
                 End If
@@ -502,36 +502,36 @@ Partial Public Class frmCatalogosSimple
                 sumaArray = tablaOrig.Select(App.Text.LookupTables.GetString(741581283) & rowGrupo(Lookup.DelimiterTable.GetString(741581141)) & App.Text.Tables.GetString(741581544), Lookup.DelimiterTable.GetString(741581424))
 
                 For Each rowsuma As DataRow In sumaArray
-                    item = rowsuma(App.Text.LookupTables.GetString(741581295)).ToString
-                    cantidad = rowsuma(App.Text.TextTables.GetString(741580835))
-                    tipoimp = rowsuma(App.Text.Lexicon.GetString(741581278)).ToString
-                    anchoplano = rowsuma(Lookup.DelimiterTable.GetString(741581181)).ToString
-                    largoplano = rowsuma(Lookup.Delimiters.GetString(741581268)).ToString
-                    paginas = rowsuma(Lookup.LookupTables.GetString(741581173)).ToString
-                    posdecoracion = rowsuma(App.Text.LookupTables3.GetString(741581081)).ToString
-                    tipodecoracion = rowsuma(App.Text.LookupTables2.GetString(741581270)).ToString
-                    refinterna = rowsuma(App.Text.Tables.GetString(741581293)).ToString
-                    nombreij = rowsuma(App.Text.SymbolTable.GetString(741581153)).ToString
-                    del = rowsuma(App.Text.LookupTables.GetString(741581256))
-                    al = rowsuma(App.Text.TextTables.GetString(741581274))
-                    ancho = rowsuma(App.Text.Lexicon.GetString(741581256))
-                    area = rowsuma(Lookup.DelimiterTable.GetString(741581293))
-                    largo = rowsuma(Lookup.Delimiters.GetString(741581429))
-                    numcolores = rowsuma(Lookup.LookupTables.GetString(741581192))
-                    col = rowsuma(App.Text.LookupTables3.GetString(741581119))
-                    orden = rowsuma(App.Text.LookupTables2.GetString(741581172))
-                    grupo = rowsuma(App.Text.Tables.GetString(741581118))
+                    catalogo = rowsuma(App.Text.LookupTables.GetString(741581295)).ToString
+                    id_catalogo = rowsuma(App.Text.TextTables.GetString(741580835))
+                    ref = rowsuma(App.Text.Lexicon.GetString(741581278)).ToString
+                    refDBF = rowsuma(Lookup.DelimiterTable.GetString(741581181)).ToString
+                    res = rowsuma(Lookup.Delimiters.GetString(741581268)).ToString
+                    res_especial = rowsuma(Lookup.LookupTables.GetString(741581173)).ToString
+                    res_parametrico = rowsuma(App.Text.LookupTables3.GetString(741581081)).ToString
+                    res_original = rowsuma(App.Text.LookupTables2.GetString(741581270)).ToString
+                    des = rowsuma(App.Text.Tables.GetString(741581293)).ToString
+                    obs = rowsuma(App.Text.SymbolTable.GetString(741581153)).ToString
+                    alto = rowsuma(App.Text.LookupTables.GetString(741581256))
+                    largo = rowsuma(App.Text.TextTables.GetString(741581274))
+                    fondo = rowsuma(App.Text.Lexicon.GetString(741581256))
+                    origalto = rowsuma(Lookup.DelimiterTable.GetString(741581293))
+                    origlargo = rowsuma(Lookup.Delimiters.GetString(741581429))
+                    origfondo = rowsuma(Lookup.LookupTables.GetString(741581192))
+                    cantidad = rowsuma(App.Text.LookupTables3.GetString(741581119))
+                    id_padre = rowsuma(App.Text.LookupTables2.GetString(741581172))
+                    decoentity = rowsuma(App.Text.Tables.GetString(741581118))
                     tipoLinea = rowsuma(App.Text.SymbolTable.GetString(741581259))
-                    montada = rowsuma(App.Text.LookupTables.GetString(741581254))
+                    especial = rowsuma(App.Text.LookupTables.GetString(741581254))
 
-                    valorAux = rowsuma(App.Text.TextTables.GetString(741581255))
+                    style = rowsuma(App.Text.TextTables.GetString(741581255))
 
-                    papel = IIf(rowsuma(App.Text.Lexicon.GetString(741581428)) Is DBNull.Value, Lookup.LookupTables.GetString(741581125), rowsuma(App.Text.Tables.GetString(741581418)))
+                    posiciones = IIf(rowsuma(App.Text.Lexicon.GetString(741581428)) Is DBNull.Value, Lookup.LookupTables.GetString(741581125), rowsuma(App.Text.Tables.GetString(741581418)))
                     ' This is floating division followed by CInt, which rounds halves to even. For
-                    ' example, col 6 and cantRef 4 give 1.5, so 2; col 5 and cantRef 2 give 2.5,
+                    ' example, cantidad 6 and cantRef 4 give 1.5, so 2; cantidad 5 and cantRef 2 give 2.5,
                     ' so 2. A cantRef of 0 gives infinity or NaN, and CInt then throws
                     ' OverflowException, ending the method before the database is touched.
-                    repeticiones = CInt(1 * col / cantRef)
+                    repeticiones = CInt(1 * cantidad / cantRef)
 
 
                     ' The sub-line's text and separator are appended once per repetition, for
@@ -546,13 +546,13 @@ Partial Public Class frmCatalogosSimple
 
                         rowsuma(App.Text.LookupTables.GetString(741581291)) = Lookup.LookupTables.GetString(741581125)
                     Else
-                        formato = rowsuma(App.Text.TextTables.GetString(741581110))
+                        cortes = rowsuma(App.Text.TextTables.GetString(741581110))
                     End If
 
 
-                    rowsIgualesRef = tablaREF.Select(App.Text.TextTables.GetString(741581175) & orden & App.Text.TextTables.GetString(741581343) & item &
-                                                     App.Text.LookupTables3.GetString(741581092) & tipoimp & App.Text.TextTables.GetString(741581717) & largoplano &
-                                                     App.Text.LookupTables3.GetString(741581546) & papel & App.Text.SymbolTable.GetString(741581127))
+                    rowsIgualesRef = tablaREF.Select(App.Text.TextTables.GetString(741581175) & id_padre & App.Text.TextTables.GetString(741581343) & catalogo &
+                                                     App.Text.LookupTables3.GetString(741581092) & ref & App.Text.TextTables.GetString(741581717) & res &
+                                                     App.Text.LookupTables3.GetString(741581546) & posiciones & App.Text.SymbolTable.GetString(741581127))
                     If rowsIgualesRef.Length = 0 Then
                         sufijo = CStr(contSub).PadLeft(3, "0"c)
                         ' A sub-line name joins the group value, the group number and a per-group
@@ -563,7 +563,7 @@ Partial Public Class frmCatalogosSimple
                         contSub += 1
                         tablaREF.ImportRow(rowsuma)
                     Else
-                        ' A sub-line matching on orden, item, tipoimp, largoplano and papel is not
+                        ' A sub-line matching on id_padre, catalogo, ref, res and posiciones is not
                         ' added again. Its quantity grows by cantRef, and two totals are
                         ' recomputed as unit value times the new quantity. For example, 4 + 2
                         ' gives 6, and 1.5 × 6 gives 9.
@@ -592,7 +592,7 @@ Partial Public Class frmCatalogosSimple
             rowsPendientes = tablaREF.Select(Lookup.DelimiterTable.GetString(741581266))
 
             For Each row3 As DataRow In rowsPendientes
-                grupo = row3(App.Text.LookupTables.GetString(741581246))
+                decoentity = row3(App.Text.LookupTables.GetString(741581246))
                 tipoimpRef = row3(App.Text.TextTables.GetString(741581178))
                 If row3(App.Text.Lexicon.GetString(741581103)) Is DBNull.Value Then
                     row3(App.Text.Lexicon.GetString(741581103)) = App.Text.LookupTables2.GetString(741581151)
@@ -601,8 +601,8 @@ Partial Public Class frmCatalogosSimple
                 End If
 
                 refTexto = row3(Lookup.LookupTables.GetString(741581101))
-                marcado = row3(App.Text.LookupTables3.GetString(741581203))
-                rowitemssuma = tablaREF.Select(App.Text.LookupTables2.GetString(741581212) & grupo)
+                ignora_incremento_especial = row3(App.Text.LookupTables3.GetString(741581203))
+                rowitemssuma = tablaREF.Select(App.Text.LookupTables2.GetString(741581212) & decoentity)
                 ' This search decides between two outcomes: adding the reference as a new line, or
                 ' adding one unit to an existing line. It looks for an existing line in tablaAux
                 ' with the same tipoimpRef, refTexto and further columns of the header.
@@ -766,7 +766,7 @@ Partial Public Class frmCatalogosSimple
                             rowitems(x)(App.Text.LookupTables.GetString(741581263)) = rowitems(x)(App.Text.LookupTables.GetString(741581257)) * rowitems(x)(Lookup.LookupTables.GetString(741581288))
                             rowitems(x)(App.Text.LookupTables.GetString(741581157)) = rowitems(x)(App.Text.LookupTables.GetString(741581263))
                             rowsDetalle = tablaAux.Select(App.Text.Tables.GetString(741581299) & rowitems(x)(App.Text.Tables.GetString(741581118)))
-                            rowitems(x)(App.Text.Tables.GetString(741581327)) &= App.Text.LookupTables2.GetString(741581141) & grupo
+                            rowitems(x)(App.Text.Tables.GetString(741581327)) &= App.Text.LookupTables2.GetString(741581141) & decoentity
                             indice = 0
                             For Each rowbuscado As DataRow In rowsDetalle
                                 rowbuscado(App.Text.TextTables.GetString(741581064)) = rowitems(x)(App.Text.TextTables.GetString(741581064)) * rowbuscado(App.Text.SymbolTable.GetString(741581173)) / (rowitems(x)(App.Text.SymbolTable.GetString(741581173)) - 1)
@@ -799,7 +799,7 @@ Partial Public Class frmCatalogosSimple
                         row3(Lookup.Delimiters.GetString(741580876)) = row3(App.Text.LookupTables2.GetString(741581086))
                         row3(Lookup.LookupTables.GetString(741581290)) = row3(App.Text.Tables.GetString(741581057))
                         row3(App.Text.LookupTables3.GetString(741581268)) = row3(App.Text.SymbolTable.GetString(741581064))
-                        rowitemssuma = tablaREF.Select(App.Text.LookupTables2.GetString(741581212) & grupo)
+                        rowitemssuma = tablaREF.Select(App.Text.LookupTables2.GetString(741581212) & decoentity)
 
 
                         tablaAux.ImportRow(row3)
@@ -838,76 +838,76 @@ Partial Public Class frmCatalogosSimple
             App.Text.SharedState.CurrentCommand.ExecuteNonQuery()
             ' Rows are written in tablaAux order, which is the order they were imported.
             For Each row2 As DataRow In tablaAux.Rows
-                item = row2(App.Text.TextTables.GetString(741581268)).ToString
-                cantidad = row2(App.Text.Lexicon.GetString(741581249))
-                tipoimp = row2(Lookup.DelimiterTable.GetString(741581177)).ToString
-                anchoplano = row2(Lookup.Delimiters.GetString(741581386)).ToString
-                largoplano = row2(Lookup.LookupTables.GetString(741581071)).ToString
-                paginas = row2(App.Text.LookupTables3.GetString(741581525)).ToString
-                posdecoracion = row2(App.Text.LookupTables2.GetString(741581153)).ToString
-                tipodecoracion = row2(App.Text.Tables.GetString(741581265)).ToString
-                refinterna = row2(App.Text.SymbolTable.GetString(741581161)).ToString
-                nombreij = row2(App.Text.LookupTables.GetString(741581182)).ToString
-                del = DL_General.cambioSeparadorDec(row2(App.Text.TextTables.GetString(741581181)))
-                al = DL_General.cambioSeparadorDec(row2(App.Text.Lexicon.GetString(741581070)))
-                ancho = DL_General.cambioSeparadorDec(row2(Lookup.DelimiterTable.GetString(741581175)))
-                area = DL_General.cambioSeparadorDec(row2(Lookup.Delimiters.GetString(741581070)))
-                largo = DL_General.cambioSeparadorDec(row2(Lookup.LookupTables.GetString(741581177)))
-                numcolores = DL_General.cambioSeparadorDec(row2(App.Text.LookupTables3.GetString(741581181)))
-                col = row2(App.Text.LookupTables2.GetString(741581183))
-                orden = row2(App.Text.Tables.GetString(741581168))
-                grupo = row2(App.Text.SymbolTable.GetString(741581155))
+                catalogo = row2(App.Text.TextTables.GetString(741581268)).ToString
+                id_catalogo = row2(App.Text.Lexicon.GetString(741581249))
+                ref = row2(Lookup.DelimiterTable.GetString(741581177)).ToString
+                refDBF = row2(Lookup.Delimiters.GetString(741581386)).ToString
+                res = row2(Lookup.LookupTables.GetString(741581071)).ToString
+                res_especial = row2(App.Text.LookupTables3.GetString(741581525)).ToString
+                res_parametrico = row2(App.Text.LookupTables2.GetString(741581153)).ToString
+                res_original = row2(App.Text.Tables.GetString(741581265)).ToString
+                des = row2(App.Text.SymbolTable.GetString(741581161)).ToString
+                obs = row2(App.Text.LookupTables.GetString(741581182)).ToString
+                alto = DL_General.cambioSeparadorDec(row2(App.Text.TextTables.GetString(741581181)))
+                largo = DL_General.cambioSeparadorDec(row2(App.Text.Lexicon.GetString(741581070)))
+                fondo = DL_General.cambioSeparadorDec(row2(Lookup.DelimiterTable.GetString(741581175)))
+                origalto = DL_General.cambioSeparadorDec(row2(Lookup.Delimiters.GetString(741581070)))
+                origlargo = DL_General.cambioSeparadorDec(row2(Lookup.LookupTables.GetString(741581177)))
+                origfondo = DL_General.cambioSeparadorDec(row2(App.Text.LookupTables3.GetString(741581181)))
+                cantidad = row2(App.Text.LookupTables2.GetString(741581183))
+                id_padre = row2(App.Text.Tables.GetString(741581168))
+                decoentity = row2(App.Text.SymbolTable.GetString(741581155))
                 tipoLinea = row2(App.Text.LookupTables.GetString(741581176))
-                montada = row2(App.Text.TextTables.GetString(741581137))
-                rematado = IIf(row2(App.Text.Lexicon.GetString(741580817)) Is DBNull.Value, False, row2(App.Text.LookupTables2.GetString(741581058)))
-                rematado = IIf(row2(App.Text.Tables.GetString(741580876)) Is DBNull.Value, False, row2(Lookup.DelimiterTable.GetString(741581056)))
-                rematado = IIf(row2(Lookup.Delimiters.GetString(741581065)) Is DBNull.Value, False, row2(App.Text.SymbolTable.GetString(741581069)))
-                marcado = IIf(row2(App.Text.LookupTables.GetString(741581244)) Is DBNull.Value, False, row2(Lookup.LookupTables.GetString(741581168)))
-                ok = IIf(row2(App.Text.LookupTables3.GetString(741581172)) Is DBNull.Value, False, row2(App.Text.TextTables.GetString(741581104)))
-                seleccionado = IIf(row2(App.Text.Lexicon.GetString(741581209)) Is DBNull.Value, False, row2(App.Text.LookupTables2.GetString(741581179)))
-                montaje = IIf(row2(App.Text.Tables.GetString(741581061)) Is DBNull.Value, App.Text.TextTables.GetString(741581123), row2(Lookup.Delimiters.GetString(741581287)))
-                repeticion = IIf(row2(Lookup.LookupTables.GetString(741581119)) Is DBNull.Value, App.Text.Tables.GetString(741581146), row2(App.Text.TextTables.GetString(741581280)))
-                valorAux = row2(App.Text.Lexicon.GetString(741581105))
-                acabadoExtra = row2(Lookup.DelimiterTable.GetString(741581092))
-                detalleExtra = row2(Lookup.Delimiters.GetString(741581289))
-                pliegosTexto = DL_General.cambioSeparadorDec(row2(Lookup.LookupTables.GetString(741581072)))
-                tarifa = IIf(row2(App.Text.LookupTables3.GetString(741581106)) Is DBNull.Value, App.Text.SymbolTable.GetString(741581141), row2(App.Text.Lexicon.GetString(741580868)))
-                modoCalculo = IIf(row2(Lookup.DelimiterTable.GetString(741581059)) Is DBNull.Value, App.Text.LookupTables3.GetString(741581146), row2(App.Text.SymbolTable.GetString(741581076)))
-                unidad = IIf(row2(App.Text.LookupTables.GetString(741581169)) Is DBNull.Value, Lookup.DelimiterTable.GetString(741581164), row2(App.Text.LookupTables3.GetString(741581068)))
-                importeTexto = DL_General.cambioSeparadorDec(row2(App.Text.LookupTables2.GetString(741581082)))
-                descripcion = DL_General.cambioSeparadorDec(row2(App.Text.Tables.GetString(741581083)))
-                importeOriginal = row2(App.Text.SymbolTable.GetString(741581087))
-                medida = DL_General.cambioSeparadorDec(row2(App.Text.LookupTables.GetString(741580874)))
+                especial = row2(App.Text.TextTables.GetString(741581137))
+                especial_alto = IIf(row2(App.Text.Lexicon.GetString(741580817)) Is DBNull.Value, False, row2(App.Text.LookupTables2.GetString(741581058)))
+                especial_alto = IIf(row2(App.Text.Tables.GetString(741580876)) Is DBNull.Value, False, row2(Lookup.DelimiterTable.GetString(741581056)))
+                especial_alto = IIf(row2(Lookup.Delimiters.GetString(741581065)) Is DBNull.Value, False, row2(App.Text.SymbolTable.GetString(741581069)))
+                ignora_incremento_especial = IIf(row2(App.Text.LookupTables.GetString(741581244)) Is DBNull.Value, False, row2(Lookup.LookupTables.GetString(741581168)))
+                es_decodata = IIf(row2(App.Text.LookupTables3.GetString(741581172)) Is DBNull.Value, False, row2(App.Text.TextTables.GetString(741581104)))
+                oculto = IIf(row2(App.Text.Lexicon.GetString(741581209)) Is DBNull.Value, False, row2(App.Text.LookupTables2.GetString(741581179)))
+                funcion_aux = IIf(row2(App.Text.Tables.GetString(741581061)) Is DBNull.Value, App.Text.TextTables.GetString(741581123), row2(Lookup.Delimiters.GetString(741581287)))
+                funcion_calcula = IIf(row2(Lookup.LookupTables.GetString(741581119)) Is DBNull.Value, App.Text.Tables.GetString(741581146), row2(App.Text.TextTables.GetString(741581280)))
+                style = row2(App.Text.Lexicon.GetString(741581105))
+                sim_x = row2(Lookup.DelimiterTable.GetString(741581092))
+                sim_z = row2(Lookup.Delimiters.GetString(741581289))
+                importe = DL_General.cambioSeparadorDec(row2(Lookup.LookupTables.GetString(741581072)))
+                importe_especial = IIf(row2(App.Text.LookupTables3.GetString(741581106)) Is DBNull.Value, App.Text.SymbolTable.GetString(741581141), row2(App.Text.Lexicon.GetString(741580868)))
+                incremento_especial_moneda = IIf(row2(Lookup.DelimiterTable.GetString(741581059)) Is DBNull.Value, App.Text.LookupTables3.GetString(741581146), row2(App.Text.SymbolTable.GetString(741581076)))
+                importe_punto = IIf(row2(App.Text.LookupTables.GetString(741581169)) Is DBNull.Value, Lookup.DelimiterTable.GetString(741581164), row2(App.Text.LookupTables3.GetString(741581068)))
+                importe_neto = DL_General.cambioSeparadorDec(row2(App.Text.LookupTables2.GetString(741581082)))
+                precio = DL_General.cambioSeparadorDec(row2(App.Text.Tables.GetString(741581083)))
+                medicion = row2(App.Text.SymbolTable.GetString(741581087))
+                dto = DL_General.cambioSeparadorDec(row2(App.Text.LookupTables.GetString(741580874)))
                 imagen = IIf(row2(App.Text.TextTables.GetString(741581230)) Is DBNull.Value, Nothing, row2(App.Text.TextTables.GetString(741581230)))
-                dimensionRef = DL_General.cambioSeparadorDec(row2(App.Text.Lexicon.GetString(741581057)))
+                punto = DL_General.cambioSeparadorDec(row2(App.Text.Lexicon.GetString(741581057)))
                 ' A blank or whitespace-only value falls back to the default. Any other value goes
                 ' through cambioSeparadorDec.
                 If row2(Lookup.DelimiterTable.GetString(741581101)).ToString.Trim.Length = 0 Then
-                    acabado = Lookup.LookupTables.GetString(741581125)
+                    plus = Lookup.LookupTables.GetString(741581125)
                 Else
-                    acabado = DL_General.cambioSeparadorDec(row2(Lookup.Delimiters.GetString(741581255)))
+                    plus = DL_General.cambioSeparadorDec(row2(Lookup.Delimiters.GetString(741581255)))
                 End If
-                idAcabado = IIf(row2(Lookup.LookupTables.GetString(741581259)) Is DBNull.Value, App.Text.Tables.GetString(741581146), row2(App.Text.TextTables.GetString(741581087)))
-                clase = row2(App.Text.Lexicon.GetString(741581060))
-                codigo = row2(Lookup.Delimiters.GetString(741581083))
-                adicional = row2(Lookup.LookupTables.GetString(741581058))
-                prodref = row2(App.Text.LookupTables3.GetString(741581066))
-                refOtra = row2(App.Text.LookupTables2.GetString(741581065))
-                troquel = row2(App.Text.Tables.GetString(741581076))
-                observaciones = row2(App.Text.SymbolTable.GetString(741581286))
-                notas = row2(App.Text.LookupTables.GetString(741581308))
-                cara1 = row2(App.Text.TextTables.GetString(741581220))
-                cara2 = row2(App.Text.Lexicon.GetString(741580881))
-                anchocara1 = row2(Lookup.DelimiterTable.GetString(741581095))
-                largocara1 = IIf(row2(Lookup.Delimiters.GetString(741581219)) Is DBNull.Value, App.Text.LookupTables2.GetString(741581166), row2(App.Text.LookupTables.GetString(741581247)))
-                formato = IIf(row2(App.Text.TextTables.GetString(741581110)) Is DBNull.Value, Lookup.Delimiters.GetString(741581135), row2(App.Text.LookupTables2.GetString(741581310)))
-                papel = IIf(row2(App.Text.Tables.GetString(741581418)) Is DBNull.Value, App.Text.TextTables.GetString(741581123), row2(Lookup.Delimiters.GetString(741581078)))
-                opcionExtra = IIf(row2(Lookup.LookupTables.GetString(741581433)) Is DBNull.Value, False, row2(App.Text.LookupTables.GetString(741581648)))
-                gramaje = row2(App.Text.TextTables.GetString(741581271))
-                activo = IIf(row2(App.Text.Lexicon.GetString(741581397)) Is DBNull.Value, True, row2(App.Text.LookupTables2.GetString(741581308)))
-                ignorarColor = IIf(row2(App.Text.Tables.GetString(741581199)) Is DBNull.Value, False, row2(Lookup.DelimiterTable.GetString(741581359)))
-                codigoId = IIf(row2(Lookup.Delimiters.GetString(741581242)) Is DBNull.Value, App.Text.LookupTables2.GetString(741581151), row2(App.Text.LookupTables.GetString(741581030)))
-                calado = IIf(row2(App.Text.TextTables.GetString(741581088)) Is DBNull.Value, Lookup.Delimiters.GetString(741581135), row2(App.Text.LookupTables2.GetString(741581668)))
+                unidad = IIf(row2(Lookup.LookupTables.GetString(741581259)) Is DBNull.Value, App.Text.Tables.GetString(741581146), row2(App.Text.TextTables.GetString(741581087)))
+                acabados = row2(App.Text.Lexicon.GetString(741581060))
+                parametros = row2(Lookup.Delimiters.GetString(741581083))
+                formula_medicion = row2(Lookup.LookupTables.GetString(741581058))
+                precioGrupo = row2(App.Text.LookupTables3.GetString(741581066))
+                importeGrupo = row2(App.Text.LookupTables2.GetString(741581065))
+                importeNetoGrupo = row2(App.Text.Tables.GetString(741581076))
+                precio_minimo = row2(App.Text.SymbolTable.GetString(741581286))
+                precio_maximo = row2(App.Text.LookupTables.GetString(741581308))
+                orden_global = row2(App.Text.TextTables.GetString(741581220))
+                nombre_catalogo = row2(App.Text.Lexicon.GetString(741580881))
+                orden_dls = row2(Lookup.DelimiterTable.GetString(741581095))
+                posicion = IIf(row2(Lookup.Delimiters.GetString(741581219)) Is DBNull.Value, App.Text.LookupTables2.GetString(741581166), row2(App.Text.LookupTables.GetString(741581247)))
+                cortes = IIf(row2(App.Text.TextTables.GetString(741581110)) Is DBNull.Value, Lookup.Delimiters.GetString(741581135), row2(App.Text.LookupTables2.GetString(741581310)))
+                posiciones = IIf(row2(App.Text.Tables.GetString(741581418)) Is DBNull.Value, App.Text.TextTables.GetString(741581123), row2(Lookup.Delimiters.GetString(741581078)))
+                tieneRPL = IIf(row2(Lookup.LookupTables.GetString(741581433)) Is DBNull.Value, False, row2(App.Text.LookupTables.GetString(741581648)))
+                ordenacion_lineas = row2(App.Text.TextTables.GetString(741581271))
+                nuevo_elem_grupo = IIf(row2(App.Text.Lexicon.GetString(741581397)) Is DBNull.Value, True, row2(App.Text.LookupTables2.GetString(741581308)))
+                no_actualizar = IIf(row2(App.Text.Tables.GetString(741581199)) Is DBNull.Value, False, row2(Lookup.DelimiterTable.GetString(741581359)))
+                compo = IIf(row2(Lookup.Delimiters.GetString(741581242)) Is DBNull.Value, App.Text.LookupTables2.GetString(741581151), row2(App.Text.LookupTables.GetString(741581030)))
+                id_entidades_deco = IIf(row2(App.Text.TextTables.GetString(741581088)) Is DBNull.Value, Lookup.Delimiters.GetString(741581135), row2(App.Text.LookupTables2.GetString(741581668)))
 
 
                 ' A fresh id is fetched before each insert and also passed to guardarAcabados. The
@@ -915,18 +915,18 @@ Partial Public Class frmCatalogosSimple
                 ' right after them.
                 idLinea = DL_General.getMaxID(App.Text.LookupTables.GetString(741581092), Lookup.LookupTables.GetString(741581159), App.Text.SharedState.gg_cnLanneRix)
                 If tipoLinea = 1 Then
-                    ' Only tipoLinea 1 rows get finishes saved, and the clase returned replaces
-                    ' the row's own clase for this insert.
-                    clase = DL_General.guardarAcabados(idLinea, _budgetId, item.Trim, anchoplano, valorAux, acabadoExtra, detalleExtra, del, al, ancho, area, largo, numcolores, formato, True)
+                    ' Only tipoLinea 1 rows get finishes saved, and the acabados returned replaces
+                    ' the row's own acabados for this insert.
+                    acabados = DL_General.guardarAcabados(idLinea, _budgetId, catalogo.Trim, refDBF, style, sim_x, sim_z, alto, largo, fondo, origalto, origlargo, origfondo, cortes, True)
                 End If
 
-                DL_General.insertarLineasDetalle(_budgetId, idLinea, item, cantidad, tipoimp, anchoplano, largoplano, paginas, posdecoracion, refinterna, nombreij,
-                                                 del, al, ancho, area, largo, numcolores, CStr(col), orden, numColoresB, numPaginas, importe, grupo, tipoLinea,
-                                                 montada, soloDentro, rematado, soloFuera, marcado, ok, seleccionado, montaje, repeticion, valorAux, descripcion,
-                                                 pliegosTexto, tarifa, modoCalculo, importeTexto, dimensionRef, acabado, importeOriginal, acabadoExtra, detalleExtra,
-                                                 medida, idAcabado, clase, imagen, codigo, adicional, prodref, refOtra, troquel, observaciones, notas, cara1, cara2,
-                                                 anchocara1, largocara1, formato, papel, gramaje, opcionExtra, tipodecoracion, ignorarColor, codigoId, unidad, activo, calado)
-                clase = App.Text.TextTables.GetString(741581123)
+                DL_General.insertarLineasDetalle(_budgetId, idLinea, catalogo, id_catalogo, ref, refDBF, res, res_especial, res_parametrico, des, obs,
+                                                 alto, largo, fondo, origalto, origlargo, origfondo, CStr(cantidad), id_padre, aca_pri, aca_asp, aca_comb, decoentity, tipoLinea,
+                                                 especial, especial_ancho, especial_alto, especial_fondo, ignora_incremento_especial, es_decodata, oculto, funcion_aux, funcion_calcula, style, precio,
+                                                 importe, importe_especial, incremento_especial_moneda, importe_neto, punto, plus, medicion, sim_x, sim_z,
+                                                 dto, unidad, acabados, imagen, parametros, formula_medicion, precioGrupo, importeGrupo, importeNetoGrupo, precio_minimo, precio_maximo, orden_global, nombre_catalogo,
+                                                 orden_dls, posicion, cortes, posiciones, ordenacion_lineas, tieneRPL, res_original, no_actualizar, compo, importe_punto, nuevo_elem_grupo, id_entidades_deco)
+                acabados = App.Text.TextTables.GetString(741581123)
             Next
         Catch ex As Exception
             ' The exception is logged and not rethrown, so the caller sees a normal return either
