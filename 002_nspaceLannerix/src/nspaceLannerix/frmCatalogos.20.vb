@@ -12,69 +12,69 @@ Partial Public Class frmCatalogos
     ''' será agrupada</param>
     Public Sub Agrupar(ByVal tablaOrig As DataTable)
 
-        Dim valorE, valorM, valorP As Integer
-        Dim codAcabado, anchocms As String
-        Dim unidades As Integer
-        Dim codProv, idReferencia, FiltroTipoTobre, referencia, codDp, descuento As String
-        Dim aplica_convenio As Boolean
-        Dim incluirL As Boolean = False
-        Dim IncluirA As Boolean
-        Dim IncluirP As Boolean = False
-        IncluirA = False
-        Dim ajuste1 As Boolean = False
-        Dim altoML, colorAcabado, udconvenio, udCoste As String
-        Dim idDetalle, idLinea As Integer
-        Dim codigoGrupo As String
-        Dim unidadesNodo As Integer
-        Dim ajuste2 As Boolean = False
-        aplica_convenio = False
-        Dim importeLinea, codParametrico, costeLinea, coddpCompAdaptador, textura, acabado, desparametrico, anchoML, precioRedondeado As String
-        Dim mantenerDescripcion As Boolean
-        Dim serie As String
-        Dim esVisible As Boolean
-        Dim codprov2 As String
-        Dim introCantManual As Boolean = False
+        Dim aca_asp, aca_comb, aca_pri As Integer
+        Dim acabados, alto As String
+        Dim cantidad As Integer
+        Dim catalogo, compo, cortes, decoentity, des, dto As String
+        Dim es_decodata As Boolean
+        Dim especial As Boolean = False
+        Dim especial_alto As Boolean
+        Dim especial_ancho As Boolean = False
+        especial_alto = False
+        Dim especial_fondo As Boolean = False
+        Dim fondo, formula_medicion, funcion_aux, funcion_calcula As String
+        Dim idDetalle, id_catalogo As Integer
+        Dim id_entidades_deco As String
+        Dim id_padre As Integer
+        Dim ignora_incremento_especial As Boolean = False
+        es_decodata = False
+        Dim importe, importe_especial, importe_neto, importe_punto, importeGrupo, importeNetoGrupo, incremento_especial_moneda, largo, medicion As String
+        Dim no_actualizar As Boolean
+        Dim nombre_catalogo As String
+        Dim nuevo_elem_grupo As Boolean
+        Dim obs As String
+        Dim oculto As Boolean = False
         ' These are starting values only. The per-line loops reassign each one from the row before
         ' it is used.
-        udconvenio = AppStrings.ConfigTexts.GetText(741581135)
-        udCoste = AppGlobals.TitleTexts.GetText(741581151)
-        Dim familia, modelo, codigoPadre, alcms, dimensionesMM, poreunidades, textoFiltro As String
+        funcion_aux = AppStrings.ConfigTexts.GetText(741581135)
+        funcion_calcula = AppGlobals.TitleTexts.GetText(741581151)
+        Dim orden_dls, orden_global, ordenacion_lineas, origalto, origfondo, origlargo, parametros As String
         Dim imagen As Byte()
-        Dim PrecioNeto, codigoProveedor2, tipoGrupo, udMedida, notas2, notas1 As String
-        Dim material, codsParametrico, descripcion, udComp, udComp_1, precioUnitario, coddpComp, importe, observaciones1, observaciones2 As String
-        Dim decodpMod As String = AppGlobals.PromptTexts.GetText(741581147)
-        udMedida = AppGlobals.LabelTexts.GetText(741581137)
-        notas1 = AppStrings.MiscTexts.GetText(741581142)
-        notas2 = AppGlobals.ErrorTexts.GetText(741581156)
-        costeLinea = AppGlobals.CaptionTexts.GetText(741581166)
-        codsParametrico = AppStrings.ConfigTexts.GetText(741581167)
-        PrecioNeto = AppGlobals.TitleTexts.GetText(741581166)
-        precioRedondeado = AppGlobals.PromptTexts.GetText(741581133)
-        importeLinea = AppGlobals.QueryTexts.GetText(741581146)
-        codParametrico = AppGlobals.MessageTexts.GetText(741581141)
-        desparametrico = AppGlobals.LabelTexts.GetText(741581137)
-        coddpCompAdaptador = AppStrings.MiscTexts.GetText(741581142)
-        codAcabado = AppGlobals.ErrorTexts.GetText(741581146)
-        FiltroTipoTobre = AppGlobals.LabelTexts.GetText(741581126)
-        textoFiltro = AppStrings.MiscTexts.GetText(741581125)
-        colorAcabado = AppGlobals.ErrorTexts.GetText(741581146)
-        material = AppGlobals.CaptionTexts.GetText(741581166)
-        textura = AppStrings.ConfigTexts.GetText(741581167)
-        acabado = AppGlobals.TitleTexts.GetText(741581166)
-        modelo = AppGlobals.PromptTexts.GetText(741581147)
-        serie = AppStrings.SqlTexts.GetText(741581131)
-        familia = AppGlobals.QueryTexts.GetText(741581146)
-        codigoProveedor2 = AppGlobals.MessageTexts.GetText(741581141)
-        mantenerDescripcion = False
-        tipoGrupo = AppGlobals.MessageTexts.GetText(741581149)
-        codigoPadre = AppGlobals.LabelTexts.GetText(741581126)
-        esVisible = True
-        Dim AplicarPrecioNeto As Boolean = False
-        idReferencia = AppGlobals.MessageTexts.GetText(741581149)
-        codigoGrupo = AppGlobals.LabelTexts.GetText(741581126)
+        Dim plus, posicion, textoPosiciones, precio, precio_maximo, precio_minimo As String
+        Dim precioGrupo, punto, ref, refDBF, res, res_especial, res_original, res_parametrico, sim_x, sim_z As String
+        Dim style As String = AppGlobals.PromptTexts.GetText(741581147)
+        precio = AppGlobals.LabelTexts.GetText(741581137)
+        precio_minimo = AppStrings.MiscTexts.GetText(741581142)
+        precio_maximo = AppGlobals.ErrorTexts.GetText(741581156)
+        importe_neto = AppGlobals.CaptionTexts.GetText(741581166)
+        punto = AppStrings.ConfigTexts.GetText(741581167)
+        plus = AppGlobals.TitleTexts.GetText(741581166)
+        medicion = AppGlobals.PromptTexts.GetText(741581133)
+        importe = AppGlobals.QueryTexts.GetText(741581146)
+        importe_especial = AppGlobals.MessageTexts.GetText(741581141)
+        incremento_especial_moneda = AppGlobals.LabelTexts.GetText(741581137)
+        importe_punto = AppStrings.MiscTexts.GetText(741581142)
+        acabados = AppGlobals.ErrorTexts.GetText(741581146)
+        cortes = AppGlobals.LabelTexts.GetText(741581126)
+        parametros = AppStrings.MiscTexts.GetText(741581125)
+        formula_medicion = AppGlobals.ErrorTexts.GetText(741581146)
+        precioGrupo = AppGlobals.CaptionTexts.GetText(741581166)
+        importeGrupo = AppStrings.ConfigTexts.GetText(741581167)
+        importeNetoGrupo = AppGlobals.TitleTexts.GetText(741581166)
+        orden_global = AppGlobals.PromptTexts.GetText(741581147)
+        nombre_catalogo = AppStrings.SqlTexts.GetText(741581131)
+        orden_dls = AppGlobals.QueryTexts.GetText(741581146)
+        posicion = AppGlobals.MessageTexts.GetText(741581141)
+        no_actualizar = False
+        textoPosiciones = AppGlobals.MessageTexts.GetText(741581149)
+        ordenacion_lineas = AppGlobals.LabelTexts.GetText(741581126)
+        nuevo_elem_grupo = True
+        Dim tieneRPL As Boolean = False
+        compo = AppGlobals.MessageTexts.GetText(741581149)
+        id_entidades_deco = AppGlobals.LabelTexts.GetText(741581126)
 
         Dim tipoLinea As Integer
-        Dim codigoFamilia As String
+        Dim unidad As String
         Dim unidadesPadre As Integer
         Dim padresC, lineasC As DataRow()
         Dim contador As Integer
@@ -87,7 +87,7 @@ Partial Public Class frmCatalogos
         Dim aplicar_ajuste2, aplicar_convenio, AplicaAjuste1 As Boolean
         Dim textoParametrico As String
         Dim sumaUnidades As Integer
-        Dim importeAnterior, costeAnterior, precioAnterior As Double
+        Dim importeAnterior, importeNetoAnterior, medicionAnterior As Double
         Dim lineasResumen As DataRow()
         Dim cont As Integer
         Dim filtroOrigen1 As String
@@ -121,79 +121,79 @@ Partial Public Class frmCatalogos
             ' raises InvalidCastException, and the Catch ends the whole grouping.
             For Each lineaPadre As DataRow In lineasOrigen
 
-                codProv = lineaPadre(AppStrings.MiscTexts.GetText(741581180)).ToString()
-                idLinea = CInt(lineaPadre(AppGlobals.QueryTexts.GetText(741581304)))
-                descripcion = lineaPadre(AppGlobals.TitleTexts.GetText(741581192)).ToString()
-                udComp = lineaPadre(AppGlobals.ErrorTexts.GetText(741581200)).ToString()
-                udComp_1 = lineaPadre(AppGlobals.MessageTexts.GetText(741581154)).ToString()
-                precioUnitario = lineaPadre(AppGlobals.PromptTexts.GetText(741581276)).ToString()
-                importe = lineaPadre(AppGlobals.CaptionTexts.GetText(741581264)).ToString()
-                coddpComp = lineaPadre(AppGlobals.LabelTexts.GetText(741581753)).ToString()
-                codDp = lineaPadre(AppStrings.SqlTexts.GetText(741581168)).ToString()
-                codprov2 = lineaPadre(AppStrings.ConfigTexts.GetText(741581750)).ToString()
-                anchocms = CStr(lineaPadre(AppStrings.MiscTexts.GetText(741581169)))
-                anchoML = CStr(lineaPadre(AppGlobals.QueryTexts.GetText(741581177)))
-                altoML = CStr(lineaPadre(AppGlobals.TitleTexts.GetText(741581177)))
-                alcms = CStr(lineaPadre(AppGlobals.ErrorTexts.GetText(741581410)))
-                poreunidades = CStr(lineaPadre(AppGlobals.MessageTexts.GetText(741581179)))
-                dimensionesMM = CStr(lineaPadre(AppGlobals.PromptTexts.GetText(741581168)))
-                unidades = CInt(lineaPadre(AppGlobals.CaptionTexts.GetText(741581064)))
-                unidadesNodo = CInt(lineaPadre(AppGlobals.LabelTexts.GetText(741581287)))
-                referencia = CStr(lineaPadre(AppStrings.SqlTexts.GetText(741581141)))
+                catalogo = lineaPadre(AppStrings.MiscTexts.GetText(741581180)).ToString()
+                id_catalogo = CInt(lineaPadre(AppGlobals.QueryTexts.GetText(741581304)))
+                ref = lineaPadre(AppGlobals.TitleTexts.GetText(741581192)).ToString()
+                refDBF = lineaPadre(AppGlobals.ErrorTexts.GetText(741581200)).ToString()
+                res = lineaPadre(AppGlobals.MessageTexts.GetText(741581154)).ToString()
+                res_especial = lineaPadre(AppGlobals.PromptTexts.GetText(741581276)).ToString()
+                res_parametrico = lineaPadre(AppGlobals.CaptionTexts.GetText(741581264)).ToString()
+                res_original = lineaPadre(AppGlobals.LabelTexts.GetText(741581753)).ToString()
+                des = lineaPadre(AppStrings.SqlTexts.GetText(741581168)).ToString()
+                obs = lineaPadre(AppStrings.ConfigTexts.GetText(741581750)).ToString()
+                alto = CStr(lineaPadre(AppStrings.MiscTexts.GetText(741581169)))
+                largo = CStr(lineaPadre(AppGlobals.QueryTexts.GetText(741581177)))
+                fondo = CStr(lineaPadre(AppGlobals.TitleTexts.GetText(741581177)))
+                origalto = CStr(lineaPadre(AppGlobals.ErrorTexts.GetText(741581410)))
+                origlargo = CStr(lineaPadre(AppGlobals.MessageTexts.GetText(741581179)))
+                origfondo = CStr(lineaPadre(AppGlobals.PromptTexts.GetText(741581168)))
+                cantidad = CInt(lineaPadre(AppGlobals.CaptionTexts.GetText(741581064)))
+                id_padre = CInt(lineaPadre(AppGlobals.LabelTexts.GetText(741581287)))
+                decoentity = CStr(lineaPadre(AppStrings.SqlTexts.GetText(741581141)))
                 tipoLinea = CInt(lineaPadre(AppStrings.ConfigTexts.GetText(741581180)))
-                incluirL = CBool(lineaPadre(AppStrings.MiscTexts.GetText(741581062)))
-                IncluirA = CBool(lineaPadre(AppGlobals.QueryTexts.GetText(741581194)))
-                IncluirP = CBool(lineaPadre(AppGlobals.TitleTexts.GetText(741581245)))
-                ajuste1 = CBool(lineaPadre(AppGlobals.ErrorTexts.GetText(741580873)))
-                ajuste2 = CBool(lineaPadre(AppGlobals.MessageTexts.GetText(741581739)))
-                aplica_convenio = CBool(lineaPadre(AppGlobals.PromptTexts.GetText(741581744)))
-                introCantManual = CBool(lineaPadre(AppGlobals.CaptionTexts.GetText(741581113)))
+                especial = CBool(lineaPadre(AppStrings.MiscTexts.GetText(741581062)))
+                especial_alto = CBool(lineaPadre(AppGlobals.QueryTexts.GetText(741581194)))
+                especial_ancho = CBool(lineaPadre(AppGlobals.TitleTexts.GetText(741581245)))
+                especial_fondo = CBool(lineaPadre(AppGlobals.ErrorTexts.GetText(741580873)))
+                ignora_incremento_especial = CBool(lineaPadre(AppGlobals.MessageTexts.GetText(741581739)))
+                es_decodata = CBool(lineaPadre(AppGlobals.PromptTexts.GetText(741581744)))
+                oculto = CBool(lineaPadre(AppGlobals.CaptionTexts.GetText(741581113)))
                 ' IIf evaluates both branches, so both columns are read even when the tested value
                 ' is null. A missing column throws regardless of the test.
-                udconvenio = CStr(IIf(lineaPadre(AppGlobals.LabelTexts.GetText(741581390)) Is DBNull.Value, AppStrings.MiscTexts.GetText(741581125), lineaPadre(AppGlobals.ErrorTexts.GetText(741581061))))
-                udCoste = CStr(IIf(lineaPadre(AppGlobals.MessageTexts.GetText(741581181)) Is DBNull.Value, AppGlobals.LabelTexts.GetText(741581126), lineaPadre(AppStrings.MiscTexts.GetText(741581119))))
-                decodpMod = CStr(lineaPadre(AppGlobals.QueryTexts.GetText(741581118)))
-                observaciones1 = CStr(lineaPadre(AppGlobals.TitleTexts.GetText(741581076)))
-                observaciones2 = CStr(lineaPadre(AppGlobals.ErrorTexts.GetText(741581671)))
-                ' The price is rounded by DL_General.redondeo and kept as text. This text is what
+                funcion_aux = CStr(IIf(lineaPadre(AppGlobals.LabelTexts.GetText(741581390)) Is DBNull.Value, AppStrings.MiscTexts.GetText(741581125), lineaPadre(AppGlobals.ErrorTexts.GetText(741581061))))
+                funcion_calcula = CStr(IIf(lineaPadre(AppGlobals.MessageTexts.GetText(741581181)) Is DBNull.Value, AppGlobals.LabelTexts.GetText(741581126), lineaPadre(AppStrings.MiscTexts.GetText(741581119))))
+                style = CStr(lineaPadre(AppGlobals.QueryTexts.GetText(741581118)))
+                sim_x = CStr(lineaPadre(AppGlobals.TitleTexts.GetText(741581076)))
+                sim_z = CStr(lineaPadre(AppGlobals.ErrorTexts.GetText(741581671)))
+                ' medicion is rounded by DL_General.redondeo and kept as text. This text is what
                 ' the merge adds at 359.
-                precioRedondeado = CStr(DataLayer.DL_General.redondeo(CDec(CDbl(lineaPadre(AppGlobals.MessageTexts.GetText(741581087)))), -1))
-                importeLinea = CStr(lineaPadre(AppStrings.ConfigTexts.GetText(741581258)))
-                codParametrico = CStr(IIf(lineaPadre(AppStrings.MiscTexts.GetText(741581081)) Is DBNull.Value, AppGlobals.ErrorTexts.GetText(741581156), lineaPadre(AppGlobals.CaptionTexts.GetText(741581065))))
-                desparametrico = CStr(IIf(lineaPadre(AppGlobals.LabelTexts.GetText(741581252)) Is DBNull.Value, AppStrings.MiscTexts.GetText(741581142), lineaPadre(AppGlobals.ErrorTexts.GetText(741581270))))
-                coddpCompAdaptador = CStr(IIf(lineaPadre(AppGlobals.MessageTexts.GetText(741581256)) Is DBNull.Value, AppGlobals.LabelTexts.GetText(741581137), lineaPadre(AppStrings.MiscTexts.GetText(741581113))))
-                costeLinea = CStr(lineaPadre(AppGlobals.QueryTexts.GetText(741581091)))
-                udMedida = CStr(lineaPadre(AppGlobals.TitleTexts.GetText(741581086)))
-                notas1 = CStr(lineaPadre(AppGlobals.ErrorTexts.GetText(741581219)))
-                notas2 = CStr(lineaPadre(AppGlobals.MessageTexts.GetText(741581731)))
-                descuento = CStr(lineaPadre(AppGlobals.PromptTexts.GetText(741580874)))
+                medicion = CStr(DataLayer.DL_General.redondeo(CDec(CDbl(lineaPadre(AppGlobals.MessageTexts.GetText(741581087)))), -1))
+                importe = CStr(lineaPadre(AppStrings.ConfigTexts.GetText(741581258)))
+                importe_especial = CStr(IIf(lineaPadre(AppStrings.MiscTexts.GetText(741581081)) Is DBNull.Value, AppGlobals.ErrorTexts.GetText(741581156), lineaPadre(AppGlobals.CaptionTexts.GetText(741581065))))
+                incremento_especial_moneda = CStr(IIf(lineaPadre(AppGlobals.LabelTexts.GetText(741581252)) Is DBNull.Value, AppStrings.MiscTexts.GetText(741581142), lineaPadre(AppGlobals.ErrorTexts.GetText(741581270))))
+                importe_punto = CStr(IIf(lineaPadre(AppGlobals.MessageTexts.GetText(741581256)) Is DBNull.Value, AppGlobals.LabelTexts.GetText(741581137), lineaPadre(AppStrings.MiscTexts.GetText(741581113))))
+                importe_neto = CStr(lineaPadre(AppGlobals.QueryTexts.GetText(741581091)))
+                precio = CStr(lineaPadre(AppGlobals.TitleTexts.GetText(741581086)))
+                precio_minimo = CStr(lineaPadre(AppGlobals.ErrorTexts.GetText(741581219)))
+                precio_maximo = CStr(lineaPadre(AppGlobals.MessageTexts.GetText(741581731)))
+                dto = CStr(lineaPadre(AppGlobals.PromptTexts.GetText(741580874)))
                 imagen = CType(IIf(lineaPadre(AppGlobals.CaptionTexts.GetText(741581230)) Is DBNull.Value, Nothing, lineaPadre(AppGlobals.CaptionTexts.GetText(741581230))), Byte())
-                codsParametrico = CStr(IIf(lineaPadre(AppGlobals.LabelTexts.GetText(741581057)) Is DBNull.Value, AppStrings.MiscTexts.GetText(741581125), lineaPadre(AppGlobals.ErrorTexts.GetText(741581304))))
-                PrecioNeto = CStr(IIf(lineaPadre(AppGlobals.MessageTexts.GetText(741581075)) Is DBNull.Value, AppGlobals.LabelTexts.GetText(741581126), lineaPadre(AppStrings.MiscTexts.GetText(741581060))))
-                codigoFamilia = CStr(IIf(lineaPadre(AppGlobals.QueryTexts.GetText(741581236)) Is DBNull.Value, AppGlobals.MessageTexts.GetText(741581149), lineaPadre(AppGlobals.LabelTexts.GetText(741581211))))
-                codAcabado = CStr(lineaPadre(AppStrings.SqlTexts.GetText(741581308)))
-                textoFiltro = CStr(lineaPadre(AppStrings.MiscTexts.GetText(741581111)))
-                colorAcabado = CStr(lineaPadre(AppGlobals.QueryTexts.GetText(741581223)))
-                material = CStr(lineaPadre(AppGlobals.TitleTexts.GetText(741581260)))
-                textura = CStr(lineaPadre(AppGlobals.ErrorTexts.GetText(741581274)))
-                acabado = CStr(lineaPadre(AppGlobals.MessageTexts.GetText(741581102)))
-                modelo = CStr(lineaPadre(AppGlobals.PromptTexts.GetText(741581078)))
-                serie = CStr(lineaPadre(AppGlobals.CaptionTexts.GetText(741581092)))
-                familia = CStr(lineaPadre(AppGlobals.LabelTexts.GetText(741581229)))
-                codigoProveedor2 = CStr(IIf(lineaPadre(AppStrings.SqlTexts.GetText(741581108)) Is DBNull.Value, AppGlobals.QueryTexts.GetText(741581146), lineaPadre(AppGlobals.MessageTexts.GetText(741581203))))
-                FiltroTipoTobre = CStr(IIf(lineaPadre(AppGlobals.PromptTexts.GetText(741581291)) Is DBNull.Value, AppStrings.SqlTexts.GetText(741581131), lineaPadre(AppGlobals.QueryTexts.GetText(741581260))))
-                tipoGrupo = CStr(IIf(lineaPadre(AppGlobals.TitleTexts.GetText(741581101)) Is DBNull.Value, AppGlobals.PromptTexts.GetText(741581147), lineaPadre(AppStrings.SqlTexts.GetText(741581119))))
-                codigoPadre = CStr(IIf(lineaPadre(AppStrings.ConfigTexts.GetText(741581252)) Is DBNull.Value, AppGlobals.TitleTexts.GetText(741581151), lineaPadre(AppGlobals.PromptTexts.GetText(741581309))))
-                esVisible = CBool(lineaPadre(AppGlobals.CaptionTexts.GetText(741581298)))
-                introCantManual = CBool(lineaPadre(AppGlobals.LabelTexts.GetText(741581209)))
-                AplicarPrecioNeto = CBool(IIf(lineaPadre(AppStrings.SqlTexts.GetText(741581110)) Is DBNull.Value, False, lineaPadre(AppGlobals.ErrorTexts.GetText(741581425))))
-                mantenerDescripcion = CBool(IIf(lineaPadre(AppGlobals.MessageTexts.GetText(741581754)) Is DBNull.Value, False, lineaPadre(AppStrings.ConfigTexts.GetText(741581302))))
-                idReferencia = CStr(IIf(lineaPadre(AppStrings.MiscTexts.GetText(741581212)) Is DBNull.Value, AppGlobals.ErrorTexts.GetText(741581146), lineaPadre(AppGlobals.CaptionTexts.GetText(741580869))))
-                codigoGrupo = CStr(IIf(lineaPadre(AppGlobals.LabelTexts.GetText(741581285)) Is DBNull.Value, AppStrings.MiscTexts.GetText(741581125), lineaPadre(AppGlobals.ErrorTexts.GetText(741581327))))
+                punto = CStr(IIf(lineaPadre(AppGlobals.LabelTexts.GetText(741581057)) Is DBNull.Value, AppStrings.MiscTexts.GetText(741581125), lineaPadre(AppGlobals.ErrorTexts.GetText(741581304))))
+                plus = CStr(IIf(lineaPadre(AppGlobals.MessageTexts.GetText(741581075)) Is DBNull.Value, AppGlobals.LabelTexts.GetText(741581126), lineaPadre(AppStrings.MiscTexts.GetText(741581060))))
+                unidad = CStr(IIf(lineaPadre(AppGlobals.QueryTexts.GetText(741581236)) Is DBNull.Value, AppGlobals.MessageTexts.GetText(741581149), lineaPadre(AppGlobals.LabelTexts.GetText(741581211))))
+                acabados = CStr(lineaPadre(AppStrings.SqlTexts.GetText(741581308)))
+                parametros = CStr(lineaPadre(AppStrings.MiscTexts.GetText(741581111)))
+                formula_medicion = CStr(lineaPadre(AppGlobals.QueryTexts.GetText(741581223)))
+                precioGrupo = CStr(lineaPadre(AppGlobals.TitleTexts.GetText(741581260)))
+                importeGrupo = CStr(lineaPadre(AppGlobals.ErrorTexts.GetText(741581274)))
+                importeNetoGrupo = CStr(lineaPadre(AppGlobals.MessageTexts.GetText(741581102)))
+                orden_global = CStr(lineaPadre(AppGlobals.PromptTexts.GetText(741581078)))
+                nombre_catalogo = CStr(lineaPadre(AppGlobals.CaptionTexts.GetText(741581092)))
+                orden_dls = CStr(lineaPadre(AppGlobals.LabelTexts.GetText(741581229)))
+                posicion = CStr(IIf(lineaPadre(AppStrings.SqlTexts.GetText(741581108)) Is DBNull.Value, AppGlobals.QueryTexts.GetText(741581146), lineaPadre(AppGlobals.MessageTexts.GetText(741581203))))
+                cortes = CStr(IIf(lineaPadre(AppGlobals.PromptTexts.GetText(741581291)) Is DBNull.Value, AppStrings.SqlTexts.GetText(741581131), lineaPadre(AppGlobals.QueryTexts.GetText(741581260))))
+                textoPosiciones = CStr(IIf(lineaPadre(AppGlobals.TitleTexts.GetText(741581101)) Is DBNull.Value, AppGlobals.PromptTexts.GetText(741581147), lineaPadre(AppStrings.SqlTexts.GetText(741581119))))
+                ordenacion_lineas = CStr(IIf(lineaPadre(AppStrings.ConfigTexts.GetText(741581252)) Is DBNull.Value, AppGlobals.TitleTexts.GetText(741581151), lineaPadre(AppGlobals.PromptTexts.GetText(741581309))))
+                nuevo_elem_grupo = CBool(lineaPadre(AppGlobals.CaptionTexts.GetText(741581298)))
+                oculto = CBool(lineaPadre(AppGlobals.LabelTexts.GetText(741581209)))
+                tieneRPL = CBool(IIf(lineaPadre(AppStrings.SqlTexts.GetText(741581110)) Is DBNull.Value, False, lineaPadre(AppGlobals.ErrorTexts.GetText(741581425))))
+                no_actualizar = CBool(IIf(lineaPadre(AppGlobals.MessageTexts.GetText(741581754)) Is DBNull.Value, False, lineaPadre(AppStrings.ConfigTexts.GetText(741581302))))
+                compo = CStr(IIf(lineaPadre(AppStrings.MiscTexts.GetText(741581212)) Is DBNull.Value, AppGlobals.ErrorTexts.GetText(741581146), lineaPadre(AppGlobals.CaptionTexts.GetText(741580869))))
+                id_entidades_deco = CStr(IIf(lineaPadre(AppGlobals.LabelTexts.GetText(741581285)) Is DBNull.Value, AppStrings.MiscTexts.GetText(741581125), lineaPadre(AppGlobals.ErrorTexts.GetText(741581327))))
 
-                ' A type 0 line always takes a fixed measure unit, whatever was read at 157.
+                ' A type 0 line always takes a fixed precio, whatever was read at 157.
                 If tipoLinea = 0 Then
-                    udMedida = AppGlobals.QueryTexts.GetText(741581413)
+                    precio = AppGlobals.QueryTexts.GetText(741581413)
                 End If
 
                 ' The flags are reset per line so the previous line's tags do not carry over.
@@ -201,19 +201,19 @@ Partial Public Class frmCatalogos
                 aplicar_ajuste2 = False
                 AplicaAjuste1 = False
 
-                ' Empty or blank filter text, or text equal to the default, leaves all three flags
+                ' Empty or blank cortes text, or text equal to the default, leaves all three flags
                 ' False, so no tag is added.
-                If FiltroTipoTobre.Trim.Length > 0 And Not (FiltroTipoTobre.Trim = AppGlobals.ErrorTexts.GetText(741581156)) Then
+                If cortes.Trim.Length > 0 And Not (cortes.Trim = AppGlobals.ErrorTexts.GetText(741581156)) Then
                     ' convenio and ajuste2 exclude each other, with convenio tested first. ajuste1
                     ' is tested separately and can combine with either. All tests use the
                     ' upper-cased text.
-                    If FiltroTipoTobre.ToUpper.IndexOf(AppGlobals.CaptionTexts.GetText(741581306)) >= 0 Then
+                    If cortes.ToUpper.IndexOf(AppGlobals.CaptionTexts.GetText(741581306)) >= 0 Then
                         aplicar_convenio = True
-                    ElseIf FiltroTipoTobre.ToUpper.IndexOf(AppGlobals.QueryTexts.GetText(741581408)) >= 0 Then
+                    ElseIf cortes.ToUpper.IndexOf(AppGlobals.QueryTexts.GetText(741581408)) >= 0 Then
                         aplicar_ajuste2 = True
                     End If
 
-                    If FiltroTipoTobre.ToUpper.IndexOf(AppStrings.SqlTexts.GetText(741581311)) >= 0 Then
+                    If cortes.ToUpper.IndexOf(AppStrings.SqlTexts.GetText(741581311)) >= 0 Then
                         AplicaAjuste1 = True
                     End If
                 End If
@@ -236,13 +236,13 @@ Partial Public Class frmCatalogos
                     textoParametrico = AppGlobals.ErrorTexts.GetText(741581322)
                 End If
 
-                If Not mantenerDescripcion AndAlso textoParametrico.Trim.Length > 0 Then
+                If Not no_actualizar AndAlso textoParametrico.Trim.Length > 0 Then
                     ' The tag is appended in the tablaOrig row itself. AcceptChanges commits the
-                    ' edit so the row is not left pending, and udComp_1 is re-read from the
+                    ' edit so the row is not left pending, and res is re-read from the
                     ' changed row.
                     lineaPadre(AppGlobals.PromptTexts.GetText(741581104)) = lineaPadre(AppStrings.SqlTexts.GetText(741581265)) & textoParametrico
                     lineaPadre.AcceptChanges()
-                    udComp_1 = CStr(lineaPadre(AppGlobals.LabelTexts.GetText(741581086)))
+                    res = CStr(lineaPadre(AppGlobals.LabelTexts.GetText(741581086)))
                 End If
 
                 ' Only lines without a parametric tag are merged. A tagged line always gets a row
@@ -250,42 +250,42 @@ Partial Public Class frmCatalogos
                 ' above requires.
                 If textoParametrico.Trim.Length = 0 Then
 
-                    If textoFiltro.Length > 0 Then
-                        ' The merge key includes textoFiltro only when it is non-empty. Booleans
-                        ' go into the expression as True or False text. ajuste2, aplica_convenio,
-                        ' units and amounts are not in the key, so lines that differ only there
+                    If parametros.Length > 0 Then
+                        ' The merge key includes parametros only when it is non-empty. Booleans
+                        ' go into the expression as True or False text. ignora_incremento_especial, es_decodata,
+                        ' cantidad and the amounts are not in the key, so lines that differ only there
                         ' are merged, and the first row's values for those columns are kept.
-                        lineasAgrupadas = tablaAgrupada.Select(AppGlobals.PromptTexts.GetText(741581400) & codProv _
-                                 & AppStrings.MiscTexts.GetText(741581736) & descripcion _
-                                 & AppGlobals.PromptTexts.GetText(741581401) & udComp_1 _
-                                 & AppStrings.MiscTexts.GetText(741581388) & anchocms _
-                                 & AppGlobals.PromptTexts.GetText(741581211) & anchoML _
-                                 & AppStrings.SqlTexts.GetText(741581731) & altoML _
-                                 & AppGlobals.QueryTexts.GetText(741581435) & decodpMod _
-                                 & AppGlobals.MessageTexts.GetText(741581746) & observaciones1 _
-                                 & AppGlobals.LabelTexts.GetText(741581114) & observaciones2 _
-                                 & AppStrings.MiscTexts.GetText(741581386) & precioUnitario _
-                                 & AppGlobals.ErrorTexts.GetText(741581319) & incluirL _
-                                 & AppGlobals.QueryTexts.GetText(741581430) & IncluirA _
-                                 & AppStrings.ConfigTexts.GetText(741581401) & IncluirP _
-                                 & AppGlobals.LabelTexts.GetText(741581403) & ajuste1 _
-                                 & AppGlobals.PromptTexts.GetText(741581394) & textoFiltro _
+                        lineasAgrupadas = tablaAgrupada.Select(AppGlobals.PromptTexts.GetText(741581400) & catalogo _
+                                 & AppStrings.MiscTexts.GetText(741581736) & ref _
+                                 & AppGlobals.PromptTexts.GetText(741581401) & res _
+                                 & AppStrings.MiscTexts.GetText(741581388) & alto _
+                                 & AppGlobals.PromptTexts.GetText(741581211) & largo _
+                                 & AppStrings.SqlTexts.GetText(741581731) & fondo _
+                                 & AppGlobals.QueryTexts.GetText(741581435) & style _
+                                 & AppGlobals.MessageTexts.GetText(741581746) & sim_x _
+                                 & AppGlobals.LabelTexts.GetText(741581114) & sim_z _
+                                 & AppStrings.MiscTexts.GetText(741581386) & res_especial _
+                                 & AppGlobals.ErrorTexts.GetText(741581319) & especial _
+                                 & AppGlobals.QueryTexts.GetText(741581430) & especial_alto _
+                                 & AppStrings.ConfigTexts.GetText(741581401) & especial_ancho _
+                                 & AppGlobals.LabelTexts.GetText(741581403) & especial_fondo _
+                                 & AppGlobals.PromptTexts.GetText(741581394) & parametros _
                                  & AppStrings.SqlTexts.GetText(741581145))
                     Else
-                        lineasAgrupadas = tablaAgrupada.Select(AppStrings.ConfigTexts.GetText(741581731) & codProv _
-                                 & AppGlobals.MessageTexts.GetText(741581747) & descripcion _
-                                 & AppStrings.ConfigTexts.GetText(741581399) & udComp_1 _
-                                 & AppGlobals.MessageTexts.GetText(741581744) & anchocms _
-                                 & AppStrings.ConfigTexts.GetText(741581259) & anchoML _
-                                 & AppGlobals.TitleTexts.GetText(741581718) & altoML _
-                                 & AppGlobals.PromptTexts.GetText(741581393) & decodpMod _
-                                 & AppStrings.SqlTexts.GetText(741581260) & observaciones1 _
-                                 & AppGlobals.QueryTexts.GetText(741581427) & observaciones2 _
-                                 & AppGlobals.MessageTexts.GetText(741581390) & precioUnitario _
-                                 & AppGlobals.LabelTexts.GetText(741581401) & incluirL _
-                                 & AppGlobals.PromptTexts.GetText(741581422) & IncluirA _
-                                 & AppGlobals.ErrorTexts.GetText(741581314) & IncluirP _
-                                 & AppGlobals.QueryTexts.GetText(741581424) & ajuste1)
+                        lineasAgrupadas = tablaAgrupada.Select(AppStrings.ConfigTexts.GetText(741581731) & catalogo _
+                                 & AppGlobals.MessageTexts.GetText(741581747) & ref _
+                                 & AppStrings.ConfigTexts.GetText(741581399) & res _
+                                 & AppGlobals.MessageTexts.GetText(741581744) & alto _
+                                 & AppStrings.ConfigTexts.GetText(741581259) & largo _
+                                 & AppGlobals.TitleTexts.GetText(741581718) & fondo _
+                                 & AppGlobals.PromptTexts.GetText(741581393) & style _
+                                 & AppStrings.SqlTexts.GetText(741581260) & sim_x _
+                                 & AppGlobals.QueryTexts.GetText(741581427) & sim_z _
+                                 & AppGlobals.MessageTexts.GetText(741581390) & res_especial _
+                                 & AppGlobals.LabelTexts.GetText(741581401) & especial _
+                                 & AppGlobals.PromptTexts.GetText(741581422) & especial_alto _
+                                 & AppGlobals.ErrorTexts.GetText(741581314) & especial_ancho _
+                                 & AppGlobals.QueryTexts.GetText(741581424) & especial_fondo)
                     End If
 
 
@@ -294,72 +294,72 @@ Partial Public Class frmCatalogos
                     ' then adds a separate copy.
                     If lineasAgrupadas.Length = 0 Then
 
-                        lineaPadre(AppGlobals.LabelTexts.GetText(741581249)) = idLinea
-                        lineaPadre(AppStrings.SqlTexts.GetText(741581239)) = codProv
-                        lineaPadre(AppGlobals.MessageTexts.GetText(741581248)) = descripcion
-                        lineaPadre(AppStrings.MiscTexts.GetText(741581182)) = udComp
-                        lineaPadre(AppGlobals.CaptionTexts.GetText(741581183)) = udComp_1
-                        lineaPadre(AppGlobals.TitleTexts.GetText(741581156)) = precioUnitario
-                        lineaPadre(AppStrings.SqlTexts.GetText(741581169)) = importe
-                        lineaPadre(AppGlobals.MessageTexts.GetText(741581093)) = coddpComp
-                        lineaPadre(AppStrings.MiscTexts.GetText(741581179)) = codDp
-                        lineaPadre(AppGlobals.CaptionTexts.GetText(741581168)) = codprov2
-                        lineaPadre(AppGlobals.TitleTexts.GetText(741581178)) = anchocms
-                        lineaPadre(AppStrings.SqlTexts.GetText(741581229)) = anchoML
-                        lineaPadre(AppGlobals.MessageTexts.GetText(741581182)) = altoML
-                        lineaPadre(AppStrings.MiscTexts.GetText(741581187)) = alcms
-                        lineaPadre(AppGlobals.CaptionTexts.GetText(741581068)) = poreunidades
-                        lineaPadre(AppGlobals.TitleTexts.GetText(741581266)) = dimensionesMM
-                        lineaPadre(AppStrings.SqlTexts.GetText(741581272)) = unidades
-                        lineaPadre(AppStrings.ConfigTexts.GetText(741581290)) = unidadesNodo
-                        lineaPadre(AppStrings.MiscTexts.GetText(741581066)) = valorP
-                        lineaPadre(AppGlobals.TitleTexts.GetText(741581717)) = valorE
-                        lineaPadre(AppGlobals.MessageTexts.GetText(741581168)) = valorM
-                        lineaPadre(AppGlobals.CaptionTexts.GetText(741581305)) = referencia
+                        lineaPadre(AppGlobals.LabelTexts.GetText(741581249)) = id_catalogo
+                        lineaPadre(AppStrings.SqlTexts.GetText(741581239)) = catalogo
+                        lineaPadre(AppGlobals.MessageTexts.GetText(741581248)) = ref
+                        lineaPadre(AppStrings.MiscTexts.GetText(741581182)) = refDBF
+                        lineaPadre(AppGlobals.CaptionTexts.GetText(741581183)) = res
+                        lineaPadre(AppGlobals.TitleTexts.GetText(741581156)) = res_especial
+                        lineaPadre(AppStrings.SqlTexts.GetText(741581169)) = res_parametrico
+                        lineaPadre(AppGlobals.MessageTexts.GetText(741581093)) = res_original
+                        lineaPadre(AppStrings.MiscTexts.GetText(741581179)) = des
+                        lineaPadre(AppGlobals.CaptionTexts.GetText(741581168)) = obs
+                        lineaPadre(AppGlobals.TitleTexts.GetText(741581178)) = alto
+                        lineaPadre(AppStrings.SqlTexts.GetText(741581229)) = largo
+                        lineaPadre(AppGlobals.MessageTexts.GetText(741581182)) = fondo
+                        lineaPadre(AppStrings.MiscTexts.GetText(741581187)) = origalto
+                        lineaPadre(AppGlobals.CaptionTexts.GetText(741581068)) = origlargo
+                        lineaPadre(AppGlobals.TitleTexts.GetText(741581266)) = origfondo
+                        lineaPadre(AppStrings.SqlTexts.GetText(741581272)) = cantidad
+                        lineaPadre(AppStrings.ConfigTexts.GetText(741581290)) = id_padre
+                        lineaPadre(AppStrings.MiscTexts.GetText(741581066)) = aca_pri
+                        lineaPadre(AppGlobals.TitleTexts.GetText(741581717)) = aca_asp
+                        lineaPadre(AppGlobals.MessageTexts.GetText(741581168)) = aca_comb
+                        lineaPadre(AppGlobals.CaptionTexts.GetText(741581305)) = decoentity
                         lineaPadre(AppGlobals.TitleTexts.GetText(741581136)) = tipoLinea
-                        lineaPadre(AppGlobals.ErrorTexts.GetText(741581260)) = incluirL
-                        lineaPadre(AppGlobals.MessageTexts.GetText(741581065)) = IncluirP
-                        lineaPadre(AppGlobals.PromptTexts.GetText(741581249)) = IncluirA
-                        lineaPadre(AppGlobals.CaptionTexts.GetText(741581267)) = ajuste1
-                        lineaPadre(AppGlobals.LabelTexts.GetText(741581276)) = ajuste2
-                        lineaPadre(AppStrings.SqlTexts.GetText(741581755)) = aplica_convenio
-                        lineaPadre(AppStrings.ConfigTexts.GetText(741581111)) = introCantManual
-                        lineaPadre(AppStrings.MiscTexts.GetText(741581068)) = udconvenio
-                        lineaPadre(AppGlobals.CaptionTexts.GetText(741581280)) = udCoste
-                        lineaPadre(AppGlobals.TitleTexts.GetText(741581057)) = decodpMod
-                        lineaPadre(AppStrings.SqlTexts.GetText(741581103)) = udMedida
-                        lineaPadre(AppGlobals.MessageTexts.GetText(741581064)) = importeLinea
-                        lineaPadre(AppStrings.MiscTexts.GetText(741581081)) = codParametrico
-                        lineaPadre(AppGlobals.CaptionTexts.GetText(741581074)) = desparametrico
-                        lineaPadre(AppGlobals.TitleTexts.GetText(741581168)) = coddpCompAdaptador
-                        lineaPadre(AppStrings.SqlTexts.GetText(741581060)) = costeLinea
-                        lineaPadre(AppGlobals.MessageTexts.GetText(741581169)) = codsParametrico
-                        lineaPadre(AppStrings.MiscTexts.GetText(741581060)) = PrecioNeto
-                        lineaPadre(AppGlobals.CaptionTexts.GetText(741581102)) = precioRedondeado
-                        lineaPadre(AppGlobals.TitleTexts.GetText(741581076)) = observaciones1
-                        lineaPadre(AppStrings.SqlTexts.GetText(741581072)) = observaciones2
-                        lineaPadre(AppGlobals.MessageTexts.GetText(741581083)) = descuento
-                        lineaPadre(AppStrings.MiscTexts.GetText(741581259)) = codigoFamilia
-                        lineaPadre(AppGlobals.CaptionTexts.GetText(741581099)) = codAcabado
-                        lineaPadre(AppGlobals.ErrorTexts.GetText(741581303)) = textoFiltro
-                        lineaPadre(AppStrings.ConfigTexts.GetText(741581397)) = colorAcabado
-                        lineaPadre(AppGlobals.PromptTexts.GetText(741581210)) = material
-                        lineaPadre(AppGlobals.QueryTexts.GetText(741581325)) = textura
-                        lineaPadre(AppGlobals.LabelTexts.GetText(741581288)) = acabado
-                        lineaPadre(AppGlobals.ErrorTexts.GetText(741581219)) = notas1
-                        lineaPadre(AppStrings.ConfigTexts.GetText(741581084)) = notas2
-                        lineaPadre(AppGlobals.PromptTexts.GetText(741581078)) = modelo
-                        lineaPadre(AppGlobals.QueryTexts.GetText(741581205)) = serie
-                        lineaPadre(AppGlobals.LabelTexts.GetText(741581229)) = familia
-                        lineaPadre(AppGlobals.ErrorTexts.GetText(741581088)) = codigoProveedor2
-                        lineaPadre(AppStrings.ConfigTexts.GetText(741581119)) = FiltroTipoTobre
-                        lineaPadre(AppGlobals.PromptTexts.GetText(741581222)) = tipoGrupo
-                        lineaPadre(AppGlobals.QueryTexts.GetText(741581200)) = codigoPadre
-                        lineaPadre(AppGlobals.LabelTexts.GetText(741581397)) = esVisible
-                        lineaPadre(AppStrings.SqlTexts.GetText(741581645)) = introCantManual
-                        lineaPadre(AppStrings.ConfigTexts.GetText(741581682)) = AplicarPrecioNeto
-                        lineaPadre(AppStrings.MiscTexts.GetText(741581212)) = idReferencia
-                        lineaPadre(AppGlobals.CaptionTexts.GetText(741581088)) = codigoGrupo
+                        lineaPadre(AppGlobals.ErrorTexts.GetText(741581260)) = especial
+                        lineaPadre(AppGlobals.MessageTexts.GetText(741581065)) = especial_ancho
+                        lineaPadre(AppGlobals.PromptTexts.GetText(741581249)) = especial_alto
+                        lineaPadre(AppGlobals.CaptionTexts.GetText(741581267)) = especial_fondo
+                        lineaPadre(AppGlobals.LabelTexts.GetText(741581276)) = ignora_incremento_especial
+                        lineaPadre(AppStrings.SqlTexts.GetText(741581755)) = es_decodata
+                        lineaPadre(AppStrings.ConfigTexts.GetText(741581111)) = oculto
+                        lineaPadre(AppStrings.MiscTexts.GetText(741581068)) = funcion_aux
+                        lineaPadre(AppGlobals.CaptionTexts.GetText(741581280)) = funcion_calcula
+                        lineaPadre(AppGlobals.TitleTexts.GetText(741581057)) = style
+                        lineaPadre(AppStrings.SqlTexts.GetText(741581103)) = precio
+                        lineaPadre(AppGlobals.MessageTexts.GetText(741581064)) = importe
+                        lineaPadre(AppStrings.MiscTexts.GetText(741581081)) = importe_especial
+                        lineaPadre(AppGlobals.CaptionTexts.GetText(741581074)) = incremento_especial_moneda
+                        lineaPadre(AppGlobals.TitleTexts.GetText(741581168)) = importe_punto
+                        lineaPadre(AppStrings.SqlTexts.GetText(741581060)) = importe_neto
+                        lineaPadre(AppGlobals.MessageTexts.GetText(741581169)) = punto
+                        lineaPadre(AppStrings.MiscTexts.GetText(741581060)) = plus
+                        lineaPadre(AppGlobals.CaptionTexts.GetText(741581102)) = medicion
+                        lineaPadre(AppGlobals.TitleTexts.GetText(741581076)) = sim_x
+                        lineaPadre(AppStrings.SqlTexts.GetText(741581072)) = sim_z
+                        lineaPadre(AppGlobals.MessageTexts.GetText(741581083)) = dto
+                        lineaPadre(AppStrings.MiscTexts.GetText(741581259)) = unidad
+                        lineaPadre(AppGlobals.CaptionTexts.GetText(741581099)) = acabados
+                        lineaPadre(AppGlobals.ErrorTexts.GetText(741581303)) = parametros
+                        lineaPadre(AppStrings.ConfigTexts.GetText(741581397)) = formula_medicion
+                        lineaPadre(AppGlobals.PromptTexts.GetText(741581210)) = precioGrupo
+                        lineaPadre(AppGlobals.QueryTexts.GetText(741581325)) = importeGrupo
+                        lineaPadre(AppGlobals.LabelTexts.GetText(741581288)) = importeNetoGrupo
+                        lineaPadre(AppGlobals.ErrorTexts.GetText(741581219)) = precio_minimo
+                        lineaPadre(AppStrings.ConfigTexts.GetText(741581084)) = precio_maximo
+                        lineaPadre(AppGlobals.PromptTexts.GetText(741581078)) = orden_global
+                        lineaPadre(AppGlobals.QueryTexts.GetText(741581205)) = nombre_catalogo
+                        lineaPadre(AppGlobals.LabelTexts.GetText(741581229)) = orden_dls
+                        lineaPadre(AppGlobals.ErrorTexts.GetText(741581088)) = posicion
+                        lineaPadre(AppStrings.ConfigTexts.GetText(741581119)) = cortes
+                        lineaPadre(AppGlobals.PromptTexts.GetText(741581222)) = textoPosiciones
+                        lineaPadre(AppGlobals.QueryTexts.GetText(741581200)) = ordenacion_lineas
+                        lineaPadre(AppGlobals.LabelTexts.GetText(741581397)) = nuevo_elem_grupo
+                        lineaPadre(AppStrings.SqlTexts.GetText(741581645)) = oculto
+                        lineaPadre(AppStrings.ConfigTexts.GetText(741581682)) = tieneRPL
+                        lineaPadre(AppStrings.MiscTexts.GetText(741581212)) = compo
+                        lineaPadre(AppGlobals.CaptionTexts.GetText(741581088)) = id_entidades_deco
 
                         ' ImportRow adds an independent copy, so later edits to lineaPadre do not
                         ' reach tablaAgrupada.
@@ -371,106 +371,106 @@ Partial Public Class frmCatalogos
                         ' no match exists, so a key normally has a single row.
                         lineasAgrupadas(0).BeginEdit()
 
-                        ' Units, amount, cost and rounded price are summed. For example, 3 + 2
-                        ' units give 5 and amounts 10.5 + 7 give 17.5. CDbl parses importeLinea,
-                        ' costeLinea and precioRedondeado with the current culture.
-                        sumaUnidades = unidades + CInt(lineasAgrupadas(0)(AppGlobals.PromptTexts.GetText(741581113)))
+                        ' cantidad, importe, importe_neto and medicion are summed. For example, 3 + 2
+                        ' units give 5 and amounts 10.5 + 7 give 17.5. CDbl parses importe,
+                        ' importe_neto and medicion with the current culture.
+                        sumaUnidades = cantidad + CInt(lineasAgrupadas(0)(AppGlobals.PromptTexts.GetText(741581113)))
 
                         importeAnterior = CDbl(lineasAgrupadas(0)(AppGlobals.ErrorTexts.GetText(741581057)))
 
-                        costeAnterior = CDbl(lineasAgrupadas(0)(AppGlobals.TitleTexts.GetText(741581082)))
+                        importeNetoAnterior = CDbl(lineasAgrupadas(0)(AppGlobals.TitleTexts.GetText(741581082)))
 
-                        precioAnterior = CDbl(lineasAgrupadas(0)(AppGlobals.QueryTexts.GetText(741581303)))
+                        medicionAnterior = CDbl(lineasAgrupadas(0)(AppGlobals.QueryTexts.GetText(741581303)))
 
                         lineasAgrupadas(0)(AppStrings.MiscTexts.GetText(741581288)) = sumaUnidades
 
-                        lineasAgrupadas(0)(AppStrings.ConfigTexts.GetText(741581258)) = importeAnterior + CDbl(importeLinea)
+                        lineasAgrupadas(0)(AppStrings.ConfigTexts.GetText(741581258)) = importeAnterior + CDbl(importe)
 
-                        ' The parametric code, its description and the adaptor code are
+                        ' importe_especial, incremento_especial_moneda and importe_punto are
                         ' overwritten, so the last merged line's values win.
-                        lineasAgrupadas(0)(AppStrings.MiscTexts.GetText(741581081)) = codParametrico
+                        lineasAgrupadas(0)(AppStrings.MiscTexts.GetText(741581081)) = importe_especial
 
-                        lineasAgrupadas(0)(AppGlobals.MessageTexts.GetText(741581076)) = desparametrico
+                        lineasAgrupadas(0)(AppGlobals.MessageTexts.GetText(741581076)) = incremento_especial_moneda
 
-                        lineasAgrupadas(0)(AppStrings.SqlTexts.GetText(741581086)) = coddpCompAdaptador
+                        lineasAgrupadas(0)(AppStrings.SqlTexts.GetText(741581086)) = importe_punto
 
-                        lineasAgrupadas(0)(AppGlobals.TitleTexts.GetText(741581082)) = costeAnterior + CDbl(costeLinea)
+                        lineasAgrupadas(0)(AppGlobals.TitleTexts.GetText(741581082)) = importeNetoAnterior + CDbl(importe_neto)
 
-                        lineasAgrupadas(0)(AppGlobals.ErrorTexts.GetText(741581302)) = precioAnterior + CDbl(precioRedondeado)
+                        lineasAgrupadas(0)(AppGlobals.ErrorTexts.GetText(741581302)) = medicionAnterior + CDbl(medicion)
 
-                        ' The reference of every merged line is appended to the first row's
-                        ' reference, each with a separator.
-                        lineasAgrupadas(0)(AppGlobals.CaptionTexts.GetText(741581088)) &= AppGlobals.PromptTexts.GetText(741580909) & referencia
+                        ' The decoentity of every merged line is appended to the first row's
+                        ' decoentity, each with a separator.
+                        lineasAgrupadas(0)(AppGlobals.CaptionTexts.GetText(741581088)) &= AppGlobals.PromptTexts.GetText(741580909) & decoentity
 
                         lineasAgrupadas(0).AcceptChanges()
 
                     End If
 
                 Else
-                    lineaPadre(AppGlobals.LabelTexts.GetText(741581249)) = idLinea
-                    lineaPadre(AppStrings.SqlTexts.GetText(741581239)) = codProv
-                    lineaPadre(AppGlobals.MessageTexts.GetText(741581248)) = descripcion
-                    lineaPadre(AppStrings.MiscTexts.GetText(741581182)) = udComp
-                    lineaPadre(AppGlobals.CaptionTexts.GetText(741581183)) = udComp_1
-                    lineaPadre(AppGlobals.TitleTexts.GetText(741581156)) = precioUnitario
-                    lineaPadre(AppStrings.SqlTexts.GetText(741581169)) = importe
-                    lineaPadre(AppGlobals.MessageTexts.GetText(741581093)) = coddpComp
-                    lineaPadre(AppStrings.MiscTexts.GetText(741581179)) = codDp
-                    lineaPadre(AppGlobals.CaptionTexts.GetText(741581168)) = codprov2
-                    lineaPadre(AppGlobals.TitleTexts.GetText(741581178)) = anchocms
-                    lineaPadre(AppStrings.SqlTexts.GetText(741581229)) = anchoML
-                    lineaPadre(AppGlobals.MessageTexts.GetText(741581182)) = altoML
-                    lineaPadre(AppStrings.MiscTexts.GetText(741581187)) = alcms
-                    lineaPadre(AppGlobals.CaptionTexts.GetText(741581068)) = poreunidades
-                    lineaPadre(AppGlobals.TitleTexts.GetText(741581266)) = dimensionesMM
-                    lineaPadre(AppStrings.SqlTexts.GetText(741581272)) = unidades
-                    lineaPadre(AppStrings.ConfigTexts.GetText(741581290)) = unidadesNodo
-                    lineaPadre(AppStrings.MiscTexts.GetText(741581066)) = valorP
-                    lineaPadre(AppGlobals.TitleTexts.GetText(741581717)) = valorE
-                    lineaPadre(AppGlobals.MessageTexts.GetText(741581168)) = valorM
-                    lineaPadre(AppGlobals.CaptionTexts.GetText(741581305)) = referencia
+                    lineaPadre(AppGlobals.LabelTexts.GetText(741581249)) = id_catalogo
+                    lineaPadre(AppStrings.SqlTexts.GetText(741581239)) = catalogo
+                    lineaPadre(AppGlobals.MessageTexts.GetText(741581248)) = ref
+                    lineaPadre(AppStrings.MiscTexts.GetText(741581182)) = refDBF
+                    lineaPadre(AppGlobals.CaptionTexts.GetText(741581183)) = res
+                    lineaPadre(AppGlobals.TitleTexts.GetText(741581156)) = res_especial
+                    lineaPadre(AppStrings.SqlTexts.GetText(741581169)) = res_parametrico
+                    lineaPadre(AppGlobals.MessageTexts.GetText(741581093)) = res_original
+                    lineaPadre(AppStrings.MiscTexts.GetText(741581179)) = des
+                    lineaPadre(AppGlobals.CaptionTexts.GetText(741581168)) = obs
+                    lineaPadre(AppGlobals.TitleTexts.GetText(741581178)) = alto
+                    lineaPadre(AppStrings.SqlTexts.GetText(741581229)) = largo
+                    lineaPadre(AppGlobals.MessageTexts.GetText(741581182)) = fondo
+                    lineaPadre(AppStrings.MiscTexts.GetText(741581187)) = origalto
+                    lineaPadre(AppGlobals.CaptionTexts.GetText(741581068)) = origlargo
+                    lineaPadre(AppGlobals.TitleTexts.GetText(741581266)) = origfondo
+                    lineaPadre(AppStrings.SqlTexts.GetText(741581272)) = cantidad
+                    lineaPadre(AppStrings.ConfigTexts.GetText(741581290)) = id_padre
+                    lineaPadre(AppStrings.MiscTexts.GetText(741581066)) = aca_pri
+                    lineaPadre(AppGlobals.TitleTexts.GetText(741581717)) = aca_asp
+                    lineaPadre(AppGlobals.MessageTexts.GetText(741581168)) = aca_comb
+                    lineaPadre(AppGlobals.CaptionTexts.GetText(741581305)) = decoentity
                     lineaPadre(AppGlobals.TitleTexts.GetText(741581136)) = tipoLinea
-                    lineaPadre(AppGlobals.ErrorTexts.GetText(741581260)) = incluirL
-                    lineaPadre(AppGlobals.MessageTexts.GetText(741581065)) = IncluirP
-                    lineaPadre(AppGlobals.PromptTexts.GetText(741581249)) = IncluirA
-                    lineaPadre(AppGlobals.CaptionTexts.GetText(741581267)) = ajuste1
-                    lineaPadre(AppGlobals.LabelTexts.GetText(741581276)) = ajuste2
-                    lineaPadre(AppStrings.SqlTexts.GetText(741581755)) = aplica_convenio
-                    lineaPadre(AppStrings.ConfigTexts.GetText(741581111)) = introCantManual
-                    lineaPadre(AppStrings.MiscTexts.GetText(741581068)) = udconvenio
-                    lineaPadre(AppGlobals.CaptionTexts.GetText(741581280)) = udCoste
-                    lineaPadre(AppGlobals.TitleTexts.GetText(741581057)) = decodpMod
-                    lineaPadre(AppStrings.SqlTexts.GetText(741581103)) = udMedida
-                    lineaPadre(AppGlobals.MessageTexts.GetText(741581064)) = importeLinea
-                    lineaPadre(AppStrings.MiscTexts.GetText(741581081)) = codParametrico
-                    lineaPadre(AppGlobals.CaptionTexts.GetText(741581074)) = desparametrico
-                    lineaPadre(AppGlobals.TitleTexts.GetText(741581168)) = coddpCompAdaptador
-                    lineaPadre(AppStrings.SqlTexts.GetText(741581060)) = costeLinea
-                    lineaPadre(AppGlobals.MessageTexts.GetText(741581169)) = codsParametrico
-                    lineaPadre(AppStrings.MiscTexts.GetText(741581060)) = PrecioNeto
-                    lineaPadre(AppGlobals.CaptionTexts.GetText(741581102)) = precioRedondeado
-                    lineaPadre(AppGlobals.TitleTexts.GetText(741581076)) = observaciones1
-                    lineaPadre(AppStrings.SqlTexts.GetText(741581072)) = observaciones2
-                    lineaPadre(AppGlobals.MessageTexts.GetText(741581083)) = descuento
-                    lineaPadre(AppStrings.MiscTexts.GetText(741581259)) = codigoFamilia
-                    lineaPadre(AppGlobals.CaptionTexts.GetText(741581099)) = codAcabado
-                    lineaPadre(AppGlobals.ErrorTexts.GetText(741581303)) = textoFiltro
-                    lineaPadre(AppStrings.ConfigTexts.GetText(741581397)) = colorAcabado
-                    lineaPadre(AppGlobals.PromptTexts.GetText(741581210)) = material
-                    lineaPadre(AppGlobals.QueryTexts.GetText(741581325)) = textura
-                    lineaPadre(AppGlobals.LabelTexts.GetText(741581288)) = acabado
-                    lineaPadre(AppGlobals.ErrorTexts.GetText(741581219)) = notas1
-                    lineaPadre(AppStrings.ConfigTexts.GetText(741581084)) = notas2
-                    lineaPadre(AppGlobals.PromptTexts.GetText(741581078)) = modelo
-                    lineaPadre(AppGlobals.QueryTexts.GetText(741581205)) = serie
-                    lineaPadre(AppGlobals.LabelTexts.GetText(741581229)) = familia
-                    lineaPadre(AppGlobals.ErrorTexts.GetText(741581088)) = codigoProveedor2
-                    lineaPadre(AppStrings.ConfigTexts.GetText(741581119)) = FiltroTipoTobre
-                    lineaPadre(AppGlobals.PromptTexts.GetText(741581222)) = tipoGrupo
-                    lineaPadre(AppGlobals.QueryTexts.GetText(741581200)) = codigoPadre
-                    lineaPadre(AppGlobals.LabelTexts.GetText(741581397)) = esVisible
-                    lineaPadre(AppStrings.SqlTexts.GetText(741581259)) = idReferencia
-                    lineaPadre(AppGlobals.MessageTexts.GetText(741581101)) = referencia
+                    lineaPadre(AppGlobals.ErrorTexts.GetText(741581260)) = especial
+                    lineaPadre(AppGlobals.MessageTexts.GetText(741581065)) = especial_ancho
+                    lineaPadre(AppGlobals.PromptTexts.GetText(741581249)) = especial_alto
+                    lineaPadre(AppGlobals.CaptionTexts.GetText(741581267)) = especial_fondo
+                    lineaPadre(AppGlobals.LabelTexts.GetText(741581276)) = ignora_incremento_especial
+                    lineaPadre(AppStrings.SqlTexts.GetText(741581755)) = es_decodata
+                    lineaPadre(AppStrings.ConfigTexts.GetText(741581111)) = oculto
+                    lineaPadre(AppStrings.MiscTexts.GetText(741581068)) = funcion_aux
+                    lineaPadre(AppGlobals.CaptionTexts.GetText(741581280)) = funcion_calcula
+                    lineaPadre(AppGlobals.TitleTexts.GetText(741581057)) = style
+                    lineaPadre(AppStrings.SqlTexts.GetText(741581103)) = precio
+                    lineaPadre(AppGlobals.MessageTexts.GetText(741581064)) = importe
+                    lineaPadre(AppStrings.MiscTexts.GetText(741581081)) = importe_especial
+                    lineaPadre(AppGlobals.CaptionTexts.GetText(741581074)) = incremento_especial_moneda
+                    lineaPadre(AppGlobals.TitleTexts.GetText(741581168)) = importe_punto
+                    lineaPadre(AppStrings.SqlTexts.GetText(741581060)) = importe_neto
+                    lineaPadre(AppGlobals.MessageTexts.GetText(741581169)) = punto
+                    lineaPadre(AppStrings.MiscTexts.GetText(741581060)) = plus
+                    lineaPadre(AppGlobals.CaptionTexts.GetText(741581102)) = medicion
+                    lineaPadre(AppGlobals.TitleTexts.GetText(741581076)) = sim_x
+                    lineaPadre(AppStrings.SqlTexts.GetText(741581072)) = sim_z
+                    lineaPadre(AppGlobals.MessageTexts.GetText(741581083)) = dto
+                    lineaPadre(AppStrings.MiscTexts.GetText(741581259)) = unidad
+                    lineaPadre(AppGlobals.CaptionTexts.GetText(741581099)) = acabados
+                    lineaPadre(AppGlobals.ErrorTexts.GetText(741581303)) = parametros
+                    lineaPadre(AppStrings.ConfigTexts.GetText(741581397)) = formula_medicion
+                    lineaPadre(AppGlobals.PromptTexts.GetText(741581210)) = precioGrupo
+                    lineaPadre(AppGlobals.QueryTexts.GetText(741581325)) = importeGrupo
+                    lineaPadre(AppGlobals.LabelTexts.GetText(741581288)) = importeNetoGrupo
+                    lineaPadre(AppGlobals.ErrorTexts.GetText(741581219)) = precio_minimo
+                    lineaPadre(AppStrings.ConfigTexts.GetText(741581084)) = precio_maximo
+                    lineaPadre(AppGlobals.PromptTexts.GetText(741581078)) = orden_global
+                    lineaPadre(AppGlobals.QueryTexts.GetText(741581205)) = nombre_catalogo
+                    lineaPadre(AppGlobals.LabelTexts.GetText(741581229)) = orden_dls
+                    lineaPadre(AppGlobals.ErrorTexts.GetText(741581088)) = posicion
+                    lineaPadre(AppStrings.ConfigTexts.GetText(741581119)) = cortes
+                    lineaPadre(AppGlobals.PromptTexts.GetText(741581222)) = textoPosiciones
+                    lineaPadre(AppGlobals.QueryTexts.GetText(741581200)) = ordenacion_lineas
+                    lineaPadre(AppGlobals.LabelTexts.GetText(741581397)) = nuevo_elem_grupo
+                    lineaPadre(AppStrings.SqlTexts.GetText(741581259)) = compo
+                    lineaPadre(AppGlobals.MessageTexts.GetText(741581101)) = decoentity
 
                     tablaAgrupada.ImportRow(lineaPadre)
 
@@ -539,36 +539,36 @@ Partial Public Class frmCatalogos
 
                 For Each lineaAgrupacion As DataRow In fila
 
-                    codProv = lineaAgrupacion(AppGlobals.ErrorTexts.GetText(741581060)).ToString()
-                    idLinea = CInt(lineaAgrupacion(AppGlobals.MessageTexts.GetText(741581180)))
-                    descripcion = lineaAgrupacion(AppGlobals.PromptTexts.GetText(741581251)).ToString()
-                    udComp = lineaAgrupacion(AppGlobals.CaptionTexts.GetText(741581179)).ToString()
-                    udComp_1 = lineaAgrupacion(AppGlobals.LabelTexts.GetText(741581086)).ToString()
-                    precioUnitario = lineaAgrupacion(AppStrings.SqlTexts.GetText(741581228)).ToString()
-                    importe = lineaAgrupacion(AppStrings.ConfigTexts.GetText(741581245)).ToString()
-                    coddpComp = lineaAgrupacion(AppStrings.MiscTexts.GetText(741581082)).ToString()
-                    codDp = lineaAgrupacion(AppGlobals.QueryTexts.GetText(741580892)).ToString()
-                    codprov2 = lineaAgrupacion(AppGlobals.TitleTexts.GetText(741581230)).ToString()
-                    anchocms = CStr(lineaAgrupacion(AppGlobals.ErrorTexts.GetText(741581290)))
-                    anchoML = CStr(lineaAgrupacion(AppGlobals.MessageTexts.GetText(741581275)))
-                    altoML = CStr(lineaAgrupacion(AppGlobals.PromptTexts.GetText(741581269)))
-                    alcms = CStr(lineaAgrupacion(AppGlobals.CaptionTexts.GetText(741581291)))
-                    poreunidades = CStr(lineaAgrupacion(AppGlobals.LabelTexts.GetText(741581268)))
-                    dimensionesMM = CStr(lineaAgrupacion(AppStrings.SqlTexts.GetText(741581290)))
-                    unidades = CInt(lineaAgrupacion(AppStrings.ConfigTexts.GetText(741581254)))
-                    unidadesNodo = CInt(lineaAgrupacion(AppStrings.MiscTexts.GetText(741581067)))
-                    referencia = CStr(lineaAgrupacion(AppGlobals.QueryTexts.GetText(741581113)))
+                    catalogo = lineaAgrupacion(AppGlobals.ErrorTexts.GetText(741581060)).ToString()
+                    id_catalogo = CInt(lineaAgrupacion(AppGlobals.MessageTexts.GetText(741581180)))
+                    ref = lineaAgrupacion(AppGlobals.PromptTexts.GetText(741581251)).ToString()
+                    refDBF = lineaAgrupacion(AppGlobals.CaptionTexts.GetText(741581179)).ToString()
+                    res = lineaAgrupacion(AppGlobals.LabelTexts.GetText(741581086)).ToString()
+                    res_especial = lineaAgrupacion(AppStrings.SqlTexts.GetText(741581228)).ToString()
+                    res_parametrico = lineaAgrupacion(AppStrings.ConfigTexts.GetText(741581245)).ToString()
+                    res_original = lineaAgrupacion(AppStrings.MiscTexts.GetText(741581082)).ToString()
+                    des = lineaAgrupacion(AppGlobals.QueryTexts.GetText(741580892)).ToString()
+                    obs = lineaAgrupacion(AppGlobals.TitleTexts.GetText(741581230)).ToString()
+                    alto = CStr(lineaAgrupacion(AppGlobals.ErrorTexts.GetText(741581290)))
+                    largo = CStr(lineaAgrupacion(AppGlobals.MessageTexts.GetText(741581275)))
+                    fondo = CStr(lineaAgrupacion(AppGlobals.PromptTexts.GetText(741581269)))
+                    origalto = CStr(lineaAgrupacion(AppGlobals.CaptionTexts.GetText(741581291)))
+                    origlargo = CStr(lineaAgrupacion(AppGlobals.LabelTexts.GetText(741581268)))
+                    origfondo = CStr(lineaAgrupacion(AppStrings.SqlTexts.GetText(741581290)))
+                    cantidad = CInt(lineaAgrupacion(AppStrings.ConfigTexts.GetText(741581254)))
+                    id_padre = CInt(lineaAgrupacion(AppStrings.MiscTexts.GetText(741581067)))
+                    decoentity = CStr(lineaAgrupacion(AppGlobals.QueryTexts.GetText(741581113)))
                     tipoLinea = CInt(lineaAgrupacion(AppGlobals.TitleTexts.GetText(741581136)))
-                    incluirL = CBool(lineaAgrupacion(AppGlobals.ErrorTexts.GetText(741581260)))
-                    decodpMod = CStr(lineaAgrupacion(AppGlobals.MessageTexts.GetText(741581058)))
-                    tipoGrupo = CStr(IIf(lineaAgrupacion(AppGlobals.PromptTexts.GetText(741581222)) Is DBNull.Value, AppStrings.SqlTexts.GetText(741581131), lineaAgrupacion(AppGlobals.QueryTexts.GetText(741581670))))
+                    especial = CBool(lineaAgrupacion(AppGlobals.ErrorTexts.GetText(741581260)))
+                    style = CStr(lineaAgrupacion(AppGlobals.MessageTexts.GetText(741581058)))
+                    textoPosiciones = CStr(IIf(lineaAgrupacion(AppGlobals.PromptTexts.GetText(741581222)) Is DBNull.Value, AppStrings.SqlTexts.GetText(741581131), lineaAgrupacion(AppGlobals.QueryTexts.GetText(741581670))))
 
                     vecesRepetir = 1
                     ' In VB, / on two integers is Double division, and CInt then rounds half to
                     ' even. So 6 / 2 gives 3, 5 / 2 = 2.5 gives 2, and 7 / 2 = 3.5 gives 4. A
                     ' parent with 0 units gives Infinity or NaN, CInt throws OverflowException,
                     ' and the Catch ends the whole method.
-                    vecesRepetir = CInt(1 * unidades / unidadesPadre)
+                    vecesRepetir = CInt(1 * cantidad / unidadesPadre)
 
                     ' Appends the child's value and a separator once per repetition, so filtro2
                     ' spells out the parent's make-up. For example, a child of 6 units under a
@@ -580,20 +580,20 @@ Partial Public Class frmCatalogos
                     Next
 
                     If lineaAgrupacion(AppGlobals.ErrorTexts.GetText(741581113)) IsNot DBNull.Value Then
-                        FiltroTipoTobre = CStr(lineaAgrupacion(AppGlobals.MessageTexts.GetText(741581270)))
+                        cortes = CStr(lineaAgrupacion(AppGlobals.MessageTexts.GetText(741581270)))
                     Else
                         ' A null in this column of the source row is replaced before the row is
                         ' copied into tablaC.
                         lineaAgrupacion(AppGlobals.ErrorTexts.GetText(741581113)) = AppStrings.SqlTexts.GetText(741581131)
                     End If
 
-                    ' Looks in tablaC for a child with the same node units, supplier code,
-                    ' description, unit and group type.
-                    coincidencias = tablaC.Select(AppGlobals.MessageTexts.GetText(741581294) & unidadesNodo _
-                             & AppGlobals.MessageTexts.GetText(741581395) & codProv _
-                             & AppStrings.ConfigTexts.GetText(741581206) & descripcion _
-                             & AppGlobals.MessageTexts.GetText(741581116) & udComp_1 _
-                             & AppStrings.ConfigTexts.GetText(741581434) & tipoGrupo _
+                    ' Looks in tablaC for a child with the same id_padre, catalogo, ref,
+                    ' res and textoPosiciones.
+                    coincidencias = tablaC.Select(AppGlobals.MessageTexts.GetText(741581294) & id_padre _
+                             & AppGlobals.MessageTexts.GetText(741581395) & catalogo _
+                             & AppStrings.ConfigTexts.GetText(741581206) & ref _
+                             & AppGlobals.MessageTexts.GetText(741581116) & res _
+                             & AppStrings.ConfigTexts.GetText(741581434) & textoPosiciones _
                              & AppGlobals.TitleTexts.GetText(741581257))
 
                     If coincidencias.Length = 0 Then
@@ -639,7 +639,7 @@ Partial Public Class frmCatalogos
 
             For Each lineaC As DataRow In lineasC
 
-                referencia = CStr(lineaC(AppGlobals.ErrorTexts.GetText(741581118)))
+                decoentity = CStr(lineaC(AppGlobals.ErrorTexts.GetText(741581118)))
                 filtroCodigo = CStr(lineaC(AppGlobals.MessageTexts.GetText(741581156)))
                 If lineaC(AppGlobals.PromptTexts.GetText(741581291)) IsNot DBNull.Value Then
                     codigoNota = CStr(lineaC(AppGlobals.CaptionTexts.GetText(741581110)))
@@ -647,9 +647,9 @@ Partial Public Class frmCatalogos
                     lineaC(AppGlobals.PromptTexts.GetText(741581291)) = AppStrings.MiscTexts.GetText(741581125)
                 End If
                 filtro2 = CStr(lineaC(AppStrings.SqlTexts.GetText(741581119)))
-                ajuste2 = CBool(lineaC(AppStrings.ConfigTexts.GetText(741581061)))
-                ' These are the children of this parent in tablaC, selected by its reference.
-                lineasHijas = tablaC.Select(AppStrings.MiscTexts.GetText(741581274) & referencia)
+                ignora_incremento_especial = CBool(lineaC(AppStrings.ConfigTexts.GetText(741581061)))
+                ' These are the children of this parent in tablaC, selected by its decoentity.
+                lineasHijas = tablaC.Select(AppStrings.MiscTexts.GetText(741581274) & decoentity)
                 ' Looks in tablaAgrupada for an identical assembly already placed. It must have
                 ' the same code, the same make-up text written at 546, and the same values in the
                 ' five further columns of lineaC. Only such candidates go through the
@@ -796,14 +796,14 @@ Partial Public Class frmCatalogos
                         Next
 
                         ' The first candidate without differences absorbs this parent. Its count
-                        ' rises by one, its amount is recomputed and copied, and this reference is
+                        ' rises by one, its amount is recomputed and copied, and this decoentity is
                         ' appended. Neither lineaC nor its children are imported in this case.
                         If Not hayDiferencias Then
                             lineasExistentes(j)(AppGlobals.MessageTexts.GetText(741581173)) = lineasExistentes(j)(AppGlobals.MessageTexts.GetText(741581173)) + 1
                             lineasExistentes(j)(AppGlobals.ErrorTexts.GetText(741581057)) = lineasExistentes(j)(AppGlobals.ErrorTexts.GetText(741581083)) * lineasExistentes(j)(AppStrings.SqlTexts.GetText(741581272))
                             lineasExistentes(j)(AppGlobals.ErrorTexts.GetText(741581272)) = lineasExistentes(j)(AppGlobals.ErrorTexts.GetText(741581057))
                             lineasDependientes = tablaAgrupada.Select(CStr(AppGlobals.QueryTexts.GetText(741581518) & lineasExistentes(j)(AppGlobals.QueryTexts.GetText(741581113))))
-                            lineasExistentes(j)(AppGlobals.QueryTexts.GetText(741581433)) &= AppStrings.MiscTexts.GetText(741581138) & referencia
+                            lineasExistentes(j)(AppGlobals.QueryTexts.GetText(741581433)) &= AppStrings.MiscTexts.GetText(741581138) & decoentity
                             indiceHija = 0
                             For Each lineaDependiente As DataRow In lineasDependientes
                                 ' Rescales each dependent by the candidate's new count: new count
@@ -836,7 +836,7 @@ Partial Public Class frmCatalogos
                         lineaC(AppStrings.SqlTexts.GetText(741581411)) = lineaC(AppGlobals.QueryTexts.GetText(741581156))
                         lineaC(AppStrings.ConfigTexts.GetText(741581202)) = lineaC(AppGlobals.TitleTexts.GetText(741581107))
                         ' This is the same selection as 564, taken again after the parent's edits.
-                        lineasHijas = tablaC.Select(AppStrings.MiscTexts.GetText(741581274) & referencia)
+                        lineasHijas = tablaC.Select(AppStrings.MiscTexts.GetText(741581274) & decoentity)
                         tablaAgrupada.ImportRow(lineaC)
                         For Each lineaHijaCero As DataRow In lineasHijas
                             lineaHijaCero(AppGlobals.QueryTexts.GetText(741581119)) = lineaHijaCero(AppGlobals.MessageTexts.GetText(741581173))
@@ -875,95 +875,95 @@ Partial Public Class frmCatalogos
             ' after it in the other.
             For Each linea As DataRow In tablaAgrupada.Rows
 
-                codProv = linea(AppGlobals.MessageTexts.GetText(741581162)).ToString()
-                idLinea = CInt(linea(AppGlobals.PromptTexts.GetText(741581202)))
-                descripcion = linea(AppGlobals.CaptionTexts.GetText(741581178)).ToString()
-                udComp = linea(AppGlobals.LabelTexts.GetText(741581279)).ToString()
-                udComp_1 = linea(AppStrings.SqlTexts.GetText(741581077)).ToString()
-                precioUnitario = linea(AppStrings.ConfigTexts.GetText(741581267)).ToString()
-                importe = linea(AppStrings.MiscTexts.GetText(741581170)).ToString()
-                coddpComp = linea(AppGlobals.QueryTexts.GetText(741581302)).ToString()
-                codDp = linea(AppGlobals.TitleTexts.GetText(741581256)).ToString()
-                codprov2 = linea(AppGlobals.ErrorTexts.GetText(741581087)).ToString()
-                ' Numeric texts go through cambioSeparadorDec before the insert. CStr(unidades) in
+                catalogo = linea(AppGlobals.MessageTexts.GetText(741581162)).ToString()
+                id_catalogo = CInt(linea(AppGlobals.PromptTexts.GetText(741581202)))
+                ref = linea(AppGlobals.CaptionTexts.GetText(741581178)).ToString()
+                refDBF = linea(AppGlobals.LabelTexts.GetText(741581279)).ToString()
+                res = linea(AppStrings.SqlTexts.GetText(741581077)).ToString()
+                res_especial = linea(AppStrings.ConfigTexts.GetText(741581267)).ToString()
+                res_parametrico = linea(AppStrings.MiscTexts.GetText(741581170)).ToString()
+                res_original = linea(AppGlobals.QueryTexts.GetText(741581302)).ToString()
+                des = linea(AppGlobals.TitleTexts.GetText(741581256)).ToString()
+                obs = linea(AppGlobals.ErrorTexts.GetText(741581087)).ToString()
+                ' Numeric texts go through cambioSeparadorDec before the insert. CStr(cantidad) in
                 ' the insert call does not.
-                anchocms = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(linea(AppGlobals.MessageTexts.GetText(741581152)))))
-                anchoML = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(linea(AppGlobals.PromptTexts.GetText(741581172)))))
-                altoML = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(linea(AppGlobals.CaptionTexts.GetText(741581070)))))
-                alcms = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(linea(AppGlobals.LabelTexts.GetText(741581067)))))
-                poreunidades = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(linea(AppStrings.SqlTexts.GetText(741581291)))))
-                dimensionesMM = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(linea(AppStrings.ConfigTexts.GetText(741581063)))))
-                unidades = CInt(linea(AppStrings.MiscTexts.GetText(741581288)))
-                unidadesNodo = CInt(linea(AppGlobals.QueryTexts.GetText(741581229)))
-                referencia = CStr(linea(AppGlobals.TitleTexts.GetText(741581068)))
+                alto = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(linea(AppGlobals.MessageTexts.GetText(741581152)))))
+                largo = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(linea(AppGlobals.PromptTexts.GetText(741581172)))))
+                fondo = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(linea(AppGlobals.CaptionTexts.GetText(741581070)))))
+                origalto = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(linea(AppGlobals.LabelTexts.GetText(741581067)))))
+                origlargo = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(linea(AppStrings.SqlTexts.GetText(741581291)))))
+                origfondo = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(linea(AppStrings.ConfigTexts.GetText(741581063)))))
+                cantidad = CInt(linea(AppStrings.MiscTexts.GetText(741581288)))
+                id_padre = CInt(linea(AppGlobals.QueryTexts.GetText(741581229)))
+                decoentity = CStr(linea(AppGlobals.TitleTexts.GetText(741581068)))
                 tipoLinea = CInt(linea(AppGlobals.ErrorTexts.GetText(741581217)))
-                incluirL = CBool(linea(AppGlobals.MessageTexts.GetText(741581268)))
-                IncluirA = CBool(IIf(linea(AppGlobals.PromptTexts.GetText(741581249)) Is DBNull.Value, False, linea(AppStrings.MiscTexts.GetText(741581436))))
-                IncluirP = CBool(IIf(linea(AppGlobals.QueryTexts.GetText(741581259)) Is DBNull.Value, False, linea(AppGlobals.CaptionTexts.GetText(741581082))))
-                ajuste1 = CBool(IIf(linea(AppGlobals.LabelTexts.GetText(741581272)) Is DBNull.Value, False, linea(AppGlobals.TitleTexts.GetText(741581062))))
-                ajuste2 = CBool(IIf(linea(AppGlobals.ErrorTexts.GetText(741581223)) Is DBNull.Value, False, linea(AppStrings.SqlTexts.GetText(741581079))))
-                aplica_convenio = CBool(IIf(linea(AppStrings.ConfigTexts.GetText(741581377)) Is DBNull.Value, False, linea(AppGlobals.MessageTexts.GetText(741581227))))
-                introCantManual = CBool(IIf(linea(AppGlobals.PromptTexts.GetText(741581289)) Is DBNull.Value, False, linea(AppStrings.MiscTexts.GetText(741581402))))
-                udconvenio = CStr(IIf(linea(AppGlobals.QueryTexts.GetText(741581398)) Is DBNull.Value, AppGlobals.MessageTexts.GetText(741581149), linea(AppGlobals.LabelTexts.GetText(741581390))))
-                udCoste = CStr(IIf(linea(AppStrings.SqlTexts.GetText(741581184)) Is DBNull.Value, AppGlobals.QueryTexts.GetText(741581135), linea(AppGlobals.MessageTexts.GetText(741581181))))
-                decodpMod = CStr(linea(AppGlobals.PromptTexts.GetText(741581175)))
-                observaciones1 = CStr(linea(AppGlobals.CaptionTexts.GetText(741581066)))
-                observaciones2 = CStr(linea(AppGlobals.LabelTexts.GetText(741581066)))
-                importeLinea = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(linea(AppStrings.SqlTexts.GetText(741581073)))))
-                codParametrico = CStr(IIf(linea(AppStrings.ConfigTexts.GetText(741581060)) Is DBNull.Value, AppGlobals.TitleTexts.GetText(741581166), linea(AppGlobals.PromptTexts.GetText(741581068))))
-                desparametrico = CStr(IIf(linea(AppGlobals.CaptionTexts.GetText(741581074)) Is DBNull.Value, AppStrings.ConfigTexts.GetText(741581167), linea(AppGlobals.TitleTexts.GetText(741581175))))
-                coddpCompAdaptador = CStr(IIf(linea(AppGlobals.ErrorTexts.GetText(741580892)) Is DBNull.Value, AppGlobals.CaptionTexts.GetText(741581166), linea(AppStrings.ConfigTexts.GetText(741580865))))
-                costeLinea = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(linea(AppStrings.MiscTexts.GetText(741581163)))))
-                udMedida = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(linea(AppGlobals.QueryTexts.GetText(741581282)))))
-                precioRedondeado = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(linea(AppGlobals.TitleTexts.GetText(741581075)))))
-                descuento = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(linea(AppGlobals.ErrorTexts.GetText(741581100)))))
+                especial = CBool(linea(AppGlobals.MessageTexts.GetText(741581268)))
+                especial_alto = CBool(IIf(linea(AppGlobals.PromptTexts.GetText(741581249)) Is DBNull.Value, False, linea(AppStrings.MiscTexts.GetText(741581436))))
+                especial_ancho = CBool(IIf(linea(AppGlobals.QueryTexts.GetText(741581259)) Is DBNull.Value, False, linea(AppGlobals.CaptionTexts.GetText(741581082))))
+                especial_fondo = CBool(IIf(linea(AppGlobals.LabelTexts.GetText(741581272)) Is DBNull.Value, False, linea(AppGlobals.TitleTexts.GetText(741581062))))
+                ignora_incremento_especial = CBool(IIf(linea(AppGlobals.ErrorTexts.GetText(741581223)) Is DBNull.Value, False, linea(AppStrings.SqlTexts.GetText(741581079))))
+                es_decodata = CBool(IIf(linea(AppStrings.ConfigTexts.GetText(741581377)) Is DBNull.Value, False, linea(AppGlobals.MessageTexts.GetText(741581227))))
+                oculto = CBool(IIf(linea(AppGlobals.PromptTexts.GetText(741581289)) Is DBNull.Value, False, linea(AppStrings.MiscTexts.GetText(741581402))))
+                funcion_aux = CStr(IIf(linea(AppGlobals.QueryTexts.GetText(741581398)) Is DBNull.Value, AppGlobals.MessageTexts.GetText(741581149), linea(AppGlobals.LabelTexts.GetText(741581390))))
+                funcion_calcula = CStr(IIf(linea(AppStrings.SqlTexts.GetText(741581184)) Is DBNull.Value, AppGlobals.QueryTexts.GetText(741581135), linea(AppGlobals.MessageTexts.GetText(741581181))))
+                style = CStr(linea(AppGlobals.PromptTexts.GetText(741581175)))
+                sim_x = CStr(linea(AppGlobals.CaptionTexts.GetText(741581066)))
+                sim_z = CStr(linea(AppGlobals.LabelTexts.GetText(741581066)))
+                importe = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(linea(AppStrings.SqlTexts.GetText(741581073)))))
+                importe_especial = CStr(IIf(linea(AppStrings.ConfigTexts.GetText(741581060)) Is DBNull.Value, AppGlobals.TitleTexts.GetText(741581166), linea(AppGlobals.PromptTexts.GetText(741581068))))
+                incremento_especial_moneda = CStr(IIf(linea(AppGlobals.CaptionTexts.GetText(741581074)) Is DBNull.Value, AppStrings.ConfigTexts.GetText(741581167), linea(AppGlobals.TitleTexts.GetText(741581175))))
+                importe_punto = CStr(IIf(linea(AppGlobals.ErrorTexts.GetText(741580892)) Is DBNull.Value, AppGlobals.CaptionTexts.GetText(741581166), linea(AppStrings.ConfigTexts.GetText(741580865))))
+                importe_neto = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(linea(AppStrings.MiscTexts.GetText(741581163)))))
+                precio = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(linea(AppGlobals.QueryTexts.GetText(741581282)))))
+                medicion = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(linea(AppGlobals.TitleTexts.GetText(741581075)))))
+                dto = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(linea(AppGlobals.ErrorTexts.GetText(741581100)))))
                 ' A null image becomes Nothing and is passed to the insert as Nothing.
                 imagen = CType(IIf(linea(AppGlobals.MessageTexts.GetText(741581073)) Is DBNull.Value, Nothing, linea(AppGlobals.MessageTexts.GetText(741581073))), Byte())
-                codsParametrico = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(linea(AppGlobals.PromptTexts.GetText(741581208)))))
-                ' A blank net price is replaced with a default text instead of going through
+                punto = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(linea(AppGlobals.PromptTexts.GetText(741581208)))))
+                ' A blank plus is replaced with a default text instead of going through
                 ' cambioSeparadorDec.
                 If linea(AppGlobals.CaptionTexts.GetText(741581076)).ToString().Trim().Length = 0 Then
-                    PrecioNeto = AppStrings.SqlTexts.GetText(741581131)
+                    plus = AppStrings.SqlTexts.GetText(741581131)
                 Else
-                    PrecioNeto = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(linea(AppGlobals.LabelTexts.GetText(741581692)))))
+                    plus = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(linea(AppGlobals.LabelTexts.GetText(741581692)))))
                 End If
-                codigoFamilia = CStr(IIf(linea(AppStrings.SqlTexts.GetText(741581096)) Is DBNull.Value, AppGlobals.QueryTexts.GetText(741581135), linea(AppGlobals.MessageTexts.GetText(741581079))))
-                codAcabado = CStr(linea(AppGlobals.PromptTexts.GetText(741581281)))
-                textoFiltro = CStr(linea(AppGlobals.LabelTexts.GetText(741581435)))
-                colorAcabado = CStr(linea(AppStrings.SqlTexts.GetText(741581377)))
-                material = CStr(linea(AppStrings.ConfigTexts.GetText(741580876)))
-                textura = CStr(linea(AppStrings.MiscTexts.GetText(741581290)))
-                acabado = CStr(linea(AppGlobals.QueryTexts.GetText(741581268)))
-                notas1 = CStr(linea(AppGlobals.TitleTexts.GetText(741581103)))
-                notas2 = CStr(linea(AppGlobals.ErrorTexts.GetText(741581439)))
-                modelo = CStr(linea(AppGlobals.MessageTexts.GetText(741581066)))
-                serie = CStr(linea(AppGlobals.PromptTexts.GetText(741581064)))
-                familia = CStr(linea(AppGlobals.CaptionTexts.GetText(741581083)))
-                codigoProveedor2 = CStr(IIf(linea(AppGlobals.LabelTexts.GetText(741581058)) Is DBNull.Value, AppStrings.MiscTexts.GetText(741581142), linea(AppGlobals.ErrorTexts.GetText(741581088))))
-                FiltroTipoTobre = CStr(IIf(linea(AppGlobals.MessageTexts.GetText(741581270)) Is DBNull.Value, AppGlobals.LabelTexts.GetText(741581126), linea(AppStrings.MiscTexts.GetText(741581095))))
-                tipoGrupo = CStr(IIf(linea(AppGlobals.QueryTexts.GetText(741581670)) Is DBNull.Value, AppGlobals.MessageTexts.GetText(741581149), linea(AppGlobals.LabelTexts.GetText(741581428))))
-                AplicarPrecioNeto = CBool(IIf(linea(AppStrings.SqlTexts.GetText(741581110)) Is DBNull.Value, False, linea(AppGlobals.ErrorTexts.GetText(741581425))))
-                codigoPadre = CStr(linea(AppGlobals.MessageTexts.GetText(741580871)))
+                unidad = CStr(IIf(linea(AppStrings.SqlTexts.GetText(741581096)) Is DBNull.Value, AppGlobals.QueryTexts.GetText(741581135), linea(AppGlobals.MessageTexts.GetText(741581079))))
+                acabados = CStr(linea(AppGlobals.PromptTexts.GetText(741581281)))
+                parametros = CStr(linea(AppGlobals.LabelTexts.GetText(741581435)))
+                formula_medicion = CStr(linea(AppStrings.SqlTexts.GetText(741581377)))
+                precioGrupo = CStr(linea(AppStrings.ConfigTexts.GetText(741580876)))
+                importeGrupo = CStr(linea(AppStrings.MiscTexts.GetText(741581290)))
+                importeNetoGrupo = CStr(linea(AppGlobals.QueryTexts.GetText(741581268)))
+                precio_minimo = CStr(linea(AppGlobals.TitleTexts.GetText(741581103)))
+                precio_maximo = CStr(linea(AppGlobals.ErrorTexts.GetText(741581439)))
+                orden_global = CStr(linea(AppGlobals.MessageTexts.GetText(741581066)))
+                nombre_catalogo = CStr(linea(AppGlobals.PromptTexts.GetText(741581064)))
+                orden_dls = CStr(linea(AppGlobals.CaptionTexts.GetText(741581083)))
+                posicion = CStr(IIf(linea(AppGlobals.LabelTexts.GetText(741581058)) Is DBNull.Value, AppStrings.MiscTexts.GetText(741581142), linea(AppGlobals.ErrorTexts.GetText(741581088))))
+                cortes = CStr(IIf(linea(AppGlobals.MessageTexts.GetText(741581270)) Is DBNull.Value, AppGlobals.LabelTexts.GetText(741581126), linea(AppStrings.MiscTexts.GetText(741581095))))
+                textoPosiciones = CStr(IIf(linea(AppGlobals.QueryTexts.GetText(741581670)) Is DBNull.Value, AppGlobals.MessageTexts.GetText(741581149), linea(AppGlobals.LabelTexts.GetText(741581428))))
+                tieneRPL = CBool(IIf(linea(AppStrings.SqlTexts.GetText(741581110)) Is DBNull.Value, False, linea(AppGlobals.ErrorTexts.GetText(741581425))))
+                ordenacion_lineas = CStr(linea(AppGlobals.MessageTexts.GetText(741580871)))
                 ' A null visibility defaults to True, unlike the flags above, which default to
                 ' False.
-                esVisible = CBool(IIf(linea(AppGlobals.PromptTexts.GetText(741581402)) Is DBNull.Value, True, linea(AppStrings.MiscTexts.GetText(741581385))))
-                mantenerDescripcion = CBool(IIf(linea(AppGlobals.QueryTexts.GetText(741581371)) Is DBNull.Value, False, linea(AppGlobals.CaptionTexts.GetText(741581395))))
-                idReferencia = CStr(IIf(linea(AppGlobals.LabelTexts.GetText(741581656)) Is DBNull.Value, AppStrings.MiscTexts.GetText(741581125), linea(AppGlobals.ErrorTexts.GetText(741581117))))
-                codigoGrupo = CStr(IIf(linea(AppGlobals.MessageTexts.GetText(741581101)) Is DBNull.Value, AppGlobals.LabelTexts.GetText(741581126), linea(AppStrings.MiscTexts.GetText(741581118))))
+                nuevo_elem_grupo = CBool(IIf(linea(AppGlobals.PromptTexts.GetText(741581402)) Is DBNull.Value, True, linea(AppStrings.MiscTexts.GetText(741581385))))
+                no_actualizar = CBool(IIf(linea(AppGlobals.QueryTexts.GetText(741581371)) Is DBNull.Value, False, linea(AppGlobals.CaptionTexts.GetText(741581395))))
+                compo = CStr(IIf(linea(AppGlobals.LabelTexts.GetText(741581656)) Is DBNull.Value, AppStrings.MiscTexts.GetText(741581125), linea(AppGlobals.ErrorTexts.GetText(741581117))))
+                id_entidades_deco = CStr(IIf(linea(AppGlobals.MessageTexts.GetText(741581101)) Is DBNull.Value, AppGlobals.LabelTexts.GetText(741581126), linea(AppStrings.MiscTexts.GetText(741581118))))
 
                 ' A new detail id is fetched for every row before its finishes are saved, so
                 ' guardarAcabados and insertarLineasDetalle receive the same id.
                 idDetalle = DataLayer.DL_General.getMaxID(AppGlobals.ErrorTexts.GetText(741581152), AppStrings.SqlTexts.GetText(741581154), AppGlobals.AppData.gg_cnLanneRix)
 
-                ' Only type 1 lines save finishes. The returned code replaces the one read from
+                ' Only type 1 lines save finishes. The returned acabados text replaces the one read from
                 ' the row and is passed to the insert.
                 If tipoLinea = 1 Then
-                    codAcabado = DataLayer.DL_General.guardarAcabados(idDetalle, _budgetId, codProv.Trim(), udComp, decodpMod, observaciones1, observaciones2, anchocms, anchoML, altoML, alcms, poreunidades, dimensionesMM, FiltroTipoTobre, True)
+                    acabados = DataLayer.DL_General.guardarAcabados(idDetalle, _budgetId, catalogo.Trim(), refDBF, style, sim_x, sim_z, alto, largo, fondo, origalto, origlargo, origfondo, cortes, True)
                 End If
 
-                DataLayer.DL_General.insertarLineasDetalle(_budgetId, idDetalle, codProv, idLinea, descripcion, udComp, udComp_1, precioUnitario, importe, codDp, codprov2, anchocms, anchoML, altoML, alcms, poreunidades, dimensionesMM, CStr(unidades), unidadesNodo, valorP, valorE, valorM, referencia, tipoLinea, incluirL, IncluirP, IncluirA, ajuste1, ajuste2, aplica_convenio, introCantManual, udconvenio, udCoste, decodpMod, udMedida, importeLinea, codParametrico, desparametrico, costeLinea, codsParametrico, PrecioNeto, precioRedondeado, observaciones1, observaciones2, descuento, codigoFamilia, codAcabado, imagen, textoFiltro, colorAcabado, material, textura, acabado, notas1, notas2, modelo, serie, familia, codigoProveedor2, FiltroTipoTobre, tipoGrupo, codigoPadre, AplicarPrecioNeto, coddpComp, mantenerDescripcion, idReferencia, coddpCompAdaptador, esVisible, codigoGrupo)
+                DataLayer.DL_General.insertarLineasDetalle(_budgetId, idDetalle, catalogo, id_catalogo, ref, refDBF, res, res_especial, res_parametrico, des, obs, alto, largo, fondo, origalto, origlargo, origfondo, CStr(cantidad), id_padre, aca_pri, aca_asp, aca_comb, decoentity, tipoLinea, especial, especial_ancho, especial_alto, especial_fondo, ignora_incremento_especial, es_decodata, oculto, funcion_aux, funcion_calcula, style, precio, importe, importe_especial, incremento_especial_moneda, importe_neto, punto, plus, medicion, sim_x, sim_z, dto, unidad, acabados, imagen, parametros, formula_medicion, precioGrupo, importeGrupo, importeNetoGrupo, precio_minimo, precio_maximo, orden_global, nombre_catalogo, orden_dls, posicion, cortes, textoPosiciones, ordenacion_lineas, tieneRPL, res_original, no_actualizar, compo, importe_punto, nuevo_elem_grupo, id_entidades_deco)
 
-                codAcabado = AppGlobals.MessageTexts.GetText(741581149)
+                acabados = AppGlobals.MessageTexts.GetText(741581149)
 
             Next
 
