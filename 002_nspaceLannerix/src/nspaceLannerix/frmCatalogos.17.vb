@@ -237,7 +237,7 @@ Partial Public Class frmCatalogos
         Dim lv_codigo_punto_encuentro As Integer
         Dim lv_alto_aux As String
         Dim lv_anagrama_pais As String
-        Dim modo_entrada As String
+        Dim lv_fabricante_catalogo As String
         Dim id_frances_insert As String
         Dim lv_cantidad As String
         Dim lv_codigo_proveedor As String
@@ -251,7 +251,7 @@ Partial Public Class frmCatalogos
         Dim lv_lacado_base As String
         Dim lv_lacado_base_txt As String
         Dim lv_catalogo As String
-        Dim lv_id_familia As Integer
+        Dim lv_id_linea As Integer
         Dim id_catalogo_aux As Integer
         Dim lv_consecutivo_linea_padre_presupuesto As Integer
         Dim lv_id_presupuesto_actual As Integer
@@ -359,24 +359,24 @@ Partial Public Class frmCatalogos
             ' loaded. NewRow does not attach the row; it only joins the table once it is added.
             dr_nuevaLinea = AppGlobals.AppData.gg_dsLineasDetalle.Tables(AppGlobals.LabelTexts.GetString(741581164)).NewRow
 
-            lv_id_familia = DataLayer.DL_General.getMaxID(AppStrings.MiscTexts.GetString(741581136), AppGlobals.PromptTexts.GetString(741581141), AppGlobals.AppData.gg_cnLanneRix)
+            lv_id_linea = DataLayer.DL_General.getMaxID(AppStrings.MiscTexts.GetString(741581136), AppGlobals.PromptTexts.GetString(741581141), AppGlobals.AppData.gg_cnLanneRix)
 
 
             lv_catalogo = AppStrings.SqlTexts.GetString(741581131)
 
-            modo_entrada = g_fabricante_catalogo
+            lv_fabricante_catalogo = g_fabricante_catalogo
             lv_nombre_fabricante = AppGlobals.ErrorTexts.GetString(741581146)
             ' An empty value falls back to the default manufacturer and catalogue name. A value of
             ' Nothing throws on .Length and ends in the Catch.
-            If modo_entrada.Length > 0 Then
+            If lv_fabricante_catalogo.Length > 0 Then
                 ' g_fabricante_catalogo must contain the separator. Without it, IndexOf returns -1
                 ' and Substring(0, -1) throws, so the Catch logs and no line is added. For a value
                 ' "A<sep>B", the manufacturer is "A" and the catalogue name is "B".
-                lv_fabricante = modo_entrada.Substring(0, modo_entrada.IndexOf(AppGlobals.QueryTexts.GetString(741581261)))
+                lv_fabricante = lv_fabricante_catalogo.Substring(0, lv_fabricante_catalogo.IndexOf(AppGlobals.QueryTexts.GetString(741581261)))
                 ' The name starts one character after the first separator found, so this split
                 ' assumes a one-character separator. If IndexOf finds nothing it returns -1, so
                 ' the start is 0 and the whole string is taken.
-                nombre_catalogo = modo_entrada.Substring(modo_entrada.IndexOf(AppStrings.MiscTexts.GetString(741581263)) + 1)
+                nombre_catalogo = lv_fabricante_catalogo.Substring(lv_fabricante_catalogo.IndexOf(AppStrings.MiscTexts.GetString(741581263)) + 1)
             Else
                 lv_fabricante = AppStrings.ConfigTexts.GetString(741581135)
                 nombre_catalogo = AppGlobals.TitleTexts.GetString(741581151)
@@ -490,9 +490,9 @@ Partial Public Class frmCatalogos
             lv_img_path_cat1 = AppGlobals.CaptionTexts.GetString(741581166)
             l_contenedor_etiqueta = True
 
-            dr_nuevaLinea(AppGlobals.MessageTexts.GetString(741581146)) = lv_id_familia
+            dr_nuevaLinea(AppGlobals.MessageTexts.GetString(741581146)) = lv_id_linea
             dr_nuevaLinea(AppGlobals.PromptTexts.GetString(741581754)) = lv_catalogo
-            dr_nuevaLinea(AppGlobals.QueryTexts.GetString(741581272)) = modo_entrada
+            dr_nuevaLinea(AppGlobals.QueryTexts.GetString(741581272)) = lv_fabricante_catalogo
             dr_nuevaLinea(AppGlobals.LabelTexts.GetString(741580881)) = Me.g_nombre_catalogo
             dr_nuevaLinea(AppStrings.ConfigTexts.GetString(741581247)) = id_catalogo_aux
             dr_nuevaLinea(AppStrings.MiscTexts.GetString(741581153)) = lv_ancho_aux_f
