@@ -96,8 +96,8 @@ Partial Public Class frmCatalogosSimple
         Dim nodeCount As Integer
         Dim matAc As Acabados
         Dim cadOrdenada, cadMatOrdenada As String
-        Dim enum1 As DictionaryEntry
-        Dim enum2 As DictionaryEntry
+        Dim acabadoPrimerHijo As DictionaryEntry
+        Dim acabadoHijo As DictionaryEntry
 
         Try
 
@@ -119,8 +119,8 @@ Partial Public Class frmCatalogosSimple
                 matAc = SecondaryTree.SelectedNode.Nodes(0).Tag
 
                 Cont2 = 0
-                For Each enum1 In matAc.SelectedFinishes
-                    cadOrdenada = cadOrdenada + "|" & enum1.Key
+                For Each acabadoPrimerHijo In matAc.SelectedFinishes
+                    cadOrdenada = cadOrdenada + "|" & acabadoPrimerHijo.Key
                 Next
 
                 For Cont = 0 To nodeCount - 1
@@ -129,8 +129,8 @@ Partial Public Class frmCatalogosSimple
                     ' Starting from Nothing still compares equal, because VB concatenation treats
                     ' Nothing as an empty string.
                     cadMatOrdenada = Nothing
-                    For Each enum2 In matAc.SelectedFinishes
-                        cadMatOrdenada = cadMatOrdenada + "|" & enum2.Key
+                    For Each acabadoHijo In matAc.SelectedFinishes
+                        cadMatOrdenada = cadMatOrdenada + "|" & acabadoHijo.Key
                     Next
 
                     If cadMatOrdenada <> cadOrdenada Then
