@@ -11,8 +11,8 @@ Partial Public Class frmOpcionesImpresion
     Private Function BuildGroupSummary(ByVal table As DataTable, ByVal groupName As String) As String
         Try
             Dim prt As String = ""
-            Dim jjjj As String = ""
-            Dim ccc As New ArrayList
+            Dim descGrupo As String = ""
+            Dim gruposVistos As New ArrayList
             ' Opens the connection only if it is closed. It is closed again after the loop, but
             ' not when an exception returns "".
             If AppGlobals.AppData.gg_cnCatalogo.State = ConnectionState.Closed Then AppGlobals.AppData.gg_cnCatalogo.Open()
@@ -21,35 +21,35 @@ Partial Public Class frmOpcionesImpresion
                 cmd.CommandText = "SELECT DescGrupo FROM Grupo WHERE CodGrupo=?"
                 cmd.Parameters.Clear()
                 cmd.Parameters.AddWithValue("?", sd("Cls"))
-                jjjj = cmd.ExecuteScalar
-                If jjjj IsNot Nothing Then
-                    ' ccc holds the descriptions already opened in this call. Each group therefore
+                descGrupo = cmd.ExecuteScalar
+                If descGrupo IsNot Nothing Then
+                    ' gruposVistos holds the descriptions already opened in this call. Each group therefore
                     ' starts once in the summary, and later rows only add "CodCat|Cls" entries.
-                    If jjjj.ToString.Trim.Length > 0 And ccc.Contains(jjjj) = False Then
-                        ccc.Add(jjjj)
-                        Dim lll As New ArrayList
-                        If _groupedEntries.ContainsKey(jjjj) Then
-                            For Each jjjssd As String In _groupedEntries.Item(jjjj)
-                                lll.Add(jjjssd)
+                    If descGrupo.ToString.Trim.Length > 0 And gruposVistos.Contains(descGrupo) = False Then
+                        gruposVistos.Add(descGrupo)
+                        Dim entradasGrupo As New ArrayList
+                        If _groupedEntries.ContainsKey(descGrupo) Then
+                            For Each entradaPrevia As String In _groupedEntries.Item(descGrupo)
+                                entradasGrupo.Add(entradaPrevia)
                             Next
-                            lll.Add(sd("CodCat") & "|" & sd("Cls"))
-                            _groupedEntries.Item(jjjj) = lll
+                            entradasGrupo.Add(sd("CodCat") & "|" & sd("Cls"))
+                            _groupedEntries.Item(descGrupo) = entradasGrupo
                         Else
-                            lll.Add(sd("CodCat") & "|" & sd("Cls"))
-                            _groupedEntries.Add(jjjj, lll)
+                            entradasGrupo.Add(sd("CodCat") & "|" & sd("Cls"))
+                            _groupedEntries.Add(descGrupo, entradasGrupo)
                         End If
                         If prt.Trim.Length = 0 Then
-                            prt &= jjjj & ", ( " & sd("DesCate")
+                            prt &= descGrupo & ", ( " & sd("DesCate")
                         Else
-                            prt &= " + " & jjjj & ", ( " & sd("DesCate")
+                            prt &= " + " & descGrupo & ", ( " & sd("DesCate")
                         End If
                     Else
-                        Dim lll As New ArrayList
-                        For Each jjjssd As String In _groupedEntries.Item(jjjj)
-                            lll.Add(jjjssd)
+                        Dim entradasGrupo As New ArrayList
+                        For Each entradaPrevia As String In _groupedEntries.Item(descGrupo)
+                            entradasGrupo.Add(entradaPrevia)
                         Next
-                        lll.Add(sd("CodCat") & "|" & sd("Cls"))
-                        _groupedEntries.Item(jjjj) = lll
+                        entradasGrupo.Add(sd("CodCat") & "|" & sd("Cls"))
+                        _groupedEntries.Item(descGrupo) = entradasGrupo
                     End If
                 Else
                     If prt.Trim.Length = 0 Then
@@ -63,30 +63,30 @@ Partial Public Class frmOpcionesImpresion
             ' When the summary equals groupName, the entries of every other group are added to
             ' groupName's list. Then one other key, the last one enumerated, is removed.
             If groupName = prt And _groupedEntries.Count > 0 Then
-                Dim kkk As New ArrayList
+                Dim entradasUnidas As New ArrayList
                 Dim grpsAeliminar As String = ""
-                For Each lbjj As DictionaryEntry In _groupedEntries
-                    If lbjj.Key <> groupName Then
-                        For Each item As String In _groupedEntries.Item(lbjj.Key)
-                            kkk.Add(item)
+                For Each grupo As DictionaryEntry In _groupedEntries
+                    If grupo.Key <> groupName Then
+                        For Each item As String In _groupedEntries.Item(grupo.Key)
+                            entradasUnidas.Add(item)
                         Next
-                        grpsAeliminar = lbjj.Key
+                        grpsAeliminar = grupo.Key
                     End If
                 Next
                 If grpsAeliminar.Trim.Length > 0 Then _groupedEntries.Remove(grpsAeliminar)
                 If _groupedEntries.ContainsKey(groupName) Then
                     For Each entrada As String In _groupedEntries.Item(groupName)
-                        kkk.Add(entrada)
+                        entradasUnidas.Add(entrada)
                     Next
-                    _groupedEntries.Item(groupName) = kkk
+                    _groupedEntries.Item(groupName) = entradasUnidas
                 Else
-                    _groupedEntries.Add(groupName, kkk)
+                    _groupedEntries.Add(groupName, entradasUnidas)
                 End If
             Else
                 Dim grpsAeliminar As String = ""
-                For Each lbjj As DictionaryEntry In _groupedEntries
-                    If lbjj.Key <> groupName Then
-                        grpsAeliminar = lbjj.Key
+                For Each grupo As DictionaryEntry In _groupedEntries
+                    If grupo.Key <> groupName Then
+                        grpsAeliminar = grupo.Key
                     End If
                 Next
                 If grpsAeliminar.Trim.Length > 0 Then _groupedEntries.Remove(grpsAeliminar)
@@ -100,17 +100,17 @@ Partial Public Class frmOpcionesImpresion
     Private Function FormatRangeLabel(ByVal entries As ArrayList, ByRef codes As ArrayList) As String
         Try
             Dim prt As String = ""
-            Dim miarr As New ArrayList
-            Dim lll As New Hashtable
-            Dim ccc As New ArrayList
+            Dim entradasUnicas As New ArrayList
+            Dim etiquetasPorClase As New Hashtable
+            Dim etiquetas As New ArrayList
             For Each s As String In entries
-                If miarr.Contains(s) = False Then miarr.Add(s)
+                If entradasUnicas.Contains(s) = False Then entradasUnicas.Add(s)
             Next
-            For Each s As String In miarr
-                ' An entry without "|" makes thgj(1) throw, and the whole label comes back as "".
-                Dim thgj() As String = s.Split("|")
-                If lll.Contains(thgj(1)) Then
-                    Dim codigo As String = thgj(0)
+            For Each s As String In entradasUnicas
+                ' An entry without "|" makes partes(1) throw, and the whole label comes back as "".
+                Dim partes() As String = s.Split("|")
+                If etiquetasPorClase.Contains(partes(1)) Then
+                    Dim codigo As String = partes(0)
                     Dim sino As String = ""
                     Dim numeroALforzar As String = ""
                     ' Keeps the longest tail that IsNumeric accepts, so "AB12" gives "12".
@@ -124,24 +124,24 @@ Partial Public Class frmOpcionesImpresion
                         numeroALforzar = sino
                     Next
                     If numeroALforzar.Trim.Length > 0 Then
-                        lll(thgj(1)) &= ", " & numeroALforzar
+                        etiquetasPorClase(partes(1)) &= ", " & numeroALforzar
                     Else
-                        Dim entro As String = thgj(0)
-                        Dim bbuu As String = "a"
+                        Dim entro As String = partes(0)
+                        Dim sufijo As String = "a"
                         Dim numero As String = ""
                         Dim elPrefijo As String = ""
                         For n As Integer = entro.Length - 1 To 0 Step -1
-                            bbuu = entro.Substring(n, entro.Length - n)
-                            If IsNumeric(bbuu) = False Then
+                            sufijo = entro.Substring(n, entro.Length - n)
+                            If IsNumeric(sufijo) = False Then
                                 Exit For
                             End If
-                            numero = bbuu
+                            numero = sufijo
                             elPrefijo = entro.Substring(0, n)
                         Next
-                        lll(thgj(1)) &= "| " & elPrefijo & " " & numero
+                        etiquetasPorClase(partes(1)) &= "| " & elPrefijo & " " & numero
                     End If
                 Else
-                    Dim entro As String = thgj(0)
+                    Dim entro As String = partes(0)
                     Dim postFijo As String = "a"
                     Dim aSumar As String = ""
                     Dim pref As String = ""
@@ -160,22 +160,22 @@ Partial Public Class frmOpcionesImpresion
                             Exit For
                         End If
                     Next
-                    lll.Add(thgj(1), (pref & " Grp " & aSumar).Trim)
-                    ccc.Add((pref & " Grp " & aSumar).Trim)
+                    etiquetasPorClase.Add(partes(1), (pref & " Grp " & aSumar).Trim)
+                    etiquetas.Add((pref & " Grp " & aSumar).Trim)
                 End If
                 ' Appends to the caller's list without clearing it, one code per distinct entry.
-                codes.Add(thgj(0))
+                codes.Add(partes(0))
             Next
-            If lll.Count = 1 Then
-                For Each dd As DictionaryEntry In lll
+            If etiquetasPorClase.Count = 1 Then
+                For Each dd As DictionaryEntry In etiquetasPorClase
                     prt = dd.Value & " -SW " & dd.Key & ","
                 Next
             Else
                 ' Walks the labels in the order their classes first appeared, because Hashtable
                 ' enumeration order is arbitrary. Each label picks the first class whose text
                 ' contains it.
-                For Each s_ As String In ccc
-                    For Each dd As DictionaryEntry In lll
+                For Each s_ As String In etiquetas
+                    For Each dd As DictionaryEntry In etiquetasPorClase
                         If dd.Value.ToString.Contains(s_) Then
                             If prt.Trim.Length = 0 Then
                                 prt = dd.Value & " GS " & dd.Key
