@@ -120,17 +120,17 @@ Partial Public Class frmOpcionesImpresion
                                     Next
                                 Else
                                     Dim tmpAncho As String = TitleTexts.Ⴍ(741581151)
-                                    Dim bVA As Boolean = True
+                                    Dim bTodosIguales As Boolean = True
                                     For Each str As String In aPiezasLit
                                         If tmpAncho.Trim.Length = 0 Then
                                             tmpAncho = str
                                         End If
                                         If tmpAncho <> str Then
-                                            bVA = False
+                                            bTodosIguales = False
                                             Exit For
                                         End If
                                     Next
-                                    If bVA Then
+                                    If bTodosIguales Then
                                         tmpDescripcion = tmpDescripcion & aPiezasLit(0) & ErrorTexts.Ⴍ(741581186)
                                     Else
                                         Dim aAncho As New ArrayList
@@ -153,10 +153,10 @@ Partial Public Class frmOpcionesImpresion
                                                 aAncho.Item(i) = False
                                             Next
                                         End If
-                                        Dim aXxx As New ArrayList
+                                        Dim aLitEscritos As New ArrayList
 
                                         For i As Integer = 0 To aPiezas.Count - 1
-                                            If aXxx.Contains(aPiezasLit(i)) Then
+                                            If aLitEscritos.Contains(aPiezasLit(i)) Then
                                                 Continue For
                                             End If
                                             If aAncho.Item(i) Then
@@ -173,8 +173,8 @@ Partial Public Class frmOpcionesImpresion
                                                         tmpDescripcion = tmpDescripcion & aPiezasLit(i)
                                                     End If
 
-                                                    If aXxx.Contains(aPiezasLit(i)) = False Then
-                                                        aXxx.Add(aPiezasLit(i))
+                                                    If aLitEscritos.Contains(aPiezasLit(i)) = False Then
+                                                        aLitEscritos.Add(aPiezasLit(i))
                                                     End If
                                                 Else
                                                     If i < aPiezas.Count - 1 Then
