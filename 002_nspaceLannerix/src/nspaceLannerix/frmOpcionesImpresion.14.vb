@@ -187,7 +187,7 @@ Namespace nspaceLannerix
                         Dim dir As New DirectoryInfo(gg_rutaCatalogosLanneRix)
                         Dim NomGrupoCatalogoProveedor As String = rowFotos("Codigo_Catalogo").ToString.Trim
                         Dim FicCatalogoArray() As FileInfo = dir.GetFiles(NomGrupoCatalogoProveedor.ToLower & "*.mdb")
-                        Dim ArrayFicherosBaseDatosVacias() As String = Nothing
+                        Dim PartesNombreFichero() As String = Nothing
                         ' Each catalogue file name is split on underscores, and only names with
                         ' exactly three parts are used. The path is rebuilt as
                         ' part1\Lannerix\part2\part3, so a file named "a_b_c.mdb" gives
@@ -195,11 +195,11 @@ Namespace nspaceLannerix
                         ' wins. If none qualifies, rutaLanneRixCatalogo stays empty and the
                         ' catalogue lookup below is skipped.
                         For Each Fich As FileInfo In FicCatalogoArray
-                            ArrayFicherosBaseDatosVacias = Fich.Name.Split("_"c)
-                            If ArrayFicherosBaseDatosVacias.Length = 3 Then
-                                rutaLanneRixCatalogo = ArrayFicherosBaseDatosVacias(0).Trim &
-                                    "\Lannerix\" & ArrayFicherosBaseDatosVacias(1).Trim &
-                                    "\" & ArrayFicherosBaseDatosVacias(2).Trim
+                            PartesNombreFichero = Fich.Name.Split("_"c)
+                            If PartesNombreFichero.Length = 3 Then
+                                rutaLanneRixCatalogo = PartesNombreFichero(0).Trim &
+                                    "\Lannerix\" & PartesNombreFichero(1).Trim &
+                                    "\" & PartesNombreFichero(2).Trim
                             End If
                         Next
                         If rutaLanneRixCatalogo <> "" Then
@@ -446,13 +446,13 @@ Namespace nspaceLannerix
                         Dim dir As New DirectoryInfo(gg_rutaCatalogosLanneRix)
                         Dim NomGrupoCatalogoProveedor As String = rowNF("Codigo_Catalogo").ToString.Trim
                         Dim FicCatalogoArray() As FileInfo = dir.GetFiles(NomGrupoCatalogoProveedor.ToLower & "*.mdb")
-                        Dim ArrayFicherosBaseDatosVacias() As String = Nothing
+                        Dim PartesNombreFichero() As String = Nothing
                         For Each Fich As FileInfo In FicCatalogoArray
-                            ArrayFicherosBaseDatosVacias = Fich.Name.Split("_"c)
-                            If ArrayFicherosBaseDatosVacias.Length = 3 Then
-                                rutaLanneRixCatalogo = ArrayFicherosBaseDatosVacias(0).Trim &
-                                    "\Lannerix\" & ArrayFicherosBaseDatosVacias(1).Trim &
-                                    "\" & ArrayFicherosBaseDatosVacias(2).Trim
+                            PartesNombreFichero = Fich.Name.Split("_"c)
+                            If PartesNombreFichero.Length = 3 Then
+                                rutaLanneRixCatalogo = PartesNombreFichero(0).Trim &
+                                    "\Lannerix\" & PartesNombreFichero(1).Trim &
+                                    "\" & PartesNombreFichero(2).Trim
                             End If
                         Next
                         If rutaLanneRixCatalogo <> "" Then
@@ -909,14 +909,14 @@ Namespace nspaceLannerix
                         End If
                     Next
                 End If
-                Dim cer As New frmImprimir(CStr(_documentId))
-                cer.Text = "Albaranes Valorados"
+                Dim frm_imprimir As New frmImprimir(CStr(_documentId))
+                frm_imprimir.Text = "Albaranes Valorados"
                 PrintWorker.ReportProgress(50)
 
                 ' Every parameter follows the same steps: set the name, set the value, add the
-                ' value to CurrentValues, add the field to COMO. Each name must match a parameter
+                ' value to CurrentValues, add the field to paramFields. Each name must match a parameter
                 ' defined in the report.
-                Dim COMO As New CrystalDecisions.Shared.ParameterFields
+                Dim paramFields As New CrystalDecisions.Shared.ParameterFields
                 Dim Mostrar_Catalogo As New CrystalDecisions.Shared.ParameterField
                 Dim Mostrar_Catalogo_Valor As New CrystalDecisions.Shared.ParameterDiscreteValue
                 Dim Mostrar_Referencia As New CrystalDecisions.Shared.ParameterField
@@ -977,8 +977,8 @@ Namespace nspaceLannerix
                 Dim Num_Nf_Valor As New CrystalDecisions.Shared.ParameterDiscreteValue
                 Dim Existe_Antes_NF As New CrystalDecisions.Shared.ParameterField
                 Dim Existe_Antes_NF_Valor As New CrystalDecisions.Shared.ParameterDiscreteValue
-                Dim FUERON As New CrystalDecisions.Shared.ParameterField
-                Dim FIN_FUERON As New CrystalDecisions.Shared.ParameterDiscreteValue
+                Dim Fecha As New CrystalDecisions.Shared.ParameterField
+                Dim Fecha_Valor As New CrystalDecisions.Shared.ParameterDiscreteValue
                 Dim REFERENCIA_OBRA_SINGULAR As New CrystalDecisions.Shared.ParameterField
                 Dim REFERENCIA_OBRA_SINGULAR_VALOR As New CrystalDecisions.Shared.ParameterDiscreteValue
                 Dim Mostrar_Precios_Todos As New CrystalDecisions.Shared.ParameterField
@@ -991,10 +991,10 @@ Namespace nspaceLannerix
                 Dim Mostrar_Logo_Valor As New CrystalDecisions.Shared.ParameterDiscreteValue
                 Dim FormaPago As New CrystalDecisions.Shared.ParameterField
                 Dim FormaPago_valor As New CrystalDecisions.Shared.ParameterDiscreteValue
+                Dim Pto_Decimal As New CrystalDecisions.Shared.ParameterField
+                Dim Pto_Decimal_Valor As New CrystalDecisions.Shared.ParameterDiscreteValue
                 Dim Pto_Miles As New CrystalDecisions.Shared.ParameterField
                 Dim Pto_Miles_Valor As New CrystalDecisions.Shared.ParameterDiscreteValue
-                Dim Pto_mil As New CrystalDecisions.Shared.ParameterField
-                Dim Pto_mil_Valor As New CrystalDecisions.Shared.ParameterDiscreteValue
                 Dim Chk_Por_Verdadero As New CrystalDecisions.Shared.ParameterField
                 Dim Chk_Por_Verdadero_valor As New CrystalDecisions.Shared.ParameterDiscreteValue
                 Dim Literal_IVA As New CrystalDecisions.Shared.ParameterField
@@ -1012,12 +1012,12 @@ Namespace nspaceLannerix
                 Mostrar_Catalogo.ParameterFieldName = "Mostrar_Catalogo"
                 Mostrar_Catalogo_Valor.Value = ShowCatalogCheck.Checked
                 Mostrar_Catalogo.CurrentValues.Add(Mostrar_Catalogo_Valor)
-                COMO.Add(Mostrar_Catalogo)
+                paramFields.Add(Mostrar_Catalogo)
 
                 Mostrar_Referencia.ParameterFieldName = "Mostrar_Referencia"
                 Mostrar_Referencia_Valor.Value = ShowReferenceCheck.Checked
                 Mostrar_Referencia.CurrentValues.Add(Mostrar_Referencia_Valor)
-                COMO.Add(Mostrar_Referencia)
+                paramFields.Add(Mostrar_Referencia)
 
                 IVA.ParameterFieldName = "IVA"
                 Dim strIva As String
@@ -1030,47 +1030,47 @@ Namespace nspaceLannerix
                 End If
                 IVA_Valor.Value = strIva
                 IVA.CurrentValues.Add(IVA_Valor)
-                COMO.Add(IVA)
+                paramFields.Add(IVA)
 
                 Todo_Mayusculas.ParameterFieldName = "Todo_Mayusculas"
                 Todo_Mayusculas_Valor.Value = ThirdCheckBox.Checked
                 Todo_Mayusculas.CurrentValues.Add(Todo_Mayusculas_Valor)
-                COMO.Add(Todo_Mayusculas)
+                paramFields.Add(Todo_Mayusculas)
 
                 Mostrar_Des_Presupuesto.ParameterFieldName = "Mostrar_Des_Presupuesto"
                 Mostrar_Des_Presupuesto_Valor.Value = ShowNotesCheck.Checked
                 Mostrar_Des_Presupuesto.CurrentValues.Add(Mostrar_Des_Presupuesto_Valor)
-                COMO.Add(Mostrar_Des_Presupuesto)
+                paramFields.Add(Mostrar_Des_Presupuesto)
 
                 Mostrar_Especial.ParameterFieldName = "Mostrar_Especial"
                 Mostrar_Especial_Valor.Value = ShowSpecialCheck.Checked
                 Mostrar_Especial.CurrentValues.Add(Mostrar_Especial_Valor)
-                COMO.Add(Mostrar_Especial)
+                paramFields.Add(Mostrar_Especial)
 
                 Solo_Resumen.ParameterFieldName = "Solo_Resumen"
                 Solo_Resumen_Valor.Value = SummaryOnlyCheck.Checked
                 Solo_Resumen.CurrentValues.Add(Solo_Resumen_Valor)
-                COMO.Add(Solo_Resumen)
+                paramFields.Add(Solo_Resumen)
 
                 Mostrar_Medicion.ParameterFieldName = "Mostrar_Medicion"
                 Mostrar_Medicion_Valor.Value = ShowMeasurementCheck.Checked
                 Mostrar_Medicion.CurrentValues.Add(Mostrar_Medicion_Valor)
-                COMO.Add(Mostrar_Medicion)
+                paramFields.Add(Mostrar_Medicion)
 
                 Mostrar_Imagen_Elementos.ParameterFieldName = "Mostrar_Imagen_Elementos"
                 Mostrar_Imagen_Elementos_Valor.Value = ShowImageElementsCheck.Checked
                 Mostrar_Imagen_Elementos.CurrentValues.Add(Mostrar_Imagen_Elementos_Valor)
-                COMO.Add(Mostrar_Imagen_Elementos)
+                paramFields.Add(Mostrar_Imagen_Elementos)
 
                 Mostrar_Precio.ParameterFieldName = "Mostrar_Precio"
                 Mostrar_Precio_Valor.Value = ShowPriceCheck.Checked
                 Mostrar_Precio.CurrentValues.Add(Mostrar_Precio_Valor)
-                COMO.Add(Mostrar_Precio)
+                paramFields.Add(Mostrar_Precio)
 
                 Mostrar_Acabados.ParameterFieldName = "Mostrar_Acabados"
                 Mostrar_Acabados_Valor.Value = ShowFinishesCheck.Checked
                 Mostrar_Acabados.CurrentValues.Add(Mostrar_Acabados_Valor)
-                COMO.Add(Mostrar_Acabados)
+                paramFields.Add(Mostrar_Acabados)
 
                 ' Sub-headers are shown only when one of the two options is on and Subcabecera2
                 ' has rows. Reading Rows.Count is valid because either option guarantees the table
@@ -1087,7 +1087,7 @@ Namespace nspaceLannerix
                 Mostrar_Subcabezeras.ParameterFieldName = "Mostrar_Subcabezeras"
                 Mostrar_Subcabezeras_Valor.Value = mostrarSubcabeceras
                 Mostrar_Subcabezeras.CurrentValues.Add(Mostrar_Subcabezeras_Valor)
-                COMO.Add(Mostrar_Subcabezeras)
+                paramFields.Add(Mostrar_Subcabezeras)
                 '
                 'Sumas de la N/Entrega y valoracion
                 '
@@ -1144,41 +1144,41 @@ Namespace nspaceLannerix
                 Valoracion_Text.ParameterFieldName = "Valoracion_Text"
                 Valoracion_Text_Valor.Value = Texto_Valoración
                 Valoracion_Text.CurrentValues.Add(Valoracion_Text_Valor)
-                COMO.Add(Valoracion_Text)
+                paramFields.Add(Valoracion_Text)
 
                 X_DtoOferta.ParameterFieldName = "X_DtoOferta"
                 X_DtoOferta_Valor.Value = dtoLocal.ToString
                 X_DtoOferta.CurrentValues.Add(X_DtoOferta_Valor)
-                COMO.Add(X_DtoOferta)
+                paramFields.Add(X_DtoOferta)
 
                 Mostrar_total_Documento_No_Ofertas.ParameterFieldName = "Mostrar_total_Documento_No_Ofertas"
                 Mostrar_total_Documento_No_Ofertas_Valor.Value = SecondaryCheckBox.Checked
                 Mostrar_total_Documento_No_Ofertas.CurrentValues.Add(Mostrar_total_Documento_No_Ofertas_Valor)
-                COMO.Add(Mostrar_total_Documento_No_Ofertas)
+                paramFields.Add(Mostrar_total_Documento_No_Ofertas)
 
                 Importe_Valoracion.ParameterFieldName = "Importe_Valoracion"
                 Importe_Valoracion_Valor.Value = valoracion.ToString
                 Importe_Valoracion.CurrentValues.Add(Importe_Valoracion_Valor)
-                COMO.Add(Importe_Valoracion)
+                paramFields.Add(Importe_Valoracion)
 
                 ' The parameter named Suma_Total_Importe_Bruto takes the gross amount from
                 ' NfRecibidas_Tmp. Importe_Bruto_NF takes the one from Totales_Pedido_Bruto.
                 Valoracion_Importe_bruto.ParameterFieldName = "Suma_Total_Importe_Bruto"
                 Valoracion_Importe_bruto_Valor.Value = importe_bruto.ToString
                 Valoracion_Importe_bruto.CurrentValues.Add(Valoracion_Importe_bruto_Valor)
-                COMO.Add(Valoracion_Importe_bruto)
+                paramFields.Add(Valoracion_Importe_bruto)
 
                 Dto_Aplicado.ParameterFieldName = "Dto_Aplicado"
                 Dto_Aplicado_Valor.Value = Valoracion_Descuentos_Aplicados.ToString
                 Dto_Aplicado.CurrentValues.Add(Dto_Aplicado_Valor)
-                COMO.Add(Dto_Aplicado)
+                paramFields.Add(Dto_Aplicado)
 
                 Letra_Grande.ParameterFieldName = "Letra_Grande"
                 ' CStr turns the Boolean into "True" or "False", so this parameter reaches the
                 ' report as text, as Contar_Scaleprice does.
                 Letra_Grande_Valor.Value = CStr(FifthCheckBox.Checked)
                 Letra_Grande.CurrentValues.Add(Letra_Grande_Valor)
-                COMO.Add(Letra_Grande)
+                paramFields.Add(Letra_Grande)
                 '
                 'Comprobar si debemos contabilizar los borrados
                 '
@@ -1197,12 +1197,12 @@ Namespace nspaceLannerix
                 ParamsContarDtos.ParameterFieldName = "Contar_Scaleprice"
                 ParamsContarDtosValores.Value = CStr(VerBorrados)
                 ParamsContarDtos.CurrentValues.Add(ParamsContarDtosValores)
-                COMO.Add(ParamsContarDtos)
+                paramFields.Add(ParamsContarDtos)
 
                 Ocultar_Texto_Etiqueta.ParameterFieldName = "Ocultar_Texto_Etiqueta"
                 Ocultar_Texto_Etiqueta_Valor.Value = SixthCheckBox.Checked
                 Ocultar_Texto_Etiqueta.CurrentValues.Add(Ocultar_Texto_Etiqueta_Valor)
-                COMO.Add(Ocultar_Texto_Etiqueta)
+                paramFields.Add(Ocultar_Texto_Etiqueta)
 
                 Setter_Proveedor_Principal.ParameterFieldName = "Nom_Proveedor_Principal"
                 Dim strProveedorPrincipal_Valor As String = ""
@@ -1224,7 +1224,7 @@ Namespace nspaceLannerix
                 End Try
                 Setter_Proveedor_Principal_Valor.Value = strProveedorPrincipal_Valor
                 Setter_Proveedor_Principal.CurrentValues.Add(Setter_Proveedor_Principal_Valor)
-                COMO.Add(Setter_Proveedor_Principal)
+                paramFields.Add(Setter_Proveedor_Principal)
 
                 Setter_Proveedor_Secundario.ParameterFieldName = "Nom_Proveedor_Secundario"
                 Dim Proveedor_Secundario_Valor As String = ""
@@ -1243,27 +1243,27 @@ Namespace nspaceLannerix
                 End Try
                 Setter_Proveedor_Secundario_Valor.Value = Proveedor_Secundario_Valor
                 Setter_Proveedor_Secundario.CurrentValues.Add(Setter_Proveedor_Secundario_Valor)
-                COMO.Add(Setter_Proveedor_Secundario)
+                paramFields.Add(Setter_Proveedor_Secundario)
 
                 Importe_Bruto_NF.ParameterFieldName = "Importe_Bruto_NF"
                 Importe_Bruto_NF_Valor.Value = sumaImporteBruto.ToString
                 Importe_Bruto_NF.CurrentValues.Add(Importe_Bruto_NF_Valor)
-                COMO.Add(Importe_Bruto_NF)
+                paramFields.Add(Importe_Bruto_NF)
 
                 Importe_Valorado_NF.ParameterFieldName = "Importe_Valorado_NF"
                 Importe_Valorado_NF_Valor.Value = sumaImporteValorado.ToString
                 Importe_Valorado_NF.CurrentValues.Add(Importe_Valorado_NF_Valor)
-                COMO.Add(Importe_Valorado_NF)
+                paramFields.Add(Importe_Valorado_NF)
 
                 Param_SoloEnteros.ParameterFieldName = "gg_soloEnteros"
                 Param_SoloEnteros_Valor.Value = gg_soloEnteros
                 Param_SoloEnteros.CurrentValues.Add(Param_SoloEnteros_Valor)
-                COMO.Add(Param_SoloEnteros)
+                paramFields.Add(Param_SoloEnteros)
 
                 Mostrar_Color.ParameterFieldName = "Mostrar_Color"
                 Mostrar_Color_Valor.Value = mostrarColor
                 Mostrar_Color.CurrentValues.Add(Mostrar_Color_Valor)
-                COMO.Add(Mostrar_Color)
+                paramFields.Add(Mostrar_Color)
 
                 Param_Observaciones.ParameterFieldName = "Observaciones"
                 Dim strObservaciones As String
@@ -1274,14 +1274,14 @@ Namespace nspaceLannerix
                 End If
                 Param_Observaciones_Valor.Value = strObservaciones
                 Param_Observaciones.CurrentValues.Add(Param_Observaciones_Valor)
-                COMO.Add(Param_Observaciones)
+                paramFields.Add(Param_Observaciones)
                 '
                 'Num de la N/E
                 '
                 Num_Nf.ParameterFieldName = "Num_Nf"
                 Num_Nf_Valor.Value = FileNameTextBox.Text
                 Num_Nf.CurrentValues.Add(Num_Nf_Valor)
-                COMO.Add(Num_Nf)
+                paramFields.Add(Num_Nf)
 
                 Existe_Antes_NF.ParameterFieldName = "Existe_Antes_NF"
                 Dim mostrarAntesNF As Boolean = False
@@ -1296,21 +1296,21 @@ Namespace nspaceLannerix
                 End If
                 Existe_Antes_NF_Valor.Value = mostrarAntesNF
                 Existe_Antes_NF.CurrentValues.Add(Existe_Antes_NF_Valor)
-                COMO.Add(Existe_Antes_NF)
+                paramFields.Add(Existe_Antes_NF)
                 '
                 'Formateo de Fechas
                 '
-                FUERON.ParameterFieldName = "WHITE"
-                FIN_FUERON.Value = DatePicker.Value.ToShortDateString
-                FUERON.CurrentValues.Add(FIN_FUERON)
-                COMO.Add(FUERON)
+                Fecha.ParameterFieldName = "WHITE"
+                Fecha_Valor.Value = DatePicker.Value.ToShortDateString
+                Fecha.CurrentValues.Add(Fecha_Valor)
+                paramFields.Add(Fecha)
                 '
                 'Referencia de la obra singular
                 '
                 REFERENCIA_OBRA_SINGULAR.ParameterFieldName = "REFERENCIA_OBRA"
                 REFERENCIA_OBRA_SINGULAR_VALOR.Value = CommentTextBox.Text.Trim
                 REFERENCIA_OBRA_SINGULAR.CurrentValues.Add(REFERENCIA_OBRA_SINGULAR_VALOR)
-                COMO.Add(REFERENCIA_OBRA_SINGULAR)
+                paramFields.Add(REFERENCIA_OBRA_SINGULAR)
 
                 Mostrar_Precios_Todos.ParameterFieldName = "Mostrar_Precios_Todos"
                 Dim Mostrar_Precios_Todos_Valor_Aux As Boolean = False
@@ -1320,72 +1320,72 @@ Namespace nspaceLannerix
                 End If
                 Mostrar_Precios_Todos_Valor.Value = Mostrar_Precios_Todos_Valor_Aux
                 Mostrar_Precios_Todos.CurrentValues.Add(Mostrar_Precios_Todos_Valor)
-                COMO.Add(Mostrar_Precios_Todos)
+                paramFields.Add(Mostrar_Precios_Todos)
 
                 Precio_Unico.ParameterFieldName = "Precio_Unico"
                 Precio_Unico_Valor.Value = precioUnico
                 Precio_Unico.CurrentValues.Add(Precio_Unico_Valor)
-                COMO.Add(Precio_Unico)
+                paramFields.Add(Precio_Unico)
 
                 Observaciones_Texto.ParameterFieldName = "Observaciones_Texto"
                 Observaciones_Texto_Valor.Value = ObservationsTextBox.Text
                 Observaciones_Texto.CurrentValues.Add(Observaciones_Texto_Valor)
-                COMO.Add(Observaciones_Texto)
+                paramFields.Add(Observaciones_Texto)
 
                 Mostrar_Logo.ParameterFieldName = "Mostrar_Logo"
                 Mostrar_Logo_Valor.Value = ShowHeaderOnAllPagesCheck.Checked
                 Mostrar_Logo.CurrentValues.Add(Mostrar_Logo_Valor)
-                COMO.Add(Mostrar_Logo)
+                paramFields.Add(Mostrar_Logo)
                 '
                 'Condiciones y forma pago
                 FormaPago.ParameterFieldName = "FormaPago"
                 ' A missing selection concatenates as empty text, giving just "Tipo de ".
                 FormaPago_valor.Value = "Tipo de " & TotalsSymbolComboBox.SelectedItem
                 FormaPago.CurrentValues.Add(FormaPago_valor)
-                COMO.Add(FormaPago)
+                paramFields.Add(FormaPago)
                 '
                 'Separadores de decimales y miles en los totales
                 '
-                Pto_Miles.ParameterFieldName = "gg_separador_decimal"
-                Pto_Miles_Valor.Value = gg_separador_decimal
-                Pto_Miles.CurrentValues.Add(Pto_Miles_Valor)
-                COMO.Add(Pto_Miles)
+                Pto_Decimal.ParameterFieldName = "gg_separador_decimal"
+                Pto_Decimal_Valor.Value = gg_separador_decimal
+                Pto_Decimal.CurrentValues.Add(Pto_Decimal_Valor)
+                paramFields.Add(Pto_Decimal)
 
-                Pto_mil.ParameterFieldName = "gg_separador_miles"
-                Pto_mil_Valor.Value = gg_separador_miles
-                Pto_mil.CurrentValues.Add(Pto_mil_Valor)
-                COMO.Add(Pto_mil)
+                Pto_Miles.ParameterFieldName = "gg_separador_miles"
+                Pto_Miles_Valor.Value = gg_separador_miles
+                Pto_Miles.CurrentValues.Add(Pto_Miles_Valor)
+                paramFields.Add(Pto_Miles)
 
                 Chk_Por_Verdadero.ParameterFieldName = "Chk_Por_Verdadero"
                 Chk_Por_Verdadero_valor.Value = addLinea
                 Chk_Por_Verdadero.CurrentValues.Add(Chk_Por_Verdadero_valor)
-                COMO.Add(Chk_Por_Verdadero)
+                paramFields.Add(Chk_Por_Verdadero)
 
                 Literal_IVA.ParameterFieldName = "Literal_IVA"
                 Literal_IVA_Valor.Value = strIva & " " & traducir("% IVA")
                 Literal_IVA.CurrentValues.Add(Literal_IVA_Valor)
-                COMO.Add(Literal_IVA)
+                paramFields.Add(Literal_IVA)
 
                 Suma_Total_Importe_NF.ParameterFieldName = "Suma_Total_Importe_NF"
                 ' The net total is taken from NfRecibidas_Tmp, not from the delivery-note header.
                 Suma_Total_Importe_NF_Valor.Value = soloEnteros(redondeo(CDec(elDataSet.Tables("NfRecibidas_Tmp").Rows(0)("Importe_Neto")), -1))
                 Suma_Total_Importe_NF.CurrentValues.Add(Suma_Total_Importe_NF_Valor)
-                COMO.Add(Suma_Total_Importe_NF)
+                paramFields.Add(Suma_Total_Importe_NF)
 
                 Parametro_Acabados_Empresa.ParameterFieldName = "Acabados_Empresa"
                 Parametros_Acabados_Empresa_valor.Value = acabadosEmpresa
                 Parametro_Acabados_Empresa.CurrentValues.Add(Parametros_Acabados_Empresa_valor)
-                COMO.Add(Parametro_Acabados_Empresa)
+                paramFields.Add(Parametro_Acabados_Empresa)
 
                 Texto_Negrita.ParameterFieldName = "Texto_Negrita"
                 Texto_Negrita_Valor.Value = BoldTextCheck.Checked
                 Texto_Negrita.CurrentValues.Add(Texto_Negrita_Valor)
-                COMO.Add(Texto_Negrita)
+                paramFields.Add(Texto_Negrita)
 
                 Acabados_Resumen.ParameterFieldName = "Acabados_Resumen"
                 Acabados_Resumen_Valor.Value = FinishesSummaryCheck.Checked
                 Acabados_Resumen.CurrentValues.Add(Acabados_Resumen_Valor)
-                COMO.Add(Acabados_Resumen)
+                paramFields.Add(Acabados_Resumen)
                 '
                 'Fin parametros para el informe
                 '
@@ -1395,43 +1395,43 @@ Namespace nspaceLannerix
                 PrintWorker.ReportProgress(80)
                 ' Parameters go to the viewer, not the report document. They are set before
                 ' ReportSource is assigned.
-                cer.ReportViewer.ParameterFieldInfo = COMO
-                cer.ReportViewer.ReportSource = informe
-                cer.ReportViewer.EnableToolTips = False
+                frm_imprimir.ReportViewer.ParameterFieldInfo = paramFields
+                frm_imprimir.ReportViewer.ReportSource = informe
+                frm_imprimir.ReportViewer.EnableToolTips = False
 
                 ' Both subreport fields ALTO and ALTOTOTAL get this height, chosen by the same
                 ' option as the 0.72/0.84 image scale. The object names Subreport1, ALTO and
                 ' ALTOTOTAL must exist in the report, or the lookup fails and is logged.
-                Dim Max_Ancho As Integer = 0
+                Dim Max_Alto As Integer = 0
                 If ShowHeaderOnAllPagesCheck.Checked Then
-                    Max_Ancho = 12797
+                    Max_Alto = 12797
                 Else
-                    Max_Ancho = 14817
+                    Max_Alto = 14817
                 End If
 
                 Dim Objeto_Sub_Report As CrystalDecisions.CrystalReports.Engine.SubreportObject = CType(informe.ReportDefinition.ReportObjects("Subreport1"), CrystalDecisions.CrystalReports.Engine.SubreportObject)
                 Dim Objeto_reportDocument As CrystalDecisions.CrystalReports.Engine.ReportDocument = Objeto_Sub_Report.OpenSubreport(Objeto_Sub_Report.SubreportName)
 
-                Dim objField As CrystalDecisions.CrystalReports.Engine.FieldObject = CType(Objeto_reportDocument.ReportDefinition.ReportObjects("ALTO"), CrystalDecisions.CrystalReports.Engine.FieldObject)
-                objField.Height = Max_Ancho
+                Dim Campo_Alto As CrystalDecisions.CrystalReports.Engine.FieldObject = CType(Objeto_reportDocument.ReportDefinition.ReportObjects("ALTO"), CrystalDecisions.CrystalReports.Engine.FieldObject)
+                Campo_Alto.Height = Max_Alto
 
-                Dim objField2 As CrystalDecisions.CrystalReports.Engine.FieldObject = CType(Objeto_reportDocument.ReportDefinition.ReportObjects("ALTOTOTAL"), CrystalDecisions.CrystalReports.Engine.FieldObject)
-                objField2.Height = Max_Ancho
+                Dim Campo_Alto_Total As CrystalDecisions.CrystalReports.Engine.FieldObject = CType(Objeto_reportDocument.ReportDefinition.ReportObjects("ALTOTOTAL"), CrystalDecisions.CrystalReports.Engine.FieldObject)
+                Campo_Alto_Total.Height = Max_Alto
 
                 PrintWorker.ReportProgress(100)
                 liberaMemoria()
 
                 Me.PrintProgressBar.Visible = False
 
-                TranslateReportTexts(cer, "Imprimir")
+                TranslateReportTexts(frm_imprimir, "Imprimir")
 
                 ' These are set before ShowDialog so the viewer has the listing type and number
                 ' while it is open.
-                cer.g_tipo_Listado = "N/E"
-                cer.g_num_Listado = FileNameTextBox.Text.Trim
+                frm_imprimir.g_tipo_Listado = "N/E"
+                frm_imprimir.g_num_Listado = FileNameTextBox.Text.Trim
 
-                cer.g_listadoNotasEntrega = informe
-                cer.ShowDialog()
+                frm_imprimir.g_listadoNotasEntrega = informe
+                frm_imprimir.ShowDialog()
                 liberaMemoria()
             Catch ex As Exception
                 ' Errors are only logged. The user sees no message and no preview.
