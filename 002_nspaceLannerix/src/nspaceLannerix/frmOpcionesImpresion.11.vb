@@ -569,24 +569,24 @@ Namespace nspaceLannerix
                             ' on every page, or 667 (× 0.84) otherwise. Height: 1122.52 rounds to
                             ' 1123, then becomes 809 or 943. The inner CInt rounds before the
                             ' factor is applied.
-                            Dim dpiX As Integer, dpiY As Integer
+                            Dim int_ancho As Integer, int_alto As Integer
                             If ShowHeaderOnAllPagesCheck.Checked Then
-                                dpiX = CInt(CInt(8.26771653543307 * dibujo.DpiX) * 0.72)
-                                dpiY = CInt(CInt(11.69291338582677 * dibujo.DpiY) * 0.72)
+                                int_ancho = CInt(CInt(8.26771653543307 * dibujo.DpiX) * 0.72)
+                                int_alto = CInt(CInt(11.69291338582677 * dibujo.DpiY) * 0.72)
                             Else
-                                dpiX = CInt(CInt(8.26771653543307 * dibujo.DpiX) * 0.84)
-                                dpiY = CInt(CInt(11.69291338582677 * dibujo.DpiY) * 0.84)
+                                int_ancho = CInt(CInt(8.26771653543307 * dibujo.DpiX) * 0.84)
+                                int_alto = CInt(CInt(11.69291338582677 * dibujo.DpiY) * 0.84)
                             End If
 
-                            drEmp.Item(TextTables.GetString(741582280)) = DataLayer.DL_General.redimensionarImagen(CStr(drEmp(Lookup.Delimiters.GetString(741582326))), drEmp.Item(LookupTables2.GetString(741582083)).ToString, imagen, dpiX, dpiY, dibujo)
+                            drEmp.Item(TextTables.GetString(741582280)) = DataLayer.DL_General.redimensionarImagen(CStr(drEmp(Lookup.Delimiters.GetString(741582326))), drEmp.Item(LookupTables2.GetString(741582083)).ToString, imagen, int_ancho, int_alto, dibujo)
                             If ShowHeaderOnAllPagesCheck.Checked Then
                                 ' The two branches write different columns. With the header on all
                                 ' pages, AddTop replaces the compressed image column read at the
                                 ' top of this loop. Otherwise it replaces the column just filled
                                 ' by redimensionarImagen.
-                                drEmp.Item(SymbolTable.GetString(741582132)) = DataLayer.DL_General.AddTop(drEmp.Item(Lexicon.GetString(741581702)), dpiY)
+                                drEmp.Item(SymbolTable.GetString(741582132)) = DataLayer.DL_General.AddTop(drEmp.Item(Lexicon.GetString(741581702)), int_alto)
                             Else
-                                drEmp.Item(TextTables.GetString(741582280)) = DataLayer.DL_General.AddTop(drEmp.Item(Lookup.Delimiters.GetString(741582298)), dpiY)
+                                drEmp.Item(TextTables.GetString(741582280)) = DataLayer.DL_General.AddTop(drEmp.Item(Lookup.Delimiters.GetString(741582298)), int_alto)
                             End If
 
 
@@ -661,8 +661,8 @@ Namespace nspaceLannerix
                 Dim pdvMostrarAcabados As New ParameterDiscreteValue()
                 Dim pfMostrarResumenCapitulos As New ParameterField()
                 Dim pdvMostrarResumenCapitulos As New ParameterDiscreteValue()
-                Dim pf2 As New ParameterField()
-                Dim value2 As New ParameterDiscreteValue()
+                Dim pfValPrint As New ParameterField()
+                Dim pdvValPrint As New ParameterDiscreteValue()
                 Dim pfFechaTarifa As New ParameterField()
                 Dim pdvFechaTarifa As New ParameterDiscreteValue()
                 Dim pfMostrarSecundario As New ParameterField()
@@ -694,7 +694,7 @@ Namespace nspaceLannerix
                 Dim pfMostrarHojaCapitulo As New ParameterField()
                 Dim pdvMostrarHojaCapitulo As New ParameterDiscreteValue()
                 Dim pf_unidades_linea As New ParameterField()
-                Dim value6 As New ParameterDiscreteValue()
+                Dim pdvUnidadesLinea As New ParameterDiscreteValue()
 
                 PrintWorker.ReportProgress(70)
 
@@ -813,10 +813,10 @@ Namespace nspaceLannerix
                     End If
 
                 End If
-                pf2.ParameterFieldName = Lookup.LookupTables.GetString(741582289)
-                value2.Value = val_Print
-                pf2.CurrentValues.Add(value2)
-                parameterFieldsInformeActual.Add(pf2)
+                pfValPrint.ParameterFieldName = Lookup.LookupTables.GetString(741582289)
+                pdvValPrint.Value = val_Print
+                pfValPrint.CurrentValues.Add(pdvValPrint)
+                parameterFieldsInformeActual.Add(pfValPrint)
                 listado_presupuesto.SetParameterValue(SymbolTable.GetString(741582278), val_Print)
 
                 pfFechaTarifa.ParameterFieldName = Lookup.LookupTables.GetString(741582318)
@@ -868,14 +868,14 @@ Namespace nspaceLannerix
                 Dim costeTotalRedondeado As String = CStr(DataLayer.DL_General.soloEnteros(DataLayer.DL_General.redondeo(CDec(ds_informe.Tables(Tables.GetString(741581490)).Rows(0)(LookupTables2.GetString(741581082))), -1)))
 
                 pfCosteTotal.ParameterFieldName = LookupTables2.GetString(741582103)
-                Dim ct As String = costeTotalRedondeado
-                pdvCosteTotal.Value = ct
+                Dim valorCosteTotal As String = costeTotalRedondeado
+                pdvCosteTotal.Value = valorCosteTotal
                 pfCosteTotal.CurrentValues.Add(pdvCosteTotal)
                 parameterFieldsInformeActual.Add(pfCosteTotal)
 
                 pfCosteManoObra.ParameterFieldName = LookupTables2.GetString(741582100)
-                Dim cm As String = costeManoObraRedondeado
-                pdvCosteManoObra.Value = cm
+                Dim valorCosteManoObra As String = costeManoObraRedondeado
+                pdvCosteManoObra.Value = valorCosteManoObra
                 pfCosteManoObra.CurrentValues.Add(pdvCosteManoObra)
                 parameterFieldsInformeActual.Add(pfCosteManoObra)
 
@@ -947,8 +947,8 @@ Namespace nspaceLannerix
 
                 pf_unidades_linea.ParameterFieldName = LookupTables3.GetString(741581893)
                 Dim unidadesLinea As String = SharedState.gg_simbolo_moneda
-                value6.Value = unidadesLinea
-                pf_unidades_linea.CurrentValues.Add(value6)
+                pdvUnidadesLinea.Value = unidadesLinea
+                pf_unidades_linea.CurrentValues.Add(pdvUnidadesLinea)
                 parameterFieldsInformeActual.Add(pf_unidades_linea)
 
                 ' Path.Combine returns gg_fichero_adjunto alone when it is a rooted path.
