@@ -109,22 +109,22 @@ Partial Public Class frmOpcionesImpresion
                 ' The logo is decoded, shrunk to fit a 250 x 135 box at the screen's horizontal
                 ' DPI, and saved again as BMP bytes. Those bytes replace the original value in the
                 ' first "Empresa" row.
-                Dim b() As Byte = CType(ds.Tables("logotipo").Rows(0)("imagen"), Byte())
+                Dim bytesLogo() As Byte = CType(ds.Tables("logotipo").Rows(0)("imagen"), Byte())
 
-                If Not b Is Nothing Then
-                    Dim i As Image
-                    Using ms As New System.IO.MemoryStream(b)
-                        i = System.Drawing.Image.FromStream(ms)
+                If Not bytesLogo Is Nothing Then
+                    Dim imagen As Image
+                    Using ms As New System.IO.MemoryStream(bytesLogo)
+                        imagen = System.Drawing.Image.FromStream(ms)
                     End Using
 
-                    i = DataLayer.DL_General.redimensionarImagenContenedor(i, 250, 135, Me.CreateGraphics().DpiX)
+                    imagen = DataLayer.DL_General.redimensionarImagenContenedor(imagen, 250, 135, Me.CreateGraphics().DpiX)
 
-                    Dim b2 As New Bitmap(i, i.Size)
-                    Dim ms2 As New System.IO.MemoryStream()
-                    b2.Save(ms2, System.Drawing.Imaging.ImageFormat.Bmp)
-                    b = ms2.ToArray()
+                    Dim logo As New Bitmap(imagen, imagen.Size)
+                    Dim logoStream As New System.IO.MemoryStream()
+                    logo.Save(logoStream, System.Drawing.Imaging.ImageFormat.Bmp)
+                    bytesLogo = logoStream.ToArray()
 
-                    ds.Tables("Empresa").Rows(0)("imagen") = b
+                    ds.Tables("Empresa").Rows(0)("imagen") = bytesLogo
                 End If
 
             End If
@@ -145,9 +145,9 @@ Partial Public Class frmOpcionesImpresion
                 End If
             End If
 
-            Dim r_id_Menu As New frmImprimir(_documentId)
+            Dim frm_imprimir As New frmImprimir(_documentId)
 
-            r_id_Menu.Text = My.Resources.sql_LineasEntregaCuentasTodos_primera
+            frm_imprimir.Text = My.Resources.sql_LineasEntregaCuentasTodos_primera
 
             'DATOS PARA EL INFORME
             Dim d_paramFields As New CrystalDecisions.Shared.ParameterFields
@@ -399,24 +399,24 @@ Partial Public Class frmOpcionesImpresion
 
             PrintWorker.ReportProgress(80)
             ' Parameters and source are set on the viewer before the dialog opens.
-            r_id_Menu.ReportViewer.ParameterFieldInfo = d_paramFields
-            r_id_Menu.ReportViewer.ReportSource = r_listado
-            r_id_Menu.ReportViewer.EnableToolTips = False
+            frm_imprimir.ReportViewer.ParameterFieldInfo = d_paramFields
+            frm_imprimir.ReportViewer.ReportSource = r_listado
+            frm_imprimir.ReportViewer.EnableToolTips = False
             PrintWorker.ReportProgress(100)
 
             '*************** LIBERO MEMORIA DE INFORME Y DE DATASET **************
             DataLayer.DL_General.liberaMemoria()
             Me.PrintProgressBar.Visible = False
 
-            TranslateReportTexts(r_id_Menu, My.Resources.tit_listadoEntregaCuenta)
+            TranslateReportTexts(frm_imprimir, My.Resources.tit_listadoEntregaCuenta)
 
-            r_id_Menu.g_tipo_Listado = My.Resources.carpeta_Categoria
+            frm_imprimir.g_tipo_Listado = My.Resources.carpeta_Categoria
             ' The preview form keeps its own reference to the report object.
-            r_id_Menu.g_listadoEntregaCuenta = r_listado
+            frm_imprimir.g_listadoEntregaCuenta = r_listado
 
             ' ShowDialog blocks until the preview closes. The second liberaMemoria call runs only
             ' after that.
-            r_id_Menu.ShowDialog()
+            frm_imprimir.ShowDialog()
 
             '*************** LIBERO MEMORIA DE INFORME Y DE DATASET **************
             DataLayer.DL_General.liberaMemoria()
