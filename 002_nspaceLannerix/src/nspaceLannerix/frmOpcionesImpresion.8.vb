@@ -206,11 +206,11 @@ Partial Public Class frmOpcionesImpresion
                     ' several match, the last one enumerated wins. For a_b_c.ext the parts are
                     ' "a", "b" and "c.ext"; the extension stays in the third part.
                     Dim filesBuscando As FileInfo() = di.GetFiles(referencia.ToLower + PromptTexts.GetString(741581275))
-                    Dim ssubstring() As String = Nothing
+                    Dim partesNombreFichero() As String = Nothing
                     For Each fi As FileInfo In filesBuscando
-                        ssubstring = fi.Name.Split("_"c)
-                        If ssubstring.Length = 3 Then
-                            coleccion = ssubstring(0).Trim + MessageTexts.GetString(741581108) + ssubstring(1).Trim + TitleTexts.GetString(741581302) + ssubstring(2).Trim
+                        partesNombreFichero = fi.Name.Split("_"c)
+                        If partesNombreFichero.Length = 3 Then
+                            coleccion = partesNombreFichero(0).Trim + MessageTexts.GetString(741581108) + partesNombreFichero(1).Trim + TitleTexts.GetString(741581302) + partesNombreFichero(2).Trim
                         End If
                     Next
                     ' The catalog connection and image lookup run only when coleccion differs from
@@ -470,11 +470,11 @@ Partial Public Class frmOpcionesImpresion
                     Dim di As New DirectoryInfo(AppData.gg_rutaCatalogosLanneRix)
                     Dim referencia As String = dtrOrden(QueryTexts.GetString(741581655)).ToString.Trim
                     Dim filesBuscando As FileInfo() = di.GetFiles(referencia.ToLower + MiscTexts.Lookup(741581231))
-                    Dim ssubstring() As String = Nothing
+                    Dim partesNombreFichero() As String = Nothing
                     For Each fi As FileInfo In filesBuscando
-                        ssubstring = fi.Name.Split("_"c)
-                        If ssubstring.Length = 3 Then
-                            coleccion = ssubstring(0).Trim + ConfigTexts.GetString(741581292) + ssubstring(1).Trim + LabelTexts.GetString(741581127) + ssubstring(2).Trim
+                        partesNombreFichero = fi.Name.Split("_"c)
+                        If partesNombreFichero.Length = 3 Then
+                            coleccion = partesNombreFichero(0).Trim + ConfigTexts.GetString(741581292) + partesNombreFichero(1).Trim + LabelTexts.GetString(741581127) + partesNombreFichero(2).Trim
                         End If
                     Next
                     If coleccion <> MiscTexts.Lookup(741581125) Then
@@ -890,31 +890,31 @@ Partial Public Class frmOpcionesImpresion
                         Using stream As New MemoryStream(arrayBytesVariosNe)
                             imagenOriginalVarios = Image.FromStream(stream)
                         End Using
-                        Dim filas As Integer
-                        Dim columnas As Integer
+                        Dim int_alto As Integer
+                        Dim int_ancho As Integer
                         ' The target size is a fraction of a page of 8.2677 by 11.6929 inches,
                         ' which is 210 by 297 mm, at the screen DPI. At 96 DPI the page is 794 by
                         ' 1123 pixels. The area is then 572 by 809 with 0.72, or 667 by 943 with
                         ' 0.84. The repeated-header option uses the smaller factor.
                         If ShowHeaderOnAllPagesCheck.Checked Then
-                            columnas = CInt(CInt(8.26771653543307 * graphics.DpiX) * 0.72)
-                            filas = CInt(CInt(11.69291338582677 * graphics.DpiY) * 0.72)
+                            int_ancho = CInt(CInt(8.26771653543307 * graphics.DpiX) * 0.72)
+                            int_alto = CInt(CInt(11.69291338582677 * graphics.DpiY) * 0.72)
                         Else
-                            columnas = CInt(CInt(8.26771653543307 * graphics.DpiX) * 0.84)
-                            filas = CInt(CInt(11.69291338582677 * graphics.DpiY) * 0.84)
+                            int_ancho = CInt(CInt(8.26771653543307 * graphics.DpiX) * 0.84)
+                            int_alto = CInt(CInt(11.69291338582677 * graphics.DpiY) * 0.84)
                         End If
-                        rowVaNe(SqlTexts.GetString(741581459)) = DataLayer.DL_General.redimensionarImagen(CStr(rowVaNe(QueryTexts.GetString(741581949))), rowVaNe(MessageTexts.GetString(741582311)).ToString, imagenOriginalVarios, columnas, filas, graphics)
+                        rowVaNe(SqlTexts.GetString(741581459)) = DataLayer.DL_General.redimensionarImagen(CStr(rowVaNe(QueryTexts.GetString(741581949))), rowVaNe(MessageTexts.GetString(741582311)).ToString, imagenOriginalVarios, int_ancho, int_alto, graphics)
                         If ShowHeaderOnAllPagesCheck.Checked Then
-                            rowVaNe(CaptionTexts.GetString(741582280)) = DataLayer.DL_General.AddTop(CType(rowVaNe(ConfigTexts.GetString(741582298)), Byte()), filas)
+                            rowVaNe(CaptionTexts.GetString(741582280)) = DataLayer.DL_General.AddTop(CType(rowVaNe(ConfigTexts.GetString(741582298)), Byte()), int_alto)
                         Else
-                            rowVaNe(SqlTexts.GetString(741581459)) = DataLayer.DL_General.AddTop(CType(rowVaNe(QueryTexts.GetString(741582086)), Byte()), filas)
+                            rowVaNe(SqlTexts.GetString(741581459)) = DataLayer.DL_General.AddTop(CType(rowVaNe(QueryTexts.GetString(741582086)), Byte()), int_alto)
                         End If
                     End If
                 Next
             End If
 
-            Dim fd As New frmImprimir(CStr(_documentId))
-            fd.Text = TitleTexts.GetString(741582287)
+            Dim frm_imprimir As New frmImprimir(CStr(_documentId))
+            frm_imprimir.Text = TitleTexts.GetString(741582287)
 
             PrintWorker.ReportProgress(50)
 
@@ -1405,18 +1405,18 @@ Partial Public Class frmOpcionesImpresion
             PrintWorker.ReportProgress(80)
 
             ' Parameters are set on the viewer, not on rePresupuesto, so they apply only when the
-            ' report is shown through fd.ReportViewer.
-            fd.ReportViewer.ParameterFieldInfo = ParameterFields
-            fd.ReportViewer.ReportSource = rePresupuesto
-            fd.ReportViewer.EnableToolTips = False
+            ' report is shown through frm_imprimir.ReportViewer.
+            frm_imprimir.ReportViewer.ParameterFieldInfo = ParameterFields
+            frm_imprimir.ReportViewer.ReportSource = rePresupuesto
+            frm_imprimir.ReportViewer.EnableToolTips = False
 
-            Dim salto As Integer = 0
+            Dim altura As Integer = 0
             ' The field height follows the same repeated-header option as the image sizing above.
             ' Crystal Reports measures object sizes in twips, 1440 per inch.
             If ShowHeaderOnAllPagesCheck.Checked Then
-                salto = 12797
+                altura = 12797
             Else
-                salto = 14817
+                altura = 14817
             End If
 
             Dim suReport As CrystalDecisions.CrystalReports.Engine.SubreportObject
@@ -1428,24 +1428,24 @@ Partial Public Class frmOpcionesImpresion
 
             Dim objField1 As CrystalDecisions.CrystalReports.Engine.FieldObject
             objField1 = CType(ReportSubCatalogo.ReportDefinition.ReportObjects(TitleTexts.GetString(741582098)), CrystalDecisions.CrystalReports.Engine.FieldObject)
-            objField1.Height = salto
+            objField1.Height = altura
             Dim objField2 As CrystalDecisions.CrystalReports.Engine.FieldObject
             objField2 = CType(ReportSubCatalogo.ReportDefinition.ReportObjects(MessageTexts.GetString(741582277)), CrystalDecisions.CrystalReports.Engine.FieldObject)
-            objField2.Height = salto
+            objField2.Height = altura
             PrintWorker.ReportProgress(100)
             DataLayer.DL_General.liberaMemoria()
             PrintProgressBar.Visible = False
 
-            TranslateReportTexts(fd, PromptTexts.GetString(741581170))
+            TranslateReportTexts(frm_imprimir, PromptTexts.GetString(741581170))
 
-            fd.g_tipo_Listado = ErrorTexts.GetString(741581084)
-            ' This needs at least one row in that table, and its value is passed to fd as the
+            frm_imprimir.g_tipo_Listado = ErrorTexts.GetString(741581084)
+            ' This needs at least one row in that table, and its value is passed to frm_imprimir as the
             ' listing number.
-            fd.g_num_Listado = dsDatosPresupuesto.Tables(MessageTexts.GetString(741581651)).Rows(0)(ErrorTexts.GetString(741582208)).ToString
-            fd.g_listadoPresupuesto = rePresupuesto
+            frm_imprimir.g_num_Listado = dsDatosPresupuesto.Tables(MessageTexts.GetString(741581651)).Rows(0)(ErrorTexts.GetString(741582208)).ToString
+            frm_imprimir.g_listadoPresupuesto = rePresupuesto
             ' ShowDialog blocks until the preview is closed, and memory is released only after
             ' that.
-            fd.ShowDialog()
+            frm_imprimir.ShowDialog()
             DataLayer.DL_General.liberaMemoria()
 
         Catch ex As Exception
