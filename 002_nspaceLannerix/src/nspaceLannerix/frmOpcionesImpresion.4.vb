@@ -154,7 +154,7 @@ Partial Public Class frmOpcionesImpresion
                             ' The report source must be this report class. Any other class fails
                             ' the conversion, the exception is logged, and no label is translated.
                             Dim CrystalReportAux As listadoPresupuesto = .ReportViewer.ReportSource
-                            Dim CO As CrystalDecisions.CrystalReports.Engine.TextObject
+                            Dim objetoTexto As CrystalDecisions.CrystalReports.Engine.TextObject
                             With CrystalReportAux
                                 ' Only objects of kind TextObject are changed. Field objects are
                                 ' skipped, and so is the text inside subreports, since this
@@ -162,11 +162,11 @@ Partial Public Class frmOpcionesImpresion
                                 For i = 0 To .ReportDefinition.ReportObjects().Count - 1
                                     If .ReportDefinition.ReportObjects(i).Kind = CrystalDecisions.[Shared].ReportObjectKind.TextObject Then
 
-                                        CO = CType(.ReportDefinition.ReportObjects(i), CrystalDecisions.CrystalReports.Engine.TextObject)
+                                        objetoTexto = CType(.ReportDefinition.ReportObjects(i), CrystalDecisions.CrystalReports.Engine.TextObject)
                                         ' The text is overwritten in place. Running this twice on
                                         ' the same report passes already translated text back
                                         ' through traducir.
-                                        CO.Text = DataLayer.DL_General.traducir(CO.Text)
+                                        objetoTexto.Text = DataLayer.DL_General.traducir(objetoTexto.Text)
 
                                     End If
                                 Next
@@ -180,13 +180,13 @@ Partial Public Class frmOpcionesImpresion
 
                             Dim CrystalReportAux As listadoNotasEntrega = .ReportViewer.ReportSource
 
-                            Dim CO As CrystalDecisions.CrystalReports.Engine.TextObject
+                            Dim objetoTexto As CrystalDecisions.CrystalReports.Engine.TextObject
                             With CrystalReportAux
                                 For i = 0 To .ReportDefinition.ReportObjects().Count - 1
                                     If .ReportDefinition.ReportObjects(i).Kind = CrystalDecisions.[Shared].ReportObjectKind.TextObject Then
 
-                                        CO = CType(.ReportDefinition.ReportObjects(i), CrystalDecisions.CrystalReports.Engine.TextObject)
-                                        CO.Text = DataLayer.DL_General.traducir(CO.Text)
+                                        objetoTexto = CType(.ReportDefinition.ReportObjects(i), CrystalDecisions.CrystalReports.Engine.TextObject)
+                                        objetoTexto.Text = DataLayer.DL_General.traducir(objetoTexto.Text)
 
                                     End If
                                 Next
@@ -201,13 +201,13 @@ Partial Public Class frmOpcionesImpresion
 
                             Dim CrystalReportAux As listadoOfertaAceptada = .ReportViewer.ReportSource
 
-                            Dim CO As CrystalDecisions.CrystalReports.Engine.TextObject
+                            Dim objetoTexto As CrystalDecisions.CrystalReports.Engine.TextObject
                             With CrystalReportAux
                                 For i = 0 To .ReportDefinition.ReportObjects().Count - 1
                                     If .ReportDefinition.ReportObjects(i).Kind = CrystalDecisions.[Shared].ReportObjectKind.TextObject Then
 
-                                        CO = CType(.ReportDefinition.ReportObjects(i), CrystalDecisions.CrystalReports.Engine.TextObject)
-                                        CO.Text = DataLayer.DL_General.traducir(CO.Text)
+                                        objetoTexto = CType(.ReportDefinition.ReportObjects(i), CrystalDecisions.CrystalReports.Engine.TextObject)
+                                        objetoTexto.Text = DataLayer.DL_General.traducir(objetoTexto.Text)
 
                                     End If
                                 Next
@@ -222,13 +222,13 @@ Partial Public Class frmOpcionesImpresion
 
                             Dim CrystalReportAux As listadoPedido = .ReportViewer.ReportSource
 
-                            Dim CO As CrystalDecisions.CrystalReports.Engine.TextObject
+                            Dim objetoTexto As CrystalDecisions.CrystalReports.Engine.TextObject
                             With CrystalReportAux
                                 For i = 0 To .ReportDefinition.ReportObjects().Count - 1
                                     If .ReportDefinition.ReportObjects(i).Kind = CrystalDecisions.[Shared].ReportObjectKind.TextObject Then
 
-                                        CO = CType(.ReportDefinition.ReportObjects(i), CrystalDecisions.CrystalReports.Engine.TextObject)
-                                        CO.Text = DataLayer.DL_General.traducir(CO.Text)
+                                        objetoTexto = CType(.ReportDefinition.ReportObjects(i), CrystalDecisions.CrystalReports.Engine.TextObject)
+                                        objetoTexto.Text = DataLayer.DL_General.traducir(objetoTexto.Text)
 
                                     End If
                                 Next
@@ -242,13 +242,13 @@ Partial Public Class frmOpcionesImpresion
 
                             Dim CrystalReportAux As listadoEntregaCuenta = .ReportViewer.ReportSource
 
-                            Dim CO As CrystalDecisions.CrystalReports.Engine.TextObject
+                            Dim objetoTexto As CrystalDecisions.CrystalReports.Engine.TextObject
                             With CrystalReportAux
                                 For i = 0 To .ReportDefinition.ReportObjects().Count - 1
                                     If .ReportDefinition.ReportObjects(i).Kind = CrystalDecisions.[Shared].ReportObjectKind.TextObject Then
 
-                                        CO = CType(.ReportDefinition.ReportObjects(i), CrystalDecisions.CrystalReports.Engine.TextObject)
-                                        CO.Text = DataLayer.DL_General.traducir(CO.Text)
+                                        objetoTexto = CType(.ReportDefinition.ReportObjects(i), CrystalDecisions.CrystalReports.Engine.TextObject)
+                                        objetoTexto.Text = DataLayer.DL_General.traducir(objetoTexto.Text)
 
                                     End If
                                 Next
