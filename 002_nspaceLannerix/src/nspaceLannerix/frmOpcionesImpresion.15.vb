@@ -141,8 +141,8 @@ Partial Public Class frmOpcionesImpresion
                 FinishesPositionCheck.Checked = True
             End If
             ' Keep the remembered finishes states in step with the defaults just applied.
-            _isUpdating = ShowFinishesCheck.Checked
-            _isRunning = FinishesPositionCheck.Checked
+            _savedShowFinishes = ShowFinishesCheck.Checked
+            _savedFinishesPosition = FinishesPositionCheck.Checked
         Catch Ex As Exception
             escribirFicheroLog(AppGlobals.ErrorTexts.GetString(741581138) + Ex.TargetSite.Name + AppGlobals.LabelTexts.GetString(741581163) + Ex.ToString())
         End Try
@@ -162,8 +162,8 @@ Partial Public Class frmOpcionesImpresion
                     ' SixthCheckBox and the finishes options exclude each other. Clearing it
                     ' brings back the finishes states the user last chose. Checking it forces both
                     ' finishes boxes off.
-                    ShowFinishesCheck.Checked = _isUpdating
-                    FinishesPositionCheck.Checked = _isRunning
+                    ShowFinishesCheck.Checked = _savedShowFinishes
+                    FinishesPositionCheck.Checked = _savedFinishesPosition
                 Else
                     ShowFinishesCheck.Checked = False
                     FinishesPositionCheck.Checked = False
@@ -210,8 +210,8 @@ Partial Public Class frmOpcionesImpresion
         End If
         ' Record the finishes boxes after every change so that a later uncheck of SixthCheckBox
         ' restores these values.
-        _isUpdating = ShowFinishesCheck.Checked
-        _isRunning = FinishesPositionCheck.Checked
+        _savedShowFinishes = ShowFinishesCheck.Checked
+        _savedFinishesPosition = FinishesPositionCheck.Checked
     End Sub
     Private Sub ToggleSelectAll(ByVal Sender As Object, ByVal e As System.EventArgs)
         Try

@@ -86,8 +86,8 @@ Partial Public Class frmOpcionesImpresion
     ''' These three flags start False under every constructor.
     ''' </summary>
     Private _hasPendingAction As Boolean = False
-    Private _isUpdating As Boolean = False
-    Private _isRunning As Boolean = False
+    Private _savedShowFinishes As Boolean = False
+    Private _savedFinishesPosition As Boolean = False
     ''' <summary>
     ''' No constructor creates this table, so it is Nothing until something assigns it.
     ''' </summary>
