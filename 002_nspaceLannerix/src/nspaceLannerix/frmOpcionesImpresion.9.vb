@@ -12,11 +12,11 @@ Namespace nspaceLannerix
 
             Dim textoComentario As String
             Dim textoNotas As String
-            Dim bc As String
+            Dim comentarioFila As String
             Dim notasFila As String
             Dim num_titulo As Double
 
-            bc = ""
+            comentarioFila = ""
             notasFila = ""
             textoComentario = ""
             textoNotas = ""
@@ -241,21 +241,21 @@ Namespace nspaceLannerix
                     filaElem2.Item("codigo") = codigoFila.Trim
 
                     'TEXTO QUE SE INSERTA EN FILAS DE ELEMENTO
-                    bc = ""
+                    comentarioFila = ""
                     If filaElem2.Item("comentario") IsNot DBNull.Value Then
                         ' The first pass already sentence-cased comentario and gave it a trailing
                         ' space. So a stored "FRENTE" arrives as "Frente. " and becomes
                         ' "BAJOfrente.", with no space after the prefix.
-                        bc = filaElem2.Item("comentario").ToString.ToLower.Trim
-                        If bc.Length > 0 Then
+                        comentarioFila = filaElem2.Item("comentario").ToString.ToLower.Trim
+                        If comentarioFila.Length > 0 Then
                             If ThirdCheckBox.Checked Then
-                                bc = "BAJO" + bc
+                                comentarioFila = "BAJO" + comentarioFila
                             Else
-                                bc = ""
+                                comentarioFila = ""
                             End If
                         End If
                     End If
-                    filaElem2.Item("des_equipo") &= bc
+                    filaElem2.Item("des_equipo") &= comentarioFila
 
                     notasFila = ""
                     If filaElem2.Item("notas") IsNot DBNull.Value Then
