@@ -24,16 +24,16 @@ Partial Public Class frmOpcionesImpresion
         Next tables
 
         Dim currentReportObject As CrystalDecisions.CrystalReports.Engine.ReportObject
-        Dim swr As CrystalDecisions.CrystalReports.Engine.SubreportObject
+        Dim subreport As CrystalDecisions.CrystalReports.Engine.SubreportObject
         Dim sbrDoc As CrystalDecisions.CrystalReports.Engine.ReportDocument
         For Each reportSection As CrystalDecisions.CrystalReports.Engine.Section In ReporteI.ReportDefinition.Sections
             For Each currentReportObject In reportSection.ReportObjects
                 Select Case currentReportObject.Kind
                     Case ReportObjectKind.SubreportObject
-                        swr = DirectCast(currentReportObject, CrystalDecisions.CrystalReports.Engine.SubreportObject)
+                        subreport = DirectCast(currentReportObject, CrystalDecisions.CrystalReports.Engine.SubreportObject)
                         ' Subreport tables are not in the main report's table list, so each
                         ' subreport is opened and logged on separately.
-                        sbrDoc = swr.OpenSubreport(swr.SubreportName)
+                        sbrDoc = subreport.OpenSubreport(subreport.SubreportName)
                         Dim myTable As CrystalDecisions.CrystalReports.Engine.Table
 
                         For Each myTable In sbrDoc.Database.Tables
