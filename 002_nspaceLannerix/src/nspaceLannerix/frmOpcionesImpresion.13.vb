@@ -220,8 +220,8 @@ Namespace nspaceLannerix
                             str_idcatalogo = dr_datos_det_presupuesto(CaptionTexts.GetText(741581693)).ToString.Trim
 
                             Dim Lista_De_Ficheros_Catalogo() As IO.FileInfo = dir_directorio_imágenes_Catalogo.GetFiles(str_idcatalogo.ToLower & PromptTexts.GetText(741581275))
-                            Dim separador() As String
-                            separador = Nothing
+                            Dim partes_nombre_fichero() As String
+                            partes_nombre_fichero = Nothing
 
                             ' Every matching file is checked, and the last one whose name splits
                             ' into exactly three parts by "_" decides BD_Cat. A name such as
@@ -231,9 +231,9 @@ Namespace nspaceLannerix
                                 Dim str_cadena As String = chequeo_de_foto_de_catalogo.Name
                                 Dim caracteres(0) As Char
                                 caracteres(0) = "_"c
-                                separador = str_cadena.Split(caracteres)
-                                If separador.Length = 3 Then
-                                    BD_Cat = separador(0).Trim & QueryTexts.GetText(741581261) & separador(1).Trim & PromptTexts.GetText(741581105) & separador(2).Trim
+                                partes_nombre_fichero = str_cadena.Split(caracteres)
+                                If partes_nombre_fichero.Length = 3 Then
+                                    BD_Cat = partes_nombre_fichero(0).Trim & QueryTexts.GetText(741581261) & partes_nombre_fichero(1).Trim & PromptTexts.GetText(741581105) & partes_nombre_fichero(2).Trim
                                 End If
                             Next
                             ' If no file name had three parts, BD_Cat still holds its starting
@@ -254,14 +254,14 @@ Namespace nspaceLannerix
 
                                 dr_nw_datos_det_presupuesto(LabelTexts.GetText(741582138)) = TitleTexts.GetText(741581151)
 
-                                Dim php_imgcatalogo As Byte()
+                                Dim bytes_imgcatalogo As Byte()
                                 ' The image bytes are decompressed before use. They are stored
                                 ' only when the result is not Nothing, so a missing image leaves
                                 ' the column DBNull.
-                                php_imgcatalogo = getImagenElementoGrupo(BD_Cat, str_descripcion, 0)
-                                php_imgcatalogo = descomprimir(php_imgcatalogo)
-                                If Not php_imgcatalogo Is Nothing Then
-                                    dr_nw_datos_det_presupuesto(MiscTexts.GetString(741581098)) = php_imgcatalogo
+                                bytes_imgcatalogo = getImagenElementoGrupo(BD_Cat, str_descripcion, 0)
+                                bytes_imgcatalogo = descomprimir(bytes_imgcatalogo)
+                                If Not bytes_imgcatalogo Is Nothing Then
+                                    dr_nw_datos_det_presupuesto(MiscTexts.GetString(741581098)) = bytes_imgcatalogo
                                 End If
                             Else
                                 dr_nw_datos_det_presupuesto(MessageTexts.GetText(741581073)) = Nothing
@@ -550,16 +550,16 @@ Namespace nspaceLannerix
                             str_idcatalogo = dr_datos_det_presupuesto_elem_des_acab_gr(ErrorTexts.GetText(741582279)).ToString.Trim
 
                             Dim Lista_De_Ficheros_Catalogo() As IO.FileInfo = dir_directorio_imágenes_Catalogo.GetFiles(str_idcatalogo.ToLower & TitleTexts.GetText(741581290))
-                            Dim separador() As String
-                            separador = Nothing
+                            Dim partes_nombre_fichero() As String
+                            partes_nombre_fichero = Nothing
 
                             For Each chequeo_de_foto_de_catalogo As IO.FileInfo In Lista_De_Ficheros_Catalogo 'recorremos los imagenes una a una obteniendo su nombre y su ruta
                                 Dim str_cadena As String = chequeo_de_foto_de_catalogo.Name
                                 Dim caracteres(0) As Char
                                 caracteres(0) = "_"c
-                                separador = str_cadena.Split(caracteres)
-                                If separador.Length = 3 Then
-                                    BD_Cat = separador(0).Trim & SqlTexts.GetText(741581274) & separador(1).Trim & TitleTexts.GetText(741581302) & separador(2).Trim
+                                partes_nombre_fichero = str_cadena.Split(caracteres)
+                                If partes_nombre_fichero.Length = 3 Then
+                                    BD_Cat = partes_nombre_fichero(0).Trim & SqlTexts.GetText(741581274) & partes_nombre_fichero(1).Trim & TitleTexts.GetText(741581302) & partes_nombre_fichero(2).Trim
                                 End If
                             Next
                             If BD_Cat <> ErrorTexts.GetText(741581146) Then
@@ -570,11 +570,11 @@ Namespace nspaceLannerix
                                 Dim str_desc_acortada As String = cmd_descripcion.ExecuteScalar
                                 dr_nw_datos_det_presupuesto(SqlTexts.GetText(741581077)) = str_desc_acortada
                                 dr_nw_datos_det_presupuesto(MessageTexts.GetText(741581485)) = ConfigTexts.GetText(741581135)
-                                Dim php_imgcatalogo As Byte()
-                                php_imgcatalogo = getImagenElementoGrupo(BD_Cat, str_descripcion_importacion, 0)
-                                php_imgcatalogo = descomprimir(php_imgcatalogo)
-                                If Not php_imgcatalogo Is Nothing Then
-                                    dr_nw_datos_det_presupuesto(LabelTexts.GetText(741581327)) = php_imgcatalogo
+                                Dim bytes_imgcatalogo As Byte()
+                                bytes_imgcatalogo = getImagenElementoGrupo(BD_Cat, str_descripcion_importacion, 0)
+                                bytes_imgcatalogo = descomprimir(bytes_imgcatalogo)
+                                If Not bytes_imgcatalogo Is Nothing Then
+                                    dr_nw_datos_det_presupuesto(LabelTexts.GetText(741581327)) = bytes_imgcatalogo
                                 End If
                             Else
                                 dr_nw_datos_det_presupuesto(QueryTexts.GetText(741581210)) = Nothing
