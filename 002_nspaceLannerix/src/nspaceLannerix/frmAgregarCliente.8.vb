@@ -19,7 +19,7 @@ Partial Public Class frmAgregarCliente
             ' Nothing is cleared unless the user answers Si.
             If DataLayer.DL_General.Msg(My.Resources.str_pregLimpiar, My.Resources.str_info, DataLayer.DL_General.botones.YesNo, DataLayer.DL_General.iconos.Pregunta, DataLayer.DL_General.tipoMsg.msgGeneral, My.Resources.str_provNoCorresp, 0, True) = Mensaje.respuesta.Si Then
                 'Controles causantes de validación
-                RemoveHandler ClientList.SelectedIndexChanged, AddressOf OnCloseClick
+                RemoveHandler ClientList.SelectedIndexChanged, AddressOf OnClientSelected
                 ' With the line above and the next one, the handlers are detached so the resets
                 ' below do not fire validation or reload events. They are attached again once
                 ' every field has been cleared.
@@ -53,13 +53,13 @@ Partial Public Class frmAgregarCliente
                 TypeCombo.SelectedIndex = 0
                 CategoryCombo.SelectedIndex = 0
 
-                ' This runs while OnCloseClick is detached, so clearing the selection does not
+                ' This runs while OnClientSelected is detached, so clearing the selection does not
                 ' trigger it.
                 ClientList.SelectedItems.Clear()
                 _fieldsCleared = True
                 desbloquearRegistro(My.Resources.str_tclien)
                 'Vuelve a insertar los handlers para que existan validaciones
-                AddHandler ClientList.SelectedIndexChanged, AddressOf OnCloseClick
+                AddHandler ClientList.SelectedIndexChanged, AddressOf OnClientSelected
                 AddHandler StateCombo.SelectedIndexChanged, AddressOf RefreshDependentComboBoxes
                 AddHandler CityCombo.SelectedIndexChanged, AddressOf RefreshDependentComboBoxes
                 'El primer control a la hora de incluir datos es el cod cliente porque es el único que se autogenera
@@ -80,7 +80,7 @@ Partial Public Class frmAgregarCliente
         Dim codform As String = "00000"
         Dim codICV As String = My.Resources.str_cadenaVacia
         Dim codid As String
-        Dim strct As String = My.Resources.cero
+        Dim codigoSiguiente As String = My.Resources.cero
         Dim idSiguiente As Object
         Try
             ' The shared connection is opened only when closed and is not closed here, so it stays
@@ -123,10 +123,10 @@ Partial Public Class frmAgregarCliente
                     ' A numeric part beyond the Integer range makes CInt throw. The catch then
                     ' logs the error and returns str_00000 instead of a code.
                     idSiguiente = CInt(codICV) + 1
-                    strct = codform + Format(idSiguiente, codid)
+                    codigoSiguiente = codform + Format(idSiguiente, codid)
                 End If
             End If
-            Return strct
+            Return codigoSiguiente
         Catch es As Exception
             escribirFicheroLog(My.Resources.str_coge_ID_MaxError & es.TargetSite.Name & My.Resources.str_separador & es.ToString)
             Return My.Resources.str_00000
@@ -465,7 +465,7 @@ Partial Public Class frmAgregarCliente
     End Sub
 
     ''' <summary>A selected client in the list is loaded into the fields.</summary>
-    Private Sub OnCloseClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnClientSelected(ByVal sender As Object, ByVal e As EventArgs)
         LoadClientDetails()
     End Sub
 
