@@ -11,13 +11,13 @@ Partial Public Class frmElementoGrupoCatalogo
     Public Sub crearPanelInfo()
 
         Dim cmd As OleDbCommand
-        Dim m_elemento As String = "crearPanelInfo"
+        Dim m_metodo As String = "crearPanelInfo"
         Dim m_cantidad_paneles, m_indice As Integer
         Dim m_aControl() As Control
         Dim m_ds As DataSet
         Dim m_id_entidad As Integer
         Dim desdeOrden As Boolean = False
-        Dim m_linea_fabricante As String = m_elemento
+        Dim m_texto_log As String = m_metodo
 
         m_id_entidad = 0
 
@@ -77,7 +77,7 @@ Partial Public Class frmElementoGrupoCatalogo
             End If
 
         Catch ex As Exception
-            escribirFicheroLog(m_linea_fabricante & ex.TargetSite.Name & vbCrLf & ex.ToString)
+            escribirFicheroLog(m_texto_log & ex.TargetSite.Name & vbCrLf & ex.ToString)
         End Try
 
     End Sub
@@ -98,9 +98,9 @@ Partial Public Class frmElementoGrupoCatalogo
         Dim m_resumen_original As String = String.Empty
         Dim m_precio As Double
         Dim m_filter() As DataRow
-        Dim m_elemento2 As String
-        Dim m_indice2 As String
-        Dim m_subitem As Integer
+        Dim m_indice_panel As String
+        Dim m_indice_acabado As String
+        Dim m_indice_opcion As Integer
         Dim m_ind As Integer
 
         Try
@@ -210,13 +210,13 @@ Partial Public Class frmElementoGrupoCatalogo
                 m_precio = 0.0
 
                 For Each m_ctrl As Control In m_pi.GetFlPanelAcabadosSel().Controls
-                    m_elemento2 = CType(m_ctrl, PanelAcabadoSel).m_indice
-                    m_indice2 = CType(m_ctrl, PanelAcabadoSel).m_posicion
-                    m_subitem = CType(m_ctrl, PanelAcabadoSel).m_posicion_opcion
+                    m_indice_panel = CType(m_ctrl, PanelAcabadoSel).m_indice
+                    m_indice_acabado = CType(m_ctrl, PanelAcabadoSel).m_posicion
+                    m_indice_opcion = CType(m_ctrl, PanelAcabadoSel).m_posicion_opcion
 
                     ' The key joins panel order and finish index, so panel 0 with indice_acabado 3
                     ' gives "0_3".
-                    m_elementos.Add(m_elemento2 & "_" & m_indice2)
+                    m_elementos.Add(m_indice_panel & "_" & m_indice_acabado)
                     m_elementos_prp.Add(CType(m_ctrl, PanelAcabadoSel).lblParte.Text & "_" _
                                         & CType(m_ctrl, PanelAcabadoSel).lblAcabado.Text)
                 Next
