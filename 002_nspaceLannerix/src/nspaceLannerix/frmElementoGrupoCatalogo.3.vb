@@ -43,7 +43,7 @@ Partial Public Class frmElementoGrupoCatalogo
 
             ' The click can come from the option's picture, its label or the panel itself, so
             ' resolve it to the containing PanelAcabado first.
-            Select Case DirectCast(sender, Object).GetType().Name
+            Select Case sender.GetType().Name
                 Case AppGlobals.LabelTexts.GetString(741581292)
                     pnAcabado = DirectCast(sender, PictureBox).Parent
                 Case AppGlobals.QueryTexts.GetString(741581342)
