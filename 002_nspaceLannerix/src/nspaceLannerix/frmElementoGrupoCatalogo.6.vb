@@ -480,7 +480,7 @@ Partial Public Class frmElementoGrupoCatalogo
                     DataLayer.DL_General.recuperarCondicionados(l_arrayOpciones, alLaminas, cadenaTextoClave, laPreguntas, lArPosiciones)
 
                     lint_cont_opciones = 0
-                    Dim boIn_in As Boolean = True
+                    Dim opcionVisible As Boolean = True
 
                     For Each elementoAcabado As Control In l_panelFlotante.Controls
 
@@ -506,7 +506,7 @@ Partial Public Class frmElementoGrupoCatalogo
                         ' header index. A name without "|" throws, and the exception only reaches
                         ' the log.
                         If lint_cont_opciones = CType(l_array_controlNombre(1), Double) Then
-                            boIn_in = CType(elementoAcabado, PanelAcabadoSel).m_mostrar
+                            opcionVisible = CType(elementoAcabado, PanelAcabadoSel).m_mostrar
                         End If
 
                         lint_cont_opciones += 1
@@ -559,23 +559,23 @@ Partial Public Class frmElementoGrupoCatalogo
                 End If
 
                 'Añadimos las piezas del grupo seleccionado al despiece
-                Dim l_elemetno As Object
-                For Each l_elemetno In CType(sender, ListView).Items(CType(sender, ListView).SelectedIndices(0)).Tag
+                Dim l_pieza As Object
+                For Each l_pieza In CType(sender, ListView).Items(CType(sender, ListView).SelectedIndices(0)).Tag
 
                     ' Only the first piece fills the image, reference and size labels.
                     If l_bInfo Then
-                        l_ucGrupo.PboxImagen.Image = CType(l_elemetno, PanelAcabadoSel).m_imagen_parte
-                        l_ucGrupo.LblRef.Text = CType(l_elemetno, PanelAcabadoSel).m_ref
-                        l_ucGrupo.LblAlto.Text = CType(l_elemetno, PanelAcabadoSel).m_alto
-                        l_ucGrupo.LblAncho.Text = CType(l_elemetno, PanelAcabadoSel).m_ancho
-                        l_ucGrupo.LblFondo.Text = CType(l_elemetno, PanelAcabadoSel).m_fondo
+                        l_ucGrupo.PboxImagen.Image = CType(l_pieza, PanelAcabadoSel).m_imagen_parte
+                        l_ucGrupo.LblRef.Text = CType(l_pieza, PanelAcabadoSel).m_ref
+                        l_ucGrupo.LblAlto.Text = CType(l_pieza, PanelAcabadoSel).m_alto
+                        l_ucGrupo.LblAncho.Text = CType(l_pieza, PanelAcabadoSel).m_ancho
+                        l_ucGrupo.LblFondo.Text = CType(l_pieza, PanelAcabadoSel).m_fondo
 
                         l_bInfo = False
                     End If
 
                     ' Adding a control to another parent removes it from its previous one, so
                     ' these panels move into the despiece rather than being copied.
-                    l_ucGrupo.flPanelDespiece.Controls.Add(CType(l_elemetno, Control))
+                    l_ucGrupo.flPanelDespiece.Controls.Add(CType(l_pieza, Control))
                 Next
             End If
         Catch ex As Exception
