@@ -139,27 +139,27 @@ Partial Public Class frmElementoGrupoCatalogo
                                 If linePositions.Item(nivel) <> row_contoller.Item("idel_emento") Then
                                     If nuevo_indice > 1 Then
 
-                                        Dim int_copia As Object = CreateDetailRow(row_contoller)
-                                        If int_copia IsNot Nothing Then
-                                            int_copia("num_lineas") = lineStyles(nivel)
-                                            int_copia("idel_emento") = linePositions(nivel)
+                                        Dim fila_copia As Object = CreateDetailRow(row_contoller)
+                                        If fila_copia IsNot Nothing Then
+                                            fila_copia("num_lineas") = lineStyles(nivel)
+                                            fila_copia("idel_emento") = linePositions(nivel)
 
                                             row_contoller.Item("alto") = lineOptions.Item(nivel).ToString.Replace("-", "").Trim
                                             ' The suffix is the 1-based piece number, padded to
                                             ' three digits: nivel 0 gives "-001" and nivel 11
                                             ' gives "-012".
-                                            int_copia("ref_mate") = rFilas(0).Item("ref_mate") & "-" & CType(nivel + 1, String).PadLeft(3, "0")
-                                            int_copia("pk_ide_control_presupuesto") = row_contoller.Item("pk_ide_control_presupuesto")
-                                            int_copia("ancho") = 1 * i_grupo
-                                            int_copia("ide_catalogo_materiales_4") = lineMaterials(nivel)
-                                            int_copia("cantidad") = row_contoller.Item("")
-                                            int_copia("cantidad_presupuestada") = linePrices(nivel)
-                                            int_copia("cantidad_facturada") = linePrices(nivel)
-                                            int_copia("ide_filas_orden") = linePrices(nivel)
-                                            int_copia("") = linePrices(nivel)
+                                            fila_copia("ref_mate") = rFilas(0).Item("ref_mate") & "-" & CType(nivel + 1, String).PadLeft(3, "0")
+                                            fila_copia("pk_ide_control_presupuesto") = row_contoller.Item("pk_ide_control_presupuesto")
+                                            fila_copia("ancho") = 1 * i_grupo
+                                            fila_copia("ide_catalogo_materiales_4") = lineMaterials(nivel)
+                                            fila_copia("cantidad") = row_contoller.Item("")
+                                            fila_copia("cantidad_presupuestada") = linePrices(nivel)
+                                            fila_copia("cantidad_facturada") = linePrices(nivel)
+                                            fila_copia("ide_filas_orden") = linePrices(nivel)
+                                            fila_copia("") = linePrices(nivel)
                                             ' The index is an absolute position in the table, not
                                             ' an offset from row_contoller.
-                                            SharedState.gg_dsLineasDetalle.Tables("Controles_Presupuestos").Rows.InsertAt(int_copia, nivel + 1)
+                                            SharedState.gg_dsLineasDetalle.Tables("Controles_Presupuestos").Rows.InsertAt(fila_copia, nivel + 1)
                                         End If
                                         ' This runs even when no copy was created.
                                         row_contoller.Item("num_lineas") = 1 * i_grupo
