@@ -296,8 +296,8 @@ Partial Public Class frmGestionPedidosFabrica
                     ' because both only read the row.
                     id = IIf(myRowElem.Item(CAMPO_ELEMENTOS_ID) Is DBNull.Value, "-", myRowElem.Item(CAMPO_ELEMENTOS_ID))
 
-                    ' While _customerName is still -1, it takes the id of the first line read.
-                    If _customerName = -1 Then _customerName = id
+                    ' While _selectedLineKey is still -1, it takes the id of the first line read.
+                    If _selectedLineKey = -1 Then _selectedLineKey = id
 
                     id_pedido = IIf(myRowElem.Item(CAMPO_ELEMENTOS_ID_PEDIDO) Is DBNull.Value, 0, myRowElem.Item(CAMPO_ELEMENTOS_ID_PEDIDO))
                     codigo_catalogo = IIf(myRowElem.Item(CAMPO_ELEMENTOS_CODIGO_CATALOGO) Is DBNull.Value, "", myRowElem.Item(CAMPO_ELEMENTOS_CODIGO_CATALOGO))

@@ -81,14 +81,14 @@ Namespace nspaceLannerix
         Private Sub RememberReferenceText(ByVal sender As System.Object, ByVal e As System.EventArgs)
             _savedReferenceText = TxtRefPed.Text
         End Sub
-        Private Sub RememberDescriptionText(ByVal sender As System.Object, ByVal e As System.EventArgs)
-            _labelText = TxtResumen.Text
+        Private Sub RememberSummaryText(ByVal sender As System.Object, ByVal e As System.EventArgs)
+            _savedSummaryText = TxtResumen.Text
         End Sub
-        Private Sub RememberQuantityText(ByVal sender As System.Object, ByVal e As System.EventArgs)
-            _captionText = Me.TxtObs.Text
+        Private Sub RememberObservationsText(ByVal sender As System.Object, ByVal e As System.EventArgs)
+            _savedObservationsText = Me.TxtObs.Text
         End Sub
-        Private Sub RememberPriceText(ByVal sender As System.Object, ByVal e As System.EventArgs)
-            _messageText = TxtCompromiso.Text
+        Private Sub RememberCommitmentText(ByVal sender As System.Object, ByVal e As System.EventArgs)
+            _savedCommitmentText = TxtCompromiso.Text
         End Sub
 
         'Al salir del campo
@@ -166,25 +166,25 @@ Namespace nspaceLannerix
                         AddHandler TxtRefPed.GotFocus, AddressOf RememberReferenceText
                     Case "t_num_pedido"
                         If _isDirty Then
-                            TxtResumen.Text = _labelText
+                            TxtResumen.Text = _savedSummaryText
                             Exit Sub
                         End If
                         sql = "ref_cliente=?"
-                        sql_antes = _labelText
+                        sql_antes = _savedSummaryText
                     Case "t_proveedor"
                         If _isDirty Then
-                            Me.TxtObs.Text = _captionText
+                            Me.TxtObs.Text = _savedObservationsText
                             Exit Sub
                         End If
                         sql = "doc_cliente=?"
-                        sql_antes = _captionText
+                        sql_antes = _savedObservationsText
                     Case "t_ref_proveedor"
                         If _isDirty Then
-                            TxtCompromiso.Text = _messageText
+                            TxtCompromiso.Text = _savedCommitmentText
                             Exit Sub
                         End If
                         sql = "ref_proveedor=?"
-                        sql_antes = _messageText
+                        sql_antes = _savedCommitmentText
                 End Select
                 ' Writes only when the text differs from the value saved on focus. The update sets
                 ' the field on every line of the order, not a single line.

@@ -10,13 +10,13 @@ Partial Public Class frmGestionPedidosFabrica
     ''' <summary>
     ''' Handles a click on any part of an order line. The steps run in this order. First the four
     ''' line globals are cleared. Then the previously selected line, found by name as
-    ''' TableLayoutPanel1.Controls(_customerName), gets its base colour back and its element icon
+    ''' TableLayoutPanel1.Controls(_selectedLineKey), gets its base colour back and its element icon
     ''' hidden. Next the clicked line and the value about to be edited are captured. The new line is
     ''' then marked and its key and child index stored. Last, the move-up and move-down buttons are
-    ''' set. State carried between calls: _customerName keys the selected top-level line.
-    ''' _observation keys the selected group inside a composition. _copyCount is the number of the
+    ''' set. State carried between calls: _selectedLineKey keys the selected top-level line.
+    ''' _selectedGroupKey keys the selected group inside a composition. _selectedGroupElementId is the number of the
     ''' selected element inside a group. _childIndex is the line's position in TableLayoutPanel1.
-    ''' This method sets _isReadOnly to True only when an element of group is selected.
+    ''' This method sets _groupElementSelected to True only when an element of group is selected.
     ''' </summary>
     Friend Sub HighlightSelectedRow(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
@@ -30,17 +30,17 @@ Partial Public Class frmGestionPedidosFabrica
 
             ' The string indexer returns Nothing when no child has that name, for example after
             ' the previously selected line was removed. Nothing is restored then.
-            If Not Me.TableLayoutPanel1.Controls(_customerName) Is Nothing Then ' línea seleccionada - no nula
+            If Not Me.TableLayoutPanel1.Controls(_selectedLineKey) Is Nothing Then ' línea seleccionada - no nula
                 ' A key made of the composition type name plus "comun" is a mode, not a line name.
                 ' The restore is skipped, and only a click on a composition's picture box is
                 ' handled, in the ElseIf branch below.
-                If _customerName <> CStr(cTablas.clDetCompoPedidos) + "comun" Then
-                    ' Within this method _isReadOnly becomes True only after an element inside a
+                If _selectedLineKey <> CStr(cTablas.clDetCompoPedidos) + "comun" Then
+                    ' Within this method _groupElementSelected becomes True only after an element inside a
                     ' group was selected. This path therefore runs when the previous selection was
                     ' such an element: it restores by the clicked control's type and hides the
                     ' element's compo_id icon. Otherwise the Else branch restores the previous
                     ' line by its own type, whatever was clicked.
-                    If _isReadOnly = True Then ' se ha hecho click en la fila - no es un mousedown desde el programa
+                    If _groupElementSelected = True Then ' se ha hecho click en la fila - no es un mousedown desde el programa
                         ' The match is on the short type name against cTablas constants. Each Case
                         ' then casts sender to the class it expects. A matching name on another
                         ' class throws, and the call ends in the Catch.
@@ -54,23 +54,23 @@ Partial Public Class frmGestionPedidosFabrica
                                         ' step. Everything else in this Case works on the previous
                                         ' line.
                                         g_ldElementosPedidos = CType(CType(sender, TextBox).Parent, LineaDetalleElementosPedidos)
-                                        If Me.TableLayoutPanel1.Controls(_customerName).GetType.Name = cTablas.clDetGrupos Then
-                                            CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
+                                        If Me.TableLayoutPanel1.Controls(_selectedLineKey).GetType.Name = cTablas.clDetGrupos Then
+                                            CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
                                             ' si estaba marcado el icono de compo_id, lo hace desaparecer porque
                                             ' el restaurar color fila solo funciona en el texbox forecolor
                                             ' y no en el picturebox
-                                            If Not IsNothing(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount))) Then
+                                            If Not IsNothing(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId))) Then
                                                 ' The name lookup can return any kind of control, so
                                                 ' the type test guards the cast to
                                                 ' LineaDetalleElementosGruposPedidos below.
-                                                If CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)).GetType.Name = cTablas.clDetElementosGrupos Then
+                                                If CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)).GetType.Name = cTablas.clDetElementosGrupos Then
                                                     ' si hay un elemento de grupo seleccionado
                                                     ' compo_id = 1 (en el mousedown anterior)
-                                                    CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
+                                                    CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
                                                     ' The image is cleared as well as hidden. The
                                                     ' selection step assigns ImageList2.Images(0) again
                                                     ' whenever it shows the icon.
-                                                    CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
+                                                    CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
                                                 End If
                                             End If
 
@@ -79,7 +79,7 @@ Partial Public Class frmGestionPedidosFabrica
                                             ' take their parent's colour. A group needs one level:
                                             ' panels of type pnElementosPedidos, their
                                             ' pnGruposPedidos children, and the controls in those.
-                                            For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).Controls ' para cada objeto de la colección
+                                            For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).Controls ' para cada objeto de la colección
                                                 If pnl.GetType.Name = cTablas.pnElementosPedidos Then
                                                     For Each tlp As Control In pnl.Controls
                                                         If tlp.GetType.Name = cTablas.pnGruposPedidos Then
@@ -99,31 +99,31 @@ Partial Public Class frmGestionPedidosFabrica
                                             Exit Select
                                         End If
                                         ' A previous composition is reset in two parts: the group
-                                        ' named _observation inside its TableLayoutPanel2, then
+                                        ' named _selectedGroupKey inside its TableLayoutPanel2, then
                                         ' the nested walk below.
-                                        If Me.TableLayoutPanel1.Controls(_customerName).GetType.Name = cTablas.clDetCompoPedidos Then
-                                            CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_compo
-                                            ' _observation must name a group in this composition's
+                                        If Me.TableLayoutPanel1.Controls(_selectedLineKey).GetType.Name = cTablas.clDetCompoPedidos Then
+                                            CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_compo
+                                            ' _selectedGroupKey must name a group in this composition's
                                             ' TableLayoutPanel2, because the result is cast to
                                             ' LineaDetalleGruposPedidos before FooterLayout is
                                             ' read.
-                                            If Not IsNothing(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount))) Then
-                                                If CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)).GetType.Name = cTablas.clDetElementosGrupos Then
+                                            If Not IsNothing(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId))) Then
+                                                If CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)).GetType.Name = cTablas.clDetElementosGrupos Then
                                                     ' si hay un elemento de grupo seleccionado
                                                     ' compo_id = 1 (en el mousedown anterior)
-                                                    CType(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
-                                                    CType(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
+                                                    CType(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
+                                                    CType(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
                                                 End If
                                                 ' The inner group gets the composition colour, not
                                                 ' the group colour.
-                                                CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).BackColor = gg_color_fila_compo
+                                                CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).BackColor = gg_color_fila_compo
                                                 ' A composition nests group rows. Each fila found
                                                 ' under pnGruposPedidos is itself a group line, so
                                                 ' its own pnElementosPedidos and pnGruposPedidos
                                                 ' levels are walked again. Only this two-level walk
                                                 ' reaches the controls painted when the composition
                                                 ' was marked.
-                                                For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).Controls ' para cada objeto de la colección
+                                                For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).Controls ' para cada objeto de la colección
                                                     If pnl.GetType.Name = cTablas.pnElementosPedidos Then
                                                         For Each tlp As Control In pnl.Controls
                                                             If tlp.GetType.Name = cTablas.pnGruposPedidos Then
@@ -156,16 +156,16 @@ Partial Public Class frmGestionPedidosFabrica
                                         ' or composition; any other type is left unchanged. The
                                         ' same two resets repeat for each kind of clicked field
                                         ' below.
-                                        Select Case Me.TableLayoutPanel1.Controls(_customerName).GetType.Name
+                                        Select Case Me.TableLayoutPanel1.Controls(_selectedLineKey).GetType.Name
                                             Case cTablas.clDetGrupos
-                                                If Not IsNothing(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount))) Then
-                                                    If CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)).GetType.Name = cTablas.clDetElementosGrupos Then
-                                                        CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
-                                                        CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
+                                                If Not IsNothing(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId))) Then
+                                                    If CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)).GetType.Name = cTablas.clDetElementosGrupos Then
+                                                        CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
+                                                        CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
                                                     End If
                                                 End If
-                                                CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
-                                                For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).Controls
+                                                CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
+                                                For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).Controls
                                                     If pnl.GetType.Name = cTablas.pnElementosPedidos Then
                                                         For Each tlp As Control In pnl.Controls
                                                             If tlp.GetType.Name = cTablas.pnGruposPedidos Then
@@ -179,16 +179,16 @@ Partial Public Class frmGestionPedidosFabrica
                                                     End If
                                                 Next
                                             Case cTablas.clDetCompoPedidos
-                                                CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_compo
-                                                If Not IsNothing(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount))) Then
-                                                    If CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)).GetType.Name = cTablas.clDetElementosGrupos Then
+                                                CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_compo
+                                                If Not IsNothing(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId))) Then
+                                                    If CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)).GetType.Name = cTablas.clDetElementosGrupos Then
                                                         ' si hay un elemento de grupo seleccionado
                                                         ' compo_id = 1 (en el mousedown anterior)
-                                                        CType(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
-                                                        CType(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
+                                                        CType(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
+                                                        CType(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
                                                     End If
-                                                    CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_compo
-                                                    For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).Controls
+                                                    CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_compo
+                                                    For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).Controls
                                                         If pnl.GetType.Name = cTablas.pnElementosPedidos Then
                                                             For Each tlp As Control In pnl.Controls
                                                                 If tlp.GetType.Name = cTablas.pnGruposPedidos Then
@@ -219,16 +219,16 @@ Partial Public Class frmGestionPedidosFabrica
                                         ' The element is captured in g_ldElementosGruposPedidos,
                                         ' which the selection step tests last.
                                         g_ldElementosGruposPedidos = CType(CType(sender, TextBox).Parent, LineaDetalleElementosGruposPedidos)
-                                        Select Case Me.TableLayoutPanel1.Controls(_customerName).GetType.Name
+                                        Select Case Me.TableLayoutPanel1.Controls(_selectedLineKey).GetType.Name
                                             Case cTablas.clDetGrupos
-                                                If Not IsNothing(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount))) Then
-                                                    If CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)).GetType.Name = cTablas.clDetElementosGrupos Then
-                                                        CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
-                                                        CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
+                                                If Not IsNothing(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId))) Then
+                                                    If CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)).GetType.Name = cTablas.clDetElementosGrupos Then
+                                                        CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
+                                                        CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
                                                     End If
                                                 End If
-                                                CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
-                                                For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).Controls
+                                                CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
+                                                For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).Controls
                                                     If pnl.GetType.Name = cTablas.pnElementosPedidos Then
                                                         For Each tlp As Control In pnl.Controls
                                                             If tlp.GetType.Name = cTablas.pnGruposPedidos Then
@@ -242,15 +242,15 @@ Partial Public Class frmGestionPedidosFabrica
                                                     End If
                                                 Next
                                             Case cTablas.clDetCompoPedidos
-                                                ' Here the child named _copyCount is cast without a
+                                                ' Here the child named _selectedGroupElementId is cast without a
                                                 ' type test, so it must be a
                                                 ' LineaDetalleElementosGruposPedidos.
-                                                If Not IsNothing(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount))) Then
-                                                    CType(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
-                                                    CType(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
+                                                If Not IsNothing(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId))) Then
+                                                    CType(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
+                                                    CType(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
                                                 End If
-                                                CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_compo
-                                                For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).Controls
+                                                CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_compo
+                                                For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).Controls
                                                     If pnl.GetType.Name = cTablas.pnElementosPedidos Then
                                                         For Each tlp As Control In pnl.Controls
                                                             If tlp.GetType.Name = cTablas.pnGruposPedidos Then
@@ -282,16 +282,16 @@ Partial Public Class frmGestionPedidosFabrica
                                         ' A composition captured here is tested first by the
                                         ' selection step.
                                         g_ldCompoPedidos = CType(CType(sender, TextBox).Parent, LineaDetalleComposicionPedidos)
-                                        Select Case Me.TableLayoutPanel1.Controls(_customerName).GetType.Name
+                                        Select Case Me.TableLayoutPanel1.Controls(_selectedLineKey).GetType.Name
                                             Case cTablas.clDetGrupos
-                                                If Not IsNothing(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount))) Then
-                                                    If CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)).GetType.Name = cTablas.clDetElementosGrupos Then
-                                                        CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
-                                                        CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
+                                                If Not IsNothing(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId))) Then
+                                                    If CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)).GetType.Name = cTablas.clDetElementosGrupos Then
+                                                        CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
+                                                        CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
                                                     End If
                                                 End If
-                                                CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
-                                                For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).Controls
+                                                CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
+                                                For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).Controls
                                                     If pnl.GetType.Name = cTablas.pnElementosPedidos Then
                                                         For Each tlp As Control In pnl.Controls
                                                             If tlp.GetType.Name = cTablas.pnGruposPedidos Then
@@ -305,12 +305,12 @@ Partial Public Class frmGestionPedidosFabrica
                                                     End If
                                                 Next
                                             Case cTablas.clDetCompoPedidos
-                                                If Not IsNothing(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount))) Then
-                                                    CType(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
-                                                    CType(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
+                                                If Not IsNothing(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId))) Then
+                                                    CType(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
+                                                    CType(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
                                                 End If
-                                                CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_compo
-                                                For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).Controls
+                                                CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_compo
+                                                For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).Controls
                                                     If pnl.GetType.Name = cTablas.pnElementosPedidos Then
                                                         For Each tlp As Control In pnl.Controls
                                                             If tlp.GetType.Name = cTablas.pnGruposPedidos Then
@@ -342,23 +342,23 @@ Partial Public Class frmGestionPedidosFabrica
                                     ' line is reset first; the clicked line is found afterwards
                                     ' through Parent.Parent.
                                     Case cTablas.pnGruposPedidos
-                                        Select Case Me.TableLayoutPanel1.Controls(_customerName).GetType.Name
+                                        Select Case Me.TableLayoutPanel1.Controls(_selectedLineKey).GetType.Name
                                             Case cTablas.clDetGrupos
-                                                If Not IsNothing(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount))) Then
-                                                    If CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)).GetType.Name = cTablas.clDetElementosGrupos Then
-                                                        CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
-                                                        CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
+                                                If Not IsNothing(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId))) Then
+                                                    If CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)).GetType.Name = cTablas.clDetElementosGrupos Then
+                                                        CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
+                                                        CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
                                                     End If
                                                 End If
-                                                CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
+                                                CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
                                             Case cTablas.clDetCompoPedidos
-                                                If Not IsNothing(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount))) Then
-                                                    If CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)).GetType.Name = cTablas.clDetElementosGrupos Then
-                                                        CType(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
-                                                        CType(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
+                                                If Not IsNothing(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId))) Then
+                                                    If CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)).GetType.Name = cTablas.clDetElementosGrupos Then
+                                                        CType(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
+                                                        CType(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
                                                     End If
-                                                    CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_compo
-                                                    For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).Controls
+                                                    CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_compo
+                                                    For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).Controls
                                                         If pnl.GetType.Name = cTablas.pnElementosPedidos Then
                                                             For Each tlp As Control In pnl.Controls
                                                                 If tlp.GetType.Name = cTablas.pnGruposPedidos Then
@@ -421,31 +421,31 @@ Partial Public Class frmGestionPedidosFabrica
                                         ' without a type test, so this path requires the previous
                                         ' selection to be a group line. Any other line type makes
                                         ' the cast throw, and the rest of the call is skipped.
-                                        CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
+                                        CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
                                     Case cTablas.clDetGrupos
                                         g_ldGruposPedidos = CType(CType(sender, Button).Parent, LineaDetalleGruposPedidos)
-                                        Select Case Me.TableLayoutPanel1.Controls(_customerName).GetType.Name
+                                        Select Case Me.TableLayoutPanel1.Controls(_selectedLineKey).GetType.Name
                                             Case cTablas.clDetGrupos
-                                                If Not IsNothing(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount))) Then
-                                                    If CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)).GetType.Name = cTablas.clDetElementosGrupos Then
-                                                        CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
-                                                        CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
+                                                If Not IsNothing(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId))) Then
+                                                    If CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)).GetType.Name = cTablas.clDetElementosGrupos Then
+                                                        CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
+                                                        CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
                                                     End If
                                                 End If
-                                                CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
+                                                CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
                                             Case cTablas.clDetCompoPedidos
                                                 ' The outer composition is recoloured before its
                                                 ' inner group is looked up, so that colour is
                                                 ' restored even when the lookup finds no element.
-                                                CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_compo
-                                                If Not IsNothing(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount))) Then
-                                                    If CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)).GetType.Name = cTablas.clDetElementosGrupos Then
-                                                        CType(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
-                                                        CType(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
+                                                CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_compo
+                                                If Not IsNothing(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId))) Then
+                                                    If CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)).GetType.Name = cTablas.clDetElementosGrupos Then
+                                                        CType(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
+                                                        CType(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
                                                     End If
-                                                    CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).BackColor = gg_color_fila_compo
+                                                    CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).BackColor = gg_color_fila_compo
                                                 End If
-                                                For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).Controls
+                                                For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).Controls
                                                     If pnl.GetType.Name = cTablas.pnElementosPedidos Then
                                                         For Each tlp As Control In pnl.Controls
                                                             If tlp.GetType.Name = cTablas.pnGruposPedidos Then
@@ -482,28 +482,28 @@ Partial Public Class frmGestionPedidosFabrica
                                         g_ldElementosPedidos = CType(CType(sender, CheckBox).Parent, LineaDetalleElementosPedidos)
                                         ' As with the button on an item, the previous selection
                                         ' must be a group line here.
-                                        CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
+                                        CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
                                     Case cTablas.clDetGrupos
                                         g_ldGruposPedidos = CType(CType(sender, CheckBox).Parent, LineaDetalleGruposPedidos)
-                                        Select Case Me.TableLayoutPanel1.Controls(_customerName).GetType.Name
+                                        Select Case Me.TableLayoutPanel1.Controls(_selectedLineKey).GetType.Name
                                             Case cTablas.clDetGrupos
-                                                If Not IsNothing(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount))) Then
-                                                    If CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)).GetType.Name = cTablas.clDetElementosGrupos Then
-                                                        CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
-                                                        CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
+                                                If Not IsNothing(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId))) Then
+                                                    If CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)).GetType.Name = cTablas.clDetElementosGrupos Then
+                                                        CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
+                                                        CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
                                                     End If
                                                 End If
-                                                CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
+                                                CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
                                             Case cTablas.clDetCompoPedidos
-                                                CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_compo
-                                                If Not IsNothing(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount))) Then
-                                                    If CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)).GetType.Name = cTablas.clDetElementosGrupos Then
-                                                        CType(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
-                                                        CType(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
+                                                CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_compo
+                                                If Not IsNothing(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId))) Then
+                                                    If CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)).GetType.Name = cTablas.clDetElementosGrupos Then
+                                                        CType(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
+                                                        CType(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
                                                     End If
-                                                    CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).BackColor = gg_color_fila_compo
+                                                    CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).BackColor = gg_color_fila_compo
                                                 End If
-                                                For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).Controls
+                                                For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).Controls
                                                     If pnl.GetType.Name = cTablas.pnElementosPedidos Then
                                                         For Each tlp As Control In pnl.Controls
                                                             If tlp.GetType.Name = cTablas.pnGruposPedidos Then
@@ -544,27 +544,27 @@ Partial Public Class frmGestionPedidosFabrica
                                                 If g_ldGruposPedidos.compo.Trim.Length = 0 Then
                                                     ' si ha sido el mousedown sobre compo_id y estaba seleccionada el elemento de grupo
                                                     ' que se estaba haciendo click previamente
-                                                    If Not IsNothing(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount))) Then
-                                                        If CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)).GetType.Name = cTablas.clDetElementosGrupos Then
+                                                    If Not IsNothing(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId))) Then
+                                                        If CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)).GetType.Name = cTablas.clDetElementosGrupos Then
                                                             ' si hay un elemento de grupo seleccionado
                                                             ' compo_id = 1 (en el mousedown anterior)
-                                                            CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
-                                                            CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
+                                                            CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
+                                                            CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
                                                         End If
                                                     End If
-                                                    CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
+                                                    CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
                                                 Else
                                                     ' The previous line is cast to a composition and
                                                     ' must be one.
-                                                    CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_compo
-                                                    If Not IsNothing(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount))) Then
-                                                        If CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)).GetType.Name = cTablas.clDetElementosGrupos Then
-                                                            CType(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
-                                                            CType(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
+                                                    CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_compo
+                                                    If Not IsNothing(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId))) Then
+                                                        If CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)).GetType.Name = cTablas.clDetElementosGrupos Then
+                                                            CType(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
+                                                            CType(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
                                                         End If
-                                                        CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).BackColor = gg_color_fila_compo
+                                                        CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).BackColor = gg_color_fila_compo
                                                     End If
-                                                    For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).Controls
+                                                    For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).Controls
                                                         If pnl.GetType.Name = cTablas.pnElementosPedidos Then
                                                             For Each tlp As Control In pnl.Controls
                                                                 If tlp.GetType.Name = cTablas.pnGruposPedidos Then
@@ -592,15 +592,15 @@ Partial Public Class frmGestionPedidosFabrica
                                                     Next
                                                 End If
                                             Case cTablas.clDetCompoPedidos
-                                                CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_compo
-                                                If Not IsNothing(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount))) Then
-                                                    If CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)).GetType.Name = cTablas.clDetElementosGrupos Then
-                                                        CType(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
-                                                        CType(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
+                                                CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_compo
+                                                If Not IsNothing(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId))) Then
+                                                    If CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)).GetType.Name = cTablas.clDetElementosGrupos Then
+                                                        CType(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
+                                                        CType(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
                                                     End If
-                                                    CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).BackColor = gg_color_fila_compo
+                                                    CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).BackColor = gg_color_fila_compo
                                                 End If
-                                                For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).Controls
+                                                For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).Controls
                                                     If pnl.GetType.Name = cTablas.pnElementosPedidos Then
                                                         For Each tlp As Control In pnl.Controls
                                                             If tlp.GetType.Name = cTablas.pnGruposPedidos Then
@@ -634,72 +634,72 @@ Partial Public Class frmGestionPedidosFabrica
                                 Select Case CType(sender, PictureBox).Parent.GetType.Name ' grupos al que pertenece el pictureBox
                                     Case cTablas.clDetGrupos
                                         g_ldGruposPedidos = CType(CType(sender, PictureBox).Parent, LineaDetalleGruposPedidos)
-                                        Select Case Me.TableLayoutPanel1.Controls(_customerName).GetType.Name
+                                        Select Case Me.TableLayoutPanel1.Controls(_selectedLineKey).GetType.Name
                                             Case cTablas.clDetGrupos
-                                                If Not IsNothing(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount))) Then
-                                                    If CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)).GetType.Name = cTablas.clDetElementosGrupos Then
-                                                        CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
-                                                        CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
+                                                If Not IsNothing(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId))) Then
+                                                    If CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)).GetType.Name = cTablas.clDetElementosGrupos Then
+                                                        CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
+                                                        CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
                                                     End If
                                                 End If
-                                                CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
+                                                CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
                                             Case cTablas.clDetCompoPedidos
-                                                CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_grupos
-                                                If Not IsNothing(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount))) Then
-                                                    If CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)).GetType.Name = cTablas.clDetElementosGrupos Then
-                                                        CType(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
-                                                        CType(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
+                                                CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_grupos
+                                                If Not IsNothing(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId))) Then
+                                                    If CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)).GetType.Name = cTablas.clDetElementosGrupos Then
+                                                        CType(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
+                                                        CType(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
                                                     End If
-                                                    CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
+                                                    CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
                                                 End If
                                         End Select
                                     Case cTablas.clDetCompoPedidos ' código de composición
                                         g_ldCompoPedidos = CType(CType(sender, PictureBox).Parent, LineaDetalleComposicionPedidos)
                                         ' The composition is only captured. The previous line is
                                         ' cast to a group, as in the item cases, and must be one.
-                                        CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
+                                        CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
                                 End Select
 
                             ' Here sender is a line control itself rather than a field on it.
                             Case cTablas.clDetElementosPedidos
                                 g_ldElementosPedidos = CType(sender, LineaDetalleElementosPedidos)
                                 ' The previous line must be a group line here as well.
-                                CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
+                                CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
 
                             Case cTablas.clDetGrupos
                                 g_ldGruposPedidos = CType(sender, LineaDetalleGruposPedidos)
                                 ' The clicked group's own element icon is hidden first, then the
                                 ' previous line's. When both are the same line, the second step
                                 ' repeats the first.
-                                If Not IsNothing(g_ldGruposPedidos.FooterLayout.Controls(CStr(_copyCount))) Then
-                                    If CType(sender, LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)).GetType.Name = cTablas.clDetElementosGrupos Then
+                                If Not IsNothing(g_ldGruposPedidos.FooterLayout.Controls(CStr(_selectedGroupElementId))) Then
+                                    If CType(sender, LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)).GetType.Name = cTablas.clDetElementosGrupos Then
                                         ' si hay un elemento de grupo seleccionado
                                         ' compo_id = 1 (en el mousedown anterior)
-                                        CType(CType(sender, LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
-                                        CType(CType(sender, LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
+                                        CType(CType(sender, LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
+                                        CType(CType(sender, LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
                                     End If
                                 End If
-                                Select Case Me.TableLayoutPanel1.Controls(_customerName).GetType.Name
+                                Select Case Me.TableLayoutPanel1.Controls(_selectedLineKey).GetType.Name
                                     Case cTablas.clDetGrupos
-                                        CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
-                                        If Not IsNothing(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount))) Then
-                                            If CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)).GetType.Name = cTablas.clDetElementosGrupos Then
-                                                CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
-                                                CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
+                                        CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
+                                        If Not IsNothing(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId))) Then
+                                            If CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)).GetType.Name = cTablas.clDetElementosGrupos Then
+                                                CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
+                                                CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
                                             End If
                                         End If
 
                                     Case cTablas.clDetCompoPedidos
-                                        CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_compo
-                                        If Not IsNothing(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount))) Then
-                                            If CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)).GetType.Name = cTablas.clDetElementosGrupos Then
+                                        CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_compo
+                                        If Not IsNothing(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId))) Then
+                                            If CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)).GetType.Name = cTablas.clDetElementosGrupos Then
                                                 ' si hay un elemento de grupo seleccionado
                                                 ' compo_id = 1 (en el mousedown anterior)
-                                                CType(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
-                                                CType(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
+                                                CType(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
+                                                CType(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
                                             End If
-                                            CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_compo
-                                            For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).Controls
+                                            CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_compo
+                                            For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).Controls
                                                 If pnl.GetType.Name = cTablas.pnElementosPedidos Then
                                                     For Each tlp As Control In pnl.Controls
                                                         If tlp.GetType.Name = cTablas.pnGruposPedidos Then
@@ -732,23 +732,23 @@ Partial Public Class frmGestionPedidosFabrica
                             ' reset here. The composition is captured in the second pass, by its
                             ' type name.
                             Case cTablas.clDetCompoPedidos
-                                Select Case Me.TableLayoutPanel1.Controls(_customerName).GetType.Name
+                                Select Case Me.TableLayoutPanel1.Controls(_selectedLineKey).GetType.Name
                                     Case cTablas.clDetGrupos
-                                        If Not IsNothing(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount))) Then
-                                            If CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)).GetType.Name = cTablas.clDetElementosGrupos Then
-                                                CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
-                                                CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
+                                        If Not IsNothing(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId))) Then
+                                            If CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)).GetType.Name = cTablas.clDetElementosGrupos Then
+                                                CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
+                                                CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
                                             End If
                                         End If
-                                        CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
+                                        CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
                                     Case cTablas.clDetCompoPedidos
-                                        If Not IsNothing(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount))) Then
-                                            If CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)).GetType.Name = cTablas.clDetElementosGrupos Then
-                                                CType(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
-                                                CType(CType(CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_observation), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_copyCount)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
+                                        If Not IsNothing(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId))) Then
+                                            If CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)).GetType.Name = cTablas.clDetElementosGrupos Then
+                                                CType(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Visible = False
+                                                CType(CType(CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).TableLayoutPanel2.Controls(_selectedGroupKey), LineaDetalleGruposPedidos).FooterLayout.Controls(CStr(_selectedGroupElementId)), LineaDetalleElementosGruposPedidos).compo_id.Image = Nothing
                                             End If
-                                            CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_compo
-                                            For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).Controls
+                                            CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_compo
+                                            For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).Controls
                                                 If pnl.GetType.Name = cTablas.pnElementosPedidos Then
                                                     For Each tlp As Control In pnl.Controls
                                                         If tlp.GetType.Name = cTablas.pnGruposPedidos Then
@@ -781,10 +781,10 @@ Partial Public Class frmGestionPedidosFabrica
                         ' The previous selection was a whole line, so it is restored by its own
                         ' type, whatever was clicked. Items are reset at the top level only;
                         ' groups and compositions need the nested walks.
-                        Select Case Me.TableLayoutPanel1.Controls(_customerName).GetType.Name
+                        Select Case Me.TableLayoutPanel1.Controls(_selectedLineKey).GetType.Name
                             Case cTablas.clDetGrupos
-                                CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
-                                For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos).Controls ' para cada objeto de la colección
+                                CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).BackColor = gg_color_fila_grupos
+                                For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos).Controls ' para cada objeto de la colección
                                     If pnl.GetType.Name = cTablas.pnElementosPedidos Then
                                         For Each tlp As Control In pnl.Controls
                                             If tlp.GetType.Name = cTablas.pnGruposPedidos Then
@@ -799,12 +799,12 @@ Partial Public Class frmGestionPedidosFabrica
                                 Next
                             Case cTablas.clDetElementosPedidos
                                 ' Items have no nested panels to reset.
-                                CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleElementosPedidos).BackColor = gg_color_fila_elementos
+                                CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleElementosPedidos).BackColor = gg_color_fila_elementos
                             Case cTablas.clDetElementosGrupos
-                                CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleElementosPedidos).BackColor = gg_color_fila_grupos
+                                CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleElementosPedidos).BackColor = gg_color_fila_grupos
                             Case cTablas.clDetCompoPedidos
-                                CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_compo
-                                For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).Controls ' para cada objeto de la colección
+                                CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_compo
+                                For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).Controls ' para cada objeto de la colección
                                     If pnl.GetType.Name = cTablas.pnElementosPedidos Then
                                         For Each tlp As Control In pnl.Controls
                                             If tlp.GetType.Name = cTablas.pnGruposPedidos Then
@@ -832,12 +832,12 @@ Partial Public Class frmGestionPedidosFabrica
                                 Next
                         End Select
                     End If
-                ElseIf _customerName = CStr(cTablas.clDetCompoPedidos) + "comun" Then ' comprueba si el mousedown ha sido sobre el código de compo
+                ElseIf _selectedLineKey = CStr(cTablas.clDetCompoPedidos) + "comun" Then ' comprueba si el mousedown ha sido sobre el código de compo
                     ' Only a composition's picture box is handled in this mode. The composition
                     ' and every control in its TableLayoutPanel2 get the marked colour directly.
                     ' The selection step then still runs for that composition. Because its
                     ' BackColor is already the marked colour, the nested walk there is skipped.
-                    ' _customerName is replaced by the composition's id, so the mode lasts for one
+                    ' _selectedLineKey is replaced by the composition's id, so the mode lasts for one
                     ' click.
                     Select Case sender.GetType.Name
                         Case cTablas.pb_DetPedidoOfertado
@@ -857,13 +857,13 @@ Partial Public Class frmGestionPedidosFabrica
             End If
 
             ' This is a second pass over sender. The block above captures the clicked line only
-            ' when a previous line exists, the comun mode is off and _isReadOnly is True. This
+            ' when a previous line exists, the comun mode is off and _groupElementSelected is True. This
             ' pass runs on every call, so the selection step always sees the clicked line. It is
             ' also where the value being edited is recorded.
-            Dim g_ldGeneralPedidos As String
-            g_ldGeneralPedidos = sender.GetType.Name
+            Dim senderType As String
+            senderType = sender.GetType.Name
 
-            If g_ldGeneralPedidos = cTablas.tbDetNumPedidos Then
+            If senderType = cTablas.tbDetNumPedidos Then
                 Select Case CType(sender, TextBox).Parent.GetType.Name
                     Case cTablas.clDetCompoPedidos
                         g_ldCompoPedidos = CType(CType(sender, TextBox).Parent, LineaDetalleComposicionPedidos)
@@ -889,12 +889,12 @@ Partial Public Class frmGestionPedidosFabrica
                                     ' "2.5" gives 2 and "3.5" gives 4. A number outside the
                                     ' Integer range throws OverflowException; the Catch logs it
                                     ' and the selection step does not run.
-                                    _sequence = CInt(CType(sender, TextBox).Text)
+                                    _groupOrder = CInt(CType(sender, TextBox).Text)
                                 Else
-                                    _sequence = 0
+                                    _groupOrder = 0
                                 End If
                             Else
-                                _sequence = 0
+                                _groupOrder = 0
                             End If
                         End If
                         If CType(sender, TextBox).Name = cTablas.tbDetUds Then
@@ -903,26 +903,26 @@ Partial Public Class frmGestionPedidosFabrica
                                 If IsNumeric(CType(sender, TextBox).Text) Then
                                     ' CDbl keeps the fraction, so "2.5" stays 2.5. Empty or
                                     ' non-numeric text gives 0.
-                                    _amount = CDbl(CType(sender, TextBox).Text)
+                                    _groupUnits = CDbl(CType(sender, TextBox).Text)
                                 Else
-                                    _amount = 0
+                                    _groupUnits = 0
                                 End If
                             Else
-                                _amount = 0
+                                _groupUnits = 0
                             End If
                         End If
                         If CType(sender, TextBox).Name = cTablas.tbDetPosicion Then
                             If CType(sender, TextBox).Text.Trim.Length > 0 Then
                                 ' comprueba que es un número
                                 If IsNumeric(CType(sender, TextBox).Text) Then
-                                    ' This uses the same conversion as _sequence: halves round to
+                                    ' This uses the same conversion as _groupOrder: halves round to
                                     ' even, and out-of-range input ends the call in the Catch.
-                                    _sequenceIndex = CInt(CType(sender, TextBox).Text)
+                                    _groupPosition = CInt(CType(sender, TextBox).Text)
                                 Else
-                                    _sequenceIndex = 0
+                                    _groupPosition = 0
                                 End If
                             Else
-                                _sequenceIndex = 0
+                                _groupPosition = 0
                             End If
                         End If
                     Case cTablas.clDetElementosGrupos
@@ -939,50 +939,50 @@ Partial Public Class frmGestionPedidosFabrica
                                 If CType(sender, TextBox).Text.Trim.Length > 0 Then
                                     ' comprueba que es un número
                                     If IsNumeric(CType(sender, TextBox).Text) Then
-                                        _sequence = CInt(CType(sender, TextBox).Text)
+                                        _groupOrder = CInt(CType(sender, TextBox).Text)
                                     Else
-                                        _sequence = 0
+                                        _groupOrder = 0
                                     End If
                                 Else
-                                    _sequence = 0
+                                    _groupOrder = 0
                                 End If
                             End If
                             If CType(sender, TextBox).Name = cTablas.tbDetUds Then
                                 If CType(sender, TextBox).Text.Trim.Length > 0 Then
                                     ' comprueba que es un número
                                     If IsNumeric(CType(sender, TextBox).Text) Then
-                                        _amount = CDbl(CType(sender, TextBox).Text)
+                                        _groupUnits = CDbl(CType(sender, TextBox).Text)
                                     Else
-                                        _amount = 0
+                                        _groupUnits = 0
                                     End If
                                 Else
-                                    _amount = 0
+                                    _groupUnits = 0
                                 End If
                             End If
                             If CType(sender, TextBox).Name = cTablas.tbDetPosicion Then
                                 If CType(sender, TextBox).Text.Trim.Length > 0 Then
                                     ' comprueba que es un número
                                     If IsNumeric(CType(sender, TextBox).Text) Then
-                                        _sequenceIndex = CInt(CType(sender, TextBox).Text)
+                                        _groupPosition = CInt(CType(sender, TextBox).Text)
                                     Else
-                                        _sequenceIndex = 0
+                                        _groupPosition = 0
                                     End If
                                 Else
-                                    _sequenceIndex = 0
+                                    _groupPosition = 0
                                 End If
                             End If
                         ElseIf CType(sender, TextBox).Parent.Parent.GetType.Name = cTablas.clDetElementosGrupos Then
                             g_ldElementosGruposPedidos = CType(CType(sender, TextBox).Parent.Parent, LineaDetalleElementosGruposPedidos)
                         End If
                 End Select
-            ElseIf g_ldGeneralPedidos = cTablas.bt_DetNumPedidos Then
+            ElseIf senderType = cTablas.bt_DetNumPedidos Then
                 Select Case CType(sender, Button).Parent.GetType.Name
                     Case cTablas.clDetElementosPedidos
                         g_ldElementosPedidos = CType(CType(sender, Button).Parent, LineaDetalleElementosPedidos)
                     Case cTablas.clDetGrupos
                         g_ldGruposPedidos = CType(CType(sender, Button).Parent, LineaDetalleGruposPedidos)
                 End Select
-            ElseIf g_ldGeneralPedidos = cTablas.ch_DetPedidoOfertado Then
+            ElseIf senderType = cTablas.ch_DetPedidoOfertado Then
                 ' Check boxes on a panel resolve the line through Parent.Parent; only items and
                 ' groups are recognised there.
                 Select Case CType(sender, CheckBox).Parent.GetType.Name
@@ -1001,7 +1001,7 @@ Partial Public Class frmGestionPedidosFabrica
                         g_ldCompoPedidos = CType(CType(sender, CheckBox).Parent, LineaDetalleComposicionPedidos)
                 End Select
 
-            ElseIf g_ldGeneralPedidos = cTablas.pb_DetPedidoOfertado Then
+            ElseIf senderType = cTablas.pb_DetPedidoOfertado Then
 
                 Select Case CType(sender, PictureBox).Parent.GetType.Name ' grupos al que pertenece el pictureBox
                     Case cTablas.clDetGrupos
@@ -1009,12 +1009,12 @@ Partial Public Class frmGestionPedidosFabrica
                     Case cTablas.clDetCompoPedidos ' código de composición
                         g_ldCompoPedidos = CType(CType(sender, PictureBox).Parent, LineaDetalleComposicionPedidos)
                 End Select
-            ElseIf g_ldGeneralPedidos = cTablas.clDetElementosPedidos Then
+            ElseIf senderType = cTablas.clDetElementosPedidos Then
                 ' The line itself was clicked.
                 g_ldElementosPedidos = CType(sender, LineaDetalleElementosPedidos)
-            ElseIf g_ldGeneralPedidos = cTablas.clDetGrupos Then
+            ElseIf senderType = cTablas.clDetGrupos Then
                 g_ldGruposPedidos = CType(sender, LineaDetalleGruposPedidos)
-            ElseIf g_ldGeneralPedidos = cTablas.clDetCompoPedidos Then
+            ElseIf senderType = cTablas.clDetCompoPedidos Then
                 g_ldCompoPedidos = CType(sender, LineaDetalleComposicionPedidos)
             End If
 
@@ -1024,10 +1024,10 @@ Partial Public Class frmGestionPedidosFabrica
             ' follow the previous _childIndex.
             If Not g_ldCompoPedidos Is Nothing Then
 
-                ' Selecting a whole line sets _isReadOnly to False, so the next call restores by
+                ' Selecting a whole line sets _groupElementSelected to False, so the next call restores by
                 ' this line's own type.
-                _isReadOnly = False
-                _copyCount = 0 ' se asigna cero para eliminar la linea_interna de grupo seleccionada como marcada
+                _groupElementSelected = False
+                _selectedGroupElementId = 0 ' se asigna cero para eliminar la linea_interna de grupo seleccionada como marcada
                 ' grabamos el color de dicha linea
                 Dim colorFila As Color
                 colorFila = g_ldCompoPedidos.BackColor
@@ -1066,16 +1066,16 @@ Partial Public Class frmGestionPedidosFabrica
                     Next
                 End If
 
-                ' The next call finds this line with TableLayoutPanel1.Controls(_customerName),
+                ' The next call finds this line with TableLayoutPanel1.Controls(_selectedLineKey),
                 ' which matches on Name. A line's Name must therefore equal its id, or its colour
                 ' is never restored.
-                _customerName = g_ldCompoPedidos.id
+                _selectedLineKey = g_ldCompoPedidos.id
                 ' guardo la posición en el array de controles de la primera línea del objeto seleccionado (posición arbitraria)
                 ' la posición varía, aunque sea el mismo control, por eso se debe actualizar
                 If TableLayoutPanel1.Controls.Count > 0 Then _childIndex = Me.TableLayoutPanel1.Controls.GetChildIndex(CType(g_ldCompoPedidos, Control))
             ElseIf Not g_ldElementosPedidos Is Nothing Then
-                _isReadOnly = False
-                _copyCount = 0
+                _groupElementSelected = False
+                _selectedGroupElementId = 0
                 ' compo empty means a standalone item. Otherwise the item sits inside a
                 ' composition, and the composition is what gets selected.
                 If g_ldElementosPedidos.compo.Trim.Length = 0 Then ' si no es composicion
@@ -1095,22 +1095,22 @@ Partial Public Class frmGestionPedidosFabrica
 
                     ' If the same line is clicked again, the method leaves without touching the
                     ' buttons. They keep the state set when the line was first selected.
-                    If _customerName = CType(g_ldElementosPedidos, LineaDetalleElementosPedidos).id Then Exit Sub ' si es la misma línea
+                    If _selectedLineKey = CType(g_ldElementosPedidos, LineaDetalleElementosPedidos).id Then Exit Sub ' si es la misma línea
 
-                    _customerName = CType(g_ldElementosPedidos, LineaDetalleElementosPedidos).id
+                    _selectedLineKey = CType(g_ldElementosPedidos, LineaDetalleElementosPedidos).id
                 Else
                     ' The item sits three containers deep in its composition. The composition
-                    ' becomes the selected top-level line, and the item's id goes to _observation.
+                    ' becomes the selected top-level line, and the item's id goes to _selectedGroupKey.
                     g_ldCompoPedidos = CType(g_ldElementosPedidos.Parent.Parent.Parent, LineaDetalleComposicionPedidos)
-                    _customerName = CType(g_ldCompoPedidos, LineaDetalleComposicionPedidos).id
+                    _selectedLineKey = CType(g_ldCompoPedidos, LineaDetalleComposicionPedidos).id
                     ' The composition is marked without checking its current colour, unlike a
                     ' standalone line.
-                    CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_marcada
+                    CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_marcada
                     ' The index is taken from the composition, not the item, so the button state
                     ' follows the composition's position.
                     _childIndex = Me.TableLayoutPanel1.Controls.GetChildIndex(CType(g_ldCompoPedidos, Control))
-                    _observation = g_ldElementosPedidos.id ' ponemos la linea de grupo seleccionada (esto solo pasa desde un grupo compo)
-                    For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).Controls
+                    _selectedGroupKey = g_ldElementosPedidos.id ' ponemos la linea de grupo seleccionada (esto solo pasa desde un grupo compo)
+                    For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).Controls
                         If pnl.GetType.Name = cTablas.pnElementosPedidos Then
                             For Each tlp As Control In pnl.Controls
                                 If tlp.GetType.Name = cTablas.pnGruposPedidos Then
@@ -1136,10 +1136,10 @@ Partial Public Class frmGestionPedidosFabrica
                     Next
                 End If
             ElseIf Not g_ldGruposPedidos Is Nothing Then 'Es un Grupo
-                _isReadOnly = False
-                _copyCount = 0 ' se asigna cero para eliminar la linea_interna de grupo seleccionada como marcada
+                _groupElementSelected = False
+                _selectedGroupElementId = 0 ' se asigna cero para eliminar la linea_interna de grupo seleccionada como marcada
                 ' This is the same split as for items. A group inside a composition selects the
-                ' composition and keeps the group's id in _observation. The next restore uses that
+                ' composition and keeps the group's id in _selectedGroupKey. The next restore uses that
                 ' id to find the group in TableLayoutPanel2.
                 If g_ldGruposPedidos.compo.Trim.Length = 0 Then ' si no es composicion
                     ' grabamos el color de dicha linea
@@ -1164,17 +1164,17 @@ Partial Public Class frmGestionPedidosFabrica
                         Next
                     End If
 
-                    _customerName = g_ldGruposPedidos.id
+                    _selectedLineKey = g_ldGruposPedidos.id
                     ' guardo la posición en el array de controles de la primera línea del objeto seleccionado (posición arbitraria)
                     ' la posición varía, aunque sea el mismo control, por eso se debe actualizar
                     If TableLayoutPanel1.Controls.Count > 0 Then _childIndex = Me.TableLayoutPanel1.Controls.GetChildIndex(CType(g_ldGruposPedidos, Control))
                 Else
                     g_ldCompoPedidos = CType(g_ldGruposPedidos.Parent.Parent.Parent, LineaDetalleComposicionPedidos)
-                    _customerName = g_ldCompoPedidos.id
-                    CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_marcada
+                    _selectedLineKey = g_ldCompoPedidos.id
+                    CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_marcada
                     _childIndex = Me.TableLayoutPanel1.Controls.GetChildIndex(CType(g_ldCompoPedidos, Control))
-                    _observation = g_ldGruposPedidos.id ' ponemos la linea de grupo seleccionada (esto solo pasa desde un grupo compo)
-                    For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).Controls
+                    _selectedGroupKey = g_ldGruposPedidos.id ' ponemos la linea de grupo seleccionada (esto solo pasa desde un grupo compo)
+                    For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).Controls
                         If pnl.GetType.Name = cTablas.pnElementosPedidos Then
                             For Each tlp As Control In pnl.Controls
                                 If tlp.GetType.Name = cTablas.pnGruposPedidos Then
@@ -1210,7 +1210,7 @@ Partial Public Class frmGestionPedidosFabrica
                 g_ldElementosGruposPedidos.compo_id.Image = ImageList2.Images(0)
                 ' The next call therefore restores through the sender-type path, which hides this
                 ' icon again.
-                _isReadOnly = True ' se ha seleccionado una posición en el grupo y no hay que ejecutarlo de nuevo
+                _groupElementSelected = True ' se ha seleccionado una posición en el grupo y no hay que ejecutarlo de nuevo
                 ' grabamos si es un elemento de composición o de grupo
                 If g_ldGruposPedidos.compo.Trim.Length = 0 Then
                     ' The group line is marked without a colour check.
@@ -1228,31 +1228,31 @@ Partial Public Class frmGestionPedidosFabrica
                             pnl.BackColor = gg_color_fila_marcada
                         End If
                     Next
-                    ' _copyCount is an Integer and the id is compared as a Double. For example, id
+                    ' _selectedGroupElementId is an Integer and the id is compared as a Double. For example, id
                     ' "3" after a previous element 3 gives 3 = 3.0 and the call ends.
-                    ' _customerName and the buttons are then left as they were. The id must be
+                    ' _selectedLineKey and the buttons are then left as they were. The id must be
                     ' numeric text, or CDbl throws.
-                    If _copyCount = CDbl(g_ldElementosGruposPedidos.id) Then Exit Sub ' es la misma línea
+                    If _selectedGroupElementId = CDbl(g_ldElementosGruposPedidos.id) Then Exit Sub ' es la misma línea
                     ' _childIndex is not updated on this path, so the buttons below reflect the
                     ' last line-level selection.
-                    _copyCount = CInt(g_ldElementosGruposPedidos.id)
+                    _selectedGroupElementId = CInt(g_ldElementosGruposPedidos.id)
                     ' This branch uses the group line's Name where the other branches use id. The
                     ' restore lookup matches on Name either way.
-                    _customerName = CType(CType(g_ldElementosGruposPedidos.Parent, TableLayoutPanel).Parent, Panel).Parent.Name ' recogemos el id de la linea grupos padre del elemento de grupo (contador posición + nombre grupo)
+                    _selectedLineKey = CType(CType(g_ldElementosGruposPedidos.Parent, TableLayoutPanel).Parent, Panel).Parent.Name ' recogemos el id de la linea grupos padre del elemento de grupo (contador posición + nombre grupo)
                 Else
                     ' A group inside a composition has no same-element check, so the keys are
                     ' rewritten on every click.
                     g_ldCompoPedidos = CType(g_ldGruposPedidos.Parent.Parent.Parent, LineaDetalleComposicionPedidos)
-                    _copyCount = CInt(g_ldElementosGruposPedidos.id)
-                    _customerName = g_ldCompoPedidos.id
-                    ' _observation keys the group inside the composition's TableLayoutPanel2 for
-                    ' the next restore. _copyCount keys the element inside that group's
+                    _selectedGroupElementId = CInt(g_ldElementosGruposPedidos.id)
+                    _selectedLineKey = g_ldCompoPedidos.id
+                    ' _selectedGroupKey keys the group inside the composition's TableLayoutPanel2 for
+                    ' the next restore. _selectedGroupElementId keys the element inside that group's
                     ' FooterLayout.
-                    _observation = g_ldGruposPedidos.id
+                    _selectedGroupKey = g_ldGruposPedidos.id
 
                     ' The composition is marked on every click, whatever its current colour.
-                    CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_marcada
-                    For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_customerName), LineaDetalleComposicionPedidos).Controls
+                    CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).BackColor = gg_color_fila_marcada
+                    For Each pnl As Control In CType(Me.TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleComposicionPedidos).Controls
                         If pnl.GetType.Name = cTablas.pnElementosPedidos Then
                             For Each tlp As Control In pnl.Controls
                                 If tlp.GetType.Name = cTablas.pnGruposPedidos Then

@@ -61,10 +61,10 @@ Partial Public Class frmGestionPedidosFabrica
             Dim lc_coste As String = "0"
             Dim lc_coste_especial As String = "0"
             ' NextLineNumber must run before the insert below, because it is the step that frees
-            ' the position in the database. _customerName must hold whole-number text here, since
+            ' the position in the database. _selectedLineKey must hold whole-number text here, since
             ' it is passed as the group. Otherwise CInt throws, the catch logs it and no line is
             ' added.
-            Dim lc_orden As String = CStr(NextLineNumber(lc_id_pedido, CInt(_customerName)))
+            Dim lc_orden As String = CStr(NextLineNumber(lc_id_pedido, CInt(_selectedLineKey)))
 
             drInnerGrupoElemento("id_pedido") = lc_id_pedido
             drInnerGrupoElemento("codigo_catalogo") = lc_codigo_catalogo
@@ -424,7 +424,7 @@ Partial Public Class frmGestionPedidosFabrica
 
     ''' <summary>
     ''' Recalculates the row whose text box raised KeyUp. The row is found from the box's parent, or
-    ''' by name through _customerName when the box sits directly in a panel.
+    ''' by name through _selectedLineKey when the box sits directly in a panel.
     ''' </summary>
     Friend Sub OnLineKeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         Dim l_grupo As LineaDetalleElementosGrupos = Nothing
@@ -435,24 +435,24 @@ Partial Public Class frmGestionPedidosFabrica
 
             Select Case CType(sender, TextBox).Parent.GetType().Name
                 Case "TableLayoutPanel"
-                    ' Here the row is looked up by the Name held in _customerName, not taken from
+                    ' Here the row is looked up by the Name held in _selectedLineKey, not taken from
                     ' the sender. If no control has that Name, the indexer returns Nothing, the
                     ' call throws, and the catch logs it without recalculating.
-                    Dim s_Type As String = TableLayoutPanel1.Controls(_customerName).GetType().Name
+                    Dim s_Type As String = TableLayoutPanel1.Controls(_selectedLineKey).GetType().Name
                     If (s_Type = "LineaDetalleElementosPedidos") Then
-                        g_ldElementosPedidos = CType(TableLayoutPanel1.Controls(_customerName), LineaDetalleElementosPedidos)
+                        g_ldElementosPedidos = CType(TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleElementosPedidos)
                         RecalculateLine(g_ldElementosPedidos)
                     ElseIf (s_Type = "LineaDetalleGruposPedidos") Then
-                        g_ldGruposPedidos = CType(TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos)
+                        g_ldGruposPedidos = CType(TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos)
                         RecalculateLine(g_ldGruposPedidos)
                     End If
                 Case "Panel"
-                    Dim s_Type As String = TableLayoutPanel1.Controls(_customerName).GetType().Name
+                    Dim s_Type As String = TableLayoutPanel1.Controls(_selectedLineKey).GetType().Name
                     If (s_Type = "LineaDetalleElementosPedidos") Then
-                        g_ldElementosPedidos = CType(TableLayoutPanel1.Controls(_customerName), LineaDetalleElementosPedidos)
+                        g_ldElementosPedidos = CType(TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleElementosPedidos)
                         RecalculateLine(g_ldElementosPedidos)
                     ElseIf (s_Type = "LineaDetalleGruposPedidos") Then
-                        g_ldGruposPedidos = CType(TableLayoutPanel1.Controls(_customerName), LineaDetalleGruposPedidos)
+                        g_ldGruposPedidos = CType(TableLayoutPanel1.Controls(_selectedLineKey), LineaDetalleGruposPedidos)
                         RecalculateLine(g_ldGruposPedidos)
                     End If
                 Case "LineaDetalleElementosPedidos"

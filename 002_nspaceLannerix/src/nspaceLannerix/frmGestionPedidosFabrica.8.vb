@@ -36,7 +36,7 @@ Partial Public Class frmGestionPedidosFabrica
                         ' Only these five box names trigger the early database save. Any other box
                         ' is recalculated without it.
                         If CType(sender, TextBox).Name = AppGlobals.QueryTexts.GetText(741582162) Or CType(sender, TextBox).Name = AppGlobals.CaptionTexts.GetText(741581566) Or CType(sender, TextBox).Name = AppStrings.MiscTexts.GetText(741580869) Or CType(sender, TextBox).Name = AppGlobals.MessageTexts.GetText(741581311) Or CType(sender, TextBox).Name = AppStrings.SqlTexts.GetText(741581554) Then
-                            _isClosed = True
+                            _needsEarlySave = True
                         End If
                         RecalculateLine(g_ldElementosPedidos)
                     End If
@@ -116,7 +116,7 @@ Partial Public Class frmGestionPedidosFabrica
                 g_id_linea = g_ldElementosPedidos.decoentity
                 ' The early save writes only res and quantity. The full save further down writes
                 ' them again along with the amounts.
-                If _isClosed = True Then
+                If _needsEarlySave = True Then
 
                     ' Salvo con BBDD
 
@@ -155,7 +155,7 @@ Partial Public Class frmGestionPedidosFabrica
 
                     ' Cleared only after the early save succeeds. If an exception occurs before
                     ' this point, the flag stays set and the next recalculation repeats the save.
-                    _isClosed = False
+                    _needsEarlySave = False
                     g_ldElementosPedidos.res = g_res
                     g_ldElementosPedidos.cantidad = g_cantidad
 

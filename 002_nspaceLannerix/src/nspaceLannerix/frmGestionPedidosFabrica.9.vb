@@ -29,9 +29,9 @@ Partial Public Class frmGestionPedidosFabrica
 
                     If g_ldGruposPedidos.BorrarCheckBox.CheckState = CheckState.Checked Then
                         v_seleccionados.Add(g_ldGruposPedidos.Name)
-                        ' If the removed line is the one named in _customerName, it is set to "0"
+                        ' If the removed line is the one named in _selectedLineKey, it is set to "0"
                         ' so it no longer names a control that is gone.
-                        If _customerName = g_ldGruposPedidos.Name Then _customerName = CStr(0)
+                        If _selectedLineKey = g_ldGruposPedidos.Name Then _selectedLineKey = CStr(0)
                         ' Called while the line is still in the panel, before RemoveByKey drops
                         ' it.
                         SaveOrderDetail(g_ldGruposPedidos)
@@ -46,7 +46,7 @@ Partial Public Class frmGestionPedidosFabrica
                     g_ldElementosPedidos = TableLayoutPanel1.Controls.Item(c)
                     If g_ldElementosPedidos.BorrarCheckBox.CheckState = CheckState.Checked Then
                         v_seleccionados.Add(g_ldElementosPedidos.Name)
-                        If _customerName = g_ldElementosPedidos.Name Then _customerName = CStr(0)
+                        If _selectedLineKey = g_ldElementosPedidos.Name Then _selectedLineKey = CStr(0)
                         SaveOrderDetail(g_ldElementosPedidos)
                         TableLayoutPanel1.Controls.RemoveByKey(g_ldElementosPedidos.Name)
                         c = c - 1
@@ -56,7 +56,7 @@ Partial Public Class frmGestionPedidosFabrica
 
                     If g_ldCompoPedidos.chkBorrar.CheckState = CheckState.Checked Then
                         v_seleccionados.Add(g_ldCompoPedidos.Name)
-                        If _customerName = g_ldCompoPedidos.Name Then _customerName = CStr(0)
+                        If _selectedLineKey = g_ldCompoPedidos.Name Then _selectedLineKey = CStr(0)
                         SaveOrderDetail(g_ldCompoPedidos)
                         TableLayoutPanel1.Controls.RemoveByKey(g_ldCompoPedidos.Name)
                         c = c - 1
@@ -70,7 +70,7 @@ Partial Public Class frmGestionPedidosFabrica
                                 AppGlobals.AppData.gg_ldElementosPedidos = g_componente
                                 If AppGlobals.AppData.gg_ldElementosPedidos.BorrarCheckBox.CheckState = CheckState.Checked Then
                                     v_seleccionados.Add(AppGlobals.AppData.gg_ldElementosPedidos.Name)
-                                    If _customerName = AppGlobals.AppData.gg_ldElementosPedidos.Name Then _customerName = CStr(0)
+                                    If _selectedLineKey = AppGlobals.AppData.gg_ldElementosPedidos.Name Then _selectedLineKey = CStr(0)
                                     SaveOrderDetail(AppGlobals.AppData.gg_ldElementosPedidos)
                                     'INICIO MODIFICACION 20111105
                                     Dim ge_SumaImportes As Double = 0
@@ -96,7 +96,7 @@ Partial Public Class frmGestionPedidosFabrica
                                 AppGlobals.AppData.gg_ldGruposPedidos = g_componente
                                 If AppGlobals.AppData.gg_ldGruposPedidos.BorrarCheckBox.CheckState = CheckState.Checked Then
                                     v_seleccionados.Add(AppGlobals.AppData.gg_ldGruposPedidos.Name)
-                                    If _customerName = AppGlobals.AppData.gg_ldGruposPedidos.Name Then _customerName = CStr(0)
+                                    If _selectedLineKey = AppGlobals.AppData.gg_ldGruposPedidos.Name Then _selectedLineKey = CStr(0)
                                     SaveOrderDetail(AppGlobals.AppData.gg_ldGruposPedidos)
 
                                     'INICIO MODIFICACION 20111105
@@ -195,8 +195,8 @@ Partial Public Class frmGestionPedidosFabrica
 
     Private Sub HandleSelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
-            ' MoveDetailLine is skipped while _customerName holds "pnl_Centro".
-            If _customerName <> "pnl_Centro" Then
+            ' MoveDetailLine is skipped while _selectedLineKey holds "pnl_Centro".
+            If _selectedLineKey <> "pnl_Centro" Then
                 MoveDetailLine()
             End If
         Catch ex As Exception

@@ -79,21 +79,21 @@ Partial Public Class frmGestionPedidosFabrica
 
     Private _isDirty As Boolean = False
     Private _savedReferenceText As String = Lannerix.IDCABECERAPRESPUESTOS
-    Private _labelText As String
-    Private _captionText As String
-    Private _messageText As String
+    Private _savedSummaryText As String
+    Private _savedObservationsText As String
+    Private _savedCommitmentText As String
     Private _orderCode As String = Lannerix.IDClienteCabeceraPresupuestos
     Private _headerLine As LineaDetalleCabeceraPedidos
-    Private _isClosed As Boolean = False
+    Private _needsEarlySave As Boolean = False
     Private _lastValue As String = Lannerix.numeroPresupuesto
-    Private _customerName As String = Lannerix.CODIGOCOMERCIAL
-    Private _copyCount As Integer = 0
+    Private _selectedLineKey As String = Lannerix.CODIGOCOMERCIAL
+    Private _selectedGroupElementId As Integer = 0
     Private _childIndex As Integer = 0
-    Private _observation As String = Lannerix.ENTIDAD
-    Private _sequence As Integer = 0
-    Private _amount As Double = 0
-    Private _sequenceIndex As Integer = 0
-    Private _isReadOnly As Boolean = False
+    Private _selectedGroupKey As String = Lannerix.ENTIDAD
+    Private _groupOrder As Integer = 0
+    Private _groupUnits As Double = 0
+    Private _groupPosition As Integer = 0
+    Private _groupElementSelected As Boolean = False
     Private _dataSet As DataSet
 
     ' FUNCIONES
