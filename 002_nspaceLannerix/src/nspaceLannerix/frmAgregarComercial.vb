@@ -15,12 +15,12 @@ Public Class frmAgregarComercial
     ''' </summary>
     Private cambiosRealizados As Boolean = False
     Private cargándoseRegistros As Boolean = False
-    Dim NombreVacio As String
-    Dim NifVacio As String
-    Dim CodigoVacio As String
-    Dim Telefono1Vacio As String
-    Dim Telefono2Vacio As String
-    Dim Telefono3Vacio As String
+    Dim ApellidosAnterior As String
+    Dim TelefonoAnterior As String
+    Dim NifAnterior As String
+    Dim CodigoAnterior As String
+    Dim NombreAnterior As String
+    Dim EmailAnterior As String
     ''' <summary>
     ''' Direction for the next column-header sort, flipped after every sort.
     ''' </summary>
@@ -189,11 +189,11 @@ Public Class frmAgregarComercial
                 Else
                     If DataLayer.DL_General.Msg("¿Desea actualizar el Comercial: " & NameTextBox.Text & "?", DataLayer.DL_General.información, DataLayer.DL_General.botones.YesNo, DataLayer.DL_General.iconos.Pregunta, DataLayer.DL_General.tipoMsg.msgGeneral, "", 0, True) = Mensaje.respuesta.si Then
                         'Grabaremos los datos siguientes
-                        Dim Telefono1 As String = CodeTextBox.Text
-                        Dim Nif As String = NameTextBox.Text
-                        Dim Codigo As String = SurnameTextBox.Text
-                        Dim Telefono2 As String = PhoneTextBox.Text
-                        Dim Telefono3 As String = MobilePhoneTextBox.Text
+                        Dim Apellidos As String = CodeTextBox.Text
+                        Dim Telefono As String = NameTextBox.Text
+                        Dim Nif As String = SurnameTextBox.Text
+                        Dim Codigo As String = PhoneTextBox.Text
+                        Dim Nombre As String = MobilePhoneTextBox.Text
                         Dim Email As String = EmailTextBox.Text
 
                         ' The shared connection is opened only if it is closed, and it is left
@@ -201,11 +201,11 @@ Public Class frmAgregarComercial
                         If SharedState.gg_cnLanneRix.State = ConnectionState.Closed Then SharedState.gg_cnLanneRix.Open()
                         SharedState.CurrentCommand = SharedState.gg_cnLanneRix.CreateCommand
                         'Parámetros
-                        SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("Direccion", OleDbType.VarChar)).Value = Telefono1
-                        SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("FormaPago", OleDbType.VarChar)).Value = Nif
-                        SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("Telefono1", OleDbType.VarChar)).Value = Codigo
-                        SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("Telefono2", OleDbType.VarChar)).Value = Telefono2
-                        SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("Telefono3", OleDbType.VarChar)).Value = Telefono3
+                        SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("Direccion", OleDbType.VarChar)).Value = Apellidos
+                        SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("FormaPago", OleDbType.VarChar)).Value = Telefono
+                        SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("Telefono1", OleDbType.VarChar)).Value = Nif
+                        SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("Telefono2", OleDbType.VarChar)).Value = Codigo
+                        SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("Telefono3", OleDbType.VarChar)).Value = Nombre
                         SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("EMail", OleDbType.VarChar)).Value = Email
                         ' gg_id_comercial holds the id of the row picked in the list, as set in
                         ' SelectedIndexChanged.
@@ -229,11 +229,11 @@ Public Class frmAgregarComercial
                     msg = msg & " - " & SurnameTextBox.Text.Trim
                 End If
                 If DataLayer.DL_General.Msg("¿Desea insertar el Comerial: " & msg & "?", DataLayer.DL_General.información, DataLayer.DL_General.botones.YesNo, DataLayer.DL_General.iconos.Pregunta, DataLayer.DL_General.tipoMsg.msgGeneral, "", 0, True) = Mensaje.respuesta.si Then
-                    Dim Telefono1 As String = CodeTextBox.Text
-                    Dim Nif As String = NameTextBox.Text
-                    Dim Codigo As String = SurnameTextBox.Text
-                    Dim Telefono2 As String = PhoneTextBox.Text
-                    Dim Telefono3 As String = MobilePhoneTextBox.Text
+                    Dim Apellidos As String = CodeTextBox.Text
+                    Dim Telefono As String = NameTextBox.Text
+                    Dim Nif As String = SurnameTextBox.Text
+                    Dim Codigo As String = PhoneTextBox.Text
+                    Dim Nombre As String = MobilePhoneTextBox.Text
                     Dim Email As String = EmailTextBox.Text
                     ' The new id is taken from ComercialesAltas, the same table getNextCodigo
                     ' reads and Eliminar deletes from.
@@ -245,11 +245,11 @@ Public Class frmAgregarComercial
                     SharedState.CurrentCommand = SharedState.gg_cnLanneRix.CreateCommand
                     'Parámetros
                     SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("idComercial", OleDbType.Integer)).Value = SharedState.gg_id_comercial
-                    SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("Direccion", OleDbType.VarChar)).Value = Telefono1
-                    SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("FormaPago", OleDbType.VarChar)).Value = Nif
-                    SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("Telefono1", OleDbType.VarChar)).Value = Codigo
-                    SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("Telefono2", OleDbType.VarChar)).Value = Telefono2
-                    SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("Telefono3", OleDbType.VarChar)).Value = Telefono3
+                    SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("Direccion", OleDbType.VarChar)).Value = Apellidos
+                    SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("FormaPago", OleDbType.VarChar)).Value = Telefono
+                    SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("Telefono1", OleDbType.VarChar)).Value = Nif
+                    SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("Telefono2", OleDbType.VarChar)).Value = Codigo
+                    SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("Telefono3", OleDbType.VarChar)).Value = Nombre
                     SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("EMail", OleDbType.VarChar)).Value = Email
 
                     SharedState.CurrentCommand.CommandText = "INSERT INTO Comerciales (idComercial, Apellidos, Telefono, Nif, Codigo, Nombre, Email) VALUES (?, ?, ?, ?, ?, ?, ?)"
@@ -423,42 +423,42 @@ Public Class frmAgregarComercial
         End Try
     End Function
 
-    Private Sub TextChanged1(ByVal sender As Object, ByVal e As System.EventArgs) Handles CodeTextBox.GotFocus
+    Private Sub txtApellidos_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles CodeTextBox.GotFocus
         ' The loop body runs at most once. It keeps the last non-empty value and leaves it
         ' untouched when the field is empty.
         While CodeTextBox.Text.Trim.Length > 0
-            NombreVacio = CodeTextBox.Text
+            ApellidosAnterior = CodeTextBox.Text
             Exit While
         End While
     End Sub
-    Private Sub TextChanged2(ByVal sender As Object, ByVal e As System.EventArgs) Handles NameTextBox.GotFocus
+    Private Sub txtTelefono_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles NameTextBox.GotFocus
         While NameTextBox.Text.Trim.Length > 0
-            NifVacio = NameTextBox.Text
+            TelefonoAnterior = NameTextBox.Text
             Exit While
         End While
     End Sub
-    Private Sub TextChanged3(ByVal sender As Object, ByVal e As System.EventArgs) Handles SurnameTextBox.GotFocus
+    Private Sub txtTelefonoMovil_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles SurnameTextBox.GotFocus
         While SurnameTextBox.Text.Trim.Length > 0
-            CodigoVacio = SurnameTextBox.Text
+            NifAnterior = SurnameTextBox.Text
             Exit While
         End While
     End Sub
-    Private Sub TextChanged3_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles MobilePhoneTextBox.GotFocus
+    Private Sub txtNombre_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MobilePhoneTextBox.GotFocus
         While MobilePhoneTextBox.Text.Trim.Length > 0
-            Telefono2Vacio = MobilePhoneTextBox.Text
+            NombreAnterior = MobilePhoneTextBox.Text
             Exit While
         End While
     End Sub
 
-    Private Sub TextChanged4(ByVal sender As Object, ByVal e As System.EventArgs) Handles PhoneTextBox.GotFocus
+    Private Sub txtCodigo_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles PhoneTextBox.GotFocus
         While PhoneTextBox.Text.Trim.Length > 0
-            Telefono1Vacio = PhoneTextBox.Text
+            CodigoAnterior = PhoneTextBox.Text
             Exit While
         End While
     End Sub
-    Private Sub TextChanged5(ByVal sender As Object, ByVal e As System.EventArgs) Handles EmailTextBox.GotFocus
+    Private Sub txtEMail_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles EmailTextBox.GotFocus
         While EmailTextBox.Text.Trim.Length > 0
-            Telefono3Vacio = EmailTextBox.Text
+            EmailAnterior = EmailTextBox.Text
             Exit While
         End While
     End Sub
