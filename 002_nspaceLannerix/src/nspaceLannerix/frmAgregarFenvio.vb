@@ -19,7 +19,7 @@ Public Class frmAgregarFenvio
     ''' Values used: "Agregar", "aceptar", "cancelar". Only the lowercase ones map to a DialogResult
     ''' on close.
     ''' </summary>
-    Dim ldv_tg As String = "" 'Almacena el tipo de evento que se ha source_formado para cerrar el formulario
+    Dim accionCierre As String = "" 'Almacena el tipo de evento que se ha source_formado para cerrar el formulario
 
     Friend Shared _lockedBy As String = ""
     ''' <summary>
@@ -90,7 +90,7 @@ Public Class frmAgregarFenvio
             txtFEnvio.Focus()
             txtFEnvio.Text = ""
             _editMode = ""
-            ldv_tg = "Agregar"
+            accionCierre = "Agregar"
         Catch ex As Exception
             escribirFicheroLog("Módulo frmAgregarFenvio.frmAgregarFenvio_Load " & ex.TargetSite.Name & ": " & ex.ToString)
         End Try
@@ -144,9 +144,9 @@ Public Class frmAgregarFenvio
     Private Sub cerrar()
         Try
             If _dataChanged = True Then
-                ldv_tg = "aceptar" 'Avisar al formulario que hay que buscar los resultados
+                accionCierre = "aceptar" 'Avisar al formulario que hay que buscar los resultados
             Else
-                ldv_tg = "cancelar" 'No hay que actualizar resultado
+                accionCierre = "cancelar" 'No hay que actualizar resultado
             End If
 
             ' The owner is recognised by its upper-cased type name. Setting -1 tells it that no
@@ -166,7 +166,7 @@ Public Class frmAgregarFenvio
     End Sub
 
     ''' <summary>
-    ''' The table lock is released on every close. ldv_tg maps to DialogResult as eliminar→Yes,
+    ''' The table lock is released on every close. accionCierre maps to DialogResult as eliminar→Yes,
     ''' aceptar→OK and cancelar→Cancel. Any other value leaves DialogResult unchanged, and errors
     ''' here are ignored so that closing cannot fail.
     ''' </summary>
@@ -175,7 +175,7 @@ Public Class frmAgregarFenvio
             ' Releases this form's lock on the Fenvio records whichever way the form is closed.
             desbloquearRegistro(vk_tablaFEnvio)
 
-            Select Case ldv_tg
+            Select Case accionCierre
                 Case "eliminar"
                     Me.DialogResult = Windows.Forms.DialogResult.Yes
                 Case "aceptar"
@@ -449,7 +449,7 @@ Public Class frmAgregarFenvio
             End If
             ' "cancelar" gives DialogResult.Cancel even after a choice. The chosen method travels
             ' through the owner's field instead.
-            ldv_tg = "cancelar"
+            accionCierre = "cancelar"
             Me.Close()
         Catch ex As Exception
             escribirFicheroLog("Módulo frmAgregarFenvio.ltbFEnvio_DoubleClick " & ex.TargetSite.Name & ": " & ex.ToString)
