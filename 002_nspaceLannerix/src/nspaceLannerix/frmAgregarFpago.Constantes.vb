@@ -7,7 +7,7 @@ Partial Public Class frmAgregarFpago
     Private Const g_texto_sin_seleccion As String = ""
     Private Const mensajeTitle As String = "Lannerix - Formas de pago"
     Private Const tFPago As String = "FPago"
-    Private Const tProvincia As String = "ClientesFPago"
+    Private Const tClientesFPago As String = "ClientesFPago"
     Private Const qSelectFpago As String = "SELECT idFPago, nombreFP, FPago FROM FPago ORDER BY idFPago"
     Private Const qFPagoByID As String = "SELECT id FROM Clientes WHERE fpa = "
     Private Const c0 As String = "idFPago", c0Val As String = c0, h0Val As String = c0

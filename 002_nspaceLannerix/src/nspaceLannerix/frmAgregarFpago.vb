@@ -313,7 +313,7 @@ Partial Public Class frmAgregarFpago
                     cmd = gg_cnLanneRix.CreateCommand
 
                     'APLICO EL NUEVO valor de la forma de pago
-                    cmd.Parameters.Add(New OleDbParameter(c2Param, OleDbType.VarChar)).Value = CType(Me.txtFPago.Text, String)
+                    cmd.Parameters.Add(New OleDbParameter(c2Param, OleDbType.VarChar)).Value = Me.txtFPago.Text
                     ' OLE DB binds parameters by position, not by name, so these two must be added
                     ' in the same order as c2Param and c0Param appear in the UPDATE text below.
                     cmd.Parameters.Add(New OleDbParameter(c0Param, OleDbType.Integer)).Value = Me.ltbFPago.SelectedValue
@@ -393,16 +393,16 @@ Partial Public Class frmAgregarFpago
                     mensajeTitle, botones.OKOnly,
                     iconos.Informacion, tipoMsg.msgGeneral, "", 0, True)
             Else
-                Dim daProvinciasXFormaPago As OleDbDataAdapter = New OleDbDataAdapter
+                Dim daClientesXFormaPago As OleDbDataAdapter = New OleDbDataAdapter
                 'RECUPERO LOS CLIENTES ASOCIADOS A LA FPAGO ACTUAL
-                daProvinciasXFormaPago = New OleDbDataAdapter(qFPagoByID & CInt(Me.ltbFPago.SelectedValue), gg_cnLanneRix)
+                daClientesXFormaPago = New OleDbDataAdapter(qFPagoByID & CInt(Me.ltbFPago.SelectedValue), gg_cnLanneRix)
                 ' Fill appends to an existing table, so rows from an earlier check would still be
                 ' counted; fPagoClear empties it on the refusal path, and on the delete path
                 ' cargarFPagos replaces the whole DataSet.
-                daProvinciasXFormaPago.Fill(_paymentData, tProvincia)
+                daClientesXFormaPago.Fill(_paymentData, tClientesFPago)
 
                 ' Any linked client row blocks the deletion.
-                If _paymentData.Tables(tProvincia).Rows.Count > 0 Then
+                If _paymentData.Tables(tClientesFPago).Rows.Count > 0 Then
                     'DOY AVISO
                     Msg(" No se puede borrar una forma de pago que está asociada a algún cliente. ",
                         mensajeTitle, botones.OKOnly,
@@ -451,7 +451,7 @@ Partial Public Class frmAgregarFpago
 
     'vacio la tabla de clientes asociados para no arrastrarla a la siguiente consulta
     Private Sub fPagoClear()
-        _paymentData.Tables(tProvincia).Clear()
+        _paymentData.Tables(tClientesFPago).Clear()
     End Sub
 
 
