@@ -16,13 +16,13 @@ Partial Public Class frmAgregarLocalidad
         Public Const iLiteralVacio As String = "", iNuevoDato As String = "", iParentesis As String = ""
         Public Const iSeleccioneUno As String = "-- Seleccione una provincia --"
         ' The province combo: a placeholder row, then the provinces.
-        Public Const iTableProvincia As String = "Provincias", iCadenaCNI As String = "co_prov", iNombreProvincia As String = "cni"
+        Public Const iTableProvincia As String = "Provincias", iCodigoProvincia As String = "co_prov", iNombreProvincia As String = "cni"
         Public Const iSelectFromProvincias As String = "SELECT ProvinciaID AS co_prov, provinciaNombre AS cni FROM tblProvincias ORDER BY provinciaNombre"
         ' The towns of the chosen province: one table under these names.
         Public Const iTableLocalidadesSafeName As String = "tblPoblaciones", iTableLocalidades As String = iTableLocalidadesSafeName
         Public Const iCadenaCodigosSubfamilias As String = iTableLocalidadesSafeName, iLiteralTable As String = iTableLocalidadesSafeName
         Public Const iLiteralTable2 As String = iTableLocalidadesSafeName, iLiteralTable4 As String = iTableLocalidadesSafeName
-        Public Const iCadenaId As String = "PoblacionID", iCadenaNombre As String = "poblacionNombre", iCadenaPaisId As String = "ProvinciaID"
+        Public Const iCadenaId As String = "PoblacionID", iCadenaNombre As String = "poblacionNombre", iCadenaProvinciaId As String = "ProvinciaID"
         Public Const iSelectFromLocMunDeProv As String = "SELECT PoblacionID, poblacionNombre, ProvinciaID FROM tblPoblaciones WHERE (ProvinciaID = "
         ' The clients in the town: their table, then the query around the town's id (town or shipping town).
         Public Const iTablaClientes As String = "Clientes", iTableClientes As String = iTablaClientes, iLiteralTable3 As String = iTablaClientes

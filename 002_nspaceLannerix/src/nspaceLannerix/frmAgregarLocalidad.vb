@@ -106,7 +106,7 @@ Public Class frmAgregarLocalidad
             fila = gdsDatos.Tables(_kgLiteralesGlobales.iTableProvincia).NewRow
 
             fila(_kgLiteralesGlobales.iNombreProvincia) = _kgLiteralesGlobales.iSeleccioneUno
-            fila(_kgLiteralesGlobales.iCadenaCNI) = _kgLiteralesGlobales.iParentesis & traducir(strCNI) & _kgLiteralesGlobales.iParentesis
+            fila(_kgLiteralesGlobales.iCodigoProvincia) = _kgLiteralesGlobales.iParentesis & traducir(strCNI) & _kgLiteralesGlobales.iParentesis
             gdsDatos.Tables(_kgLiteralesGlobales.iTableProvincia).Rows.Add(fila)
 
             gg_ad = New OleDbDataAdapter(_kgLiteralesGlobales.iSelectFromProvincias, gg_cnLanneRix)
@@ -179,7 +179,7 @@ Public Class frmAgregarLocalidad
                     fila(_kgLiteralesGlobales.iCadenaId) = getMaxID(_kgLiteralesGlobales.iTableLocalidadesSafeName, _kgLiteralesGlobales.iCadenaId, gg_cnLanneRix)
                     fila(_kgLiteralesGlobales.iCadenaNombre) = Me.txtLocalidad.Text
                     ' Column 0 of the province row is its id, stored as the new locality's parent.
-                    fila(_kgLiteralesGlobales.iCadenaPaisId) = registro(0)
+                    fila(_kgLiteralesGlobales.iCadenaProvinciaId) = registro(0)
                     _localityData.Tables(_kgLiteralesGlobales.iTableLocalidades).Rows.Add(fila)
                     gg_adLocalidades.Update(_localityData, _kgLiteralesGlobales.iTableLocalidadesSafeName)
 
@@ -219,12 +219,12 @@ Public Class frmAgregarLocalidad
                 Msg(kgMensajeSeleccioneRegistro, kgLiteralMantenimiento, botones.OKOnly, iconos.Informacion, tipoMsg.msgGeneral, mstrOrigen, 0, True)
             Else
                 ' Necesitamos su id:
-                Dim gi_cmd As New OleDbDataAdapter()
+                Dim daClientes As New OleDbDataAdapter()
 
                 ' The selected locality id goes into the customer query twice.
-                gi_cmd = New OleDbDataAdapter(_kgLiteralesGlobales.iSentenciaSql1 & Me.ltbLocalidades.SelectedValue & _kgLiteralesGlobales.iSentenciaSql2 & _
+                daClientes = New OleDbDataAdapter(_kgLiteralesGlobales.iSentenciaSql1 & Me.ltbLocalidades.SelectedValue & _kgLiteralesGlobales.iSentenciaSql2 & _
                     Me.ltbLocalidades.SelectedValue, gg_cnLanneRix)
-                gi_cmd.Fill(_localityData, _kgLiteralesGlobales.iTablaClientes)
+                daClientes.Fill(_localityData, _kgLiteralesGlobales.iTablaClientes)
                 ' Any customer row for this locality blocks deletion.
                 If _localityData.Tables(_kgLiteralesGlobales.iLiteralTable3).Rows.Count > 0 Then
                     Msg(_kgLiteralesGlobales.iMensajeRegistroExistente, kgLiteralMantenimiento, botones.OKOnly, iconos.Exclamacion, tipoMsg.msgGeneral, mstrOrigen, 0, True)
@@ -336,14 +336,14 @@ Public Class frmAgregarLocalidad
             ' Only a single selection loads the text box and the lock check.
             If ltbLocalidades.SelectedItems.Count = 1 Then
 
-                Dim rowtFila As DataRowView = CType(ltbLocalidades.SelectedItem, DataRowView)
-                If Not rowtFila Is Nothing Then
-                    Me.txtLocalidad.Text = CType(rowtFila.Item(1), String).Trim
-                    _lastText = CType(rowtFila.Item(1), String).Trim
+                Dim filaLocalidad As DataRowView = CType(ltbLocalidades.SelectedItem, DataRowView)
+                If Not filaLocalidad Is Nothing Then
+                    Me.txtLocalidad.Text = CType(filaLocalidad.Item(1), String).Trim
+                    _lastText = CType(filaLocalidad.Item(1), String).Trim
                     gg_locSelecc = ltbLocalidades.SelectedIndex
                     Me.txtLocalidad.Enabled = True
                     Me.lblUsuarioBloqueo.Text = iVacio
-                    strBloq = registroBloqueado(rowtFila.Item(0), _kgLiteralesGlobales.iTableLocalidadesSafeName)
+                    strBloq = registroBloqueado(filaLocalidad.Item(0), _kgLiteralesGlobales.iTableLocalidadesSafeName)
                     ' A non-blank result from registroBloqueado disables editing and shows that
                     ' name in capitals.
                     If strBloq.Trim.Length > 0 Then
@@ -382,8 +382,8 @@ Public Class frmAgregarLocalidad
     End Sub
 
     Private Sub ltbLocalidades_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ltbLocalidades.DoubleClick
-        Dim rowtFila As DataRowView = Nothing
-        Dim rowtFila2 As DataRowView = Nothing
+        Dim filaProvincia As DataRowView = Nothing
+        Dim filaLocalidad As DataRowView = Nothing
         Try
             mstrOrigen = "NOKCLOSEFORM"
             ' Close does not leave this method, so the checks below still run.
@@ -396,21 +396,21 @@ Public Class frmAgregarLocalidad
                 Close()
             End If
 
-            rowtFila = CType(cmbPro.SelectedItem, DataRowView)
-            If IsNothing(rowtFila) Then
+            filaProvincia = CType(cmbPro.SelectedItem, DataRowView)
+            If IsNothing(filaProvincia) Then
                 Close()
                 Return
             End If
 
             ' Ids and indexes are stored for the caller before the form closes.
-            g_id_provincia = CInt(rowtFila(0))
+            g_id_provincia = CInt(filaProvincia(0))
             g_indice_provincia = cmbPro.SelectedIndex
 
-            rowtFila2 = CType(ltbLocalidades.SelectedItem, DataRowView)
-            If IsNothing(rowtFila2) Then
+            filaLocalidad = CType(ltbLocalidades.SelectedItem, DataRowView)
+            If IsNothing(filaLocalidad) Then
                 Close()
             Else
-                g_id_localidad = CInt(rowtFila2(0))
+                g_id_localidad = CInt(filaLocalidad(0))
                 gg_locSelecc = ltbLocalidades.SelectedIndex
 
 
