@@ -23,7 +23,7 @@ Public Class frmAgregarPromocion
     ''' <summary>
     ''' Read by cerrarFormulario to choose the DialogResult.
     ''' </summary>
-    Dim enfoque As String = "lstPromocion"
+    Dim accionCierre As String = "lstPromocion"
     Friend Shared DefaultStatus As String = "No hay acción seleccionada"
     ''' <summary>
     ''' Passed to the owner's cargarEntregaCuenta after an update; stays -1 unless the caller sets
@@ -40,10 +40,10 @@ Public Class frmAgregarPromocion
             ' Both branches set "salir", so Escape always ends with DialogResult.Yes.
             Case Keys.Escape
                 If DataChanged = True Then
-                    enfoque = "salir"
+                    accionCierre = "salir"
 
                 Else
-                    enfoque = "salir"
+                    accionCierre = "salir"
 
                 End If
                 cerrarFormulario()
@@ -68,7 +68,7 @@ Public Class frmAgregarPromocion
         Return False
     End Function
 
-    Private Sub frmEntregaCta_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmAgregarPromocion_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             DataLayer.DL_General.traducir(Me)
             dataLoad()
@@ -77,7 +77,7 @@ Public Class frmAgregarPromocion
             DescriptionTextBox.Text = "0"
             DiscountTextBox.Text = "0"
             EditState = "No hay acción seleccionada"
-            enfoque = "salir"
+            accionCierre = "salir"
         Catch ex As Exception
             DataLayer.DL_General.escribirFicheroLog("frmEntregaCta_Load" & ex.TargetSite.Name & " - Error-> " & ex.ToString())
         End Try
@@ -212,7 +212,7 @@ Public Class frmAgregarPromocion
         End If
     End Sub
 
-    Private Sub txtImporte_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PromotionListView.DoubleClick
+    Private Sub lstPromocion_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PromotionListView.DoubleClick
         abrirEntregaCuenta()
     End Sub
 
@@ -260,23 +260,23 @@ Public Class frmAgregarPromocion
                 Exit Sub
             End If
 
-            Dim txtComercial As Object
-            Dim txtObservaciones As Object
+            Dim descuento As Object
+            Dim importe As Object
 
             ' Empty fields are written back as 0 so the comparison below has a value on both
             ' sides.
             If DiscountTextBox.Text.Length > 0 Then
-                txtComercial = DiscountTextBox.Text.Trim
+                descuento = DiscountTextBox.Text.Trim
             Else
                 DiscountTextBox.Text = 0
-                txtComercial = 0
+                descuento = 0
             End If
 
             If AmountTextBox.Text.Length > 0 Then
-                txtObservaciones = AmountTextBox.Text.Trim
+                importe = AmountTextBox.Text.Trim
             Else
                 AmountTextBox.Text = 0
-                txtObservaciones = 0
+                importe = 0
             End If
 
             ' Text is converted to a number for this comparison; text that is not numeric throws
@@ -399,8 +399,8 @@ Public Class frmAgregarPromocion
                 DataSet.Tables("query_record").Clear()
             Else
                 If DataLayer.DL_General.Msg("¿Está seguro de que desea eliminar esta promoción?", "Eliminar", DataLayer.DL_General.botones.YesNo, DataLayer.DL_General.iconos.Eliminar, DataLayer.DL_General.tipoMsg.msgGeneral, "OK", 0, True) = Mensaje.respuesta.si Then
-                    Dim iddto As Integer = PromotionListView.SelectedItems(0).Tag
-                    SharedState.CurrentCommand = New OleDbCommand("DELETE FROM Promociones where ID_PROMOCIONES=" & iddto, SharedState.gg_cnLanneRix)
+                    Dim idPromocion As Integer = PromotionListView.SelectedItems(0).Tag
+                    SharedState.CurrentCommand = New OleDbCommand("DELETE FROM Promociones where ID_PROMOCIONES=" & idPromocion, SharedState.gg_cnLanneRix)
                     SharedState.CurrentCommand.ExecuteNonQuery()
                     dataLoad()
 
@@ -437,19 +437,19 @@ Public Class frmAgregarPromocion
                     DirectCast(Me.Owner, nspaceLannerix.Lannerix.Lannerix).g_PromocionSelecc = PromotionListView.SelectedIndices(0) + 1
                 End If
             End If
-            enfoque = "cerrarEntregaCuenta"
+            accionCierre = "cerrarEntregaCuenta"
             Me.Close()
         Catch ex As Exception
             DataLayer.DL_General.escribirFicheroLog("loadData  - Error-> " & ex.TargetSite.Name & (ControlChars.Lf & " - Error-> ") & ex.ToString())
         End Try
     End Sub
     ''' <summary>
-    ''' Setting DialogResult on a form shown with ShowDialog closes it; values of enfoque not listed
+    ''' Setting DialogResult on a form shown with ShowDialog closes it; values of accionCierre not listed
     ''' here leave the form open.
     ''' </summary>
     Private Sub cerrarFormulario()
         Try
-            Select Case enfoque
+            Select Case accionCierre
                 Case "salir"
                     Me.DialogResult = DialogResult.Yes
                 Case "aceptar"
