@@ -40,8 +40,8 @@ Public Class frmEnvioMail
     Public g_email_empresa As String = "" ' cargar el email de la empresa de la que se va a mandar el correo
 
     Private Sub frmEnvioMail_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        Dim reports As listadoPresupuesto
-        Dim r As New Random()
+        Dim informePresupuesto As listadoPresupuesto
+        Dim aleatorio As New Random()
 
         Dim strTitulo As String = "Correo electrónico"
         Dim strMensaje As String = strTitulo
@@ -122,17 +122,17 @@ Public Class frmEnvioMail
                     MessageTextBox.Text = strMensaje_texto
 
                     '   generación de informe----------------------------------
-                    reports = g_listado
+                    informePresupuesto = g_listado
 
                     ' Creo un numero aleatorio para el presupuesto que se va a crear y poder enviarlo por email adjunto al mensaje
-                    Dim str_presupuesto_random As String = "presupuesto" + r.Next(1, 1000).ToString + ".pdf"
+                    Dim str_presupuesto_random As String = "presupuesto" + aleatorio.Next(1, 1000).ToString + ".pdf"
 
                     'creo la ruta y el nombre del fichero
                     g_archivo_a_enviar = Path.Combine(g_archivo_a_enviar, str_presupuesto_random)
 
                     ' The export has to finish here, before the attach button or the send handler
                     ' read the file.
-                    reports.ExportToDisk(CrystalDecisions.[Shared].ExportFormatType.PortableDocFormat, g_archivo_a_enviar)
+                    informePresupuesto.ExportToDisk(CrystalDecisions.[Shared].ExportFormatType.PortableDocFormat, g_archivo_a_enviar)
 
                     '   botón
                     AttachButton.Text = "Presupuesto"
@@ -159,14 +159,14 @@ Public Class frmEnvioMail
                     MessageTextBox.Text = strMensaje_texto
 
                     '   generación de informe----------------------------------
-                    Dim report1 = CType(g_listado, listadoOfertaAceptada)
+                    Dim informeOferta = CType(g_listado, listadoOfertaAceptada)
 
                     'creo la ruta y el nombre del fichero
-                    Dim str_oferta_random As String = "Oferta aceptada" + r.Next(1, 1000).ToString + ".pdf"
+                    Dim str_oferta_random As String = "Oferta aceptada" + aleatorio.Next(1, 1000).ToString + ".pdf"
 
                     g_archivo_a_enviar = Path.Combine(g_archivo_a_enviar, str_oferta_random)
 
-                    report1.ExportToDisk(CrystalDecisions.[Shared].ExportFormatType.PortableDocFormat, g_archivo_a_enviar)
+                    informeOferta.ExportToDisk(CrystalDecisions.[Shared].ExportFormatType.PortableDocFormat, g_archivo_a_enviar)
 
                     '   botón
                     AttachButton.Text = "Oferta"
@@ -193,13 +193,13 @@ Public Class frmEnvioMail
 
                     '   generación de informe----------------------------------
                     'creo la ruta y el nombre del fichero
-                    Dim str_entrega_random As String = "NotaEntrega" + r.Next(1, 1000).ToString + ".pdf"
+                    Dim str_entrega_random As String = "NotaEntrega" + aleatorio.Next(1, 1000).ToString + ".pdf"
 
                     g_archivo_a_enviar = Path.Combine(g_archivo_a_enviar, str_entrega_random)
 
-                    Dim reports2 = CType(g_listado, listadoNotasEntrega)
+                    Dim informeNotaEntrega = CType(g_listado, listadoNotasEntrega)
 
-                    reports2.ExportToDisk(CrystalDecisions.[Shared].ExportFormatType.PortableDocFormat, g_archivo_a_enviar)
+                    informeNotaEntrega.ExportToDisk(CrystalDecisions.[Shared].ExportFormatType.PortableDocFormat, g_archivo_a_enviar)
 
                     '   botón
                     AttachButton.Text = "Nota"
@@ -225,13 +225,13 @@ Public Class frmEnvioMail
                     MessageTextBox.Text = strMensaje_texto
 
                     '   generación de informe----------------------------------
-                    Dim str_cuenta_gastos_random As String = "Informe_gastos" + r.Next(1, 1000).ToString + ".pdf"
+                    Dim str_cuenta_gastos_random As String = "Informe_gastos" + aleatorio.Next(1, 1000).ToString + ".pdf"
 
                     g_archivo_a_enviar = Path.Combine(g_archivo_a_enviar, str_cuenta_gastos_random)
 
-                    Dim reports3 = CType(g_listado, listadoEntregaCuenta)
+                    Dim informeCuentaGastos = CType(g_listado, listadoEntregaCuenta)
 
-                    reports3.ExportToDisk(CrystalDecisions.[Shared].ExportFormatType.PortableDocFormat, g_archivo_a_enviar)
+                    informeCuentaGastos.ExportToDisk(CrystalDecisions.[Shared].ExportFormatType.PortableDocFormat, g_archivo_a_enviar)
 
                     '   botón
                     AttachButton.Text = "cuenta_de_gastos"
