@@ -13,7 +13,7 @@ Namespace nspaceLannerix
         ''' </summary>
         Dim g_Id As Integer = 1     'Identificador de la empresa utilizado en los registros bloqueados.
         Dim g_bloquearRegistro As Boolean = True
-        Dim g_tablaProvincia As Data.DataSet
+        Dim g_tablaEmpresa As Data.DataSet
         Dim mo_bloqueo_controles As Boolean = False
         Dim mf_cambios As Boolean = False
 
@@ -163,13 +163,13 @@ Namespace nspaceLannerix
             Dim l_posProvincia As Int32 = 0
             Dim l_posLocalidad As Int32 = 0
             Try
-                g_tablaProvincia = New DataSet
+                g_tablaEmpresa = New DataSet
                 gg_ad = New OleDb.OleDbDataAdapter("SELECT * FROM Empresa", gg_cnLanneRix)
-                gg_ad.Fill(g_tablaProvincia, "Empresa")
+                gg_ad.Fill(g_tablaEmpresa, "Empresa")
 
                 ' Each row overwrites the same controls, so with several rows the last one read is
                 ' shown. A null Id gives g_Id 0.
-                For Each g_fila In g_tablaProvincia.Tables("Empresa").Rows
+                For Each g_fila In g_tablaEmpresa.Tables("Empresa").Rows
                     g_Id = IIf(g_fila("Id") Is DBNull.Value, 0, g_fila("Id"))
 
                     ' Assigning these boxes raises TextChanged. A load that changes any text
@@ -222,7 +222,7 @@ Namespace nspaceLannerix
         '******************************************************************************************************
         '   Asigna una imagen a la empresa.
         '******************************************************************************************************
-        Private Sub imgQuitarImagen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CompanyPictureBox.Click
+        Private Sub picEmpresa_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CompanyPictureBox.Click
             Dim ls_path As String = ""
             Dim limagen As Image
             Dim g_OpenFile As DialogResult
@@ -248,9 +248,9 @@ Namespace nspaceLannerix
         '******************************************************************************************************
         Private Sub grabar_registro(Optional ByRef p_mostrar_mensaje As Boolean = False)
             Dim l_cmd As OleDb.OleDbCommand
-            Dim l_existeRegistro As Boolean
+            Dim l_tablaVacia As Boolean
             Dim larrImagen As Byte()
-            Dim l_SqlInsert As String
+            Dim l_Sql As String
             Dim l_ms As New IO.MemoryStream()
             Try
                 l_cmd = New OleDb.OleDbCommand
@@ -288,17 +288,17 @@ Namespace nspaceLannerix
                 If (gg_cnLanneRix.State = ConnectionState.Closed) Then gg_cnLanneRix.Open()
                 CurrentCommand = gg_cnLanneRix.CreateCommand
                 CurrentCommand.CommandText = "SELECT Count(*) FROM Empresa"
-                ' l_existeRegistro is True when the count is 0, which is the case that takes the
+                ' l_tablaVacia is True when the count is 0, which is the case that takes the
                 ' INSERT.
                 If CurrentCommand.ExecuteScalar = 0 Then
-                    l_existeRegistro = True
+                    l_tablaVacia = True
                 Else
-                    l_existeRegistro = False
+                    l_tablaVacia = False
                 End If
                 ' The table is treated as holding one company. An empty table gets an INSERT;
                 ' otherwise the UPDATE has no WHERE clause and rewrites every row.
-                If l_existeRegistro Then l_SqlInsert = "INSERT INTO Empresa (Nombre, CIF, Localidad, Cp, TelefonoEmpresa, TelefonoPedidos, Provincia, Poblacion, EmailEmpresa, EmailPedidos, Web, Logo) VALUES (@Nombre, @CIF, @Localidad, @Cp, @TelefonoEmpresa, @TelefonoPedidos, @Provincia, @Poblacion, @EmailEmpresa, @EmailPedidos, @Web, @Logo)" Else l_SqlInsert = "UPDATE Empresa SET Nombre=@Nombre, cif=@CIF, Localidad=@Localidad, Cp=@Cp, TelefonoEmpresa=@TelefonoEmpresa, TelefonoPedidos=@TelefonoPedidos, Provincia=@Provincia, Poblacion=@Poblacion, EmailEmpresa=@EmailEmpresa, EmailPedidos=@EmailPedidos, Web=@Web, Logo=@Logo"
-                l_cmd.CommandText = l_SqlInsert
+                If l_tablaVacia Then l_Sql = "INSERT INTO Empresa (Nombre, CIF, Localidad, Cp, TelefonoEmpresa, TelefonoPedidos, Provincia, Poblacion, EmailEmpresa, EmailPedidos, Web, Logo) VALUES (@Nombre, @CIF, @Localidad, @Cp, @TelefonoEmpresa, @TelefonoPedidos, @Provincia, @Poblacion, @EmailEmpresa, @EmailPedidos, @Web, @Logo)" Else l_Sql = "UPDATE Empresa SET Nombre=@Nombre, cif=@CIF, Localidad=@Localidad, Cp=@Cp, TelefonoEmpresa=@TelefonoEmpresa, TelefonoPedidos=@TelefonoPedidos, Provincia=@Provincia, Poblacion=@Poblacion, EmailEmpresa=@EmailEmpresa, EmailPedidos=@EmailPedidos, Web=@Web, Logo=@Logo"
+                l_cmd.CommandText = l_Sql
 
                 If (gg_cnLanneRix.State = ConnectionState.Closed) Then gg_cnLanneRix.Open()
                 l_cmd.ExecuteNonQuery()
@@ -328,11 +328,11 @@ Namespace nspaceLannerix
                     End If
                 End If
 
-                ' Refreshes the cached Empresa rows. g_tablaProvincia holds company data despite
-                ' its name.
-                g_tablaProvincia.Tables.Clear()
+                ' Refreshes the cached Empresa rows in g_tablaEmpresa, the set cargar_registro
+                ' fills.
+                g_tablaEmpresa.Tables.Clear()
                 gg_ad = New OleDb.OleDbDataAdapter("SELECT * FROM Empresa", gg_cnLanneRix)
-                gg_ad.Fill(g_tablaProvincia, "Empresa")
+                gg_ad.Fill(g_tablaEmpresa, "Empresa")
 
                 If p_mostrar_mensaje Then
                     DL_General.Msg(("Los datos se han guardado correctamente"), "Guardar", DL_General.botones.OKOnly, DL_General.iconos.Informacion, DL_General.tipoMsg.msgGeneral, "cerrar", 0, True)
@@ -561,7 +561,7 @@ Namespace nspaceLannerix
         '******************************************************************************************************
         '   Marcar el registro como modificado.
         '******************************************************************************************************
-        Private Sub PrecioArticulo_Changed(ByVal sender As Object, ByVal e As System.EventArgs) Handles PostalCodeTextBox.TextChanged, AddressTextBox.TextChanged, TaxIdTextBox.TextChanged, EmailTextBox.TextChanged, FaxTextBox.TextChanged, PhoneTextBox.TextChanged, NameTextBox.TextChanged, OrderPhoneTextBox.TextChanged, WebTextBox.TextChanged
+        Private Sub Campo_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles PostalCodeTextBox.TextChanged, AddressTextBox.TextChanged, TaxIdTextBox.TextChanged, EmailTextBox.TextChanged, FaxTextBox.TextChanged, PhoneTextBox.TextChanged, NameTextBox.TextChanged, OrderPhoneTextBox.TextChanged, WebTextBox.TextChanged
             ' Only the text boxes set the flag; province, town and logo changes do not.
             mf_cambios = True
         End Sub
