@@ -53,7 +53,7 @@ Public Class frmDatosFabricantes
             Case Keys.Return
                 'Si no estamos sobre los botones de añadir, guardamos
                 If Not btnAnadirProvincia.Focused And Not btnAnadirLocalidad.Focused Then
-                    Me.ss_btnGuardarVehiculos(True)
+                    Me.ss_btnGuardarFabricante(True)
                 End If
                 ' Returning False leaves the key unhandled, so the focused control still processes
                 ' it.
@@ -169,7 +169,7 @@ Public Class frmDatosFabricantes
 
     End Sub
 
-    Private Sub ss_btnGuardarVehiculos(Optional ByRef toogle As Boolean = Nothing)
+    Private Sub ss_btnGuardarFabricante(Optional ByRef toogle As Boolean = Nothing)
         Dim strSQL As String
         Dim gdtComandoSql As OleDb.OleDbCommand
         Dim img As System.Drawing.Image
@@ -402,15 +402,15 @@ Public Class frmDatosFabricantes
                     cmbLoc.DataSource = Nothing
 
                     'Creamos un DataTable con info temporal
-                    Dim dt_categVehi As DataTable
-                    dt_categVehi = New DataTable(str_tabla_Localidad)
-                    dt_categVehi.Columns.Add(New DataColumn(str_columna_Id))
-                    dt_categVehi.Columns.Add(New DataColumn(str_columna_Nombre))
+                    Dim dt_localidad As DataTable
+                    dt_localidad = New DataTable(str_tabla_Localidad)
+                    dt_localidad.Columns.Add(New DataColumn(str_columna_Id))
+                    dt_localidad.Columns.Add(New DataColumn(str_columna_Nombre))
 
                     'Creamos un DataSet
                     Dim dsCombo = New DataSet
 
-                    dsCombo.Tables.Add(dt_categVehi)
+                    dsCombo.Tables.Add(dt_localidad)
 
                     'Iniciamos un Row
                     Dim dRow = dsCombo.Tables(str_tabla_Localidad).NewRow
@@ -520,12 +520,12 @@ Public Class frmDatosFabricantes
                     txtCP.Text = IIf(drFiltro(0).Item(str_nomColumnaCP) Is DBNull.Value, str_cadenaVacia, drFiltro(0).Item(str_nomColumnaCP))
 
                     'Cargamos imagen insertada en la BBDD
-                    Dim byta As Byte() = IIf(drFiltro(0).Item(str_portadaLogotipo) Is DBNull.Value, Nothing, drFiltro(0).Item(str_portadaLogotipo))
+                    Dim bytesLogo As Byte() = IIf(drFiltro(0).Item(str_portadaLogotipo) Is DBNull.Value, Nothing, drFiltro(0).Item(str_portadaLogotipo))
 
-                    If byta IsNot Nothing Then
+                    If bytesLogo IsNot Nothing Then
                         ' The stream must stay open for as long as the Bitmap is in use, so it is
                         ' not disposed here.
-                        Dim mstream As New System.IO.MemoryStream(byta)
+                        Dim mstream As New System.IO.MemoryStream(bytesLogo)
                         Dim imagen As New Bitmap(mstream)
                         picFabricante.Image = imagen
 
@@ -689,7 +689,7 @@ Public Class frmDatosFabricantes
 
                 ' Choosing a file saves the whole record immediately, including the current field
                 ' values, without a confirmation message.
-                ss_btnGuardarVehiculos(False)
+                ss_btnGuardarFabricante(False)
 
             End If
 
@@ -732,7 +732,7 @@ Public Class frmDatosFabricantes
             If _modificado Then
 
                 'Guardamos los cambios
-                ss_btnGuardarVehiculos(False)
+                ss_btnGuardarFabricante(False)
 
             End If
 
