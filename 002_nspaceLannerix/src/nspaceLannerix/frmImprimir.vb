@@ -462,36 +462,36 @@ Public Class frmImprimir
             Me.Text = g_Presupuestos_num
             Dim parameterFields As New ParameterFields()
             Dim parameterField_AceptarPresupuesto As New ParameterField
-            Dim pdv3 As New ParameterDiscreteValue()
+            Dim pdvAceptarPresupuesto As New ParameterDiscreteValue()
             Dim parameterField_AceptarPresupuesto2 As New ParameterField
-            Dim pdv5 As New ParameterDiscreteValue()
+            Dim pdvAceptarPresupuesto2 As New ParameterDiscreteValue()
             Dim parameterField_Enviado As New ParameterField
-            Dim pdv6 As New ParameterDiscreteValue()
+            Dim pdvEnviado As New ParameterDiscreteValue()
             Dim parameterField_Aceptado As ParameterField = New ParameterField()
-            Dim pdv4 As New ParameterDiscreteValue()
+            Dim pdvAceptado As New ParameterDiscreteValue()
             Dim parameterField_MostrarTiempoSuministro As New ParameterField
-            Dim pdv7 As New ParameterDiscreteValue()
+            Dim pdvMostrarTiempoSuministro As New ParameterDiscreteValue()
             Dim parameterField_MasProveedores As New ParameterField
-            Dim pdv8 As New ParameterDiscreteValue()
+            Dim pdvMasProveedores As New ParameterDiscreteValue()
             Dim parameterFieldSoloEnteros As New ParameterField
             Dim pdvSoloEnteros As New ParameterDiscreteValue()
-            Dim oFieldsParameters As New ParameterField
+            Dim parameterFieldDecimalesEnPrecios As New ParameterField
             Dim decimalesEnPrecios As New ParameterDiscreteValue()
             parameterField_AceptarPresupuesto.ParameterFieldName = parameterField_AceptarPresupuesto_txt
-            pdv3.Value = True
-            parameterField_AceptarPresupuesto.CurrentValues.Add(pdv3)
+            pdvAceptarPresupuesto.Value = True
+            parameterField_AceptarPresupuesto.CurrentValues.Add(pdvAceptarPresupuesto)
             parameterFields.Add(parameterField_AceptarPresupuesto)
             parameterField_AceptarPresupuesto2.ParameterFieldName = cmd_campoaepresup
-            pdv5.Value = True
-            parameterField_AceptarPresupuesto2.CurrentValues.Add(pdv5)
+            pdvAceptarPresupuesto2.Value = True
+            parameterField_AceptarPresupuesto2.CurrentValues.Add(pdvAceptarPresupuesto2)
             parameterFields.Add(parameterField_AceptarPresupuesto2)
             parameterField_Enviado.ParameterFieldName = parameterField_Enviado_txt
-            pdv6.Value = False
-            parameterField_Enviado.CurrentValues.Add(pdv6)
+            pdvEnviado.Value = False
+            parameterField_Enviado.CurrentValues.Add(pdvEnviado)
             parameterFields.Add(parameterField_Enviado)
             parameterField_Aceptado.ParameterFieldName = cmd_cont_Aceptado
-            pdv4.Value = False
-            parameterField_Aceptado.CurrentValues.Add(pdv4)
+            pdvAceptado.Value = False
+            parameterField_Aceptado.CurrentValues.Add(pdvAceptado)
             parameterFields.Add(parameterField_Aceptado)
             Dim MostrarTiempoSuministro As Boolean = False
             MostrarTiempoSuministro = True
@@ -499,8 +499,8 @@ Public Class frmImprimir
                 MostrarTiempoSuministro = False
             End If
             parameterField_MostrarTiempoSuministro.ParameterFieldName = parameterField_MostrarTiempoSuministro_txt
-            pdv7.Value = MostrarTiempoSuministro
-            parameterField_MostrarTiempoSuministro.CurrentValues.Add(pdv7)
+            pdvMostrarTiempoSuministro.Value = MostrarTiempoSuministro
+            parameterField_MostrarTiempoSuministro.CurrentValues.Add(pdvMostrarTiempoSuministro)
             parameterFields.Add(parameterField_MostrarTiempoSuministro)
             Dim MasProveedores As Boolean = True
             If dsSubInforme_tmp.Tables(g_CabeceraPedidoLista).Rows.Count = 0 Then
@@ -511,17 +511,17 @@ Public Class frmImprimir
                 MasProveedores = False
             End If
             parameterField_MasProveedores.ParameterFieldName = parameterField_MasProveedores_txt
-            pdv8.Value = CStr(MasProveedores)
-            parameterField_MasProveedores.CurrentValues.Add(pdv8)
+            pdvMasProveedores.Value = CStr(MasProveedores)
+            parameterField_MasProveedores.CurrentValues.Add(pdvMasProveedores)
             parameterFields.Add(parameterField_MasProveedores)
             parameterFieldSoloEnteros.ParameterFieldName = parameterField_SoloEnteros_txt
             pdvSoloEnteros.Value = gg_soloEnteros
             parameterFieldSoloEnteros.CurrentValues.Add(pdvSoloEnteros)
             parameterFields.Add(parameterFieldSoloEnteros)
-            oFieldsParameters.ParameterFieldName = parameterField_DecimalesEnPrecios_txt
+            parameterFieldDecimalesEnPrecios.ParameterFieldName = parameterField_DecimalesEnPrecios_txt
             decimalesEnPrecios.Value = True
-            oFieldsParameters.CurrentValues.Add(decimalesEnPrecios)
-            parameterFields.Add(oFieldsParameters)
+            parameterFieldDecimalesEnPrecios.CurrentValues.Add(decimalesEnPrecios)
+            parameterFields.Add(parameterFieldDecimalesEnPrecios)
             oListado.SetDataSource(dsSubInforme_tmp)
             ReportViewer.ParameterFieldInfo = parameterFields
             ReportViewer.ReportSource = oListado
