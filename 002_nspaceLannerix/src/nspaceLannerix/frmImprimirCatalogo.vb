@@ -154,9 +154,9 @@ Public Class frmImprimirCatalogo
             If Me.chkMostrarOcultos.Checked Then
                 m_numRegToImport = dsTipoFiltro.Tables("catalogo_tipos_filtros").Rows.Count
             Else
-                Dim rowx As DataRow
-                For Each rowx In dsTipoFiltro.Tables("catalogo_tipos_filtros").Rows
-                    If rowx("mostrar") Then
+                Dim filaTipoFiltro As DataRow
+                For Each filaTipoFiltro In dsTipoFiltro.Tables("catalogo_tipos_filtros").Rows
+                    If filaTipoFiltro("mostrar") Then
                         m_numRegToImport += 1
                     End If
                 Next
@@ -186,39 +186,39 @@ Public Class frmImprimirCatalogo
                 Return False
             End If
 
-            Dim ofr As listadoCatalogo = New listadoCatalogo
+            Dim informeCatalogo As listadoCatalogo = New listadoCatalogo
             ' The dataset has to be attached before the viewer gets the report, so the report
             ' binds to the rows built above.
-            ofr.SetDataSource(m_dscatalogo)
+            informeCatalogo.SetDataSource(m_dscatalogo)
 
             Dim view As frmImprimir = New frmImprimir()
 
             Dim paramFields As New CrystalDecisions.Shared.ParameterFields
-            Dim pfield As New CrystalDecisions.Shared.ParameterField
-            Dim pdVal As New CrystalDecisions.Shared.ParameterDiscreteValue
+            Dim pfRemite As New CrystalDecisions.Shared.ParameterField
+            Dim pdvRemite As New CrystalDecisions.Shared.ParameterDiscreteValue
             ' Parameter names must match those defined in listadoCatalogo.
-            pfield.ParameterFieldName = "remite"
+            pfRemite.ParameterFieldName = "remite"
             ' Trim removes the joining space when either name is empty, so an empty manufacturer
             ' with catalogue "Cat" gives "Cat".
             Dim remite As String = (g_nombre_fabricante + " " + g_nombre_catalogo).Trim()
-            pdVal.Value = remite
-            pfield.CurrentValues.Add(pdVal)
-            paramFields.Add(pfield)
+            pdvRemite.Value = remite
+            pfRemite.CurrentValues.Add(pdvRemite)
+            paramFields.Add(pfRemite)
 
-            Dim pfieldt As New CrystalDecisions.Shared.ParameterField
-            Dim pdValt As New CrystalDecisions.Shared.ParameterDiscreteValue
+            Dim pfVisualizarFotos As New CrystalDecisions.Shared.ParameterField
+            Dim pdvVisualizarFotos As New CrystalDecisions.Shared.ParameterDiscreteValue
 
-            pfieldt.ParameterFieldName = "visualizarFotos"
+            pfVisualizarFotos.ParameterFieldName = "visualizarFotos"
 
             Dim visualizarFoto As Boolean = chkMostrarImagenes.Checked
-            pdValt.Value = visualizarFoto
+            pdvVisualizarFotos.Value = visualizarFoto
 
-            pfieldt.CurrentValues.Add(pdValt)
-            paramFields.Add(pfieldt)
+            pfVisualizarFotos.CurrentValues.Add(pdvVisualizarFotos)
+            paramFields.Add(pfVisualizarFotos)
 
             view.ReportViewer.ParameterFieldInfo = paramFields
 
-            view.ReportViewer.ReportSource = ofr
+            view.ReportViewer.ReportSource = informeCatalogo
 
             view.ReportViewer.EnableToolTips = False
 
@@ -572,40 +572,40 @@ Public Class frmImprimirCatalogo
             Dim drrtemp As DataTable = dsacb.Tables("acabados").Clone
             Dim count As Integer = 0
 
-            Dim drr1 As DataRow
+            Dim filaAcabado As DataRow
 
             Dim arrRefRow() As DataRow
 
             Dim borrar As Boolean
 
-            For Each drr1 In dsacb.Tables("acabados").Rows
+            For Each filaAcabado In dsacb.Tables("acabados").Rows
 
                 borrar = False
 
                 If g_campo_no_muestra Then
-                    If drr1("no_mostrar") Then
+                    If filaAcabado("no_mostrar") Then
                         borrar = True
                     End If
                 End If
 
                 ' A finish with at most one row in elemento_acabado_img is marked for hiding. That
                 ' mark is written back only when g_campo_no_muestra is set.
-                arrRefRow = DlsData.Tables("elemento_acabado_img").Select("ref_acabado=" & drr1("ref_acabado"))
+                arrRefRow = DlsData.Tables("elemento_acabado_img").Select("ref_acabado=" & filaAcabado("ref_acabado"))
                 If arrRefRow.Length <= 1 Then
                     borrar = True
                 End If
 
                 ' Only the first row for each g_pieza_dep is imported, and later duplicates are
                 ' dropped.
-                arrRefRow = drrtemp.Select("g_pieza_dep='" & drr1("g_pieza_dep") & "'")
+                arrRefRow = drrtemp.Select("g_pieza_dep='" & filaAcabado("g_pieza_dep") & "'")
                 If arrRefRow.Length = 0 Then
                     If g_campo_no_muestra Then
                         ' The flag is written before ImportRow so that the imported copy carries
                         ' it.
-                        drr1("no_mostrar") = borrar
+                        filaAcabado("no_mostrar") = borrar
                     End If
 
-                    drrtemp.ImportRow(drr1)
+                    drrtemp.ImportRow(filaAcabado)
                     count = count + 1
                 End If
             Next
@@ -652,7 +652,7 @@ Public Class frmImprimirCatalogo
         Dim posicion As Integer = 0
         Dim msImagen As MemoryStream
         Dim img() As Byte
-        Dim ro As DataRow
+        Dim filaPieza As DataRow
         Dim filasRef() As DataRow
         Dim x, y As Integer
         Dim sinReferencia As Boolean
@@ -695,21 +695,21 @@ Public Class frmImprimirCatalogo
                 partes = New ArrayList
 
                 For i As Integer = 0 To dTablax.Rows.Count - 1
-                    ro = dTablax.Rows(i)
+                    filaPieza = dTablax.Rows(i)
 
-                    If partesAgregadas.Contains(ro("parte")) Then
+                    If partesAgregadas.Contains(filaPieza("parte")) Then
                         Continue For
                     End If
 
                     If Me.g_partes_agrupadas Then
 
-                        drrf = Me.DlsData.Tables("acabados_referencia_id").Select("g_pieza_dep=" & ro("g_pieza"))
+                        drrf = Me.DlsData.Tables("acabados_referencia_id").Select("g_pieza_dep=" & filaPieza("g_pieza"))
 
                         If drrf.Length > 0 Then
                             If hti.ContainsKey(drrf(0)("ref_acabado")) Then
-                                hti(drrf(0)("ref_acabado")) = hti(drrf(0)("ref_acabado")) & "%" & ro("posicion")
+                                hti(drrf(0)("ref_acabado")) = hti(drrf(0)("ref_acabado")) & "%" & filaPieza("posicion")
                             Else
-                                hti.Add(drrf(0)("ref_acabado"), ro("indice"))
+                                hti.Add(drrf(0)("ref_acabado"), filaPieza("indice"))
                             End If
                         End If
                     End If
@@ -721,7 +721,7 @@ Public Class frmImprimirCatalogo
                     ' The rows are sorted by posicion, so filasRef(0) is the row with the lowest
                     ' posicion. Exactly one match marks the part as having no reference id, and it
                     ' is then hidden.
-                    filasRef = Me.DlsData.Tables("piezas_ref").Select("g_pieza=" & ro("g_pieza"), "posicion")
+                    filasRef = Me.DlsData.Tables("piezas_ref").Select("g_pieza=" & filaPieza("g_pieza"), "posicion")
                     If filasRef.Length = 1 Then 'no poseen referencia id
                         sinReferencia = True
                     ElseIf filasRef.Length > 1 Then
@@ -741,12 +741,12 @@ Public Class frmImprimirCatalogo
                         End If
                     End If
 
-                    parte = ro("parte")
+                    parte = filaPieza("parte")
 
                     objDetalle = New g_strucGrupo
                     objDetalle.ref = rowGrupo("ref")
                     If g_campo_no_muestra Then
-                        If ro("no_mostrar") Then objDetalle.no_muestra = True
+                        If filaPieza("no_mostrar") Then objDetalle.no_muestra = True
                     End If
                     If sinReferencia Then
                         objDetalle.no_muestra = True
