@@ -29,9 +29,9 @@ Partial Class frmEntregasCuenta
     Friend Const STR_ATENCION As String = "Atención"
     Friend Const CONST_BLOQUEO As String = "Bloqueado por: "
     Friend Const CONST_MSGREGNOSELEC As String = "No hay ninguna entrega a cuenta seleccionada."
-    Friend Const CONST_FILADUPLI As String = "La entrega a cuenta ya no existe: otro usuario la ha borrado."
-    Friend Const CONST_FILAESPECI As String = "Ya existe una entrega a cuenta con ese nombre."
-    Friend Const CONST_FILADUPLI_RELACIONADO As String = "La entrega a cuenta está en uso en algún presupuesto y no se puede borrar."
+    Friend Const CONST_FILABORRADA As String = "La entrega a cuenta ya no existe: otro usuario la ha borrado."
+    Friend Const CONST_FILAEXISTENTE As String = "Ya existe una entrega a cuenta con ese nombre."
+    Friend Const CONST_FILAENUSO As String = "La entrega a cuenta está en uso en algún presupuesto y no se puede borrar."
     Friend Const CONST_ELIMREGISTRO As String = "¿Desea borrar la entrega a cuenta seleccionada?"
 End Class
 End Namespace

@@ -151,7 +151,7 @@ Public Class frmEntregasCuenta
                 ' the list is rebound and the form drops into insert mode.
                 foundRows = AccountData.Tables(TAB_ENTREGASACUENTA).Select(CONST_SELECTECUENTA_ID & seleccionadoId)
                 If foundRows.Length = 0 Then
-                    Msg(CONST_FILADUPLI, STR_ERROR, botones.OKOnly, iconos.Exclamacion, tipoMsg.msgGeneral, CONST_INSERTANDO, 0, 1)
+                    Msg(CONST_FILABORRADA, STR_ERROR, botones.OKOnly, iconos.Exclamacion, tipoMsg.msgGeneral, CONST_INSERTANDO, 0, 1)
                     RemoveHandler AccountListBox.SelectedIndexChanged, AddressOf mostrarRegistros
                     If AccountData.Tables(TAB_ENTREGASACUENTA).Rows.Count > 0 Then
                         AccountListBox.DataSource = AccountData.Tables(TAB_ENTREGASACUENTA)
@@ -233,7 +233,7 @@ Public Class frmEntregasCuenta
                     Dim resultado() As DataRow = AccountData.Tables(TAB_ENTREGASACUENTA).Select(CONST_SELECTECUENTA & AccountTextBox.Text & CONST_COMILLAS)
                     If resultado.Length > 0 Then
                         'Exsiste el nombre en la tabla introducido es duplicado
-                        Msg(CONST_FILAESPECI, STR_ERROR, botones.OKOnly, iconos.Exclamacion, tipoMsg.msgGeneral, CONST_INSERTANDO, 0, 1)
+                        Msg(CONST_FILAEXISTENTE, STR_ERROR, botones.OKOnly, iconos.Exclamacion, tipoMsg.msgGeneral, CONST_INSERTANDO, 0, 1)
                         AccountTextBox.Focus()
                         Exit Sub
                     Else
@@ -282,16 +282,16 @@ Public Class frmEntregasCuenta
                 Exit Sub
             End If
 
-            ' This local adapter hides the shared gg_adECuenta, so the adapter that salvarRegistro
+            ' This local adapter is not the shared gg_adECuenta, so the adapter that salvarRegistro
             ' uses for inserts keeps its own command.
-            Dim gg_adECuenta As OleDbDataAdapter = New OleDbDataAdapter
-            gg_adECuenta = New OleDbDataAdapter(CONST_BORRARENTREGAACUENTA, gg_cnLanneRix)
-            gg_adECuenta.SelectCommand.Parameters.AddWithValue("id_entrega", AccountListBox.SelectedValue)
+            Dim daUso As OleDbDataAdapter = New OleDbDataAdapter
+            daUso = New OleDbDataAdapter(CONST_BORRARENTREGAACUENTA, gg_cnLanneRix)
+            daUso.SelectCommand.Parameters.AddWithValue("id_entrega", AccountListBox.SelectedValue)
             ' The usage query is filled into a separate table of the same dataset; any row means
             ' the entry is in use and deletion is refused.
-            gg_adECuenta.Fill(AccountData, TAB_CONCEPTOSSUMA)
+            daUso.Fill(AccountData, TAB_CONCEPTOSSUMA)
             If AccountData.Tables(TAB_CONCEPTOSSUMA).Rows.Count > 0 Then ' si hay filas es que el registro está en uso
-                Msg(CONST_FILADUPLI_RELACIONADO, STR_ATENCION, botones.OKOnly, iconos.Exclamacion, tipoMsg.msgGeneral, CONST_AVISO, 0, 1)
+                Msg(CONST_FILAENUSO, STR_ATENCION, botones.OKOnly, iconos.Exclamacion, tipoMsg.msgGeneral, CONST_AVISO, 0, 1)
                 ' Cleared so that the next check starts from an empty table rather than counting
                 ' these rows again.
                 AccountData.Tables(TAB_CONCEPTOSSUMA).Clear()
