@@ -218,16 +218,16 @@ Namespace nspaceLannerix
             Try
                 ' The batch runs on its own thread so the form's message loop keeps running during
                 ' the database work. Exceptions from starting the thread are swallowed.
-                Dim t As New Threading.Thread(AddressOf RunBackgroundUpdate)
-                t.Start()
+                Dim hilo As New Threading.Thread(AddressOf RunBackgroundUpdate)
+                hilo.Start()
             Catch ex As Exception
             End Try
         End Sub
 
         Private Sub RunBackgroundUpdate()
             Dim id_presupuesto As Integer
-            Dim dts As DataSet
-            Dim y As Integer = 0
+            Dim dsDetalle As DataSet
+            Dim totalProgreso As Integer = 0
             Dim est As Object
             Dim counterX As Integer
 
@@ -254,33 +254,33 @@ Namespace nspaceLannerix
                     cm = SharedState.gg_cnLanneRix.CreateCommand
                     cm.CommandText = Tables.GetString(741582086) & id_presupuesto
 
-                    y += cm.ExecuteScalar
+                    totalProgreso += cm.ExecuteScalar
                 Next
 
                 pbImportarBBD.Minimum = 0
-                pbImportarBBD.Maximum = y
+                pbImportarBBD.Maximum = totalProgreso
 
                 Dim row As DataRow
 
-                ' Second pass does the work for each quote. The detail lines are filled into dts
+                ' Second pass does the work for each quote. The detail lines are filled into dsDetalle
                 ' and copied before any change is written.
                 For Each row In borrar
                     id_presupuesto = row(Lookup.Delimiters.GetString(741581072))
 
-                    dts = New DataSet
+                    dsDetalle = New DataSet
                     SharedState.gg_ad = New OleDbDataAdapter(Lexicon.GetString(741581238) & id_presupuesto & TextTables.GetString(741581484), SharedState.gg_cnLanneRix)
-                    SharedState.gg_ad.Fill(dts, LookupTables.GetString(741581092))
+                    SharedState.gg_ad.Fill(dsDetalle, LookupTables.GetString(741581092))
 
                     'Antes de borrar las líneas de detalle, almacenamos una copia de las mismas.
-                    copiaLineasDetalle(row, dts)
+                    copiaLineasDetalle(row, dsDetalle)
 
                     SharedState.gg_ad = New OleDbDataAdapter(LookupTables.GetString(741582185) & id_presupuesto & SymbolTable.GetString(741581563), SharedState.gg_cnLanneRix)
-                    SharedState.gg_ad.Fill(dts, Tables.GetString(741580893))
+                    SharedState.gg_ad.Fill(dsDetalle, Tables.GetString(741580893))
 
                     ' Rows(0) requires each query to return at least one row. Otherwise the
                     ' exception ends the whole batch.
-                    est = dts.Tables(TextTables.GetString(741580878)).Rows(0)(LookupTables.GetString(741581216))
-                    Dim total_cuentas As Object = dts.Tables(LookupTables2.GetString(741580877)).Rows(0)(LookupTables3.GetString(741582103))
+                    est = dsDetalle.Tables(TextTables.GetString(741580878)).Rows(0)(LookupTables.GetString(741581216))
+                    Dim total_cuentas As Object = dsDetalle.Tables(LookupTables2.GetString(741580877)).Rows(0)(LookupTables3.GetString(741582103))
 
                     ' A missing value becomes 0 so the concatenated command below gets a number
                     ' instead of an empty gap.
@@ -301,13 +301,13 @@ Namespace nspaceLannerix
                 RemoveHandler dgListadoPresupuestos2.CurrentCellChanged, AddressOf OnGridCurrentRowChanged
 
                 For counterX = 0 To dgListadoPresupuestos2.Rows.Count - 1
-                    Dim obj As Object = dgListadoPresupuestos2.Item(1, counterX)
+                    Dim celda As Object = dgListadoPresupuestos2.Item(1, counterX)
 
                     ' An unset cell (DBNull) is normalised to False as well as a checked one, so
                     ' every box ends up False.
-                    If CType(obj, DataGridViewCheckBoxCell).Value Is DBNull.Value Then
+                    If CType(celda, DataGridViewCheckBoxCell).Value Is DBNull.Value Then
                         dgListadoPresupuestos2.Item(1, counterX).Value = False
-                    ElseIf CType(obj, DataGridViewCheckBoxCell).Value = True Then
+                    ElseIf CType(celda, DataGridViewCheckBoxCell).Value = True Then
                         dgListadoPresupuestos2.Item(1, counterX).Value = False
                     End If
                 Next
