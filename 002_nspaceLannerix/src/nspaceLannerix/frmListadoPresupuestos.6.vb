@@ -145,7 +145,7 @@ Partial Public Class frmListadoPresupuestos
 
     Private Sub WriteBudgetReport(ByVal idpresupuesto As String)
 
-        Dim fi As IO.StreamWriter
+        Dim ficheroCreado As IO.StreamWriter
         Dim idCliente As String
 
         Me._reportBox.Text = Nothing
@@ -168,14 +168,14 @@ Partial Public Class frmListadoPresupuestos
             End If
         End If
 
-        fi = IO.File.CreateText(txtRuta2.Text + AppGlobals.PromptTexts.GetString(741581111) + idCliente + AppStrings.ConfigTexts.GetString(741582204))
-        fi.Close()
+        ficheroCreado = IO.File.CreateText(txtRuta2.Text + AppGlobals.PromptTexts.GetString(741581111) + idCliente + AppStrings.ConfigTexts.GetString(741582204))
+        ficheroCreado.Close()
 
-        Dim a As StreamWriter
-        a = File.AppendText(txtRuta2.Text + AppGlobals.CaptionTexts.GetString(741580849) + idCliente + AppStrings.MiscTexts.GetString(741582144))
+        Dim ficheroInforme As StreamWriter
+        ficheroInforme = File.AppendText(txtRuta2.Text + AppGlobals.CaptionTexts.GetString(741580849) + idCliente + AppStrings.MiscTexts.GetString(741582144))
 
-        a.WriteLine(_reportBox.Text)
-        a.Close()
+        ficheroInforme.WriteLine(_reportBox.Text)
+        ficheroInforme.Close()
 
     End Sub
 
