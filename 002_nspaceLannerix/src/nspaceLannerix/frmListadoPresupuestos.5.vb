@@ -288,7 +288,7 @@ Partial Public Class frmListadoPresupuestos
         Dim lngTotalReg As Integer
 
         Dim selectedRow As DataGridViewRow
-        Dim ot As OleDbTransaction = Nothing
+        Dim transaccion As OleDbTransaction = Nothing
 
         Try
             If dgListadoPresupuestos2.Rows.Count = 0 Then Exit Sub
@@ -305,38 +305,38 @@ Partial Public Class frmListadoPresupuestos
                     lngID = selectedRow.Cells(Tables.GetString(741581110)).Value
 
                     If SharedState.gg_cnLanneRix.State = ConnectionState.Closed Then SharedState.gg_cnLanneRix.Open()
-                    ot = SharedState.gg_cnLanneRix.BeginTransaction
+                    transaccion = SharedState.gg_cnLanneRix.BeginTransaction
 
                     SharedState.CurrentCommand = New OleDbCommand(Lookup.DelimiterTable.GetString(741581503) & lngID, SharedState.gg_cnLanneRix)
-                    SharedState.CurrentCommand.Transaction = ot
+                    SharedState.CurrentCommand.Transaction = transaccion
                     SharedState.CurrentCommand.ExecuteNonQuery()
 
                     SharedState.CurrentCommand = New OleDbCommand(LookupTables.GetString(741582176) & lngID & SymbolTable.GetString(741581263), SharedState.gg_cnLanneRix)
-                    SharedState.CurrentCommand.Transaction = ot
+                    SharedState.CurrentCommand.Transaction = transaccion
                     SharedState.CurrentCommand.ExecuteNonQuery()
 
                     SharedState.CurrentCommand = New OleDbCommand(Lexicon.GetString(741582177) & lngID, SharedState.gg_cnLanneRix)
-                    SharedState.CurrentCommand.Transaction = ot
+                    SharedState.CurrentCommand.Transaction = transaccion
                     SharedState.CurrentCommand.ExecuteNonQuery()
 
                     SharedState.CurrentCommand = New OleDbCommand(SymbolTable.GetString(741581475) & lngID, SharedState.gg_cnLanneRix)
-                    SharedState.CurrentCommand.Transaction = ot
+                    SharedState.CurrentCommand.Transaction = transaccion
                     SharedState.CurrentCommand.ExecuteNonQuery()
 
                     SharedState.CurrentCommand = New OleDbCommand(LookupTables3.GetString(741582127) & lngID, SharedState.gg_cnLanneRix)
-                    SharedState.CurrentCommand.Transaction = ot
+                    SharedState.CurrentCommand.Transaction = transaccion
                     SharedState.CurrentCommand.ExecuteNonQuery()
 
                     SharedState.CurrentCommand = New OleDbCommand(Lookup.DelimiterTable.GetString(741581136) & lngID, SharedState.gg_cnLanneRix)
-                    SharedState.CurrentCommand.Transaction = ot
+                    SharedState.CurrentCommand.Transaction = transaccion
                     SharedState.CurrentCommand.ExecuteNonQuery()
 
                     SharedState.CurrentCommand = New OleDbCommand(LookupTables.GetString(741582206) & lngID, SharedState.gg_cnLanneRix)
-                    SharedState.CurrentCommand.Transaction = ot
+                    SharedState.CurrentCommand.Transaction = transaccion
                     SharedState.CurrentCommand.ExecuteNonQuery()
 
                     'guardamos los cambios
-                    ot.Commit()
+                    transaccion.Commit()
 
                     dgListadoPresupuestos2.Rows.Remove(selectedRow)
                 Next selectedRow
