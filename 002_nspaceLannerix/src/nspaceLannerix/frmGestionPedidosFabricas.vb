@@ -32,7 +32,7 @@ Partial Public Class frmGestionPedidosFabrica
 
     Private Sub OnDeleteKeyDown(sender As Object, e As KeyEventArgs)
         Dim strAno As String = String.Empty
-        Dim th As OleDb.OleDbTransaction = Nothing
+        Dim transaccion As OleDb.OleDbTransaction = Nothing
 
         Try
             If e.KeyCode = Keys.Delete Then
@@ -54,17 +54,17 @@ Partial Public Class frmGestionPedidosFabrica
                     ' All three deletes share one transaction and commit only after every one
                     ' succeeds. The order header is deleted last, after its groups and group
                     ' elements.
-                    th = gg_cnLanneRix.BeginTransaction()
+                    transaccion = gg_cnLanneRix.BeginTransaction()
                     CurrentCommand = New OleDb.OleDbCommand(Resources.const_DELETE_FROM_tblGrupos_Pedidos_WHERE_Ano__ & _orderId, gg_cnLanneRix)
-                    CurrentCommand.Transaction = th
+                    CurrentCommand.Transaction = transaccion
                     CurrentCommand.ExecuteNonQuery()
                     CurrentCommand = New OleDb.OleDbCommand(Resources.const_DELETE_FROM_tblGruposElementos_Pedidos_WHERE_Ano__ & _orderId, gg_cnLanneRix)
-                    CurrentCommand.Transaction = th
+                    CurrentCommand.Transaction = transaccion
                     CurrentCommand.ExecuteNonQuery()
                     CurrentCommand = New OleDb.OleDbCommand(Resources.const_DELETE_FROM_tblCabecera_Pedidos_WHERE_Ano__ & _orderId, gg_cnLanneRix)
-                    CurrentCommand.Transaction = th
+                    CurrentCommand.Transaction = transaccion
                     CurrentCommand.ExecuteNonQuery()
-                    th.Commit()
+                    transaccion.Commit()
                     ' The index is taken before the reload because the reload rebuilds the list
                     ' and its selection.
                     Dim iNumEl As Integer = LstSubPedidosFabrica.SelectedIndex
@@ -91,7 +91,7 @@ Partial Public Class frmGestionPedidosFabrica
         Catch ex As OleDb.OleDbException
             ' Only an OleDbException rolls the transaction back. Any other exception is only
             ' logged.
-            If th IsNot Nothing Then th.Rollback()
+            If transaccion IsNot Nothing Then transaccion.Rollback()
         Catch ex As Exception
             DL_General.escribirFicheroLog(Resources.constNombreClase & ex.TargetSite.Name & Resources.constTratandoExcepcionControlada & ex.ToString)
         End Try
@@ -100,30 +100,30 @@ Partial Public Class frmGestionPedidosFabrica
 
     Private Sub OnDeleteGroupClick(sender As Object, e As EventArgs)
 
-        Dim th As OleDb.OleDbTransaction = Nothing
+        Dim transaccion As OleDb.OleDbTransaction = Nothing
 
         Try
 
             If DL_General.Msg(Resources.constConfirmarBorrarPedido, Resources.constConfirmarBorrarPedido, DL_General.botones.YesNo, DL_General.iconos.Pregunta, DL_General.tipoMsg.msgGeneral, Resources.Mensaje_Usuario, 0, True) = Mensaje.respuesta.si Then
 
                 If gg_cnLanneRix.State = ConnectionState.Closed Then gg_cnLanneRix.Open()
-                th = gg_cnLanneRix.BeginTransaction()
+                transaccion = gg_cnLanneRix.BeginTransaction()
 
                 ' This method keys all three deletes on _budgetId, not _orderId. The header delete
                 ' matches it against Id_Pedido.
                 CurrentCommand = New OleDb.OleDbCommand(Resources.const_DELETE_FROM_tblGrupos_Pedidos_WHERE_Id_Grupo_Pedido__ & _budgetId & Resources.const__, gg_cnLanneRix)
-                CurrentCommand.Transaction = th
+                CurrentCommand.Transaction = transaccion
                 CurrentCommand.ExecuteNonQuery()
 
                 CurrentCommand = New OleDb.OleDbCommand(Resources.const_DELETE_FROM_tblGruposElementos_Pedidos_WHERE_Id_Grupo_Pedido__ & _budgetId & Resources.const__, gg_cnLanneRix)
-                CurrentCommand.Transaction = th
+                CurrentCommand.Transaction = transaccion
                 CurrentCommand.ExecuteNonQuery()
 
                 CurrentCommand = New OleDb.OleDbCommand(Resources.const_DELETE_FROM_tblCabecera_Pedidos_WHERE_Id_Pedido__ & _budgetId & Resources.const__, gg_cnLanneRix)
-                CurrentCommand.Transaction = th
+                CurrentCommand.Transaction = transaccion
                 CurrentCommand.ExecuteNonQuery()
 
-                th.Commit()
+                transaccion.Commit()
 
                 ReloadComboItems()
 
@@ -136,7 +136,7 @@ Partial Public Class frmGestionPedidosFabrica
 
 
         Catch ex As OleDb.OleDbException
-            If th IsNot Nothing Then th.Rollback()
+            If transaccion IsNot Nothing Then transaccion.Rollback()
         Catch ex As Exception
             DL_General.escribirFicheroLog(Resources.constNombreClase & ex.TargetSite.Name & Resources.constTratandoExcepcionControlada & ex.ToString)
         End Try
@@ -147,7 +147,7 @@ Partial Public Class frmGestionPedidosFabrica
     ''' <summary>
     ''' This runs on every form resize, so detail widths follow the window.
     ''' </summary>
-    Private Sub OnRefreshClick(sender As Object, e As EventArgs) Handles Me.Resize
+    Private Sub OnFormResize(sender As Object, e As EventArgs) Handles Me.Resize
         ResizeDetailControls(Resources.constLinea)
     End Sub
 
