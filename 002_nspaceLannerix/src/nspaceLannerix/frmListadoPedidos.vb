@@ -88,34 +88,34 @@ Public Class frmListadoPedidos
     ''' <remarks></remarks>
     Public Sub cargarPedidosFabrica(Optional ByVal opcion As String = "TODOS")
         Try
-            Dim gg_ds = New DataSet
-            Dim presupuesto As String = System.String.Empty
+            Dim dsPedidos = New DataSet
+            Dim columnaPresupuesto As String = System.String.Empty
             ' Según el valor de opcion establecemos la consulta y la columna del presupuesto
             Select Case opcion
                 Case "TODOS"
                     ' The shared adapter is replaced on every reload, whichever filter is chosen.
                     SharedState.gg_ad = New OleDb.OleDbDataAdapter("SELECT * FROM pedidos", SharedState.gg_cnLanneRix)
-                    presupuesto = "Num_Pre"
+                    columnaPresupuesto = "Num_Pre"
                 Case "ENVIADOS"
                     SharedState.gg_ad = New OleDb.OleDbDataAdapter("SELECT pedidos.* FROM pedidos WHERE enviado=True", SharedState.gg_cnLanneRix)
-                    presupuesto = "Num_Pre"
+                    columnaPresupuesto = "Num_Pre"
                 Case "CERRADOS"
                     SharedState.gg_ad = New OleDb.OleDbDataAdapter("SELECT pedidos.* FROM pedidos INNER JOIN Presupuesto ON Presupuesto.El__ID = pedidos.IDpres where Presupuesto.Estado = 'CERRADO'", SharedState.gg_cnLanneRix)
                     ' "Num_pre" differs only in case from the other branches; DataRow column
                     ' lookup ignores case, so it reads the same column.
-                    presupuesto = "Num_pre"
+                    columnaPresupuesto = "Num_pre"
             End Select
 
-            SharedState.gg_ad.Fill(gg_ds, "Pedidos")
+            SharedState.gg_ad.Fill(dsPedidos, "Pedidos")
 
             ' Clearing happens only after Fill succeeds, so a failed query leaves the previous
             ' rows on screen.
             Me.OrdersList.Items.Clear()
-            For Each elem As DataRow In gg_ds.Tables("Pedidos").Rows
+            For Each elem As DataRow In dsPedidos.Tables("Pedidos").Rows
                 ' Columns are filled by position: item text goes under IdColumn, then IDpres,
                 ' Nom_pre, ref_ped, res_ped, observ_ped and fec_ped. With Sorting Ascending, rows
                 ' are ordered by this text compared as a string.
-                Dim lvwI As New ListViewItem(CStr(elem(presupuesto)))
+                Dim lvwI As New ListViewItem(CStr(elem(columnaPresupuesto)))
                 'SubItem IDpres
                 If elem("IDpres") Is DBNull.Value Then
                     lvwI.SubItems.Add("")
