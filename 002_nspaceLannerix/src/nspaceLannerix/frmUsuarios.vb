@@ -94,25 +94,25 @@ Public Class frmUsuarios
         Dim cmd As Data.OleDb.OleDbCommand
         Dim ID As Integer = -1
         Dim ID_TIPO_USUARIO As Integer = -1
-        Dim FILA_SELECCIONADA As Integer = -1
+        Dim idTipoUsuario As Integer = -1
         Dim manejadorQuitado As Boolean = False
 
-        Dim rowPais As DataRowView = Nothing
+        Dim filaTipoUsuario As DataRowView = Nothing
         Try
-            rowPais = UserTypeComboBox.SelectedItem
-            If rowPais Is Nothing Then Exit Sub
+            filaTipoUsuario = UserTypeComboBox.SelectedItem
+            If filaTipoUsuario Is Nothing Then Exit Sub
             If NameTextBox.Text.Trim.Length > 0 Then
                 RemoveHandler UsersListView.SelectedIndexChanged, AddressOf ltwUsuarios_SelectedIndexChanged
                 manejadorQuitado = True
                 If ultimoUsuarioSeleccionado <> "!¬,4" Then
                     ID = UsersListView.SelectedItems(0).Tag.ToString.Split("|")(0)
-                    FILA_SELECCIONADA = rowPais.Row(0)
+                    idTipoUsuario = filaTipoUsuario.Row(0)
                     'Conectamos si hemos de conectar
                     If gg_cnLanneRix.State = ConnectionState.Closed Then
                         gg_cnLanneRix.Open()
                     End If
                     cmd = gg_cnLanneRix.CreateCommand
-                    cmd.CommandText = "UPDATE USUARIOS SET DESCRIPCION = ?, CLAVE = ?, ID_TIPO_USUARIO = " & FILA_SELECCIONADA & " WHERE ID = " & ID
+                    cmd.CommandText = "UPDATE USUARIOS SET DESCRIPCION = ?, CLAVE = ?, ID_TIPO_USUARIO = " & idTipoUsuario & " WHERE ID = " & ID
                     cmd.Parameters.AddWithValue("@DESCRIPCION", NameTextBox.Text.Trim)
                     cmd.Parameters.AddWithValue("@CLAVE", PasswordTextBox.Text.Trim)
                     cmd.ExecuteNonQuery()
@@ -120,11 +120,11 @@ Public Class frmUsuarios
 
                     UsersListView.SelectedItems(0).Text = NameTextBox.Text.Trim
                     UsersListView.SelectedItems(0).Tag = ID & "|" & PasswordTextBox.Text.Trim
-                    UsersListView.SelectedItems(0).SubItems(1).Text = rowPais.Row(1)
-                    UsersListView.SelectedItems(0).SubItems(1).Tag = FILA_SELECCIONADA
+                    UsersListView.SelectedItems(0).SubItems(1).Text = filaTipoUsuario.Row(1)
+                    UsersListView.SelectedItems(0).SubItems(1).Tag = idTipoUsuario
                     ultimoUsuarioSeleccionado = NameTextBox.Text
                 Else
-                    FILA_SELECCIONADA = rowPais.Row(0)
+                    idTipoUsuario = filaTipoUsuario.Row(0)
 
                     'Conectamos si hemos de conectar
                     If gg_cnLanneRix.State = ConnectionState.Closed Then
@@ -176,13 +176,13 @@ Public Class frmUsuarios
                         Exit Sub
                     End If
                     'comprobamos si es drecord vacío
-                    If rowPais.Row.Item(0) = 0 Then
+                    If filaTipoUsuario.Row.Item(0) = 0 Then
                         Msg("Indique un tipo de usuario.", "Tipo Usuario vacío, indique un tipo de usuario.", botones.OKOnly, iconos.Exclamacion, tipoMsg.msgGeneral, "!¬,4", 0, True)
                         UserTypeComboBox.Focus()
                         Exit Sub
                     End If
                     'insertamos
-                    cmd.CommandText = "INSERT INTO USUARIOS(DESCRIPCION, CLAVE, ID_TIPO_USUARIO, FECHAS_ANADIDO_SISTEMA) VALUES(?, ?, " & FILA_SELECCIONADA & ", ?)"
+                    cmd.CommandText = "INSERT INTO USUARIOS(DESCRIPCION, CLAVE, ID_TIPO_USUARIO, FECHAS_ANADIDO_SISTEMA) VALUES(?, ?, " & idTipoUsuario & ", ?)"
                     cmd.Parameters.Clear()
                     cmd.Parameters.AddWithValue("@DESCRIPCION", NameTextBox.Text.Trim)
                     cmd.Parameters.AddWithValue("@CLAVE", PasswordTextBox.Text.Trim)
@@ -192,13 +192,13 @@ Public Class frmUsuarios
                     'hay que ver los TagID que ha creado y veremos que le asignao, por eso hacemos una SELECT 
                     cmd.CommandText = "SELECT TOP 1 ID FROM USUARIOS ORDER BY id DESC"
                     cmd.Parameters.Clear()
-                    Dim IDD As Integer = cmd.ExecuteScalar
+                    Dim idNuevo As Integer = cmd.ExecuteScalar
                     Dim lvItm As New ListViewItem
                     lvItm.Text = NameTextBox.Text.Trim
-                    lvItm.Tag = IDD & "|" & PasswordTextBox.Text.Trim
+                    lvItm.Tag = idNuevo & "|" & PasswordTextBox.Text.Trim
                     Dim lvSub As New ListViewItem.ListViewSubItem
-                    lvSub.Text = rowPais.Row(1)
-                    lvSub.Tag = rowPais.Row(0)
+                    lvSub.Text = filaTipoUsuario.Row(1)
+                    lvSub.Tag = filaTipoUsuario.Row(0)
                     lvItm.SubItems.Add(lvSub)
                     UsersListView.Items.Add(lvItm)
 
@@ -297,9 +297,9 @@ Public Class frmUsuarios
 
     Private Sub fn_btnTiposUsuario(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddUserTypeButton.Click
         Try
-            Dim la As New frmTiposUsuarios
-            la.Owner = Me
-            la.ShowDialog()
+            Dim frmTipos As New frmTiposUsuarios
+            frmTipos.Owner = Me
+            frmTipos.ShowDialog()
         Catch ex As Exception
         End Try
     End Sub
