@@ -439,19 +439,19 @@ Public Class frmTiposUsuarios
         Dim iIDTipoRestric As Integer = -1
 
         Try
-            Dim myRowMio As DataRow
-            Dim drSonida As DataRowView = CType(ltbTiposUsuarios.SelectedItem, DataRowView)
-            iIDTipoUsuario = CType(drSonida.Item(0), Integer)
+            Dim filaRestriccion As DataRow
+            Dim drTipoUsuario As DataRowView = CType(ltbTiposUsuarios.SelectedItem, DataRowView)
+            iIDTipoUsuario = CType(drTipoUsuario.Item(0), Integer)
             iIDTipoRestric = CType(CType(ltbRestriccionesAsignadas.SelectedItem, DataRowView).Row.Item(0), Integer)
 
             ' The row moves between the two in-memory lists before the DELETE runs; if the command
             ' fails, the lists already show the move and only a log line records it.
-            myRowMio = mydsDatos.Tables(txtRestriccionesAsignadas.Text).NewRow
-            myRowMio.Item(0) = mydsDatos.Tables(txtRestricTabla.Text).Rows.Find(iIDTipoRestric).Item(0)
-            myRowMio.Item(1) = mydsDatos.Tables(cadena_tablaTiposUsuariosCopy).Rows.Find(iIDTipoRestric).Item(1)
+            filaRestriccion = mydsDatos.Tables(txtRestriccionesAsignadas.Text).NewRow
+            filaRestriccion.Item(0) = mydsDatos.Tables(txtRestricTabla.Text).Rows.Find(iIDTipoRestric).Item(0)
+            filaRestriccion.Item(1) = mydsDatos.Tables(cadena_tablaTiposUsuariosCopy).Rows.Find(iIDTipoRestric).Item(1)
 
             mydsDatos.Tables(txtRestriccVELVIDEXTabla.Text).Rows.Find(iIDTipoRestric).Delete()
-            mydsDatos.Tables(txtRestriccVentana.Text).Rows.InsertAt(myRowMio, 0)
+            mydsDatos.Tables(txtRestriccVentana.Text).Rows.InsertAt(filaRestriccion, 0)
 
             comDeleteRestrictVELVIDEX = gg_cnLanneRix.CreateCommand
 
@@ -468,22 +468,22 @@ Public Class frmTiposUsuarios
         Dim comAssignRestricc As OleDbCommand
         Dim iIDTipoUsuario As Integer = -1
         Dim iIDTipoRestric As Integer = -1
-        Dim myRowMio As DataRow
-        Dim drSonida As DataRowView
+        Dim filaRestriccion As DataRow
+        Dim drTipoUsuario As DataRowView
 
         Try
-            drSonida = CType(ltbTiposUsuarios.SelectedItem, DataRowView)
-            iIDTipoUsuario = CType(drSonida.Item(0), Integer)
+            drTipoUsuario = CType(ltbTiposUsuarios.SelectedItem, DataRowView)
+            iIDTipoUsuario = CType(drTipoUsuario.Item(0), Integer)
             iIDTipoRestric = CType(CType(ltbRestricciones.SelectedItem, DataRowView).Row.Item(0), Integer)
 
             ' Same order as removal: the lists change first, then the INSERT runs, so a failed
             ' command leaves the lists out of step with the database.
-            myRowMio = mydsDatos.Tables(txtRestUsuariosCopia.Text).NewRow
-            myRowMio.Item(0) = mydsDatos.Tables(txtComboIDRestricTablaCopy.Text).Rows.Find(iIDTipoRestric).Item(0)
-            myRowMio.Item(1) = mydsDatos.Tables(cadena_tablaTiposUsuariosCopy).Rows.Find(iIDTipoRestric).Item(1)
+            filaRestriccion = mydsDatos.Tables(txtRestUsuariosCopia.Text).NewRow
+            filaRestriccion.Item(0) = mydsDatos.Tables(txtComboIDRestricTablaCopy.Text).Rows.Find(iIDTipoRestric).Item(0)
+            filaRestriccion.Item(1) = mydsDatos.Tables(cadena_tablaTiposUsuariosCopy).Rows.Find(iIDTipoRestric).Item(1)
 
             mydsDatos.Tables(txtRestriccionesAsignadas.Text).Rows.Find(iIDTipoRestric).Delete()
-            mydsDatos.Tables(txtRestriccVELVIDEXTabla.Text).Rows.InsertAt(myRowMio, 0)
+            mydsDatos.Tables(txtRestriccVELVIDEXTabla.Text).Rows.InsertAt(filaRestriccion, 0)
 
             comAssignRestricc = gg_cnLanneRix.CreateCommand
             comAssignRestricc.CommandText = txtInsertRestrict.Text & iIDTipoUsuario & txtInsertRestrict1.Text & iIDTipoRestric & txtInsertRestrictFin.Text
@@ -502,20 +502,20 @@ Public Class frmTiposUsuarios
         Dim comAssignRestricc As OleDbCommand
         Dim iIDTipoUsuario As Integer = -1
         Dim iIDTipoRestric As Integer = -1
-        Dim myRowMio As DataRow
-        Dim drSonida As DataRowView
+        Dim filaRestriccion As DataRow
+        Dim drTipoUsuario As DataRowView
 
         Try
-            drSonida = CType(ltbTiposUsuarios.SelectedItem, DataRowView)
-            iIDTipoUsuario = CType(drSonida.Item(0), Integer)
+            drTipoUsuario = CType(ltbTiposUsuarios.SelectedItem, DataRowView)
+            iIDTipoUsuario = CType(drTipoUsuario.Item(0), Integer)
             iIDTipoRestric = CType(CType(ltbRestricciones.SelectedItem, DataRowView).Row.Item(0), Integer)
 
-            myRowMio = mydsDatos.Tables(txtRestriccVELVIDEXTabla.Text).NewRow
-            myRowMio.Item(0) = mydsDatos.Tables(txtRestriccOrigen.Text).Rows.Find(iIDTipoRestric).Item(0)
-            myRowMio.Item(1) = mydsDatos.Tables(txtRestriccCopia.Text).Rows.Find(iIDTipoRestric).Item(1)
+            filaRestriccion = mydsDatos.Tables(txtRestriccVELVIDEXTabla.Text).NewRow
+            filaRestriccion.Item(0) = mydsDatos.Tables(txtRestriccOrigen.Text).Rows.Find(iIDTipoRestric).Item(0)
+            filaRestriccion.Item(1) = mydsDatos.Tables(txtRestriccCopia.Text).Rows.Find(iIDTipoRestric).Item(1)
 
             mydsDatos.Tables(txtRestriccVentana.Text).Rows.Find(iIDTipoRestric).Delete()
-            mydsDatos.Tables(txtRestriccDestino.Text).Rows.InsertAt(myRowMio, 0)
+            mydsDatos.Tables(txtRestriccDestino.Text).Rows.InsertAt(filaRestriccion, 0)
 
             comAssignRestricc = gg_cnLanneRix.CreateCommand
             comAssignRestricc.CommandText = txtInsertRestricc.Text & iIDTipoUsuario & txtInsertRestriccMedio.Text & iIDTipoRestric & txtInsertRestriccFin.Text
@@ -536,17 +536,17 @@ Public Class frmTiposUsuarios
         Dim iIDTipoRestric As Integer = -1
 
         Try
-            Dim myRowMio As DataRow
-            Dim drSonida As DataRowView = CType(ltbTiposUsuarios.SelectedItem, DataRowView)
-            iIDTipoUsuario = CType(drSonida.Item(0), Integer)
+            Dim filaRestriccion As DataRow
+            Dim drTipoUsuario As DataRowView = CType(ltbTiposUsuarios.SelectedItem, DataRowView)
+            iIDTipoUsuario = CType(drTipoUsuario.Item(0), Integer)
             iIDTipoRestric = CType(CType(ltbRestriccionesAsignadas.SelectedItem, DataRowView).Row.Item(0), Integer)
 
-            myRowMio = mydsDatos.Tables(txtRestricTabla.Text).NewRow
-            myRowMio.Item(0) = mydsDatos.Tables(txtRestriccVELVIDEXTabla.Text).Rows.Find(iIDTipoRestric).Item(0)
-            myRowMio.Item(1) = mydsDatos.Tables(txtRestriccVELVIDEXTabla.Text).Rows.Find(iIDTipoRestric).Item(1)
+            filaRestriccion = mydsDatos.Tables(txtRestricTabla.Text).NewRow
+            filaRestriccion.Item(0) = mydsDatos.Tables(txtRestriccVELVIDEXTabla.Text).Rows.Find(iIDTipoRestric).Item(0)
+            filaRestriccion.Item(1) = mydsDatos.Tables(txtRestriccVELVIDEXTabla.Text).Rows.Find(iIDTipoRestric).Item(1)
 
             mydsDatos.Tables(txtRestriccAsignadasTabla.Text).Rows.Find(iIDTipoRestric).Delete()
-            mydsDatos.Tables(cadena_tablaTiposUsuariosCopy).Rows.InsertAt(myRowMio, 0)
+            mydsDatos.Tables(cadena_tablaTiposUsuariosCopy).Rows.InsertAt(filaRestriccion, 0)
 
             comDeleteRestrictVELVIDEX = gg_cnLanneRix.CreateCommand
 
