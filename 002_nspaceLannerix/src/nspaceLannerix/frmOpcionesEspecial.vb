@@ -3,7 +3,7 @@ Imports System.Data.OleDb
 Namespace nspaceLannerix
 Public Class frmOpcionesEspecial
     Public g_esGrupo As Boolean = False
-    Dim gg_precio_origen As Decimal = 0
+    Dim g_precio_origen As Decimal = 0
     Public g_frmPPal As Lannerix.Lannerix
     Private g_nueva_especial_personal As Boolean = True
 
@@ -57,12 +57,12 @@ Public Class frmOpcionesEspecial
                 Me.LblIncTotal.Text = DataLayer.DL_General.redondeo(gg_ldGrupos.precio, gg_decimales_importes)
                 ' Every percentage increment in aplicaEspecial is taken from this value, so it
                 ' must be set before any recalculation can run.
-                Me.gg_precio_origen = gg_ldGrupos.precio
+                Me.g_precio_origen = gg_ldGrupos.precio
             Else
                 codigo_catalogo = gg_ldElementos.id_catalogo
                 Me.LblTotalSinInc.Text = DataLayer.DL_General.redondeo(gg_ldElementos.precio, gg_decimales_importes)
                 Me.LblIncTotal.Text = DataLayer.DL_General.redondeo(gg_ldElementos.precio, gg_decimales_importes)
-                Me.gg_precio_origen = gg_ldElementos.precio
+                Me.g_precio_origen = gg_ldElementos.precio
             End If
 
             Me.TxtIncEspPersonal.Text = "Exp. numérica"
@@ -393,7 +393,7 @@ Public Class frmOpcionesEspecial
                             ' Substring receives -1 and throws, and the increment falls back to 0.
                             ' Example: "15.x" on an origin of 200 gives 30.
                             porcentaje = CType(Me.TxtIncEspAncho.Text.Substring(0, Me.TxtIncEspAncho.Text.IndexOf(".")), Decimal)
-                            incAncho = (gg_precio_origen * porcentaje) / 100
+                            incAncho = (g_precio_origen * porcentaje) / 100
                         Catch ex As Exception
                             incAncho = 0
                         Finally
@@ -414,7 +414,7 @@ Public Class frmOpcionesEspecial
                     If Me.TxtIncEspAlto.Text.Trim.Length > 1 Then
                         Try
                             porcentaje = CType(Me.TxtIncEspAlto.Text.Substring(0, Me.TxtIncEspAlto.Text.IndexOf("*")), Decimal)
-                            incAlto = (gg_precio_origen * porcentaje) / 100
+                            incAlto = (g_precio_origen * porcentaje) / 100
                         Catch ex As Exception
                             incAlto = 0
                         Finally
@@ -433,7 +433,7 @@ Public Class frmOpcionesEspecial
                     If Me.TxtIncEspFondo.Text.Trim.Length > 1 Then
                         Try
                             porcentaje = CType(Me.TxtIncEspFondo.Text.Substring(0, Me.TxtIncEspFondo.Text.IndexOf(")")), Decimal)
-                            incFondo = (gg_precio_origen * porcentaje) / 100
+                            incFondo = (g_precio_origen * porcentaje) / 100
                         Catch ex As Exception
                             incFondo = 0
                         Finally
@@ -453,7 +453,7 @@ Public Class frmOpcionesEspecial
                     If Me.TxtIncEspPersonal.Text.Trim.Length > 1 Then
                         Try
                             porcentaje = CType(Me.TxtIncEspPersonal.Text.Substring(0, Me.TxtIncEspPersonal.Text.IndexOf(".")), Decimal)
-                            incPersonal = (gg_precio_origen * porcentaje) / 100
+                            incPersonal = (g_precio_origen * porcentaje) / 100
                         Catch ex As Exception
                             incPersonal = 0
                         Finally
@@ -470,16 +470,16 @@ Public Class frmOpcionesEspecial
                 ' The four components are applied in a fixed order, ancho, alto, fondo, then
                 ' personal, each onto the running precio. A literal value above zero is added or
                 ' multiplied. Otherwise the percentage increment is added, and that increment was
-                ' always taken from gg_precio_origen, not from the running total. Example: origin
+                ' always taken from g_precio_origen, not from the running total. Example: origin
                 ' 100, ancho literal 2 multiplied gives 200; alto at 10 % then adds 10 (of 100),
                 ' giving 210.
                 If p_operacionEspecialAncho = ", " Then
-                    precio = gg_precio_origen + anchoValor
+                    precio = g_precio_origen + anchoValor
                 Else
-                    precio = gg_precio_origen * anchoValor
+                    precio = g_precio_origen * anchoValor
                 End If
             Else
-                precio = gg_precio_origen + incAncho
+                precio = g_precio_origen + incAncho
             End If
             If altoValor > 0 Then
                 If p_operacionEspecialAlto = "." Then
