@@ -98,6 +98,33 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub TheUpgradeGivesEachCatalogueTheDateOfItsOwnTable()
+        OpenMainDatabase(Path.Combine(_dir, "upgrade.mdb"))
+        Run("CREATE TABLE TCatalogos (Tarifa TEXT, Catalogo TEXT, FechaUltActualizacion TEXT);" & vbLf &
+            "INSERT INTO TCatalogos VALUES ('ART', '1', NULL);" & vbLf & "INSERT INTO TCatalogos VALUES ('ART', '2', NULL);" & vbLf &
+            "CREATE TABLE ART_1 (FechaActualizacion TEXT);" & vbLf & "INSERT INTO ART_1 VALUES ('2020-01-01');" & vbLf &
+            "CREATE TABLE ART_2 (FechaActualizacion TEXT);" & vbLf & "INSERT INTO ART_2 VALUES ('2021-06-30');" & vbLf)
+
+        DataLayer.DL_ComprobarBBDD_pre.comprobarCatalogosTarifas()
+
+        ' Each catalogue's table holds one row: its date goes to that catalogue's row only.
+        Assert.Equal("2020-01-01", Scalar("SELECT FechaUltActualizacion FROM TCatalogos WHERE Catalogo = '1'"))
+        Assert.Equal("2021-06-30", Scalar("SELECT FechaUltActualizacion FROM TCatalogos WHERE Catalogo = '2'"))
+    End Sub
+
+    <Fact>
+    Public Sub TheUpgradeRebuildsTCatalogosWithoutCatalogoFromTheKeptCopy()
+        OpenMainDatabase(Path.Combine(_dir, "rebuild.mdb"))
+        Run("CREATE TABLE ART_COR_BONIF_1_1 (ID INTEGER PRIMARY KEY);" & vbLf & "CREATE TABLE TCatalogos (Tarifa TEXT);" & vbLf &
+            "CREATE TABLE NO_BORRAR_Catalogos (Tarifa TEXT, Catalogo TEXT);" & vbLf &
+            "INSERT INTO NO_BORRAR_Catalogos VALUES ('ART', '1');" & vbLf & "INSERT INTO NO_BORRAR_Catalogos VALUES ('ART', '2');" & vbLf)
+
+        GetType(DataLayer.DL_ComprobarBBDD_pre).GetMethod("CreateOrRebuildTables", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, {AppGlobals.AppData.gg_cnLanneRix})
+
+        Assert.Equal(2L, Scalar("SELECT COUNT(*) FROM TCatalogos WHERE Tarifa = 'ART' AND Catalogo IN ('1', '2')"))
+    End Sub
+
+    <Fact>
     Public Sub TheQuoteWindowOnADesignStopsBuildingAtItsHiddenImageListKey()
         Dim design = MakeDesign()
         AppGlobals.AppData.gg_archivoDBF = Nothing

@@ -31,13 +31,15 @@ Partial Public Class DL_ComprobarBBDD_pre
                 ' catch ends the pass for all remaining catalogues.
                 gi_da = New OleDb.OleDbDataAdapter("Select * from " & gi_dr("Tarifa") & "_" & gi_dr("Catalogo"), gg_cnLanneRix)
                 gi_da.Fill(gi_dt, "TablaCatalogo")
-                Dim li_numRegs As Integer = 1
+                Dim li_numRegs As Integer = 0
                 For li_m As Integer = li_numRegs To gi_dt.Tables("TablaCatalogo").Rows.Count - 1
                     ' OleDb binds ? markers by position, so the list is cleared each time to keep
-                    ' exactly one value bound.
+                    ' exactly the values of this statement bound, in order.
                     gi_cm.Parameters.Clear()
                     gi_cm.Parameters.AddWithValue("FechaUltActualizacion", gi_dt.Tables("TablaCatalogo").Rows(li_m)("FechaActualizacion"))
-                    gi_cm.CommandText = "Update [TCatalogos] set [FechaUltActualizacion]=?"
+                    gi_cm.Parameters.AddWithValue("Tarifa", gi_dr("Tarifa"))
+                    gi_cm.Parameters.AddWithValue("Catalogo", gi_dr("Catalogo"))
+                    gi_cm.CommandText = "Update [TCatalogos] set [FechaUltActualizacion]=? Where [Tarifa]=? And [Catalogo]=?"
                     gi_cm.ExecuteNonQuery()
                 Next
             Next
@@ -86,21 +88,29 @@ Partial Public Class DL_ComprobarBBDD_pre
 
             If DL_UtilBBDD.comprobarColumnasBBDD(cn, "TCatalogos", "ImagenContenedor") Then
                 crearFicheroBBDDActualizada("img_pixeles_TCatalogos")
-                cmd.CommandText = "Select ImagenContenedor from [TCatalogos] Where 1=0"
-                Dim lo_imgContenedor = cmd.ExecuteScalar()
-                If lo_imgContenedor IsNot Nothing AndAlso Not lo_imgContenedor Is DBNull.Value Then
-                    Dim bytes As Byte() = CType(lo_imgContenedor, Byte())
-                    Dim moStream As New System.IO.MemoryStream
-                    Dim msTemp As New System.IO.MemoryStream(bytes)
-                    Dim imgImagenContenedor As Image = New Bitmap(msTemp)
-                    imgImagenContenedor = DL_General.redimensionarImagenContenedor(imgImagenContenedor, 250, 135, 72)
-                    ' The image is stored as BMP whatever format it had before.
-                    imgImagenContenedor.Save(moStream, Imaging.ImageFormat.Bmp)
-                    bytes = moStream.ToArray()
-                    cmd.Parameters.Add(New OleDbParameter("ImagenContenedor", OleDbType.LongVarBinary, bytes.Length)).Value = bytes
-                    cmd.CommandText = "Update [TCatalogos] set ImagenContenedor = @ImagenContenedor"
-                    cmd.ExecuteNonQuery()
-                End If
+                Dim dtImagenes As New DataTable
+                Dim daImagenes As New OleDbDataAdapter("Select Tarifa, Catalogo, ImagenContenedor from [TCatalogos]", cn)
+                daImagenes.Fill(dtImagenes)
+                ' Each catalogue keeps its own image: every row is resized and saved on its own.
+                For Each drImagen As DataRow In dtImagenes.Rows
+                    Dim lo_imgContenedor = drImagen("ImagenContenedor")
+                    If lo_imgContenedor IsNot Nothing AndAlso Not lo_imgContenedor Is DBNull.Value Then
+                        Dim bytes As Byte() = CType(lo_imgContenedor, Byte())
+                        Dim moStream As New System.IO.MemoryStream
+                        Dim msTemp As New System.IO.MemoryStream(bytes)
+                        Dim imgImagenContenedor As Image = New Bitmap(msTemp)
+                        imgImagenContenedor = DL_General.redimensionarImagenContenedor(imgImagenContenedor, 250, 135, 72)
+                        ' The image is stored as BMP whatever format it had before.
+                        imgImagenContenedor.Save(moStream, Imaging.ImageFormat.Bmp)
+                        bytes = moStream.ToArray()
+                        cmd.Parameters.Clear()
+                        cmd.Parameters.Add(New OleDbParameter("ImagenContenedor", OleDbType.LongVarBinary, bytes.Length)).Value = bytes
+                        cmd.Parameters.AddWithValue("Tarifa", drImagen("Tarifa"))
+                        cmd.Parameters.AddWithValue("Catalogo", drImagen("Catalogo"))
+                        cmd.CommandText = "Update [TCatalogos] set ImagenContenedor = ? Where [Tarifa]=? And [Catalogo]=?"
+                        cmd.ExecuteNonQuery()
+                    End If
+                Next
             End If
 
         Catch ex As Exception
@@ -141,6 +151,10 @@ Partial Public Class DL_ComprobarBBDD_pre
                     CurrentCommand.CommandText = strSQL
                     CurrentCommand.ExecuteNonQuery()
 
+                    strSQL = "SELECT * INTO [TCatalogos] FROM [NO_BORRAR_Catalogos] WHERE 1=0" 'creacion de la tabla catalogos
+                    CurrentCommand.CommandText = strSQL
+                    CurrentCommand.ExecuteNonQuery()
+
                     Dim ds As New DataSet
                     Dim da As New OleDbDataAdapter("Select * from [NO_BORRAR_Catalogos]", gg_cnLanneRix)
                     da.Fill(ds, "NO_BORRAR_Catalogos")
@@ -153,10 +167,6 @@ Partial Public Class DL_ComprobarBBDD_pre
                         CurrentCommand.ExecuteNonQuery()
                     Next
                     CurrentCommand.Parameters.Clear()
-
-                    strSQL = "SELECT * INTO [TCatalogos] FROM [TCatalogos]" 'creacion de la tabla catalogos
-                    CurrentCommand.CommandText = strSQL
-                    CurrentCommand.ExecuteNonQuery()
                 End If
             End If
         Catch ex As Exception
