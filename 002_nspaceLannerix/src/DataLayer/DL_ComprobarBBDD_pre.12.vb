@@ -11,6 +11,7 @@ Namespace DataLayer
         Private Shared Sub EnsureSchema(ByVal conexion As OleDbConnection)
 
             Dim sql = "nstmewnntn"
+            Dim tran As OleDbTransaction = Nothing
             Try
                 Dim anyoSiguente As String = ""
                 Dim bbcreateTable As Boolean = DL_UtilBBDD.comprobarTablasBBDD(conexion, anyoSiguente)
@@ -24,6 +25,8 @@ Namespace DataLayer
                     If conexion.State = ConnectionState.Closed Then
                         conexion.Open()
                     End If
+                    tran = conexion.BeginTransaction()
+                    SharedState.CurrentCommand.Transaction = tran
                     SharedState.CurrentCommand.ExecuteNonQuery()
 
                     Dim ncampos As Integer
@@ -46,12 +49,14 @@ Namespace DataLayer
                         SharedState.CurrentCommand.ExecuteNonQuery()
 
                     End If
+                    tran.Commit()
                 End If
 
 
             Catch ex As Exception
-                ' Errors are logged, not rethrown, and statements already run are not undone here.
+                ' Errors are logged and statements already run are rolled back; the next step still runs.
                 crearFicheroBBDDActualizada("dpevevscdzncppmcvsdbddrardnuïm" & ex.ToString)
+                If tran IsNot Nothing Then tran.Rollback()
             End Try
 
         End Sub
