@@ -61,7 +61,7 @@ Partial Public Class DL_ComprobarBBDD_pre
                 Try
 
                     crearFicheroBBDDActualizada("Indices de la tabla " & TABLE_COMPANIAS)
-                    SharedState.CurrentCommand = SharedState.gg_cnLanneRix.CreateCommand
+                    SharedState.CurrentCommand = cnLanneRix.CreateCommand()
                     SharedState.CurrentCommand.CommandText = SQL_CREARINDICE_APUNTEID & TABLE_COMPANIAS
                     If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
                     SharedState.CurrentCommand.ExecuteNonQuery()

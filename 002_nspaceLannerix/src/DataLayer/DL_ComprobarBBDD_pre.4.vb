@@ -417,7 +417,7 @@ Partial Public Class DL_ComprobarBBDD_pre
         ' every time. Whatever it does, success or a logged exception, happens again on each run.
         Try
             crearFicheroBBDDActualizada("Alter Table VentasFactura Change DtoEspecial DtoEspecial Currency;")
-            CurrentCommand = gg_cnLanneRix.CreateCommand
+            CurrentCommand = cnLanneRix.CreateCommand
             CurrentCommand.CommandText = "Alter Table VentasFactura Change DtoEspecial DtoEspecial Currency;"
             If cnLanneRix.State = ConnectionState.Closed Then cnLanneRix.Open()
             CurrentCommand.ExecuteNonQuery()

@@ -339,7 +339,7 @@ Partial Public Class DL_ComprobarBBDD_pre
             ' The exact SQL is logged before it runs, so the log records the attempt even if
             ' execution then fails.
             DL_ComprobarBBDD_pre.crearFicheroBBDDActualizada("UPDATE TIPOS_ANOMALIAS SET TIPOS_ANOMALIAS.DestpAI = '042' WHERE TIPOS_ANOMALIAS.Dest_tp_ai =42; ")
-            SharedState.CurrentCommand = SharedState.gg_cnLanneRix.CreateCommand
+            SharedState.CurrentCommand = cnLanneRix.CreateCommand
             ' Dest_tp_ai is compared as a number but DestpAI is stored as text, so 42 becomes
             ' '042'. The three-digit form fits the VARCHAR(4) column added above.
             SharedState.CurrentCommand.CommandText = "UPDATE TIPOS_ANOMALIAS SET TIPOS_ANOMALIAS.DestpAI = '042' WHERE TIPOS_ANOMALIAS.Dest_tp_ai =42;"

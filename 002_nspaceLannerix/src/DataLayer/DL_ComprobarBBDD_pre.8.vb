@@ -241,9 +241,7 @@ Try
 
                     If filasDestino.Length > 0 Then
 
-                        ' This command belongs to gg_cnLanneRix, not to cn. The open check below
-                        ' only looks at cn.
-                        SharedState.CurrentCommand = SharedState.gg_cnLanneRix.CreateCommand
+                        SharedState.CurrentCommand = cn.CreateCommand
                         ' The source value is concatenated directly into the SQL text.
                         SharedState.CurrentCommand.CommandText = "" & filasDestino(0)("") & "" & filaAntigua("")
 
@@ -314,7 +312,7 @@ Try
 
                     If filasDestino2.Length > 0 Then
 
-                        SharedState.CurrentCommand = SharedState.gg_cnLanneRix.CreateCommand
+                        SharedState.CurrentCommand = cn.CreateCommand
                         SharedState.CurrentCommand.CommandText = "" & filasDestino2(0)("") & "" & filaAntigua2("")
 
                         If cn.State = ConnectionState.Closed Then
