@@ -366,7 +366,7 @@ Partial Public Class DL_ComprobarBBDD_pre
 
 
         Try
-            If DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "Visitas_archivo", "Activo") Then
+            If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "Visitas_archivo", "Activo") Then
 
                 crearFicheroBBDDActualizada("Create [Visitas_archivo].[Activo]:INTEGER,[Visitas_archivo].[NumObjetos]:INTEGER")
                 psSQL = "ALTER TABLE Visitas_archivo ADD Activo int"
@@ -604,7 +604,7 @@ Partial Public Class DL_ComprobarBBDD_pre
         ' Drop steps follow the add steps' order of work: log the intended change, then execute,
         ' then log again with the exception text if the statement throws.
         Try
-            If Not DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "VentasLineFact_archivo", "PrecioNETOCD") Then
+            If DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "VentasLineFact_archivo", "PrecioNETOCD") Then
                 crearFicheroBBDDActualizada("Alter Table VentasLineFact_archivo Drop Column PrecioNETOCD;")
                 psSQL = ("ALTER TABLE VentasLineFact_archivo DROP COLUMN PrecioNETOCD")
                 CurrentCommand = cnLanneRix.CreateCommand
