@@ -31,6 +31,9 @@ Namespace DataLayer
                 'Comprobar si existe alguna Forma de Pago en la tabla
                 AppGlobals.SharedState.CurrentCommand = cn.CreateCommand()
                 AppGlobals.SharedState.CurrentCommand.CommandText = My.Resources.sp_COMPROBAR_TABLA & nomTabla
+                If cn.State = ConnectionState.Closed Then
+                    cn.Open()
+                End If
                 Dim existen As Integer = AppGlobals.SharedState.CurrentCommand.ExecuteScalar()
 
                 '--- Si NO existe ninguna Forma de Pago, las creamos
@@ -154,9 +157,10 @@ Namespace DataLayer
                                 idNuevo = cmdEx.ExecuteScalar
 
                                 If primera Then
-                                    cmdEx.Parameters.Add(New OleDbParameter("@comisiones", OleDbType.Double)).Value = DL_General.cambioSeparadorDec(CStr(dr("comisiones")))
-                                    primera = True
+                                    cmdEx.Parameters.Add(New OleDbParameter("@comisiones", OleDbType.Double))
+                                    primera = False
                                 End If
+                                cmdEx.Parameters("@comisiones").Value = If(IsDBNull(dr("comisiones")), DBNull.Value, CObj(DL_General.cambioSeparadorDec(CStr(dr("comisiones")))))
 
                                 cmdEx.CommandText = My.Resources.act_BBDD_a_inicio & dr("orden") & My.Resources.act_BBDD_a_valores & idNuevo & " AND idOrdenPago = " & dr("idOrdenPago") & My.Resources.act_BBDD_a_otroUpdate
                                 cmdEx.ExecuteNonQuery()
