@@ -53,9 +53,9 @@ Try
             ' is converted implicitly to Integer.
             nExiste = SharedState.CurrentCommand.ExecuteScalar
 
-            ' Only a count of exactly one drops ModeloSegmento. Zero rows, or two or more, fall
+            ' Only a count of zero drops ModeloSegmento. One row or more falls
             ' through to the modelo_planta9 check.
-            If nExiste = 1 Then
+            If nExiste = 0 Then
 
                 SQL = "DROP TABLE [MS Access;DATABASE=" & MyBBDD01 & "].[" & bTablaModeloSegmentoAntigua & "]"
 
@@ -99,6 +99,7 @@ Try
             End If
 
 
+            If DL_UtilBBDD.comprobarTablasBBDD(cn, TablaModeloSegmentoAntigua) Then
             SQL = "SELECT Count(*) FROM [MS Access;DATABASE=" & MyBBDD01 & "].[" & TablaModeloSegmentoAntigua & "]"
 
             SharedState.CurrentCommand = cn.CreateCommand
@@ -113,6 +114,7 @@ Try
                 SharedState.CurrentCommand.CommandText = SQL
                 SharedState.CurrentCommand.ExecuteNonQuery()
 
+            End If
             End If
 
             SQL = "SELECT Count(*) FROM [MS Access;DATABASE=" & MyBBDD02 & "].[" & TablaMotivoSegmentoAntigua & "]"
