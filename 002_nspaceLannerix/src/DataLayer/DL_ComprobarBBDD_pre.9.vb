@@ -51,10 +51,10 @@ Partial Public Class DL_ComprobarBBDD_pre
                     ' The count above is non-zero, so max returns a value. On an empty table it
                     ' would return DBNull, and CInt would throw.
                     buffer = CInt(CurrentCommand.ExecuteScalar())
-                    sSql = "SELECT max(id_CableCuartil) FROM CABLECUARTIL"
+                    sSql = "SELECT max(id_CableCuartil) FROM CABLECUARTIL WHERE TIPOCABLECUARTIL LIKE '50M_' "
                     CurrentCommand.CommandText = sSql
-                    ' The count above filters by TIPOCABLECUARTIL, but this max covers every
-                    ' CABLECUARTIL row.
+                    ' Like the count above, this max is filtered by TIPOCABLECUARTIL, so it only
+                    ' covers 50M CABLECUARTIL rows.
                     idcablecuartil = CInt(CurrentCommand.ExecuteScalar())
 
                     dsConsulta = New DataSet
@@ -63,7 +63,7 @@ Partial Public Class DL_ComprobarBBDD_pre
                     gg_ad = New OleDbDataAdapter("SELECT * FROM BUFFER", ACN)
                     gg_ad.Fill(dsConsulta, "BUFFER")
                     For Each dr As DataRow In dsConsulta.Tables("BUFFER").Rows
-                        sSql = "INSERT INTO TARIFA(" & dr("id_Serie") & ",Precio_5M_O_V" & ") VALUES(" & buffer
+                        sSql = "SELECT Count(*) FROM TARIFA WHERE SERIE = " & dr("id_Serie") & " AND precio_5M_O_V = " & buffer
                         CurrentCommand.CommandText = sSql
                         ultimo_buffer = CInt(CurrentCommand.ExecuteScalar())
                         ' ultimo_buffer is reused here for the scalar just returned. The count it
@@ -153,9 +153,9 @@ Partial Public Class DL_ComprobarBBDD_pre
 
                 'hay que actualizar la bbdd
                 crearFicheroBBDDActualizada("Existe Tabla FABRICANTE")
-                sSql = "SELECT Count(*) FROM IVA " 'se comprueba si hay tipos de IVAS
+                sSql = "SELECT Count(*) FROM BUFFER_IVA " 'se comprueba si hay tipos de IVAS
                 CurrentCommand.CommandText = sSql
-                ' ultimo_buffer holds the IVA row count here, not a buffer count.
+                ' ultimo_buffer holds the BUFFER_IVA row count here.
                 ultimo_buffer = CInt(CurrentCommand.ExecuteScalar())
                 sSql = "SELECT Count(*) FROM CIVAS "
                 CurrentCommand.CommandText = sSql
@@ -175,7 +175,7 @@ Partial Public Class DL_ComprobarBBDD_pre
                     gg_ad = New OleDbDataAdapter("SELECT * FROM BUFFER_IVA", ACN)
                     gg_ad.Fill(dsConsulta, "BUFFER_IVA")
                     For Each dr As DataRow In dsConsulta.Tables("BUFFER_IVA").Rows
-                        sSql = "INSERT INTO FABRICANTE(" & dr("NombreFabricante") & ",IVA" & ") VALUES(" & buffer
+                        sSql = "SELECT Count(*) FROM FABRICANTE WHERE FABRICANTE = " & dr("id_Fabricante") & " AND IVA = " & buffer
                         CurrentCommand.CommandText = sSql
                         ultimo_buffer = CInt(CurrentCommand.ExecuteScalar())
                         If ultimo_buffer = 0 Then
