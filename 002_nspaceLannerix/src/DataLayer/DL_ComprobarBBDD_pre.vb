@@ -14,9 +14,8 @@ Namespace DataLayer
                         p_cn.Open()
                     End If
 
-                    ' The marker is written before any step runs. If a step throws, the catch ends
-                    ' the sequence, and the remaining steps are not retried later.
-                    crearFicheroBBDDActualizada("Bases de datos actualizadas.")
+                    ' The completion line is written only after every step has run. Each step logs
+                    ' its own errors into this same file and goes on, so a failed step is not retried.
 
                     ' Steps run in this fixed order. The first exception skips all that follow.
                     UpgradeDatabase2(p_cn)
@@ -50,9 +49,13 @@ Namespace DataLayer
                     comprobarCatalogosTarifas()
                     SyncStoredVersion(p_cn)
 
-                End If
-            Catch ex As Exception
+                    crearFicheroBBDDActualizada("Bases de datos actualizadas.")
 
+                End If
+                Return True
+            Catch ex As Exception
+                DL_General.escribirFicheroLog(msg_error & ex.ToString)
+                Return False
             End Try
 
         End Function
@@ -60,10 +63,11 @@ Namespace DataLayer
             Try
                 ' Append mode creates the file if it is missing and otherwise adds a line. If the
                 ' write fails, no marker exists and the upgrade runs again next start.
-                Dim f As New System.IO.StreamWriter(System.IO.Path.Combine(gg_rutaTmpLanneRix, gg_bbbdd_actualizada), True)
-                f.WriteLine(Date.Now & "-" & p_texto)
-                f.Flush()
-                f.Close()
+                Using f As New System.IO.StreamWriter(System.IO.Path.Combine(gg_rutaTmpLanneRix, gg_bbbdd_actualizada), True)
+                    f.WriteLine(Date.Now & "-" & p_texto)
+                    f.Flush()
+                    f.Close()
+                End Using
             Catch ex As Exception
                 'No se hace nada
             End Try
