@@ -87,6 +87,7 @@ Namespace DataLayer
             Dim existe As Object
             Dim ds_aux As DataSet
             Dim ds_aux2 As DataSet
+            Dim posOriginales As ArrayList = Nothing
             Try
                 ' The catalogue file is the one whose name is catalogo in lower case followed by
                 ' "_" and that splits into exactly three parts on "_". If several match, the last
@@ -250,6 +251,7 @@ Namespace DataLayer
                         ' kept entry is written at the next free index. Example: style "3|5" with
                         ' row 0 Fila "A1" found in lista_encontrados_b gives tallas(0) = "3|True".
                         contador = 0
+                        posOriginales = New ArrayList
                         For pos = 0 To lista_estados_fila.Count - 1
                             If pos < listaStyle.Length Then
                                 bencontradofila = False
@@ -276,6 +278,7 @@ Namespace DataLayer
                                     End If
                                     listaEstilos_Partes(contador) = traducir("cp_Cat_Acabados", ds_acabados.Tables("Acabados").Rows(pos)("MaterialCp_Cat_Acabados_Partes_combi"), campoEstadoA, gg_cnCatalogo, gg_idiomaBBDDPreferencias & "_" & "Combinación")
                                     listaRefCombi(contador) = bencontradofila
+                                    posOriginales.Add(pos)
                                     contador = contador + 1
                                 ElseIf lista_estados_fila(pos).Substring(0, 1) = "B" Then
                                     If lista_encontrados.IndexOf(lista_estados_fila(pos)) <> -1 Then
@@ -291,16 +294,16 @@ Namespace DataLayer
                                     campoEstadoB = IIf(ds_acabados.Tables("Acabados").Rows(pos)("CodigoEstadoGenerico") Is DBNull.Value, "", ds_acabados.Tables("Acabados").Rows(pos)("CodigoEstadoGenerico"))
                                     campoAlternativoB = ""
                                     If bCpCat_Acabados_bnormal_definido = True Then
-                                        ' For "B" rows a null CodigoAlternativo becomes "Estado",
-                                        ' and because it is not blank it replaces
+                                        ' A non-blank CodigoAlternativo replaces
                                         ' CodigoEstadoGenerico in the next step.
-                                        campoAlternativoB = IIf(ds_acabados.Tables("Acabados").Rows(pos)("CodigoAlternativo") Is DBNull.Value, "Estado", ds_acabados.Tables("Acabados").Rows(pos)("CodigoAlternativo"))
+                                        campoAlternativoB = IIf(ds_acabados.Tables("Acabados").Rows(pos)("CodigoAlternativo") Is DBNull.Value, "", ds_acabados.Tables("Acabados").Rows(pos)("CodigoAlternativo"))
                                     End If
                                     If campoAlternativoB.Trim.Length > 0 Then
                                         campoEstadoB = campoAlternativoB.Trim
                                     End If
                                     listaEstilos_Partes(contador) = traducir("cp_Cat_Acabados_combi", ds_acabados.Tables("Acabados").Rows(pos)("MaterialCp_Cat_Acabados_Partes_combi"), campoEstadoB, gg_cnCatalogo, gg_idiomaBBDDPreferencias & "_" & "Combinación")
                                     listaRefCombi(contador) = bencontradofila
+                                    posOriginales.Add(pos)
                                     contador = contador + 1
                                 End If
                             End If
@@ -335,21 +338,25 @@ Namespace DataLayer
                 ' outer Catch logs it and returns an empty string, so no finish is saved. Entries
                 ' skipped by Continue For add nothing to the summary.
                 For i = 0 To tallas.Length - 1
-                    If bCpCat_Formulas AndAlso Not IsNothing(activos) AndAlso activos(i) Then
+                    Dim k As Integer = i
+                    If posOriginales IsNot Nothing AndAlso i < posOriginales.Count Then
+                        k = CInt(posOriginales(i))
+                    End If
+                    If bCpCat_Formulas AndAlso Not IsNothing(activos) AndAlso activos(k) Then
                         Continue For
                     End If
                     ' Only parts with more than one matching row in TallasCondicionadas are
                     ' processed. With zero or one match, nothing is saved for that part. The value
                     ' is put into the filter expression without quotes, so the comparison is by
                     ' value, not text.
-                    row = ds_acabados.Tables("TallasCondicionadas").Select("MaterialCp_Cat_Acabados_Partes_combi = " & ds_acabados.Tables("Acabados").Rows(i)("MaterialCp_Cat_Acabados_Partes_combi"))
+                    row = ds_acabados.Tables("TallasCondicionadas").Select("MaterialCp_Cat_Acabados_Partes_combi = " & ds_acabados.Tables("Acabados").Rows(k)("MaterialCp_Cat_Acabados_Partes_combi"))
                     If row.Length > 1 Then
                         ' Failures in the size check are logged here so that this part is still
                         ' saved with its current flag.
                         Try
-                            If bCpCat_Formulas_TallasCondicionadas AndAlso afectaTodo(i) Then
+                            If bCpCat_Formulas_TallasCondicionadas AndAlso afectaTodo(k) Then
                                 cmdTalla = New OleDbCommand("SELECT TallaCondicionadaSim FROM TallasCondicionadas WHERE Fila = ? AND NombreCopiar = ? ORDER BY Fila", gg_cnCatalogo)
-                                cmdTalla.Parameters.AddWithValue("@Fila", ds_acabados.Tables("Acabados").Rows(i)("FilaCondicionada"))
+                                cmdTalla.Parameters.AddWithValue("@Fila", ds_acabados.Tables("Acabados").Rows(k)("FilaCondicionada"))
                                 cmdTalla.Parameters.AddWithValue("@NombreCopiar", listas(1, i))
                                 valorTalla = cmdTalla.ExecuteScalar()
                                 ' ExecuteScalar returns Nothing when no row matches and
@@ -360,8 +367,8 @@ Namespace DataLayer
                                     ' The first TallaCondicionadaSim value (ordered by Fila) is
                                     ' compared with the i-th style value. Example: style "3|5", i
                                     ' = 1 and a value of 5 give tallas(1) = "5|True".
-                                    If IsNumeric(listaStyleTallas(i)) AndAlso CInt(valorTalla) = CInt(listaStyleTallas(i)) Then
-                                        tallas(i) = listaStyleTallas(i) & "|True"
+                                    If IsNumeric(listaStyleTallas(k)) AndAlso CInt(valorTalla) = CInt(listaStyleTallas(k)) Then
+                                        tallas(i) = listaStyleTallas(k) & "|True"
                                     End If
                                 End If
                             End If
@@ -388,6 +395,7 @@ Namespace DataLayer
                             ' Descripcion_raw if not blank, then translated Cambio_descripcion_txt
                             ' if not blank.
                             descripcion = traducir("cp_Cat_Acabados_Partes", id_acabado, ds_acabados.Tables("cp_Cat_Acabados_Partes").Rows(0)("Descripcion"), gg_cnCatalogo, gg_idiomaBBDDPreferencias & "_Descripcion")
+                            descripcion_final = descripcion
                             descripcion_raw = ds_acabados.Tables("cp_Cat_Acabados_Partes").Rows(0)("Descripcion_raw")
                             If descripcion_raw IsNot DBNull.Value AndAlso descripcion_raw IsNot Nothing AndAlso CStr(descripcion_raw).Trim.Length > 0 Then
                                 descripcion = traducir("cp_Cat_Acabados_Partes", id_acabado, ds_acabados.Tables("cp_Cat_Acabados_Partes").Rows(0)("Descripcion_raw"), gg_cnCatalogo, gg_idiomaBBDDPreferencias & "_Descripcion")
@@ -458,7 +466,7 @@ Namespace DataLayer
                             cmdProceso.CommandText = "SELECT COUNT(*) FROM cp_Cat_Acabados_Partes_Orden WHERE Fila = ? AND IdAcabado = ?"
                             ' Counts the order rows for the part's original Fila and its
                             ' IdAcabado. The count is saved as resultadoProceso.
-                            cmdProceso.Parameters.AddWithValue("@Fila", lista_fila_partes_originales(i))
+                            cmdProceso.Parameters.AddWithValue("@Fila", lista_fila_partes_originales(k))
                             cmdProceso.Parameters.AddWithValue("@IdAcabado", id_acabado)
                         Catch ex As Exception
                         End Try
@@ -467,7 +475,7 @@ Namespace DataLayer
                         ' Default state codes are read only when this table exists. Otherwise
                         ' codigo_estado stays empty for every part.
                         If DL_UtilBBDD.comprobarTablasBBDD(gg_cnCatalogo, "cp_Cat_Acabados_Partes_Defecto") Then
-                            If lista_filas_calculadas(i) = "B" Then
+                            If lista_filas_calculadas(k) = "B" Then
                                 If codigoEstadoDefault.Trim.Length > 0 Then
                                     codigo_estado = codigoEstadoDefault
                                 Else
@@ -481,7 +489,7 @@ Namespace DataLayer
                                         codigo_estado = ds_aux.Tables("cp_Cat_Acabados_Partes_Defecto").Rows(0)("CodigoEstadoDefault")
                                     End If
                                 End If
-                            ElseIf lista_filas_calculadas(i) = "A" Then
+                            ElseIf lista_filas_calculadas(k) = "A" Then
                                 ds_aux2 = New DataSet
                                 gg_ad.SelectCommand = New OleDbCommand("SELECT CodigoEstado FROM cp_Cat_Acabados_Partes_Defecto WHERE IdAcabado = ?", gg_cnCatalogo)
                                 gg_ad.SelectCommand.Parameters.AddWithValue("@IdAcabado", id_acabado)
@@ -493,7 +501,7 @@ Namespace DataLayer
                             End If
                         End If
                         ' The flag is passed as the text "True" or "False", as built above.
-                        insertarLineasDetalleAcabados(id_presupuesto, id_linea_detalle, listaEstilos_Partes(i).Trim, descripcion_final.Trim, combinacion, lista_fila_partes_originales(i), lista_filas_calculadas(i), id_acabado, resultadoProceso, tallas(i).Split("|"c)(0), tallas(i).Split("|"c)(1), lista_estados_fila(i), codigo_estado)
+                        insertarLineasDetalleAcabados(id_presupuesto, id_linea_detalle, listaEstilos_Partes(i).Trim, descripcion_final.Trim, combinacion, lista_fila_partes_originales(k), lista_filas_calculadas(k), id_acabado, resultadoProceso, tallas(i).Split("|"c)(0), tallas(i).Split("|"c)(1), lista_estados_fila(k), codigo_estado)
                         ' Only parts flagged True with a part label enabled go into the summary.
                         ' The label prefix is used only when there is more than one part label.
                         If CBool(tallas(i).Split("|"c)(1)) AndAlso listaRefCombi(i) Then
