@@ -227,8 +227,9 @@ Partial Public Class DL_General
             If gg_cnLanneRix.State = ConnectionState.Closed Then gg_cnLanneRix.Open()
             CurrentCommand.ExecuteNonQuery()
         Catch ex As Exception
-            ' A failed insert is only logged, and the caller is not told that the row is missing.
+            ' A failed insert is logged and then passed on to the caller.
             Call escribirFicheroLog("ERROR" & " * " & ex.TargetSite.Name & " * " & ex.ToString)
+            Throw
         End Try
     End Sub
 
@@ -257,6 +258,7 @@ Partial Public Class DL_General
             CurrentCommand.ExecuteNonQuery()
         Catch ex As Exception
             Call escribirFicheroLog("ERROR" & " * " & ex.TargetSite.Name & " * " & ex.ToString)
+            Throw
         End Try
     End Sub
     ''' <summary>
