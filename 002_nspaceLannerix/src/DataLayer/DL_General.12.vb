@@ -60,7 +60,7 @@ Partial Public Class DL_General
         Dim maxID As Integer = 0
         Try
             Dim dsAux = New DataSet
-            Dim daAux = New OleDbDataAdapter("select p_id_marca from decocliente where p_id_presupuesto= " & p_id_presupuesto, gg_cnLanneRix)
+            Dim daAux = New OleDbDataAdapter("select p_id_decoentity, p_xml_claves, p_xml_clave_valor from decocliente where p_id_presupuesto= " & p_id_presupuesto, gg_cnLanneRix)
             daAux.Fill(dsAux, "decoentity")
             Dim marcasSplit() As String
             For Each r As DataRow In dsAux.Tables("decoentity").Rows
@@ -113,8 +113,8 @@ Partial Public Class DL_General
                             End If
                         Next
                     Else
-                        If r("p_id_decoentity").ToString.Length > 0 Then
-                            clavesList.Add(r("p_xml_claves").ToString)
+                        If r("p_xml_clave_valor").ToString.Length > 0 Then
+                            clavesList.Add(r("p_xml_clave_valor").ToString)
                         End If
                     End If
                     ' Each distinct value is compared only once, and any value at or below the
@@ -123,7 +123,7 @@ Partial Public Class DL_General
                     For Each valor As String In clavesList
                         If Not arrIDs.Contains(valor) Then
                             arrIDs.Add(valor)
-                            If maxID >= valor Then
+                            If IsNumeric(valor) AndAlso maxID >= valor Then
                                 maxID = valor - 1
                             End If
                         End If
