@@ -95,13 +95,13 @@ Partial Public Class DL_General
 
                 ' Each value replaces its empty-string default only when the column is not DBNull.
                 ' Null columns are therefore written as "".
-                If Not ds.Tables(Fabricante_ComTexto).Rows(0).Item(cm_Fabricantes.Rut) Is DBNull.Value Then
+                If Not ds.Tables(Fabricante_ComTexto).Rows(0).Item(cm_TextosDatosTecnicos.Texto) Is DBNull.Value Then
                     l_texto_oficial = ds.Tables(Fabricante_ComTexto).Rows(0).Item(cm_TextosDatosTecnicos.Texto)
                 End If
-                If Not ds.Tables(Fabricante_ComTexto).Rows(0).Item(cm_Fabricantes.Razon_Social) Is DBNull.Value Then
+                If Not ds.Tables(Fabricante_ComTexto).Rows(0).Item(cm_TextosDatosTecnicos.Noticia) Is DBNull.Value Then
                     l_noticia_oficial = ds.Tables(Fabricante_ComTexto).Rows(0).Item(cm_TextosDatosTecnicos.Noticia)
                 End If
-                If Not ds.Tables(Fabricante_ComTexto).Rows(0).Item(cm_Pais.Codigo_Pais) Is DBNull.Value Then
+                If Not ds.Tables(Fabricante_ComTexto).Rows(0).Item(cm_TextosDatosTecnicos.PosibiesProblemas) Is DBNull.Value Then
                     l_posibles_problemas_oficial = ds.Tables(Fabricante_ComTexto).Rows(0).Item(cm_TextosDatosTecnicos.PosibiesProblemas)
                 End If
                 If Not ds.Tables(Fabricante_Dato).Rows(0).Item(cm_PerDat.NumCodigoTexto) Is DBNull.Value Then
@@ -129,7 +129,7 @@ Partial Public Class DL_General
                         gg_cm.CommandText = "Select Max(Codigo) from comtextodatostecnicos where Comtexto_codigo=? and Idioma=" & gc_Idioma
                         gg_cm.Parameters.AddWithValue("Comtexto_codigo", l_comtextodatostecnicos)
                         l_cod_texto_datostecnicos = gg_cm.ExecuteScalar
-                        If l_cod_texto_datostecnicos Is Nothing Then
+                        If l_cod_texto_datostecnicos Is Nothing OrElse l_cod_texto_datostecnicos Is DBNull.Value Then
                             l_cod_texto_datostecnicos = getMaxID("comtextodatostecnicos", "codigo", gg_cnLanneRix)
                             gg_cm = gg_cnLanneRix.CreateCommand
                             ' The new code is reused below as Comtextodatostecnicos_Codigo of the
@@ -186,7 +186,7 @@ Partial Public Class DL_General
                 ' Whatever command is current here, it is bound to gg_cnLanneRix. Clearing its
                 ' parameters leaves only the Fabricante value for this count.
                 gg_cm.Parameters.Clear()
-                gg_cm.CommandText = "Select Count(*) From Fabricante_ComTexto Where Fabricante=?"
+                gg_cm.CommandText = "Select Count(*) From Fabricante_ComTexto Where rut=?"
                 gg_cm.Parameters.AddWithValue("Fabricante", p_codigo_fabricante)
                 l_dt = gg_cm.ExecuteScalar
 
