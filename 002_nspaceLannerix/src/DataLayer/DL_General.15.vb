@@ -153,9 +153,9 @@ Partial Public Class DL_General
                         dic_est_descatalogado = dic_est_descatalogado_general.Item(fabricanteCatalogo(0).Trim.ToUpper)
                         If Not SharedState.gg_catalogos.ContainsKey(fabricanteCatalogo(1).Trim.ToUpper) Then
                             SharedState.gg_catalogos.Add(fabricanteCatalogo(1).Trim.ToUpper, catalogos(1).Trim.ToUpper)
-                            SharedState.gg_fabricantes_catalogos.Item(fabricanteCatalogo(0)) = SharedState.gg_catalogos
+                            SharedState.gg_fabricantes_catalogos.Item(fabricanteCatalogo(0).Trim.ToUpper) = SharedState.gg_catalogos
                             dic_est_descatalogado.Add(fabricanteCatalogo(1).Trim.ToUpper, FABRS_CATALS_row(constantes_dl.Esta_Descatalogado_local))
-                            dic_est_descatalogado_general.Item(fabricanteCatalogo(0)) = dic_est_descatalogado
+                            dic_est_descatalogado_general.Item(fabricanteCatalogo(0).Trim.ToUpper) = dic_est_descatalogado
                         End If
                     End If
                 End If
@@ -251,6 +251,10 @@ Partial Public Class DL_General
         Catch ex As Exception
             escribirFicheroLog(DL_General.constanteserrores_dl.gD.gf_gl.mensajes.mensaje_error_DL_GENERAL_obtenerDescripcion_Fabricante_Catalogo)
             obtenerDescripcion_VigenteFabricanteCatalogo_mysql = False
+        Finally
+            If cn_dde_mysql IsNot Nothing Then
+                cn_dde_mysql.Dispose()
+            End If
         End Try
     End Function
 
