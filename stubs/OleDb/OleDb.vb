@@ -519,6 +519,12 @@ Namespace System.Data.OleDb
             End Get
         End Property
 
+        Public ReadOnly Property IsClosed As Boolean
+            Get
+                Return _r.IsClosed
+            End Get
+        End Property
+
         Public Sub Close()
             _r.Close()
         End Sub

@@ -129,7 +129,7 @@ Namespace DataLayer
 
         Public Shared Function getTarifaLannerix(ByVal codigo As String) As strucTarifas
 
-            Dim l_res As OleDb.OleDbDataReader
+            Dim l_res As OleDb.OleDbDataReader = Nothing
             Dim l_valores As strucTarifas
 
             Try
@@ -159,6 +159,9 @@ Namespace DataLayer
 
                 'Guardamos el error en un fichero log
                 escribirFicheroLog(SymbolTable.GetString(741581121) & ex.TargetSite.Name & DelimiterTable.GetString(741581287) & ex.ToString)
+                If l_res IsNot Nothing AndAlso Not l_res.IsClosed Then
+                    l_res.Close()
+                End If
 
                 ' An error returns a different fixed pair, so callers never see an exception from
                 ' this function.
@@ -242,8 +245,9 @@ Namespace DataLayer
                 End If
 
             Catch ex As Exception
-                ' An exception yields Nothing without a log entry, the same result as an empty
+                ' An exception is logged and yields Nothing, the same result as an empty
                 ' table or a missing connection.
+                escribirFicheroLog(ex.ToString)
                 Return Nothing
             End Try
 
@@ -321,6 +325,7 @@ Namespace DataLayer
 
             Catch ex As Exception
 
+                escribirFicheroLog(ex.ToString)
                 Return Nothing
 
             End Try
@@ -512,6 +517,7 @@ Namespace DataLayer
 
             Catch ex As Exception
 
+                escribirFicheroLog(ex.ToString)
                 Return 1
 
             End Try
@@ -588,6 +594,10 @@ Namespace DataLayer
                 'Guardamos el error en un fichero log
                 escribirFicheroLog(Delimiters.GetString(741581151) & ex.TargetSite.Name & Tables.GetString(741581186) & ex.ToString)
 
+            Finally
+                If l_msg IsNot Nothing Then
+                    l_msg.Dispose()
+                End If
             End Try
 
         End Function
