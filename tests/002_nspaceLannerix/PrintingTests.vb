@@ -228,6 +228,11 @@ INSERT INTO tbl_log_email_pedido (ref_pedido, fecha, email, ricambio) VALUES (8,
     End Sub
 
     <Fact>
+    Public Sub ALinesIncrementTextSkipsAQuotedValueAndKeepsTheGroupsAfterIt()
+        Assert.Equal("INCREMENTOS_ANCHO + 200 -", DataLayer.DL_General.sacarParametricos("$MODELO=""Roble""$ANCHO=2", False, True, True))
+    End Sub
+
+    <Fact>
     Public Sub QuoteSentFromTheViewerReachesTheMailServerWithItsLinesAndTotalsAttachedAndIsLogged()
         Using key = Registry.LocalMachine.CreateSubKey(CorreoKey)
             key.SetValue("servidorSMTP", "127.0.0.1:" & _sink.Port)

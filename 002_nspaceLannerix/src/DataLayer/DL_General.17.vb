@@ -139,9 +139,14 @@ Partial Public Class DL_General
                         ' With aplicaTarifas off, p_precio keeps the value passed in, and only the
                         ' special amount is worked out.
                         importe_especial = CType(p_importeEspecial, Double)
-                        p_incremento_especial_moneda = CType(p_importeEspecial, Double) * tarifaCatalogo_incrementos
+                        If IsNumeric(tarifaCatalogo_incrementos) Then
+                            p_incremento_especial_moneda = CType(p_importeEspecial, Double) * tarifaCatalogo_incrementos
+                        Else
+                            p_incremento_especial_moneda = p_importeEspecial
+                        End If
                     End If
                 Case "PROVEEDOR"
+                    Dim proveedorPorcentaje As Boolean = tarifaProveedor.IndexOf("%") > -1
                     If tarifaProveedor.IndexOf("%") = -1 Then
                         p_precio = p_punto * tarifaProveedor
                     Else
@@ -150,7 +155,11 @@ Partial Public Class DL_General
                     End If
 
                     If IsNumeric(p_importeEspecial) Then
-                        importe_especial = CType(p_importeEspecial, Double) * tarifaProveedor
+                        If proveedorPorcentaje Then
+                            importe_especial = CType(p_importeEspecial, Double) + CType(p_importeEspecial, Double) * tarifaProveedor / 100
+                        Else
+                            importe_especial = CType(p_importeEspecial, Double) * tarifaProveedor
+                        End If
                         p_importeEspecial = importe_especial
                     End If
             End Select
@@ -278,7 +287,7 @@ Partial Public Class DL_General
                         If cambia_especial Or (Not cambia_especial And especialLArgo = 0 And especialFondo = 0) Then
                             If especial_fondo_.IndexOf("%") = -1 Then
                                 If especial_fondo_ <> 1 Then
-                                    If especial_datos_fondo = "*" Then
+                                    If especial_datos_fondo <> "*" Then
                                         p_precio = p_precio + especial_fondo_
                                         p_importe = p_importe + especial_fondo_
                                         p_importeNeto = p_importeNeto + especial_fondo_
@@ -343,6 +352,7 @@ Partial Public Class DL_General
     Public Shared Function aplicaPuntosTarifa(ByVal p_catalogo As String, ByVal p_ref As String, ByVal p_valor As Object, Optional ByVal p_aplica_puntos_inc_especial As Boolean = True) As Double
         Try
             Dim tarifa_punto As String = cg_tarifa1
+            Dim tarifaProveedor As String = tarifaProveedor_campoCondicion
             Dim tarifaCatalogo As String = cg_tarifa1
             Dim tarifaCliente1 As String = tarifaCliente1_campoCondicion
             Dim tarifaCliente2 As String = tarifaCliente2_campoCondicion
@@ -377,6 +387,7 @@ Partial Public Class DL_General
                     tarifaCatalogo = sTarifas("PrecioVenta1")
                     tarifaCliente1 = sTarifas("PrecioVenta2")
                     tarifaCliente2 = sTarifas("PrecioVenta3")
+                    tarifaProveedor = sTarifas("PrecioCompra1")
                 End If
             End If
 
@@ -389,9 +400,22 @@ Partial Public Class DL_General
                     tarifa_punto = tarifaCliente2
             End Select
 
-            ' Only a plain multiplier works here. A tariff with "%" or "/" cannot convert to a
-            ' number, so the catch returns 0.
-            p_valor = p_valor * tarifa_punto
+            ' The tariff follows the same three forms as in aplicaParametros: "a/b", "n%" or a
+            ' plain multiplier.
+            If tarifa_punto.IndexOf("/") > -1 Then
+                tarifa_punto = tarifa_punto.Substring(0, tarifa_punto.IndexOf("/"))
+                If tarifaProveedor.IndexOf("%") = -1 Then
+                    p_valor = CDbl(p_valor) * tarifaProveedor
+                Else
+                    p_valor = CDbl(p_valor) + CDbl(p_valor) * tarifaProveedor.Substring(0, tarifaProveedor.IndexOf("%")) / 100
+                End If
+            End If
+            If tarifa_punto.IndexOf("%") = -1 Then
+                p_valor = CDbl(p_valor) * tarifa_punto
+            Else
+                tarifa_punto = tarifa_punto.Substring(0, tarifa_punto.IndexOf("%"))
+                p_valor = CDbl(p_valor) + CDbl(p_valor) * tarifa_punto / 100
+            End If
             Return soloEnteros(p_valor)
 
         Catch ex As Exception
@@ -424,17 +448,16 @@ Partial Public Class DL_General
                 'elimino en la cadena de codigos los que van entre comillas
                 parametros_aux = p_parametros
                 retorno_aux = parametros_aux
-                ' The loop stops only when no double quote is left, and each replacement keeps
-                ' quotes in the string. In effect, everything from the first double quote onward
-                ' is dropped.
+                ' The loop stops only when no double quote is left. Each quoted value is removed
+                ' with its quotes, and an unmatched quote drops the rest of the string.
                 While retorno_aux.IndexOf("""") > -1
                     pos_inicio = retorno_aux.IndexOf("""")
                     If pos_inicio > -1 Then
-                        pos_fin = retorno_aux.IndexOf("""", pos_inicio + 3)
+                        pos_fin = retorno_aux.IndexOf("""", pos_inicio + 1)
                         If pos_fin > -1 Then
                             antes_aux = retorno_aux.Substring(0, pos_inicio)
-                            despues_aux = retorno_aux.Substring(pos_fin)
-                            retorno_aux = retorno_aux.Substring(0, pos_inicio) + """""" + retorno_aux.Substring(pos_fin)
+                            despues_aux = retorno_aux.Substring(pos_fin + 1)
+                            retorno_aux = antes_aux + despues_aux
                         Else
                             retorno_aux = retorno_aux.Substring(0, pos_inicio)
                         End If
