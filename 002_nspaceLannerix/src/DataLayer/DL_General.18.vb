@@ -318,7 +318,7 @@ Partial Public Class DL_General
                     Dim l_notas_pendientes As Integer = 0
                     If l_find_file_log.Length > 0 Then
 
-                        Dim l_lector_plano As New IO.StreamReader(l_find_file_log(0).FullName)
+                        Using l_lector_plano As New IO.StreamReader(l_find_file_log(0).FullName)
                         Dim l_linea_leida As String
                         ' Before the first separator line, lines are joined with gc_salto_lin.
                         ' After a separator line, the next three lines are fields: the first two
@@ -342,9 +342,10 @@ Partial Public Class DL_General
                             End If
 
                         End While
+                        End Using
 
-                        If l_notasDeco.Trim.LastIndexOf(gc_punto_y_coma) = l_notasDeco.Trim.Length - 1 Then
-                            l_notasDeco = l_notasDeco.Substring(0, l_notasDeco.Trim.Length - 1)
+                        If l_notasDeco.Trim.Length > 0 AndAlso l_notasDeco.Trim.LastIndexOf(gc_punto_y_coma) = l_notasDeco.Trim.Length - 1 Then
+                            l_notasDeco = l_notasDeco.Trim.Substring(0, l_notasDeco.Trim.Length - 1)
                         End If
                         ' The header is added only when a notes file exists. Without one, the
                         ' stored notes stay an empty string.
@@ -369,9 +370,11 @@ Partial Public Class DL_General
 
                         l_gr.Clear(Color.White)
                         l_gr.DrawImage(l_imagen_original, 0, 0, l_bmp.Width, l_bmp.Height)
+                        l_gr.Dispose()
                     Else
                         l_bmp = New Bitmap(l_imagen_original, l_imagen_original.Size)
                     End If
+                    l_imagen_original.Dispose()
 
                     Dim myStream As New IO.MemoryStream
                     Dim myEncoder As System.Drawing.Imaging.Encoder
@@ -394,6 +397,7 @@ Partial Public Class DL_General
                     ' throws and ends the run through the outer Catch.
                     myImageCodecInfo = FindEncoderByMimeType(gc_image_encoder_info)
                     l_bmp.Save(myStream, myImageCodecInfo, myEncoderParameters)
+                    l_bmp.Dispose()
 
                     l_archivo_plano = myStream.ToArray
                     ' The stored bytes are the comprimir output, not the encoded image, so readers
@@ -554,6 +558,7 @@ Partial Public Class DL_General
 
                     lo_gr.Clear(Color.White)
                     lo_gr.DrawImage(p_imagen, New Rectangle(0, 0, l_height, l_width))
+                    lo_gr.Dispose()
                     l_bmp.RotateFlip(RotateFlipType.Rotate270FlipNone)
                 Else
                     l_bmp = New Bitmap(p_imagen, New Size(l_Size.Width, l_Size.Height))
@@ -562,15 +567,22 @@ Partial Public Class DL_General
 
                     lo_gr.Clear(Color.White)
                     lo_gr.DrawImage(p_imagen, New Rectangle(0, 0, l_width, l_height))
+                    lo_gr.Dispose()
                 End If
 
             Else
-                l_bmp = New Bitmap(p_imagen, l_Size)
+                If l_rotado = True Then
+                    l_bmp = New Bitmap(p_imagen, New Size(l_Size.Height, l_Size.Width))
+                    l_bmp.RotateFlip(RotateFlipType.Rotate270FlipNone)
+                Else
+                    l_bmp = New Bitmap(p_imagen, l_Size)
+                End If
             End If
 
             Dim l_memoryStream As New IO.MemoryStream
 
             l_bmp.Save(l_memoryStream, Imaging.ImageFormat.Bmp)
+            l_bmp.Dispose()
 
             redimensionarImagen = l_memoryStream.ToArray
 
