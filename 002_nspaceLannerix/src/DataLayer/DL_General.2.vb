@@ -108,7 +108,7 @@ Partial Public Class DL_General
                         If IsDate(palabra) Then Continue For
 
                         'Solo grabamos las que no existen
-                        If gg_LanguageDeco = "cat" Then
+                        If gg_LanguageDeco = "esp" Then
 
 
                             If gg_cnIdiomas.State = ConnectionState.Closed Then gg_cnIdiomas.Open()
@@ -227,6 +227,8 @@ Partial Public Class DL_General
             imaginGraphic.DrawImage(imagen, 0, 0, ancho, alto)
             Dim memStream As New IO.MemoryStream
             miThumbnail.Save(memStream, System.Drawing.Imaging.ImageFormat.Bmp)
+            imaginGraphic.Dispose()
+            miThumbnail.Dispose()
             ' Image.FromStream needs its stream to stay open for as long as the returned image is
             ' used, so memStream is left undisposed here.
             imagen = Image.FromStream(memStream)
