@@ -56,9 +56,11 @@ Partial Public Class DL_General
 
                 End If
 
-                ' This query runs for every row, repeated manufacturers included, and reuses
-                ' campos from the last row whose manufacturer was new. Rows whose tariff did not
-                ' split into two parts never reach it.
+                ' This query runs for every row, repeated manufacturers included, and uses the
+                ' codes from the row's own tariff. Rows whose tariff did not split into two parts
+                ' never reach it.
+                campos = CType(dr("tarifa"), String).Split(New Char() {"_"c})
+                If campos.Length <> 2 Then Continue For
                 cm.CommandText = "Select tarifa_iva_incluido from temp_tarifa" _
                 & " where ide_cat=?" _
                 & " and id_fab=?" _
@@ -167,7 +169,7 @@ Partial Public Class DL_General
                         resultado = p_des
                     End If
                 Case "grupos"
-                    cm.CommandText = "select p." & columna & " from tarifas p, grupos g where g.id_grupo=p.id_tarifa and g.id_grupo=" & p_ide
+                    cm.CommandText = "select g." & columna & " from grupos g where g.id_grupo=" & p_ide
                     traduccion = cm.ExecuteScalar
                     If traduccion IsNot DBNull.Value AndAlso Not traduccion Is Nothing AndAlso traduccion.ToString.Trim.Length > 0 Then
                         resultado = traduccion.ToString.Trim
