@@ -247,4 +247,14 @@ Public Class CatalogTests
             Assert.Equal("PRUEBA_X_01.mdb", f.g_catalogoDLS)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub AnArticleWithoutATypeIsFoundInItsCatalogue()
+        MakeCatalogue("PRUEBA_X_01.mdb")
+        DataLayer.DL_General.Conexion("PRUEBA_X_01.mdb")
+        ' The test catalogue's articles have no TIPO_ARTICULO; group "1" reads GRUPO_ELEMENTO 0.
+        Dim datos = DataLayer.DL_General.getDatosDLSSimple("PRUEBA_X_01.mdb", "PRUEBA", "X", "M001", "", "", "", "", "", "", "", "", "", "", False, "1", False, "", "", False, False, False)
+        Assert.False(CBool(GetType(nspaceLannerix.Lannerix.DatosDLS).GetField("p_error", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(datos)))
+        Assert.Equal("M001", GetType(nspaceLannerix.Lannerix.DatosDLS).GetField("p_referencia", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(datos))
+    End Sub
 End Class

@@ -89,11 +89,12 @@ Partial Public Class DL_General
                     CurrentCommand.CommandText = "SELECT COD_FAM_SUB FROM Elementos WHERE REF_PRV = ?;"
                     CurrentCommand.Parameters.AddWithValue("?", If(ref, String.Empty))
 
-                    codigo_fam_sub = CStr(CurrentCommand.ExecuteScalar)
+                    Dim valor_fam_sub As Object = CurrentCommand.ExecuteScalar
 
-                    If codigo_fam_sub Is System.DBNull.Value Then
+                    If valor_fam_sub Is System.DBNull.Value Then
                         codigo_fam_sub = "ELEMENTO"
                     Else
+                        codigo_fam_sub = CStr(valor_fam_sub)
                         If codigo_fam_sub Is Nothing Then
                             codigo_fam_sub = ""
                         End If
@@ -119,10 +120,11 @@ Partial Public Class DL_General
             CurrentCommand.Parameters.AddWithValue("?", If(ref, String.Empty))
 
             gg_dr = CurrentCommand.ExecuteReader
+            Try
 
             If Not gg_dr.HasRows Then
 
-                Dim mensaje As String = "No existe la ref.: " & ref & "" & ref & " en la tabla Elementos con el grupo_elemento: " & li_elem & ""
+                Dim mensaje As String = "No existe la ref.: " & ref & " en la tabla Elementos con el grupo_elemento: " & li_elem & ""
 
                 Return New DatosDLS(0, "--", 0, 0, "", "", "", "", "", "", "", "", "", 0, "--", "", "--", "", especialAlto, especialLargo, especialFondo, bValido, False, "--", "", True, mensaje, 0)
 
@@ -131,7 +133,7 @@ Partial Public Class DL_General
                 ' When several rows match, only the first is used.
                 If gg_dr.Read Then
 
-                    tipo_articulo = gg_dr("TIPO_ARTICULO")
+                    If gg_dr("TIPO_ARTICULO") IsNot System.DBNull.Value Then tipo_articulo = gg_dr("TIPO_ARTICULO")
 
                     ref_original_fabricante = gg_dr("REF_PRV")
                     ' The reference is replaced by the stored spelling, which later messages then
@@ -156,8 +158,10 @@ Partial Public Class DL_General
 
             End If
 
+            Finally
             ' The reader is closed so the connection is free for the concept query.
             gg_dr.Close()
+            End Try
 
 
             Try
