@@ -20,8 +20,8 @@ Partial Public Class DL_General
             'Puede que el precio del mueble varie en funcion de alguna opcion
             Dim ll_contiene_opciones As Boolean = False
 
-            Dim ll_libreria_externa As String = "libreria_internet"
-            Dim ll_libreria_general As String = "libreria"
+            Dim ll_libreria_externa As String = ""
+            Dim ll_libreria_general As String = ""
             Dim ll_no_encontrado As String = ""
             Dim ls_salidas_int As String = ""
             Dim ls_t_categoria_idioma As String = ""
@@ -225,7 +225,7 @@ Partial Public Class DL_General
                 For i As Integer = 0 To ll_array_acabados.Count - 1
                     ls_acabados &= ll_array_acabados.Item(i) & " AND "
                 Next
-                ls_acabados = ls_acabados.Substring(0, ls_acabados.Length - 1) & ") "
+                ls_acabados = ls_acabados.Substring(0, ls_acabados.Length - " AND ".Length) & ") "
             End If
 
             ' Builds the whole request for the engine from the clauses, finishes, item values,
