@@ -124,6 +124,26 @@ Public Class QuotesTests
     End Sub
 
     <Fact>
+    Public Sub ANewCompositionReferenceFollowsTheHighestStoredNumber()
+        Run("CREATE TABLE presupuestosdeta (id INTEGER PRIMARY KEY, id_cabecera INTEGER, campoc20 TEXT);" & vbLf &
+            "INSERT INTO presupuestosdeta (id_cabecera, campoc20) VALUES (4, 'SOFA_3'), (4, 'SOFA_1');")
+        AppData.gg_separador_compo = "_"
+        Assert.Equal("SOFA_4", DataLayer.DL_General.getRefCompo("SOFA", 4))
+        AppData.gg_separador_compo = Nothing
+    End Sub
+
+    <Fact>
+    Public Sub UpdatingALineStoresEachAmountInItsOwnColumn()
+        Run("CREATE TABLE presupuestosdeta (id INTEGER PRIMARY KEY, alto DOUBLE, ancho DOUBLE, fondo DOUBLE, especial INTEGER, especial_ancho INTEGER, especial_alto INTEGER, especial_fondo INTEGER, funcion_aux TEXT, funcion_calcula TEXT," &
+            " precio DOUBLE, importe_especial DOUBLE, incremento_especial_moneda DOUBLE, importe_punto DOUBLE, neto DOUBLE, punto DOUBLE, importe DOUBLE, precio_grupo DOUBLE, importe_grupo DOUBLE, importe_neto_grupo DOUBLE);" & vbLf &
+            "INSERT INTO presupuestosdeta (id) VALUES (1);")
+        ' precio 1, importe 2, importe_especial 3, incremento 4, importe_punto 5, neto 6, punto 7, group 8, 9, 10
+        DataLayer.DL_General.actualizarLineasDetalle(1, "10", "20", "30", False, False, False, False, "fa", "fc", "1", "2", "3", "4", "5", "6", "7", "8", "9", "10")
+        Assert.Equal({"", "fc", "1", "2", "3", "4", "5", "6", "7", "10"},
+                     {"funcion_aux", "funcion_calcula", "precio", "importe", "importe_especial", "incremento_especial_moneda", "importe_punto", "neto", "punto", "importe_neto_grupo"}.Select(Function(c) CStr(Scalar("SELECT " & c & " FROM presupuestosdeta WHERE id=1"))))
+    End Sub
+
+    <Fact>
     Public Sub PaymentConceptsAreListedAddedAndRenamedWithEnterAndAKnownNameIsRefused()
         Run("INSERT INTO entrgsacuenta VALUES (1, 'Señal');")
         Using frm As New frmEntregasCuenta

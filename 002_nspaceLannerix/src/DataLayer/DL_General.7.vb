@@ -19,7 +19,7 @@ Partial Public Class DL_General
             Dim da As New OleDbDataAdapter("SELECT * FROM PRESUPUESTOSDETA WHERE id_cabecera= " & p_id_presupuesto, gg_cnLanneRix)
             da.Fill(ds, "presupuestosdeta")
 
-            ' Each match overwrites rastreador, so the last matching row read decides the number.
+            ' The highest matching suffix decides the number, whatever the row order.
             ' The query has no ORDER BY.
             For Each rDetalle As DataRow In ds.Tables("presupuestosdeta").Rows()
                 If (rDetalle("campoc20").ToString.Length > 0) Then
@@ -35,7 +35,7 @@ Partial Public Class DL_General
                             If (IsNumeric(array_aux(1))) Then
                                 ' A stored suffix of "3" gives 4. "2.5" gives CInt(3.5), which is
                                 ' 4.
-                                rastreador = CInt(CDbl(array_aux(1)) + 1)
+                                rastreador = Math.Max(rastreador, CInt(CDbl(array_aux(1)) + 1))
                             End If
                         End If
                     End If
@@ -90,8 +90,8 @@ Partial Public Class DL_General
 
             ' CDec throws on an empty or non-numeric string. The line is then not inserted, and
             ' the error is only logged.
-            CurrentCommand.Parameters.Add(New OleDbParameter("@importe", OleDbType.Double)).Value = redondeo(CDec(importe), gg_decimales_importes)
             CurrentCommand.Parameters.Add(New OleDbParameter("@importe_neto", OleDbType.Double)).Value = redondeo(CDec(importe_neto), gg_decimales_importes)
+            CurrentCommand.Parameters.Add(New OleDbParameter("@importe", OleDbType.Double)).Value = redondeo(CDec(importe), gg_decimales_importes)
 
             CurrentCommand.Parameters.Add(New OleDbParameter("@catalogo", OleDbType.VarChar)).Value = catalogo
             CurrentCommand.Parameters.Add(New OleDbParameter("@refDBF", OleDbType.VarChar)).Value = refDBF
@@ -178,22 +178,22 @@ Partial Public Class DL_General
 
             '-----------------------si la linea no es especial se quita la funcion especial para evitar que se acumulen talas funciones y ralenticen los calculos
             If especial = False Then
-                CurrentCommand.Parameters.Add(New OleDbParameter("@funcion_aux", OleDbType.VarChar)).Value = ""
+                funcion_aux = ""
             End If
 
             CurrentCommand.Parameters.Add(New OleDbParameter("@funcion_calcula", OleDbType.VarChar)).Value = funcion_aux
             CurrentCommand.Parameters.Add(New OleDbParameter("@funcion_calcula1", OleDbType.VarChar)).Value = funcion_calcula
             CurrentCommand.Parameters.Add(New OleDbParameter("@precio", OleDbType.Double)).Value = precio
             CurrentCommand.Parameters.Add(New OleDbParameter("@importe_especial", OleDbType.Double)).Value = importe_especial
+            CurrentCommand.Parameters.Add(New OleDbParameter("@incremento_especial", OleDbType.Double)).Value = incremento_especial_moneda
             CurrentCommand.Parameters.Add(New OleDbParameter("@importe_punto", OleDbType.Double)).Value = importe_punto
-            CurrentCommand.Parameters.Add(New OleDbParameter("@importe", OleDbType.Double)).Value = importe
             CurrentCommand.Parameters.Add(New OleDbParameter("@importe_neto", OleDbType.Double)).Value = importe_neto
             CurrentCommand.Parameters.Add(New OleDbParameter("@punto", OleDbType.Double)).Value = punto
+            CurrentCommand.Parameters.Add(New OleDbParameter("@importe", OleDbType.Double)).Value = importe
 
             CurrentCommand.Parameters.Add(New OleDbParameter("@precio_grupo", OleDbType.Double)).Value = precioGrupo
             CurrentCommand.Parameters.Add(New OleDbParameter("@importe_grupo", OleDbType.Double)).Value = importeGrupo
             CurrentCommand.Parameters.Add(New OleDbParameter("@importe_neto_grupo", OleDbType.Double)).Value = importeNetoGrupo
-            CurrentCommand.Parameters.Add(New OleDbParameter("@incremento_especial", OleDbType.Double)).Value = incremento_especial_moneda
 
             ' ignora_incremento is written only when cambioIgnoraIncrementoEspecial is True.
             ' Otherwise the stored value is kept.
@@ -256,12 +256,12 @@ Partial Public Class DL_General
             ' counted.
             CurrentCommand.CommandText = "SELECT count(*) FROM presupuestosdeta WHERE catalogo=@catalogo AND refdbf=@refdbf AND res=@res AND alto=@alto AND ancho=@ancho AND fondo=@fondo AND id_vinculo_padre=@vinculo AND id_forma=@forma AND id_cabecera=@id_presupuesto"
             If gg_cnLanneRix.State = ConnectionState.Closed Then gg_cnLanneRix.Open()
-            ' On error the count is 0, the same as when nothing matches.
+            ' On error the exception is logged and passed on to the caller.
             resultado = CInt(CurrentCommand.ExecuteScalar())
             Return resultado
         Catch ex As Exception
             escribirFicheroLog("getnumeroFilasLineasDetalle:" & ex.TargetSite.Name & "> " & ex.ToString)
-            Return resultado
+            Throw
         End Try
     End Function
 
