@@ -144,6 +144,22 @@ Public Class QuotesTests
     End Sub
 
     <Fact>
+    Public Sub InsertingALineStoresEachValueInItsOwnColumn()
+        Run("CREATE TABLE LineasDetalle (id_presupuesto,catalogo,id_catalogo,cref,ref,res,res_especial,res_parametrico,cdes,obs,alto,largo,fondo,orig_alto,orig_largo,orig_fondo,cantidad,id_padre,padre," &
+            "aca_pri,aca_asp,aca_comb,decoentity_id,tipo,especial,especial_ancho,especial_alto,especial_fondo,ignora_incremento_especial,es_decodata,oculto,funcion_aux,funcion_calcula,estilo,precio,importe," &
+            "importe_especial,incremento_especial_moneda,importe_punto,importe_neto,punto,plus,formula_medicion,sim_x,sim_z,dto,unidad,acabados,foto,parametros,formula_medicion_decodata,precioGrupo,importeGrupo," &
+            "importeNetoGrupo,precio_minimo,precio_maximo,orden_global,nombre_catalogo,orden_dls,posicion,cortes,posiciones,ordenacion_lineas,tieneRPL,res_original,no_actualizar,compo,nuevo_elem_grupo,id_entidades_deco);")
+        ' Original sizes 71 x 121 x 81, hidden, function "fa", composition "C", point amount 5, a new group element.
+        DataLayer.DL_General.insertarLineasDetalle(4, 9, "CAT", 1, "R1", "R1", "Mesa", "", "", "Mesa", "", "70", "120", "80", "71", "121", "81", "2", 0, 0, 0, 0, "0", 2,
+            False, False, False, False, False, False, True, "fa", "fc", "st", "1", "2", "3", "4", "6", "7", "", "", "0", "0", "0", "m", "", Nothing, "", "", "8", "9", "10", "0", "0",
+            "", "", "", "", "", "", "", False, "", False, "C", "5", True, "")
+        Assert.Equal({"71", "121", "81", "fa", "5", "C"},
+                     {"orig_alto", "orig_largo", "orig_fondo", "funcion_aux", "importe_punto", "compo"}.Select(Function(c) CStr(Scalar("SELECT " & c & " FROM LineasDetalle"))))
+        Assert.True(CBool(Scalar("SELECT oculto FROM LineasDetalle")))
+        Assert.True(CBool(Scalar("SELECT nuevo_elem_grupo FROM LineasDetalle")))
+    End Sub
+
+    <Fact>
     Public Sub PaymentConceptsAreListedAddedAndRenamedWithEnterAndAKnownNameIsRefused()
         Run("INSERT INTO entrgsacuenta VALUES (1, 'Señal');")
         Using frm As New frmEntregasCuenta

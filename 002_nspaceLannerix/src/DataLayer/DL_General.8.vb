@@ -98,6 +98,7 @@ Partial Public Class DL_General
             CurrentCommand.Parameters.Add(New System.Data.OleDb.OleDbParameter("@especial_fondo", OleDbType.Boolean)).Value = especial_fondo
             CurrentCommand.Parameters.Add(New System.Data.OleDb.OleDbParameter("@ignora_incremento_especial", OleDbType.Boolean)).Value = ignora_incremento_especial
             CurrentCommand.Parameters.Add(New System.Data.OleDb.OleDbParameter("@es_decodata", OleDbType.Boolean)).Value = es_decodata
+            CurrentCommand.Parameters.Add(New System.Data.OleDb.OleDbParameter("@oculto", OleDbType.Boolean)).Value = oculto
             CurrentCommand.Parameters.Add(New System.Data.OleDb.OleDbParameter("@funcion_aux", OleDbType.VarChar)).Value = funcion_aux
             CurrentCommand.Parameters.Add(New System.Data.OleDb.OleDbParameter("@funcion_calcula", OleDbType.VarChar)).Value = funcion_calcula
             CurrentCommand.Parameters.Add(New System.Data.OleDb.OleDbParameter("@style", OleDbType.VarChar)).Value = style
@@ -145,12 +146,11 @@ Partial Public Class DL_General
             CurrentCommand.Parameters.Add(New System.Data.OleDb.OleDbParameter("@cortes", OleDbType.VarChar)).Value = cortes
             CurrentCommand.Parameters.Add(New System.Data.OleDb.OleDbParameter("@posiciones", OleDbType.VarChar)).Value = posiciones
             CurrentCommand.Parameters.Add(New System.Data.OleDb.OleDbParameter("@ordenacion_lineas", OleDbType.VarChar)).Value = ordenacion_lineas
-            CurrentCommand.Parameters.Add(New System.Data.OleDb.OleDbParameter("@nuevo_elem_grupo", OleDbType.Boolean)).Value = nuevo_elem_grupo
             CurrentCommand.Parameters.Add(New System.Data.OleDb.OleDbParameter("@tieneRPL", OleDbType.Boolean)).Value = tieneRPL
-            CurrentCommand.Parameters.Add(New System.Data.OleDb.OleDbParameter("@oculto", OleDbType.Boolean)).Value = oculto
             CurrentCommand.Parameters.Add(New System.Data.OleDb.OleDbParameter("@res_original", OleDbType.VarChar)).Value = res_original
             CurrentCommand.Parameters.Add(New System.Data.OleDb.OleDbParameter("@no_actualizar", OleDbType.Boolean)).Value = no_actualizar
             CurrentCommand.Parameters.Add(New System.Data.OleDb.OleDbParameter("@compo", OleDbType.VarChar)).Value = compo
+            CurrentCommand.Parameters.Add(New System.Data.OleDb.OleDbParameter("@nuevo_elem_grupo", OleDbType.Boolean)).Value = nuevo_elem_grupo
             CurrentCommand.Parameters.Add(New System.Data.OleDb.OleDbParameter("@id_entidades_deco", OleDbType.VarChar)).Value = id_entidades_deco
 
             ' OleDb binds parameters by position, not by name, so each @name here is only a
@@ -158,7 +158,7 @@ Partial Public Class DL_General
             ' Parameters.Add calls above, not on the names. Adding, removing or reordering a
             ' parameter shifts every value after it.
             CurrentCommand.CommandText = "INSERT INTO LineasDetalle (id_presupuesto,catalogo,id_catalogo," & _
-                                "cref,ref,res,res_especial,res_parametrico,cdes,obs,alto,largo,fondo,orig_alto,orig_fondo,orig_largo,cantidad,id_padre,padre," & _
+                                "cref,ref,res,res_especial,res_parametrico,cdes,obs,alto,largo,fondo,orig_alto,orig_largo,orig_fondo,cantidad,id_padre,padre," & _
                                 "aca_pri,aca_asp,aca_comb,decoentity_id,tipo,especial,especial_ancho,especial_alto,especial_fondo,ignora_incremento_especial,es_decodata,oculto,funcion_aux,funcion_calcula," & _
                                 "estilo,precio,importe,importe_especial,incremento_especial_moneda,importe_punto,importe_neto,punto,plus,formula_medicion,sim_x,sim_z,dto,unidad,acabados,foto,parametros," & _
                                 "formula_medicion_decodata,precioGrupo,importeGrupo,importeNetoGrupo,precio_minimo,precio_maximo,orden_global,nombre_catalogo,orden_dls,posicion,cortes,posiciones,ordenacion_lineas,tieneRPL,res_original,no_actualizar,compo,nuevo_elem_grupo,id_entidades_deco)" & _
