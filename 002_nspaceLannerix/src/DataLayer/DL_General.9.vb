@@ -240,8 +240,8 @@ Partial Public Class DL_General
 
             ' The query is retried once if it returns Nothing. If both attempts return Nothing,
             ' the default text assigned above is parsed instead.
-            Dim binario() As Byte = cm.ExecuteScalar()
-            If binario Is Nothing Then binario = cm.ExecuteScalar()
+            Dim binario() As Byte = TryCast(cm.ExecuteScalar(), Byte())
+            If binario Is Nothing Then binario = TryCast(cm.ExecuteScalar(), Byte())
 
             If Not binario Is Nothing Then
                 ' The stored configuration is read as UTF-8 text.
@@ -266,7 +266,7 @@ Partial Public Class DL_General
                             Case "A"
                                 ' A rows take the key from after the '@' marker up to the next
                                 ' '=', and the value from after the first '='.
-                                SharedState.gg_filas_A.Add(sFila.Trim.Substring(sFila.IndexOf("@") + 2).Split("=")(0), sFila.Trim.Substring(sFila.Trim.IndexOf("=") + 1))
+                                SharedState.gg_filas_A.Add(sFila.Trim.Substring(sFila.Trim.IndexOf("@") + 2).Split("=")(0), sFila.Trim.Substring(sFila.Trim.IndexOf("=") + 1))
                             Case "B"
                                 ' B, C, T and V rows use the text before the first '=' as key and
                                 ' the text after the first ':' as value.
