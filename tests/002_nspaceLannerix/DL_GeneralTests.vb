@@ -92,6 +92,24 @@ Public Class DL_GeneralTests
     End Sub
 
     <Fact>
+    Public Sub AMissingCatalogueFolderShowsAMessageAndStopsTheStart()
+        ' As start.sh lays it out: the install folder holds the suffix folder the program appends.
+        Dim install = Directory.CreateDirectory(Path.Combine(_dir, "install")).FullName
+        Directory.CreateDirectory(Path.Combine(install, CStr(1005)))
+        WriteLanneRixKey(install & "/")
+        Using key = Registry.LocalMachine.CreateSubKey(LanneRixKey)
+            key.SetValue(CStr(1000), install)
+            key.SetValue(CStr(1025), install)
+        End Using
+        Using key = Registry.LocalMachine.CreateSubKey("SOFTWARE\LorraTro\LanneRix\Catalogos")
+            key.SetValue(CStr(1004), Path.Combine(_dir, "no-catalogos"))
+        End Using
+
+        Assert.False(WithMessagesClosed(AddressOf DataLayer.DL_General.getDatosClavesRegLanneRix))
+        Assert.Equal(1, _shown)
+    End Sub
+
+    <Fact>
     Public Sub ARecordHeldByOneUserIsReportedToAnotherUntilLetGo()
         ' The program's database through its own (stand-in) OleDbConnection, with the shipped lock table.
         Dim db = Path.Combine(_dir, "locks.mdb")

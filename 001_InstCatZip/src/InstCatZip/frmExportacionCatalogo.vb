@@ -1203,7 +1203,7 @@ Public Class frmExportacionCatalogo
                             MessageBox.Show("1644472999" + g_rutaDatosLanneRix + "1644472998", "Compactando catalogo: " + cat + "1644473054" + cve, MessageBoxButtons.OK, MessageBoxIcon.Error)
                             Return False
                         Else
-                            If (g_rutaDatosLanneRix.Trim.Substring(g_rutaDatosLanneRix.Length - 1, 1) <> "1644473002") Then g_rutaDatosLanneRix = g_rutaDatosLanneRix.Trim() + "1644473002"
+                            If (g_rutaDatosLanneRix.Trim.Substring(g_rutaDatosLanneRix.Trim.Length - 1, 1) <> "1644473002") Then g_rutaDatosLanneRix = g_rutaDatosLanneRix.Trim() + "1644473002"
                         End If
                     End If
                 End If
@@ -1229,7 +1229,7 @@ Public Class frmExportacionCatalogo
                         Dim rutaCatalogos As DirectoryInfo = New DirectoryInfo(g_rutaCatalogosDeco)
 
                         If Not rutaCatalogos.Exists Then rutaCatalogos.Create()
-                        If (g_rutaCatalogosDeco.Trim.Substring(g_rutaCatalogosDeco.Length - 1, 1) <> "1644473002") Then g_rutaCatalogosDeco = g_rutaCatalogosDeco.Trim() + "1644473002"
+                        If (g_rutaCatalogosDeco.Trim.Substring(g_rutaCatalogosDeco.Trim.Length - 1, 1) <> "1644473002") Then g_rutaCatalogosDeco = g_rutaCatalogosDeco.Trim() + "1644473002"
                     End If
                 End If
             Catch ex As Exception
@@ -1251,7 +1251,7 @@ Public Class frmExportacionCatalogo
                         MessageBox.Show("1644472999" & g_rutaCatalogosDls & "1644472932", "Compactando catalogo: " + cat + "1644473054" + cve, MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Return False
                     Else
-                        If (g_rutaCatalogosDls.Trim.Substring(g_rutaCatalogosDls.Length - 1, 1) <> "1644473002") Then g_rutaCatalogosDls = g_rutaCatalogosDls.Trim() + "1644473002"
+                        If (g_rutaCatalogosDls.Trim.Substring(g_rutaCatalogosDls.Trim.Length - 1, 1) <> "1644473002") Then g_rutaCatalogosDls = g_rutaCatalogosDls.Trim() + "1644473002"
                     End If
                 End If
 

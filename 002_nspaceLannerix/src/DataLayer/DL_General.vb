@@ -57,7 +57,7 @@ Partial Public Class DL_General
     ''' <returns>Retornar si se han cargado correctamente las claves de acceso</returns>
     Public Shared Function getDatosClavesRegLanneRix() As Boolean
 
-        Dim regKey As RegistryKey
+        Dim regKey As RegistryKey = Nothing
         'Mensaje para el manejo de errores
         Dim msgErr As String = CStr(1000)
         Dim clave As String
@@ -94,7 +94,7 @@ Partial Public Class DL_General
 
             Else
 
-                If gg_rutaLannerix.Trim.Substring(gg_rutaLannerix.Length - 1, 1) <> CStr(1000) Then
+                If gg_rutaLannerix.Trim.Substring(gg_rutaLannerix.Trim.Length - 1, 1) <> CStr(1000) Then
 
                     gg_rutaLannerix = gg_rutaLannerix.Trim & CStr(1005)
 
@@ -122,7 +122,7 @@ Partial Public Class DL_General
 
             Else
 
-                If gg_rutaDatosLannerix.Trim.Substring(gg_rutaDatosLannerix.Length - 1, 1) <> CStr(1025) Then
+                If gg_rutaDatosLannerix.Trim.Substring(gg_rutaDatosLannerix.Trim.Length - 1, 1) <> CStr(1025) Then
 
                     gg_rutaDatosLannerix = gg_rutaDatosLannerix.Trim & CStr(1026)
 
@@ -150,7 +150,7 @@ Partial Public Class DL_General
 
             Else
 
-                If gg_rutaTmpLanneRix.Trim.Substring(gg_rutaTmpLanneRix.Length - 1, 1) <> CStr(1031) Then
+                If gg_rutaTmpLanneRix.Trim.Substring(gg_rutaTmpLanneRix.Trim.Length - 1, 1) <> CStr(1031) Then
 
                     gg_rutaTmpLanneRix = gg_rutaTmpLanneRix.Trim & CStr(1000)
 
@@ -162,6 +162,7 @@ Partial Public Class DL_General
             ''OBTENER RUTA DE CATALOGOS DE LANNERIX
             ''---------------------------------------------------
             clave = "SOFTWARE\LorraTro\LanneRix\Catalogos"
+            regKey.Close()
             regKey = Registry.LocalMachine.OpenSubKey(clave, False)
 
             If regKey Is Nothing Then
@@ -175,11 +176,11 @@ Partial Public Class DL_General
 
             If gg_rutaCatalogosLanneRix.Trim.Length > 0 Then
 
-                Dim dirLanneRix As DirectoryInfo = New DirectoryInfo(gg_rutaLannerix)
+                Dim dirLanneRix As DirectoryInfo = New DirectoryInfo(gg_rutaCatalogosLanneRix)
 
                 If Not dirLanneRix.Exists Then
 
-                    DL_General.Msg(CStr(1012) & gg_rutaLannerix & CStr(1013), _
+                    DL_General.Msg(CStr(1012) & gg_rutaCatalogosLanneRix & CStr(1013), _
                                     CStr(1031), _
                                     DL_General.botones.OKOnly, _
                                     DL_General.iconos.Alerta, DL_General.tipoMsg.msgGeneral, _
@@ -195,7 +196,7 @@ Partial Public Class DL_General
                 Exit Function
             End If
 
-            If gg_rutaCatalogosLanneRix.Trim.Substring(gg_rutaCatalogosLanneRix.Length - 1, 1) <> CStr(1022) Then
+            If gg_rutaCatalogosLanneRix.Trim.Substring(gg_rutaCatalogosLanneRix.Trim.Length - 1, 1) <> CStr(1022) Then
 
                 gg_rutaCatalogosLanneRix = gg_rutaCatalogosLanneRix.Trim & CStr(1032)
 
@@ -209,6 +210,10 @@ Partial Public Class DL_General
             DL_General.Msg(CStr(1015) & msgErr & CStr(1066), "AVISO", DL_General.botones.OKOnly, DL_General.iconos.Alerta, DL_General.tipoMsg.msgGeneral, CStr(1018), 0, True)
             getDatosClavesRegLanneRix = False
 
+        Finally
+
+            If regKey IsNot Nothing Then regKey.Close()
+
         End Try
 
     End Function
@@ -219,7 +224,7 @@ Partial Public Class DL_General
     ''' <returns>Retornar si se han cargado correctamente las claves de acceso</returns>
     Public Shared Function getDatosClavesRegDeco() As Boolean
 
-        Dim regKey As RegistryKey
+        Dim regKey As RegistryKey = Nothing
         Dim clave As String
         getDatosClavesRegDeco = False
         Try
@@ -250,7 +255,7 @@ Partial Public Class DL_General
 
             Else
 
-                If gg_rutaCatalogosDeco.Trim.Substring(gg_rutaCatalogosDeco.Length - 1, 1) <> CStr(1000) Then
+                If gg_rutaCatalogosDeco.Trim.Substring(gg_rutaCatalogosDeco.Trim.Length - 1, 1) <> CStr(1000) Then
 
                     gg_rutaCatalogosDeco = gg_rutaCatalogosDeco.Trim & CStr(1005)
 
@@ -277,7 +282,7 @@ Partial Public Class DL_General
 
             Else
 
-                If gg_rutaArcUserDeco.Trim.Substring(gg_rutaArcUserDeco.Length - 1, 1) <> CStr(1018) Then
+                If gg_rutaArcUserDeco.Trim.Substring(gg_rutaArcUserDeco.Trim.Length - 1, 1) <> CStr(1018) Then
 
                     gg_rutaArcUserDeco = gg_rutaArcUserDeco.Trim & CStr(1017)
 
@@ -304,7 +309,7 @@ Partial Public Class DL_General
 
             Else
 
-                If gg_rutaArcWorkDeco.Trim.Substring(gg_rutaArcWorkDeco.Length - 1, 1) <> CStr(1000) Then
+                If gg_rutaArcWorkDeco.Trim.Substring(gg_rutaArcWorkDeco.Trim.Length - 1, 1) <> CStr(1000) Then
 
                     gg_rutaArcWorkDeco = gg_rutaArcWorkDeco.Trim & CStr(1012)
 
@@ -325,6 +330,10 @@ Partial Public Class DL_General
             escribirFicheroLog(CStr(1039) & ex.TargetSite.Name() & CStr(1041) & ex.ToString)
             DL_General.Msg(CStr(1033), CStr(1028), DL_General.botones.OKOnly, DL_General.iconos.Alerta, DL_General.tipoMsg.msgGeneral, CStr(1036), 0, True)
             getDatosClavesRegDeco = False
+
+        Finally
+
+            If regKey IsNot Nothing Then regKey.Close()
 
         End Try
 
@@ -399,7 +408,7 @@ Partial Public Class DL_General
 
     Public Shared Sub cargarTextosIdioma()
 
-        Dim regKey As RegistryKey
+        Dim regKey As RegistryKey = Nothing
         Dim clave As String
         Dim resul As String = CStr(1031)
         Try
@@ -478,6 +487,8 @@ Partial Public Class DL_General
             End If
         Catch ex As Exception
             escribirFicheroLog(CStr(1022) & ex.TargetSite.Name() & CStr(1056) & ex.ToString)
+        Finally
+            If regKey IsNot Nothing Then regKey.Close()
         End Try
     End Sub
 

@@ -197,7 +197,7 @@ Public Class Actualizar
                     End If
                 End If
 
-                If Not gg_rutaCatalogos.Trim.Substring(gg_rutaCatalogos.Length - 1, 1) = Resources.SIN_TRADUCCION_barra Then
+                If Not gg_rutaCatalogos.Trim.Substring(gg_rutaCatalogos.Trim.Length - 1, 1) = Resources.SIN_TRADUCCION_barra Then
                     gg_rutaCatalogos = gg_rutaCatalogos.Trim & Resources.SIN_TRADUCCION_barra
                 End If
             Catch ex As Exception
