@@ -24,6 +24,7 @@ Namespace DAO
 
     Public Interface Database
         ReadOnly Property TableDefs(ByVal item As Object) As TableDef
+        Sub Close()
     End Interface
 
     Public Interface TableDef

@@ -101,9 +101,13 @@ Public Class DL_UtilBBDD
 
             WorkingDatabase = DatabaseEngine.OpenDatabase(Path.Combine(gg_rutaDatosLannerix, "data.mdb"))
 
-            TabDef = WorkingDatabase.TableDefs(p_tabla_old)
-            TabDef.Name = p_tabla_new
-            TabDef = Nothing
+            Try
+                TabDef = WorkingDatabase.TableDefs(p_tabla_old)
+                TabDef.Name = p_tabla_new
+                TabDef = Nothing
+            Finally
+                WorkingDatabase.Close()
+            End Try
             WorkingDatabase = Nothing
         Catch ex As Exception
         End Try
@@ -131,13 +135,17 @@ Public Class DL_UtilBBDD
 
             WorkingDatabase = DatabaseEngine.OpenDatabase(Path.Combine(gg_rutaDatosLannerix, "LannerixData.mdb"))
 
-            TabDef = WorkingDatabase.TableDefs(strTableName)
-            ' Fields throws when the column does not exist, which lands in the empty Catch and
-            ' leaves the table unchanged.
-            ColumnToChange = TabDef.Fields(strFieldFrom)
-            ColumnToChange.Name = strFieldTo
-            ColumnToChange = Nothing
-            TabDef = Nothing
+            Try
+                TabDef = WorkingDatabase.TableDefs(strTableName)
+                ' Fields throws when the column does not exist, which lands in the empty Catch and
+                ' leaves the table unchanged.
+                ColumnToChange = TabDef.Fields(strFieldFrom)
+                ColumnToChange.Name = strFieldTo
+                ColumnToChange = Nothing
+                TabDef = Nothing
+            Finally
+                WorkingDatabase.Close()
+            End Try
             WorkingDatabase = Nothing
         Catch ex As Exception
         End Try
