@@ -65,14 +65,14 @@ Public Class DataGridListado
                     If gg_cnLanneRix.State = ConnectionState.Closed Then
                         gg_cnLanneRix.Open()
                     End If
-                    ' Grid row i is read as table row i, which holds only while the grid shows the
-                    ' table in its own row order. Rows are deleted only in the database, so the
+                    ' Grid row i is read through the grid's bound view, so it follows the order
+                    ' the grid shows. Rows are deleted only in the database, so the
                     ' indexes stay stable for the whole loop.
                     For i As Integer = 0 To dtTabla.Rows.Count - 1
                         If IsSelected(i) Then
                             Dim drFilaEliminar As DataRow
                             Dim lngIdPresu As Integer
-                            drFilaEliminar = dtTabla.Rows(i)
+                            drFilaEliminar = CType(CType(BindingContext(DataSource, DataMember), CurrencyManager).List(i), DataRowView).Row
                             ' ID_PRESUPUESTO is hidden from the grid but is still present in the
                             ' row, so it can be read here.
                             lngIdPresu = drFilaEliminar.Item(getResourceFieldPresupuesto("ID_PRESUPUESTO"))
@@ -98,6 +98,7 @@ Public Class DataGridListado
 
                             ' The header and the detail of one quote are committed together.
                             ocTx.Commit()
+                            ocTx = Nothing
                         End If
                     Next
 
@@ -118,7 +119,9 @@ Public Class DataGridListado
             End If
 
         Catch OleDb As OleDbException
-            ocTx.Rollback()
+            If Not ocTx Is Nothing Then
+                ocTx.Rollback()
+            End If
             DL_General.escribirFicheroLog(getResourceMessage("msgErrorGeneralRollBack") & OleDb.TargetSite.Name & "-" & OleDb.ToString)
         Catch ex As Exception
             ' Any other error is only logged. The user sees no message, and the grid is not
