@@ -286,7 +286,7 @@ Namespace DataLayer
                                     End If
                                     ' iLast now holds the first column of the first matching row,
                                     ' or Nothing when there is none. Either way, that value is the
-                                    ' key used by the inserts that follow.
+                                    ' key used by the tariff inserts just below.
                                     iLast = CurrentCommand.ExecuteScalar
 
                                     For Each tar In tarifas
@@ -299,10 +299,11 @@ Namespace DataLayer
                                         CurrentCommand.Parameters.AddWithValue("@Valor", If(tarCat.valor, ""))
                                         CurrentCommand.ExecuteNonQuery()
                                     Next
+                                    iLast = strCodFab
                                 End If
                                 CurrentCommand = New OleDb.OleDbCommand("INSERT INTO " & strTablaCatalogosFabricante & " VALUES (?,?);", gg_cnLanneRix)
                                 ' iLast is either the supplier code from the lookup above or the
-                                ' value read in the new-supplier branch.
+                                ' new supplier's code set in the new-supplier branch.
                                 CurrentCommand.Parameters.AddWithValue("@CodFabricante", iLast)
                                 CurrentCommand.Parameters.AddWithValue("@Periodo", CatItem(1))
                                 CurrentCommand.ExecuteNonQuery()
