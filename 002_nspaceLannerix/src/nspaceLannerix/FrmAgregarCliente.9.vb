@@ -50,20 +50,20 @@ Partial Public Class frmAgregarCliente
 
             i = Me.ClientList.SelectedItems(0).Index
 
-            gg_ad = New System.Data.OleDb.OleDbDataAdapter(nombreTabla + ".*," + c.vcliente + ".campo7 " + _
+            gg_ad = New System.Data.OleDb.OleDbDataAdapter("select " + nombreTabla + ".*," + c.vcliente + ".campo7 " + _
                     "from " + nombreTabla + " " + _
                     "inner join " + c.vcliente + " " + _
                     "on " + nombreTabla + "." + c.gg_codigo_cliente + "=" + c.vcliente + ".CodigoCliente " + n, gg_cnLanneRix)
             gg_ad.Fill(ds, c.vcliente)
 
-            If ds.Tables(nombreTabla).Rows.Count > 0 Then
+            If ds.Tables(c.vcliente).Rows.Count > 0 Then
                 ' The fields are filled only when exactly one row matches the id. With no match a
                 ' message is shown and rows are added to the list. With more than one match
                 ' nothing is filled.
                 vClientesRows = ds.Tables(c.vcliente).Select(c.id_cliente + "= " + CStr(gg_id_cliente))
                 If vClientesRows.Length = 0 Then
                     Msg(t._108, m._025, botones.OKOnly, iconos.Exclamacion, tipoMsg.msgGeneral, "", 0, True)
-                    For Each vClientesRow In ds.Tables(t.Table).Rows
+                    For Each vClientesRow In ds.Tables(c.vcliente).Rows
                         lvi = New ListViewItem()
                         lvi.Text = vClientesRow(c.CodigoCliente)
                         lvi.SubItems.Add(vClientesRow(c.Cliente))

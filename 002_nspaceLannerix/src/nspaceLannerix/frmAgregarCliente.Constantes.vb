@@ -30,7 +30,7 @@ Partial Public Class frmAgregarCliente
         Public Const vpDia As String = "Dia", vpMes As String = "Mes", vpAño As String = "Año"
     End Class
     Private Class t
-        Public Const Table As String = "Table", _107 As String = "", _108 As String = "", _109 As String = "", _113 As String = ""
+        Public Const _107 As String = "", _108 As String = "", _109 As String = "", _113 As String = ""
     End Class
     Private Class m
         Public Const _025 As String = ""
