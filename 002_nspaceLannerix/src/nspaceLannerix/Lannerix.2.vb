@@ -403,7 +403,7 @@ Partial Public Class Lannerix
 
                                     Case "LineaDetalleElementos"
                                         gg_ldElementos = CType(sender, Button).Parent
-                                        CType(LayoutGrid.Controls(g_idFilaMarcada), LineaDetalleGrupos).BackColor = gg_color_fila_grupos
+                                        RestoreNestedMarkedRow()
 
                                     Case "LineaDetalleGrupos"
                                         gg_ldGrupos = CType(sender, Button).Parent
@@ -475,7 +475,7 @@ Partial Public Class Lannerix
 
                                     Case "LineaDetalleElementos" 'CheckBox de la fila de elementos
                                         gg_ldElementos = CType(sender, CheckBox).Parent
-                                        CType(LayoutGrid.Controls(g_idFilaMarcada), LineaDetalleGrupos).BackColor = gg_color_fila_grupos
+                                        RestoreNestedMarkedRow()
 
                                     Case "LineaDetalleGrupos" 'CheckBox de la fila de grupos
                                         gg_ldGrupos = CType(sender, CheckBox).Parent
@@ -676,7 +676,7 @@ Partial Public Class Lannerix
 
                                             Case "LineaDetalleComposicion" 'la que está marcada es Composición
 
-                                                CType(LayoutGrid.Controls(g_idFilaMarcada), LineaDetalleComposicion).BackColor = gg_color_fila_grupos
+                                                CType(LayoutGrid.Controls(g_idFilaMarcada), LineaDetalleComposicion).BackColor = gg_color_fila_compo
 
                                                 'Consultar el tipo de Botón Despliegue que tiene la fila desmarcada
                                                 If Not IsNothing(CType(CType(LayoutGrid.Controls(g_idFilaMarcada), LineaDetalleComposicion).TableLayoutPanel22.Controls(g_idElementoGrupo_Compo), LineaDetalleGrupos).GetTableLayoutPanel2().Controls(CStr(SelectedGroupId))) Then
@@ -686,7 +686,7 @@ Partial Public Class Lannerix
                                                         ldeg_desmarcado.GetIconPictureBox().Image = Nothing
                                                     End If
 
-                                                    CType(CType(LayoutGrid.Controls(g_idFilaMarcada), LineaDetalleComposicion).TableLayoutPanel22.Controls(g_idElementoGrupo_Compo), LineaDetalleGrupos).BackColor = gg_color_fila_grupos
+                                                    CType(CType(LayoutGrid.Controls(g_idFilaMarcada), LineaDetalleComposicion).TableLayoutPanel22.Controls(g_idElementoGrupo_Compo), LineaDetalleGrupos).BackColor = gg_color_fila_compo
                                                 End If
 
                                         End Select
@@ -694,13 +694,13 @@ Partial Public Class Lannerix
                                     Case "LineaDetalleComposicion" 'PictureBox de la fila de composición
 
                                         gg_ldCompo = CType(sender, PictureBox).Parent
-                                        CType(LayoutGrid.Controls(g_idFilaMarcada), LineaDetalleComposicion).BackColor = gg_color_fila_grupos
+                                        RestoreNestedMarkedRow()
 
                                 End Select
 
                             Case "LineaDetalleElementos"
                                 gg_ldElementos = sender
-                                CType(LayoutGrid.Controls(g_idFilaMarcada), LineaDetalleGrupos).BackColor = gg_color_fila_grupos
+                                RestoreNestedMarkedRow()
 
                             Case "LineaDetalleGrupos"
                                 ' When the clicked control is the group row itself, the icon under
@@ -1051,7 +1051,7 @@ Partial Public Class Lannerix
 
                     Select Case CType(sender, CheckBox).Parent.GetType().Name
 
-                        Case ""
+                        Case "Panel"
                             Select Case CType(sender, CheckBox).Parent.Parent.GetType().Name
                                 Case "LineaDetalleElementos"
                                     gg_ldElementos = CType(sender, CheckBox).Parent.Parent
@@ -1349,10 +1349,10 @@ Partial Public Class Lannerix
                     SelectedGroupId = CInt(gg_ldElemGrupos.id)
 
                     ' The key stored here is the group row's Name, not its id, so the two must
-                    ' match for the lookup at the start of the next call. g_indice_fila_marcada is
-                    ' not updated in this branch. The button state below therefore uses the index
-                    ' of the row last marked by another branch.
+                    ' match for the lookup at the start of the next call. g_indice_fila_marcada
+                    ' takes the index of the group row, which drives the button state below.
                     g_idFilaMarcada = CType(CType(gg_ldElemGrupos.Parent, TableLayoutPanel).Parent, Panel).Parent.Name
+                    g_indice_fila_marcada = LayoutGrid.Controls.GetChildIndex(gg_ldGrupos)
 
                 Else
                     'Si el elemento del grupo está en compo
@@ -1450,6 +1450,42 @@ Partial Public Class Lannerix
             escribirFicheroLog(ex.TargetSite.Name + " -> " + ex.ToString)
         End Try
 
+    End Sub
+
+    ' Restores the colour of the marked group or composition row and hides the icon of its
+    ' marked nested element.
+    Private Sub RestoreNestedMarkedRow()
+        Dim ldg As LineaDetalleGrupos = Nothing
+        Select Case LayoutGrid.Controls(g_idFilaMarcada).GetType().Name
+            Case "LineaDetalleGrupos"
+                ldg = LayoutGrid.Controls(g_idFilaMarcada)
+                ldg.BackColor = gg_color_fila_grupos
+            Case "LineaDetalleComposicion"
+                Dim ldc As LineaDetalleComposicion = LayoutGrid.Controls(g_idFilaMarcada)
+                ldc.BackColor = gg_color_fila_compo
+                For Each itemControl As Control In ldc.Controls
+                    If itemControl.GetType().Name = "TableLayoutPanel" Then
+                        For Each itemControlldc As Control In itemControl.Controls
+                            If itemControlldc.GetType().Name = "Panel" Then
+                                For Each itemControlPanel As Control In itemControlldc.Controls
+                                    itemControlPanel.BackColor = gg_color_fila_compo
+                                Next
+                                itemControlldc.BackColor = gg_color_fila_compo
+                            End If
+                        Next
+                        itemControl.BackColor = gg_color_fila_compo
+                    End If
+                Next
+                ldg = CType(ldc.TableLayoutPanel22.Controls(g_idElementoGrupo_Compo), LineaDetalleGrupos)
+                ldg.BackColor = gg_color_fila_compo
+        End Select
+        If Not IsNothing(ldg.GetTableLayoutPanel2().Controls(CStr(SelectedGroupId))) Then
+            If ldg.GetTableLayoutPanel2().Controls(CStr(SelectedGroupId)).GetType().Name = "LineaDetalleElementosGrupos" Then
+                Dim ldeg As LineaDetalleElementosGrupos = ldg.GetTableLayoutPanel2().Controls(CStr(SelectedGroupId))
+                ldeg.GetIconPictureBox().Visible = False
+                ldeg.GetIconPictureBox().Image = Nothing
+            End If
+        End If
     End Sub
 
 End Class
