@@ -51,9 +51,9 @@ Partial Public Class Lannerix
                         If fila(LookupTables.GetString(741581166)).ToString.Contains(Lookup.LookupTables.GetString(741581138)) Then
                             For Each entidad As String In fila(TextTables.GetString(741581138)).ToString.Split("|"c)
                                 If entidad.ToString.Length > 0 Then
-                                    ' Hashtable.Add throws if one field repeats a code such as
-                                    ' "5|5". That ends the whole rebuild in the catch below.
-                                    entidades.Add(entidad, fila(LookupTables3.GetString(741581141)))
+                                    ' A field that repeats a code such as "5|5" keeps a single
+                                    ' entry for it.
+                                    entidades(entidad) = fila(LookupTables3.GetString(741581141))
                                 End If
                             Next
                         Else
@@ -91,7 +91,7 @@ Partial Public Class Lannerix
                         If fila(Lexicon.GetString(741581159)).ToString.Contains(LookupTables2.GetString(741581141)) Then
                             For Each entidad As String In fila(Lookup.DelimiterTable.GetString(741581137)).ToString.Split("|"c)
                                 If entidad.ToString.Length > 0 Then
-                                    entidades.Add(entidad, LookupTables.GetString(741581164))
+                                    entidades(entidad) = LookupTables.GetString(741581164)
                                 End If
                             Next
                         Else
