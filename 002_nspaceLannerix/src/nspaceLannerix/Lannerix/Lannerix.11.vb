@@ -249,11 +249,11 @@ Partial Public Class Lannerix
                             textoPartidaAux = Replace(dtrFich(AppGlobals.CaptionTexts.GetText(741581183)).ToString, AppGlobals.QueryTexts.GetText(741581112), AppGlobals.CaptionTexts.GetText(741581250))
                             If textoPartida.StartsWith(AppStrings.ConfigTexts.GetText(741581253)) Then
                                 textoPartida = textoPartida.Substring(1, textoPartida.Length - 1).Trim
-                                textoPartidaAux = textoPartida.Substring(1, textoPartida.Length - 1).Trim
+                                If textoPartidaAux.StartsWith(AppStrings.ConfigTexts.GetText(741581253)) Then textoPartidaAux = textoPartidaAux.Substring(1, textoPartidaAux.Length - 1).Trim
                             End If
                             If textoPartida.EndsWith(AppGlobals.LabelTexts.GetText(741581263)) Then
                                 textoPartida = textoPartida.Substring(0, textoPartida.Length - 1).Trim
-                                textoPartidaAux = textoPartida.Substring(0, textoPartida.Length - 1).Trim
+                                If textoPartidaAux.EndsWith(AppGlobals.LabelTexts.GetText(741581263)) Then textoPartidaAux = textoPartidaAux.Substring(0, textoPartidaAux.Length - 1).Trim
                             End If
                         End If
 
@@ -321,7 +321,7 @@ Partial Public Class Lannerix
                                 altoParam = CStr(DataLayer.DL_General.cambioSeparadorDec(altoTexto))
                             Else
                                 altoParam = CStr(DataLayer.DL_General.redondeo(CDec(DataLayer.DL_General.cambioSeparadorDec(CStr(dtrFich(AppGlobals.QueryTexts.GetText(741581104))))), -1))
-                                altoParam = CStr(DataLayer.DL_General.cambioSeparadorDec(altoEsp))
+                                altoParam = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(dtrFich(AppGlobals.QueryTexts.GetText(741581104)))))
                             End If
                         End If
                         If dtrFich(AppGlobals.LabelTexts.GetText(741581254)) IsNot DBNull.Value Then
@@ -330,7 +330,7 @@ Partial Public Class Lannerix
                                 largoParam = CStr(DataLayer.DL_General.cambioSeparadorDec(largoTexto))
                             Else
                                 largoParam = CStr(DataLayer.DL_General.redondeo(CDec(DataLayer.DL_General.cambioSeparadorDec(CStr(dtrFich(AppGlobals.TitleTexts.GetText(741581277))))), -1))
-                                largoParam = CStr(DataLayer.DL_General.cambioSeparadorDec(largoEsp))
+                                largoParam = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(dtrFich(AppGlobals.TitleTexts.GetText(741581277)))))
                             End If
                         End If
                         If dtrFich(AppStrings.SqlTexts.GetText(741581268)) IsNot DBNull.Value Then
@@ -339,7 +339,7 @@ Partial Public Class Lannerix
                                 fondoParam = CStr(DataLayer.DL_General.cambioSeparadorDec(fondoTexto))
                             Else
                                 fondoParam = CStr(DataLayer.DL_General.redondeo(CDec(DataLayer.DL_General.cambioSeparadorDec(CStr(dtrFich(AppGlobals.ErrorTexts.GetText(741581266))))), -1))
-                                fondoParam = CStr(DataLayer.DL_General.cambioSeparadorDec(fondoEsp))
+                                fondoParam = CStr(DataLayer.DL_General.cambioSeparadorDec(CStr(dtrFich(AppGlobals.ErrorTexts.GetText(741581266)))))
                             End If
                         End If
                         If dtrFich(AppStrings.ConfigTexts.GetText(741581272)) IsNot DBNull.Value Then
@@ -555,8 +555,9 @@ Partial Public Class Lannerix
                                         If esPrimero Then
                                             descripPartidaAux &= elemento
                                             esPrimero = False
+                                        Else
+                                            descripPartidaAux = descripPartidaAux & AppStrings.MiscTexts.GetText(741581248) & elemento
                                         End If
-                                        descripPartidaAux = descripPartidaAux & AppStrings.MiscTexts.GetText(741581248) & elemento
                                     Next
                                 Catch ex As Exception
                                 End Try
@@ -584,7 +585,7 @@ Partial Public Class Lannerix
                                     If udBaremoPadre.Trim.Length = 0 AndAlso CStr(filaMed(AppGlobals.QueryTexts.GetText(741581275))) = codExcel Then
                                         udBaremoPadre = CStr(filaMed(AppGlobals.ErrorTexts.GetText(741581305)))
                                     End If
-                                    If filaMed(AppGlobals.MessageTexts.GetText(741581138)) IsNot Nothing Then
+                                    If filaMed(AppGlobals.MessageTexts.GetText(741581138)) IsNot DBNull.Value Then
                                         AppGlobals.AppData.CurrentCommand.CommandText = AppGlobals.MessageTexts.GetText(741581292) & codPartida & AppGlobals.TitleTexts.GetText(741581282) & AppGlobals.TitleTexts.GetText(741581283) & AppGlobals.TitleTexts.GetText(741581280) & filaMed(AppStrings.MiscTexts.GetText(741581117)) & AppGlobals.PromptTexts.GetText(741581280)
                                         posicion = CStr(AppGlobals.AppData.CurrentCommand.ExecuteScalar)
                                         If posicion IsNot Nothing Then
@@ -605,6 +606,7 @@ Partial Public Class Lannerix
                                 Next
 
                                 If posCodigos Is Nothing Then
+                                    If AppGlobals.AppData.gg_cnCatalogo IsNot Nothing AndAlso AppGlobals.AppData.gg_cnCatalogo.State = ConnectionState.Open Then AppGlobals.AppData.gg_cnCatalogo.Close()
                                     Continue For
                                 End If
 
@@ -1269,9 +1271,9 @@ Partial Public Class Lannerix
 
             Dim cantidadFicherosError As Integer = aNuevoFicCatError.Count
             If cantidadFicherosError = 1 Then
-                textoNuevoFichero = AppGlobals.CaptionTexts.GetText(741580904) & aNuevoFicCatError(0) & AppStrings.SqlTexts.GetText(741580925) & ControlChars.Lf
+                textoNuevoFichero = textoNuevoFichero & AppGlobals.CaptionTexts.GetText(741580904) & aNuevoFicCatError(0) & AppStrings.SqlTexts.GetText(741580925) & ControlChars.Lf
             ElseIf cantidadFicherosError > 1 Then
-                textoNuevoFichero = AppStrings.MiscTexts.GetText(741580925)
+                textoNuevoFichero = textoNuevoFichero & AppStrings.MiscTexts.GetText(741580925)
                 For Each it As String In aNuevoFicCatError
                     textoNuevoFichero = textoNuevoFichero & it & AppStrings.MiscTexts.GetText(741581243)
                 Next
@@ -1296,6 +1298,10 @@ Partial Public Class Lannerix
             crearDesgloses = True
         Catch ex As Exception
             DataLayer.DL_General.escribirFicheroLog(AppGlobals.TitleTexts.GetText(741581121) & ex.TargetSite.Name & AppGlobals.PromptTexts.GetText(741581151) & ex.ToString)
+            If AppGlobals.AppData.gg_cnCatalogo IsNot Nothing AndAlso AppGlobals.AppData.gg_cnCatalogo.State = ConnectionState.Open Then
+                AppGlobals.AppData.gg_cnCatalogo.Close()
+                AppGlobals.AppData.gg_cnCatalogo.Dispose()
+            End If
             crearDesgloses = False
         End Try
     End Function
