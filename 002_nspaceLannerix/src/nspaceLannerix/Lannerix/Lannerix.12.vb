@@ -409,11 +409,11 @@ Namespace nspaceLannerix.Lannerix
                         Nota = Replace(Fila(Lookup.Delimiters.GetString(741581268)).ToString(), App.Text.SymbolTable.GetString(741581127), Lookup.Delimiters.GetString(741581266))
                         If Resumen.StartsWith(App.Text.LookupTables2.GetString(741581090)) Then
                             Resumen = Resumen.Substring(1, Resumen.Length - 1).Trim()
-                            Nota = Resumen.Substring(1, Resumen.Length - 1).Trim()
+                            If Nota.StartsWith(App.Text.LookupTables2.GetString(741581090)) Then Nota = Nota.Substring(1, Nota.Length - 1).Trim()
                         End If
                         If Resumen.EndsWith(Lookup.LookupTables.GetString(741581248)) Then
                             Resumen = Resumen.Substring(0, Resumen.Length - 1).Trim()
-                            Nota = Resumen.Substring(0, Resumen.Length - 1).Trim()
+                            If Nota.EndsWith(Lookup.LookupTables.GetString(741581248)) Then Nota = Nota.Substring(0, Nota.Length - 1).Trim()
                         End If
                     End If
                     If TieneColumnaExtra AndAlso Fila(App.Text.SymbolTable.GetString(741581274)) IsNot DBNull.Value Then
@@ -451,7 +451,6 @@ Namespace nspaceLannerix.Lannerix
                             AltoEspecial = CStr(DataLayer.DL_General.cambioSeparadorDec(AltoParametro))
                         Else
                             AltoEspecial = CStr(DataLayer.DL_General.redondeo(CDec(DataLayer.DL_General.cambioSeparadorDec(CStr(Fila(App.Text.LookupTables.GetString(741581256))))), -1))
-                            AltoEspecial = CStr(DataLayer.DL_General.cambioSeparadorDec(Alto))
                         End If
                     End If
                     If Fila(App.Text.LookupTables3.GetString(741581177)) IsNot DBNull.Value Then
@@ -460,7 +459,6 @@ Namespace nspaceLannerix.Lannerix
                             LargoEspecial = CStr(DataLayer.DL_General.cambioSeparadorDec(LargoParametro))
                         Else
                             LargoEspecial = CStr(DataLayer.DL_General.redondeo(CDec(DataLayer.DL_General.cambioSeparadorDec(CStr(Fila(App.Text.TextTables.GetString(741581274))))), -1))
-                            LargoEspecial = CStr(DataLayer.DL_General.cambioSeparadorDec(Largo))
                         End If
                     End If
                     If Fila(App.Text.LookupTables2.GetString(741581177)) IsNot DBNull.Value Then
@@ -469,7 +467,6 @@ Namespace nspaceLannerix.Lannerix
                             FondoEspecial = CStr(DataLayer.DL_General.cambioSeparadorDec(FondoParametro))
                         Else
                             FondoEspecial = CStr(DataLayer.DL_General.redondeo(CDec(DataLayer.DL_General.cambioSeparadorDec(CStr(Fila(App.Text.Lexicon.GetString(741581256))))), -1))
-                            FondoEspecial = CStr(DataLayer.DL_General.cambioSeparadorDec(Fondo))
                         End If
                     End If
                     If Fila(App.Text.Tables.GetString(741581290)) IsNot DBNull.Value Then
@@ -684,10 +681,14 @@ Namespace nspaceLannerix.Lannerix
                                         If EsPrimerCodigo Then
                                             ListaCodigos &= CodigoLista
                                             EsPrimerCodigo = False
+                                        Else
+                                            ListaCodigos = ListaCodigos & App.Text.TextTables.GetString(741581281) & CodigoLista
                                         End If
-                                        ListaCodigos = ListaCodigos & App.Text.TextTables.GetString(741581281) & CodigoLista
                                     Next
                                 Catch ex As Exception
+                                    DataLayer.DL_General.escribirFicheroLog(Lookup.LookupTables.GetString(741581130) & ex.TargetSite.Name & App.Text.Tables.GetString(741581124) & ex.ToString())
+                                    CodigoSeleccionado = App.Text.TextTables.GetString(741581123)
+                                    ListaCodigos = Lookup.Delimiters.GetString(741581135)
                                 End Try
 
                                 FilasGrupo = Ds.Tables(0).Select(Lookup.LookupTables.GetString(741581274) & CodigoAgrupacion, Lookup.DelimiterTable.GetString(741581177))
@@ -712,7 +713,7 @@ Namespace nspaceLannerix.Lannerix
                                     If DescripcionGrupo.Trim().Length = 0 AndAlso CStr(FilaGrupo(App.Text.Lexicon.GetString(741581287))) = CodigoAgrupacion Then
                                         DescripcionGrupo = CStr(FilaGrupo(Lookup.Delimiters.GetString(741581083)))
                                     End If
-                                    If FilaGrupo(Lookup.LookupTables.GetString(741581153)) IsNot Nothing Then
+                                    If FilaGrupo(Lookup.LookupTables.GetString(741581153)) IsNot DBNull.Value Then
                                         App.Text.SharedState.CurrentCommand.CommandText = Lookup.LookupTables.GetString(741581286) & CodigoArticulo & Lookup.DelimiterTable.GetString(741581309) & Lookup.DelimiterTable.GetString(741581306) & Lookup.DelimiterTable.GetString(741581307) & FilaGrupo(App.Text.TextTables.GetString(741581178)) & App.Text.LookupTables3.GetString(741581294)
                                         Posicion = CStr(App.Text.SharedState.CurrentCommand.ExecuteScalar())
                                         If Posicion IsNot Nothing Then
@@ -751,6 +752,8 @@ Namespace nspaceLannerix.Lannerix
                                         DsNombres = New DataSet()
                                         Adaptador = New OleDbDataAdapter(App.Text.LookupTables2.GetString(741581303) & IdPosicion & Lookup.LookupTables.GetString(741581310), App.Text.SharedState.gg_cnCatalogo)
                                         Adaptador.Fill(DsNombres, App.Text.SymbolTable.GetString(741581291))
+                                        Adaptador.SelectCommand.Dispose()
+                                        Adaptador.Dispose()
                                         NombresPosicion = App.Text.Tables.GetString(741581146)
                                         For Each FilaNombre In DsNombres.Tables(Lookup.Delimiters.GetString(741581306)).Rows
                                             NombresPosicion = NombresPosicion & FilaNombre(App.Text.Lexicon.GetString(741581058)) & App.Text.LookupTables2.GetString(741581155)
@@ -1423,6 +1426,10 @@ Namespace nspaceLannerix.Lannerix
                 Resultado = True
             Catch ex As Exception
                 DataLayer.DL_General.escribirFicheroLog(Lookup.LookupTables.GetString(741581130) & ex.TargetSite.Name & App.Text.Tables.GetString(741581124) & ex.ToString())
+                If App.Text.SharedState.gg_cnCatalogo IsNot Nothing AndAlso App.Text.SharedState.gg_cnCatalogo.State = ConnectionState.Open Then
+                    App.Text.SharedState.gg_cnCatalogo.Close()
+                    App.Text.SharedState.gg_cnCatalogo.Dispose()
+                End If
                 Resultado = False
             End Try
             Return Resultado
