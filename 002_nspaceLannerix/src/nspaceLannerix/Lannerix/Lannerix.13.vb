@@ -315,11 +315,11 @@ Namespace nspaceLannerix.Lannerix
                         resumenOriginal = Replace(fila(Global.AppGlobals.TextTables.GetText(741581183)).ToString(), Global.AppGlobals.LookupTables3.GetText(741581112), Global.AppGlobals.TextTables.GetText(741581250))
                         If resumen.StartsWith(ResourceStrings.Delimiters.GetText(741581253)) Then
                             resumen = resumen.Substring(1, resumen.Length - 1).Trim()
-                            resumenOriginal = resumen.Substring(1, resumen.Length - 1).Trim()
+                            If resumenOriginal.StartsWith(ResourceStrings.Delimiters.GetText(741581253)) Then resumenOriginal = resumenOriginal.Substring(1, resumenOriginal.Length - 1).Trim()
                         End If
                         If resumen.EndsWith(Global.AppGlobals.Lexicon.GetText(741581263)) Then
                             resumen = resumen.Substring(0, resumen.Length - 1).Trim()
-                            resumenOriginal = resumen.Substring(0, resumen.Length - 1).Trim()
+                            If resumenOriginal.EndsWith(Global.AppGlobals.Lexicon.GetText(741581263)) Then resumenOriginal = resumenOriginal.Substring(0, resumenOriginal.Length - 1).Trim()
                         End If
                     End If
                     If fila(Global.AppGlobals.LookupTables.GetText(741581260)) = 1 Then
@@ -382,7 +382,7 @@ Namespace nspaceLannerix.Lannerix
                             altoNuevo = CStr(DL_General.cambioSeparadorDec(altoTexto))
                         Else
                             altoNuevo = CStr(DL_General.redondeo(CDec(DL_General.cambioSeparadorDec(CStr(fila(Global.AppGlobals.LookupTables3.GetText(741581104))))), -1))
-                            altoNuevo = CStr(DL_General.cambioSeparadorDec(alto))
+                            altoNuevo = CStr(DL_General.cambioSeparadorDec(altoNuevo))
                         End If
                     End If
                     If fila(Global.AppGlobals.Lexicon.GetText(741581254)) IsNot DBNull.Value Then
@@ -391,7 +391,7 @@ Namespace nspaceLannerix.Lannerix
                             largoNuevo = CStr(DL_General.cambioSeparadorDec(largoTexto))
                         Else
                             largoNuevo = CStr(DL_General.redondeo(CDec(DL_General.cambioSeparadorDec(CStr(fila(Global.AppGlobals.LookupTables2.GetText(741581277))))), -1))
-                            largoNuevo = CStr(DL_General.cambioSeparadorDec(largo))
+                            largoNuevo = CStr(DL_General.cambioSeparadorDec(largoNuevo))
                         End If
                     End If
                     If fila(ResourceStrings.DelimiterTable.GetText(741581268)) IsNot DBNull.Value Then
@@ -400,7 +400,7 @@ Namespace nspaceLannerix.Lannerix
                             fondoNuevo = CStr(DL_General.cambioSeparadorDec(fondoTexto))
                         Else
                             fondoNuevo = CStr(DL_General.redondeo(CDec(DL_General.cambioSeparadorDec(CStr(fila(Global.AppGlobals.Tables.GetText(741581266))))), -1))
-                            fondoNuevo = CStr(DL_General.cambioSeparadorDec(fondo))
+                            fondoNuevo = CStr(DL_General.cambioSeparadorDec(fondoNuevo))
                         End If
                     End If
                     If fila(ResourceStrings.Delimiters.GetText(741581272)) IsNot DBNull.Value Then
@@ -633,7 +633,7 @@ Namespace nspaceLannerix.Lannerix
                                 If codigoGrupo.Trim().Length = 0 AndAlso CStr(filaPosicion(Global.AppGlobals.LookupTables2.GetText(741581286))) = grupo Then
                                     codigoGrupo = CStr(filaPosicion(Global.AppGlobals.SymbolTable.GetText(741581265)))
                                 End If
-                                If filaPosicion(Global.AppGlobals.LookupTables.GetText(741581285)) IsNot Nothing Then
+                                If filaPosicion(Global.AppGlobals.LookupTables.GetText(741581285)) IsNot DBNull.Value Then
                                     Global.AppGlobals.SharedState.CurrentCommand.CommandText = CStr(Global.AppGlobals.LookupTables.GetText(741581282) & referencia.Replace("'", "''") & Global.AppGlobals.Tables.GetText(741581309) & Global.AppGlobals.Tables.GetText(741581306) & Global.AppGlobals.Tables.GetText(741581307) & filaPosicion(Global.AppGlobals.LookupTables3.GetText(741581062)) & Global.AppGlobals.TextTables.GetText(741581311))
                                     posicion = CStr(Global.AppGlobals.SharedState.CurrentCommand.ExecuteScalar())
                                     If posicion IsNot Nothing Then
@@ -651,6 +651,9 @@ Namespace nspaceLannerix.Lannerix
                                 End If
                             Next
                             If grupos Is Nothing Then
+                                If Global.AppGlobals.SharedState.gg_cnCatalogo IsNot Nothing AndAlso Global.AppGlobals.SharedState.gg_cnCatalogo.State = ConnectionState.Open Then
+                                    Global.AppGlobals.SharedState.gg_cnCatalogo.Close()
+                                End If
                                 Continue For
                             End If
                             gruposTexto = ResourceStrings.LookupTables.GetText(741581125)
@@ -1125,6 +1128,10 @@ Namespace nspaceLannerix.Lannerix
                 resultado = True
             Catch ex As Exception
                 DL_General.escribirFicheroLog(ResourceStrings.LookupTables.GetText(741581130) & ex.TargetSite.Name & Global.AppGlobals.Tables.GetText(741581124) & ex.ToString())
+                If Global.AppGlobals.SharedState.gg_cnCatalogo IsNot Nothing AndAlso Global.AppGlobals.SharedState.gg_cnCatalogo.State = ConnectionState.Open Then
+                    Global.AppGlobals.SharedState.gg_cnCatalogo.Close()
+                    Global.AppGlobals.SharedState.gg_cnCatalogo.Dispose()
+                End If
                 resultado = False
             End Try
             Return resultado
