@@ -779,7 +779,7 @@ Partial Public Class frmCatalogos
                                         Exit For
                                     End If
                                 End If
-                                If n = lineasHijas.Length - 1 Then
+                                If n = lineasCodigo.Length - 1 Then
                                     posiciones(h) = AppGlobals.MessageTexts.GetText(741581439)
                                 End If
                             Next
@@ -814,10 +814,11 @@ Partial Public Class frmCatalogos
                                 lineaDependiente(AppStrings.ConfigTexts.GetText(741581258)) = lineaDependiente(AppGlobals.TitleTexts.GetText(741581086)) * lineaDependiente(AppStrings.MiscTexts.GetText(741581288))
                                 lineaDependiente(AppStrings.SqlTexts.GetText(741581060)) = lineaDependiente(AppGlobals.QueryTexts.GetText(741581156))
                                 ' Dependents are paired with this parent's children by position,
-                                ' so the nth dependent gets a column of the nth child. More
-                                ' dependents than children raises IndexOutOfRangeException, which
-                                ' the Catch handles by ending the method.
-                                lineaDependiente(AppGlobals.PromptTexts.GetText(741581262)) &= AppGlobals.LabelTexts.GetText(741580932) & lineasHijas(indiceHija)(AppGlobals.LabelTexts.GetText(741581251))
+                                ' so the nth dependent gets a column of the nth child. Dependents
+                                ' beyond the last child get none.
+                                If indiceHija < lineasHijas.Length Then
+                                    lineaDependiente(AppGlobals.PromptTexts.GetText(741581262)) &= AppGlobals.LabelTexts.GetText(741580932) & lineasHijas(indiceHija)(AppGlobals.LabelTexts.GetText(741581251))
+                                End If
                                 indiceHija += 1
                             Next
                             ' Only the first matching candidate is updated.

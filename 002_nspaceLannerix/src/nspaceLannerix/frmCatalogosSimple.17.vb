@@ -744,7 +744,7 @@ Partial Public Class frmCatalogosSimple
                                         Exit For
                                     End If
                                 End If
-                                If r = rowitemssuma.Length - 1 Then
+                                If r = rows_o.Length - 1 Then
                                     asignados(y) = App.Text.TextTables.GetString(741581302)
                                 End If
 
@@ -772,10 +772,11 @@ Partial Public Class frmCatalogosSimple
                                 rowbuscado(App.Text.TextTables.GetString(741581064)) = rowitems(x)(App.Text.TextTables.GetString(741581064)) * rowbuscado(App.Text.SymbolTable.GetString(741581173)) / (rowitems(x)(App.Text.SymbolTable.GetString(741581173)) - 1)
                                 rowbuscado(App.Text.LookupTables3.GetString(741581156)) = rowbuscado(App.Text.SymbolTable.GetString(741581171)) * rowbuscado(App.Text.LookupTables2.GetString(741581183))
                                 rowbuscado(Lookup.LookupTables.GetString(741581163)) = rowbuscado(App.Text.Tables.GetString(741581057))
-                                ' Detail rows are paired with sub-lines by position. More detail
-                                ' rows than sub-lines makes rowitemssuma(indice) throw and ends
-                                ' the method in the catch.
-                                rowbuscado(App.Text.Lexicon.GetString(741581285)) &= Lookup.Delimiters.GetString(741581173) & rowitemssuma(indice)(Lookup.Delimiters.GetString(741581089))
+                                ' Detail rows are paired with sub-lines by position. Detail rows
+                                ' beyond the last sub-line get none.
+                                If indice < rowitemssuma.Length Then
+                                    rowbuscado(App.Text.Lexicon.GetString(741581285)) &= Lookup.Delimiters.GetString(741581173) & rowitemssuma(indice)(Lookup.Delimiters.GetString(741581089))
+                                End If
                                 indice += 1
                             Next
 

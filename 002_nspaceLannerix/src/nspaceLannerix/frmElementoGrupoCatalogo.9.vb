@@ -638,7 +638,7 @@ Partial Public Class frmElementoGrupoCatalogo
                                 ' failed match. A match that finds an unused original row leaves
                                 ' through the Exit For above, so it is never overwritten here.
                                 ' Keep the Exit For ahead of this check.
-                                If iOriginal = filasDelGrupo.Length - 1 Then
+                                If iOriginal = filasOriginales.Length - 1 Then
                                     indices(iHijo) = Lookup.LookupTables.GetString(741581426)
                                 End If
                             Next

@@ -399,7 +399,7 @@ Partial Public Class Lannerix
                             row_2_insertar(0)(DelimiterTable.GetString(741581073)) = pma + pMAT
                             row_2_insertar(0)(SymbolTable.GetString(741581258)) = pUFI
                             row_2_insertar(0)(Tables.GetString(741581270)) = puver
-                            row_(SymbolTable.GetString(741581256)) = puhor
+                            row_2_insertar(0)(SymbolTable.GetString(741581256)) = puhor
                             row_2_insertar(0)(Tables.GetString(741581272)) = pv + cper
                             row_2_insertar(0)(Delimiters.GetString(741581077)) = ppv_ant + CDbl(pvp_red)
                             row_2_insertar(0)(SymbolTable.GetString(741581101)) &= Tables.GetString(741581271) & id_padre
@@ -628,7 +628,7 @@ Partial Public Class Lannerix
                                             Exit For
                                         End If
                                     End If
-                                    If m_idx = rows_hijos.Length - 1 Then
+                                    If m_idx = rows_hijos_existente.Length - 1 Then
                                         arrCoincidencias(j_idx) = TextTables.GetString(741581302)
                                     End If
                                 Next
@@ -659,9 +659,10 @@ Partial Public Class Lannerix
                                     row_base(SymbolTable.GetString(741581063)) = row_base(Lexicon.GetString(741581112))
                                     ' The child ids are paired by position, rows_hijos(0) with the
                                     ' first base row, and so on. If rows_base_existente has more
-                                    ' rows than rows_hijos, the index runs past the end. That
-                                    ' throws, and the outer Catch ends the whole run.
-                                    row_base(Lexicon.GetString(741581285)) &= LookupTables3.GetString(741581295) & rows_hijos(idx_hijo)(LookupTables3.GetString(741581113))
+                                    ' rows than rows_hijos, the extra base rows get no child id.
+                                    If idx_hijo < rows_hijos.Length Then
+                                        row_base(Lexicon.GetString(741581285)) &= LookupTables3.GetString(741581295) & rows_hijos(idx_hijo)(LookupTables3.GetString(741581113))
+                                    End If
                                     idx_hijo += 1
                                 Next
                                 ' The loop stops at the first candidate whose children all match,
@@ -1009,10 +1010,9 @@ Partial Public Class Lannerix
                         SharedState.gg_cnCatalogo = Conexion(nombre_fichero, False)
                         SharedState.CurrentCommand = SharedState.gg_cnCatalogo.CreateCommand()
                         SharedState.CurrentCommand.CommandText = LookupTables2.GetString(741581228)
-                        ' ExecuteScalar gives Nothing when the query returns no row. Calling
-                        ' ToString on it then throws, and the outer Catch stops the run for every
-                        ' later line.
-                        descripcion_catalogo = SharedState.CurrentCommand.ExecuteScalar().ToString()
+                        ' ExecuteScalar gives Nothing when the query returns no row, and
+                        ' Convert.ToString turns that into an empty string.
+                        descripcion_catalogo = Convert.ToString(SharedState.CurrentCommand.ExecuteScalar())
                     End If
 
                     texto_extra = App.Text.LookupTables.GetString(741581147)
