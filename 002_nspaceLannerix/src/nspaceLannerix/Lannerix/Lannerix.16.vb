@@ -261,8 +261,8 @@ Partial Public Class Lannerix
                 ' A null Peso gives "0".
                 If row_tmp.Item("Peso") Is DBNull.Value Then
                     pPeso = "0"
-                ElseIf IsNumeric(row_tmp.Item("Precio_unitario_bruto")) Then
-                    pPeso = cambioSeparadorDec(row_tmp.Item("Precio_Iva"))
+                ElseIf IsNumeric(row_tmp.Item("Peso")) Then
+                    pPeso = cambioSeparadorDec(row_tmp.Item("Peso"))
                 Else
                     pPeso = CStr(row_tmp.Item("Peso"))
                 End If
@@ -305,9 +305,11 @@ Partial Public Class Lannerix
                     pImagen = row_tmp.Item("Imagen")
                 End If
 
-                ' This overwrites the Precio_unitario_bruto value read above, so the insert gets
-                ' Precio_Estandar here, or "0" when that is null.
-                If row_tmp.Item("Precio_Estandar") Is DBNull.Value Then
+                ' When Precio_unitario_bruto is null, the insert gets Precio_Estandar here, or
+                ' "0" when that is null too.
+                If row_tmp.Item("Precio_unitario_bruto") IsNot DBNull.Value Then
+                    pPrecio_Bruto = CStr(row_tmp.Item("Precio_unitario_bruto"))
+                ElseIf row_tmp.Item("Precio_Estandar") Is DBNull.Value Then
                     pPrecio_Bruto = "0"
                 Else
                     pPrecio_Bruto = CStr(row_tmp.Item("Precio_Estandar"))
@@ -399,11 +401,13 @@ Partial Public Class Lannerix
 
                 'Descuentos por fabricante
                 arrayCodFabricMarca = pId.Trim.Split("_"c)
-                ' When pId does not split into exactly two parts, both keys keep the values from
-                ' an earlier row, or stay empty on the first row.
+                ' When pId does not split into exactly two parts, both keys are empty.
                 If arrayCodFabricMarca.Length = 2 Then
                     pOfer_art_marca = arrayCodFabricMarca(0)
                     pClave_art_marca = arrayCodFabricMarca(1)
+                Else
+                    pOfer_art_marca = ""
+                    pClave_art_marca = ""
                 End If
 
                 prices = New Hashtable
@@ -479,9 +483,9 @@ Partial Public Class Lannerix
                 ' or parameter steps.
                 modificada_oferta = CBool(row_tmp.Item("modificada_oferta"))
 
-                ' This adds the two values: an importe of 150 with a null Cantidad_PVL, which
-                ' defaults to 1, gives 151.
-                total_parametrizado = pImporte + cantidad_parametrizada
+                ' This scales the importe by the quantity: an importe of 150 with a null
+                ' Cantidad_PVL, which defaults to 1, gives 150.
+                total_parametrizado = pImporte * cantidad_parametrizada
 
                 ' This one id keys guardarAcabados, the insert and the update below, so it must be
                 ' fetched once per row and before all three.
@@ -539,9 +543,10 @@ Partial Public Class Lannerix
             Next
 
         Catch ex As Exception
-            ' The exception is written to the log and not rethrown. The caller gets no sign that
-            ' the rebuild stopped early.
+            ' The exception is written to the log and rethrown, so the caller learns that the
+            ' rebuild stopped early.
             escribirFicheroLog("" & ex.TargetSite.Name & "" & ex.ToString)
+            Throw
         End Try
     End Sub
 
