@@ -119,12 +119,12 @@ Namespace nspaceLannerix.Lannerix
                     AppData.gg_id_cliente = AppData.gg_dsPresupuesto.Tables("cabecera").Rows(0).Item("cliente").ToString
                     LoadCustomerData()
 
-                    AppData.gg_id_comercial = AppData.gg_dsPresupuesto.Tables("cabecera").Rows(0).Item("id").ToString
+                    AppData.gg_id_comercial = AppData.gg_dsPresupuesto.Tables("cabecera").Rows(0).Item("comercial").ToString
 
                     If AppData.gg_dsPresupuesto.Tables("cabecera").Rows(0).Item(enumerados.enumPresupuesto.id_cliente_facturar) Is DBNull.Value Then
                         Me.NotesBox.Text = enumerados.enumPresupuesto.Nuevo
                     Else
-                        Me.NotesBox.Text = DL_General.soloEnteros(AppData.gg_dsPresupuesto.Tables("cabecera").Rows(0).Item("cliente"))
+                        Me.NotesBox.Text = DL_General.soloEnteros(AppData.gg_dsPresupuesto.Tables("cabecera").Rows(0).Item(enumerados.enumPresupuesto.id_cliente_facturar))
                     End If
                     ' tenia un problema con ponerle e l valor por defecto, pero luego al cam\biar el select de promocion, mantiene el anterior
                     RemoveHandler Me.ValueBox.TextChanged, AddressOf txt_pem_importe_global_TextChanged
@@ -142,7 +142,7 @@ Namespace nspaceLannerix.Lannerix
                     If AppData.gg_dsPresupuesto.Tables("cabecera").Rows(0).Item("porcentaje_promocion") Is DBNull.Value Then
                         Me.DiscountAmountTextBox.Text = 0
                     Else
-                        Me.DiscountAmountTextBox.Text = DL_General.soloEnteros(AppData.gg_dsPresupuesto.Tables("cabecera").Rows(0).Item(enumerados.enumPresupuesto.descuento))
+                        Me.DiscountAmountTextBox.Text = DL_General.soloEnteros(AppData.gg_dsPresupuesto.Tables("cabecera").Rows(0).Item("porcentaje_promocion"))
                     End If
                     AddHandler Me.DiscountAmountTextBox.TextChanged, AddressOf txt_dto_importe_global_TextChanged
 
@@ -166,7 +166,7 @@ Namespace nspaceLannerix.Lannerix
                         Me.CodeBox.Text = 0
                     Else
                         ' The value is rounded to gg_decimales_importes decimals.
-                        Me.CodeBox.Text = DL_General.redondeo(AppData.gg_dsPresupuesto.Tables("cabecera").Rows(0).Item("observacion_general"), AppData.gg_decimales_importes)
+                        Me.CodeBox.Text = DL_General.redondeo(AppData.gg_dsPresupuesto.Tables("cabecera").Rows(0).Item("importe_descuento"), AppData.gg_decimales_importes)
                     End If
 
                     AddHandler Me.CodeBox.TextChanged, AddressOf RecalculateAmounts
@@ -174,13 +174,13 @@ Namespace nspaceLannerix.Lannerix
                     If AppData.gg_dsPresupuesto.Tables("cabecera").Rows(0).Item(enumerados.enumDatosIva.iva) Is DBNull.Value Then
                         Me.AmountBox.Text = " "
                     Else
-                        Me.AmountBox.Text = DL_General.soloEnteros(AppData.gg_dsPresupuesto.Tables("cabecera").Rows(0).Item(enumerados.enumPresupuesto.fecha))
+                        Me.AmountBox.Text = DL_General.soloEnteros(AppData.gg_dsPresupuesto.Tables("cabecera").Rows(0).Item(enumerados.enumDatosIva.iva))
                     End If
 
                     If AppData.gg_dsPresupuesto.Tables("cabecera").Rows(0).Item("fecha_objetivo") Is DBNull.Value Then
                         Me.InputBox.Text = enumerados.enumPresupuesto.Nuevo
                     Else
-                        Me.InputBox.Text = DL_General.soloEnteros(AppData.gg_dsPresupuesto.Tables("cabecera").Rows(0).Item("cliente"))
+                        Me.InputBox.Text = Convert.ToDateTime(AppData.gg_dsPresupuesto.Tables("cabecera").Rows(0).Item("fecha_objetivo").ToString).ToShortDateString
                     End If
 
                     If AppData.gg_dsPresupuesto.Tables("cabecera").Rows(0).Item(enumerados.enumDatosIva.nombre) Is DBNull.Value Then
@@ -270,13 +270,13 @@ Namespace nspaceLannerix.Lannerix
                         rellenarcomboFEnvio()
 
                         If IsNumeric(datosCliente.Tables("cliente").Rows(0).Item("pago")) Then
-                            Me.PaymentCombo.SelectedValue = CInt(datosCliente.Tables("cliente").Rows(0).Item("id").ToString)
+                            Me.PaymentCombo.SelectedValue = CInt(datosCliente.Tables("cliente").Rows(0).Item("pago").ToString)
                         Else
                             Me.PaymentCombo.SelectedValue = 0
                         End If
 
                         If IsNumeric(datosCliente.Tables("cliente").Rows(0).Item("envio")) Then
-                            Me.ShippingCombo.SelectedValue = CInt(datosCliente.Tables("cliente").Rows(0).Item("id").ToString)
+                            Me.ShippingCombo.SelectedValue = CInt(datosCliente.Tables("cliente").Rows(0).Item("envio").ToString)
                         Else
                             Me.ShippingCombo.SelectedValue = 0
                         End If
