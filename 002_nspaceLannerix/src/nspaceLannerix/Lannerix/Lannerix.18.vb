@@ -3,6 +3,7 @@ Imports System.Data.OleDb
 Imports System.Data.Common
 Imports System.Reflection
 Imports System.IO
+Imports System.Globalization
 Imports System.Drawing.Printing
 Imports CrystalDecisions.ReportSource
 Imports CrystalDecisions.CrystalReports.Engine
@@ -55,6 +56,7 @@ Partial Public Class Lannerix
             SharedState.gg_ad.Fill(ds, Globales.tablaGrupos)
 
             For Each r As DataRow In ds.Tables(Grupos.tabla).Rows
+                If r Is dr Then Continue For
                 l.Add(New DtoItem(CInt(r(Grupos.id_grupo)), CStr(r(Grupos.descripcion)), CDec(r(LineasDetalle.importe)), CDec(r(LineasDetalle.cantidad))))
             Next
 
@@ -207,6 +209,7 @@ Partial Public Class Lannerix
             End Select
 
             otData.Commit()
+            otData = Nothing
 
             'Actualizar campos de la LineaDetalle tipo Grupo.
             If tipo = 1 And id_padre <> 0 Then 'And id_padre<>0 ya estoy en grupo.
@@ -225,7 +228,7 @@ Partial Public Class Lannerix
                 If cantCabeza Is DBNull.Value Then cantCabeza = 0
                 If importeCabeza Is DBNull.Value Then importeCabeza = 0
 
-                SharedState.CurrentCommand = New OleDbCommand("update " & LineasDetalle.tabla & " set " & Grupos.cantidad & "=" & cantCabeza & ", " & LineasDetalle.importe & "=" & importeCabeza & " where " & LineasDetalle.id_presupuesto & "=" & id_presupuesto & " and " & LineasDetalle.id_grupo & "=" & id_padre, SharedState.gg_cnLanneRix)
+                SharedState.CurrentCommand = New OleDbCommand("update " & LineasDetalle.tabla & " set " & Grupos.cantidad & "=" & Convert.ToString(cantCabeza, CultureInfo.InvariantCulture) & ", " & LineasDetalle.importe & "=" & Convert.ToString(importeCabeza, CultureInfo.InvariantCulture) & " where " & LineasDetalle.id_presupuesto & "=" & id_presupuesto & " and " & LineasDetalle.id_grupo & "=" & id_padre, SharedState.gg_cnLanneRix)
                 SharedState.CurrentCommand.ExecuteNonQuery()
 
             End If
@@ -251,7 +254,7 @@ Partial Public Class Lannerix
 
             SharedState.CurrentCommand = Nothing
             ' This writes the totals onto every group row of the quote, not just one line.
-            SharedState.CurrentCommand = New OleDbCommand("update " & Globales.tablaGrupos & " set " & Grupos.cantidad & "=" & cantBase & ", " & LineasDetalle.importe & "=" & impBase & ", " & Grupos.importe_iva & "=" & impIVABase & " where " & Grupos.id_presupuesto & "=" & id_presupuesto, SharedState.gg_cnLanneRix)
+            SharedState.CurrentCommand = New OleDbCommand("update " & Globales.tablaGrupos & " set " & Grupos.cantidad & "=" & Convert.ToString(cantBase, CultureInfo.InvariantCulture) & ", " & LineasDetalle.importe & "=" & Convert.ToString(impBase, CultureInfo.InvariantCulture) & ", " & Grupos.importe_iva & "=" & Convert.ToString(impIVABase, CultureInfo.InvariantCulture) & " where " & Grupos.id_presupuesto & "=" & id_presupuesto, SharedState.gg_cnLanneRix)
             SharedState.CurrentCommand.ExecuteNonQuery()
 
             ' The table is cleared before each Fill so that rows are not appended twice.
@@ -281,7 +284,7 @@ Partial Public Class Lannerix
 
         Catch ex As OleDbException
             ' Only database errors roll back. Any other exception is just logged.
-            otData.Rollback()
+            If otData IsNot Nothing Then otData.Rollback()
             DL_General.escribirFicheroLog(MethodBase.GetCurrentMethod.Name & ex.TargetSite.Name & ":" & ex.ToString)
         Catch ex As Exception
             DL_General.escribirFicheroLog(MethodBase.GetCurrentMethod.Name & ex.TargetSite.Name & ":" & ex.ToString)
