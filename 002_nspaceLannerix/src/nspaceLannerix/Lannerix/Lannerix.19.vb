@@ -93,7 +93,7 @@ Partial Public Class Lannerix
             If _cachedNotesText = NotesTextBox.Text Then Exit Sub
 
 
-            gg_ad = New OleDbDataAdapter("SELECT * FROM PE_COMERCIALES WHERE IDCOMERCIAL = ?", gg_cnLanneRix)
+            gg_ad = New OleDbDataAdapter("SELECT * FROM PE_COMERCIALES WHERE NCOMCOM = ?", gg_cnLanneRix)
             gg_ad.SelectCommand.Parameters.AddWithValue("@valor", NotesTextBox.Text)
             gg_ad.Fill(dsComercial)
 
@@ -506,6 +506,10 @@ Partial Public Class Lannerix
             End If
 
         Catch e1 As Exception
+            RemoveHandler CustomerCodeTextBox.LostFocus, AddressOf ValidateClientEntry
+            RemoveHandler _txtCliente.LostFocus, AddressOf ClientNameLeave
+            AddHandler CustomerCodeTextBox.LostFocus, AddressOf ValidateClientEntry
+            AddHandler _txtCliente.LostFocus, AddressOf ClientNameLeave
             DL_General.escribirFicheroLog("Error en " & e1.TargetSite.Name & ": " & e1.ToString)
         End Try
 
