@@ -81,6 +81,7 @@ Partial Public Class Lannerix
                 Return
             End If
         Catch ex As Exception
+            DL_General.escribirFicheroLog(ex.ToString())
             Return
         End Try
 
