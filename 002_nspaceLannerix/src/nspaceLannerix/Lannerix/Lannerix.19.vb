@@ -348,7 +348,7 @@ Partial Public Class Lannerix
                 tr.Commit()
 
             Catch e1 As OleDbException
-                tr.Rollback()
+                If tr IsNot Nothing Then tr.Rollback()
                 DL_General.escribirFicheroLog("Error en " & e1.TargetSite.Name & ": " & e1.ToString)
 
             Catch e1 As Exception

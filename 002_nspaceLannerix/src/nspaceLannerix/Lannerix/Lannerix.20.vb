@@ -228,7 +228,7 @@ Partial Public Class Lannerix
                 ' fijamos sobre que tabla se van a realizar los cambios
                 gg_ad = New OleDbDataAdapter(cs_selectAllComercialesInCom1 + txtInformeComComercial.Text.Replace("'", "''") + cs_selectAllComercialesInCom2, gg_cnLanneRix)
                 ' rellenamos la tabla de comerciales del dataset
-                gg_ad.Fill(dt_comercial, cs_tablaclientes)
+                gg_ad.Fill(dt_comercial, cs_tablacomerciales)
 
                 ' si existen comerciales con ese informe
                 If dt_comercial.Tables(cs_tablacomerciales).Rows.Count > 0 Then
@@ -482,7 +482,7 @@ Partial Public Class Lannerix
 
         Catch ex As OleDbException
 
-            mySqlTransaction.Rollback()
+            If mySqlTransaction IsNot Nothing Then mySqlTransaction.Rollback()
             DL_General.escribirFicheroLog(cs_clase_error & ex.TargetSite.Name & cs_error_insertar & ex.ToString)
 
         Catch ex As Exception
