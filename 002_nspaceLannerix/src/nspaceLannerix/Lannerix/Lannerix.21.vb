@@ -79,11 +79,6 @@ Partial Public Class Lannerix
                 pem_temp = 0
             End If
 
-            ' dto_temp is never assigned in this handler, so it keeps its default of 0 and the
-            ' stored percentage becomes 0.
-            PreviousDiscount = dto_temp
-
-
             DiscountPercent = dto_temp
 
             SharedState.gg_dto = dto_temp
@@ -114,7 +109,9 @@ Partial Public Class Lannerix
             ' example, 1045 against 1100 gives -55.
             If diferencia < 0 AndAlso pem_importe_global_decimales_reales > 0 Then
                 DataLayer.DL_General.Msg("", "", DataLayer.DL_General.botones.OKOnly, DataLayer.DL_General.iconos.Alerta, DataLayer.DL_General.tipoMsg.msgGeneral, "mi001", 0, True)
-                ValueBox.Text = DataLayer.DL_General.soloEnteros(PreviousDiscount)
+                RemoveHandler DiscountAmountTextBox.TextChanged, AddressOf txt_dto_importe_global_TextChanged
+                DiscountAmountTextBox.Text = ""
+                AddHandler DiscountAmountTextBox.TextChanged, AddressOf txt_dto_importe_global_TextChanged
                 Exit Sub
             End If
             ' Rejected when Double arithmetic does not give back the total exactly after adding
@@ -122,10 +119,15 @@ Partial Public Class Lannerix
             If diferencia + pem_importe_global_decimales_reales <> importe_con_dto_con_pem_total Then
                 DataLayer.DL_General.Msg("", "", DataLayer.DL_General.botones.OKOnly, DataLayer.DL_General.iconos.Alerta, DataLayer.DL_General.tipoMsg.msgGeneral, "", 0, True)
 
-                ValueBox.Text = DataLayer.DL_General.soloEnteros(PreviousDiscount)
+                RemoveHandler DiscountAmountTextBox.TextChanged, AddressOf txt_dto_importe_global_TextChanged
+                DiscountAmountTextBox.Text = ""
+                AddHandler DiscountAmountTextBox.TextChanged, AddressOf txt_dto_importe_global_TextChanged
                 Exit Sub
             End If
 
+            ' dto_temp is never assigned in this handler, so it keeps its default of 0 and the
+            ' stored percentage becomes 0.
+            PreviousDiscount = dto_temp
 
             OutputBox.Text = DataLayer.DL_General.soloEnteros(DataLayer.DL_General.redondeo(CDec(diferencia), SharedState.gg_decimales_importes))
 
@@ -222,12 +224,12 @@ Partial Public Class Lannerix
             End If
 
             ' If the percentage has not changed, no recalculation or database write is done.
-            If PreviousDiscount = ValueBox.Text Then
+            If ValueBox.Text.Trim.Length > 0 AndAlso PreviousDiscount = ValueBox.Text Then
                 Exit Sub
             End If
 
             ' Percentages outside 0 to 100 are refused and the previous value is restored.
-            If (CDbl(ValueBox.Text.Trim) > 100) Or (CDbl(ValueBox.Text.Trim) < 0) Then
+            If ValueBox.Text.Trim.Length > 0 AndAlso ((CDbl(ValueBox.Text.Trim) > 100) Or (CDbl(ValueBox.Text.Trim) < 0)) Then
                 ValueBox.Text = DataLayer.DL_General.soloEnteros(PreviousDiscount)
                 Exit Sub
             End If
@@ -256,9 +258,6 @@ Partial Public Class Lannerix
                 pem_temp = 0
             End If
 
-            ' Remembered so that an identical later entry exits early, and so that rejected
-            ' entries can be restored.
-            PreviousDiscount = dto_temp
             DiscountPercent = dto_temp
 
             SharedState.gg_dto = dto_temp
@@ -291,6 +290,10 @@ Partial Public Class Lannerix
                 ValueBox.Text = DataLayer.DL_General.soloEnteros(PreviousDiscount)
                 Exit Sub
             End If
+
+            ' Remembered so that an identical later entry exits early, and so that rejected
+            ' entries can be restored.
+            PreviousDiscount = dto_temp
 
             OutputBox.Text = DataLayer.DL_General.soloEnteros(DataLayer.DL_General.redondeo(CDec(diferencia), SharedState.gg_decimales_importes))
 
