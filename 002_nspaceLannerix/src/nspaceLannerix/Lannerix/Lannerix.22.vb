@@ -300,6 +300,8 @@ Partial Public Class Lannerix
             LayoutGrid.Refresh()
 
         Catch ex As Exception
+            'Mostrar contenedor
+            LayoutGrid.Visible = True
             escribirFicheroLog(App.Text.Tables.GetString(741581138) & ex.TargetSite.Name & App.Text.TextTables.GetString(741581128) & ex.ToString)
         End Try
 
