@@ -11,7 +11,7 @@ Namespace nspaceLannerix.Lannerix
         ''' Element and group rows take different paths; the sender's type names pick the path.
         ''' </summary>
         Private Sub OnNoActualizarClick(sender As Object, e As EventArgs)
-            Dim l_comando As OleDbCommand
+            Dim l_comando As OleDbCommand = Nothing
             Dim l_fila_elemento As LineaDetalleElementos = Nothing
             Dim l_linea As LineaDetalleElementosGrupos = Nothing
             Dim l_fila_grupo As LineaDetalleGrupos = Nothing
@@ -121,6 +121,8 @@ Namespace nspaceLannerix.Lannerix
                 ' Exceptions are only logged, not rethrown. Icon and Tag changes made before a
                 ' failing update stay in place.
                 DL_General.escribirFicheroLog(AppStrings.MiscTexts.GetText(741581130) & ex.TargetSite.Name & AppGlobals.ErrorTexts.GetString(741581124) & ex.ToString())
+            Finally
+                If l_comando IsNot Nothing Then l_comando.Dispose()
             End Try
 
         End Sub
