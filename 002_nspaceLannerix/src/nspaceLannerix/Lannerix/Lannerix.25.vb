@@ -96,9 +96,9 @@ Partial Public Class Lannerix
                                         gg_ldElementos.TxtLineaIncrementoEspecial.Text = 0
                                         gg_ldElementos.TxtLineaIncrementoEspecialMoneda.Text = 0
                                         gg_ldElementos.TxtLineaImportePunto.Text = gg_ldElementos.punto
-                                        gg_ldElementos.especial = Constantes.STRING_SIN_CATEGORIA
+                                        gg_ldElementos.especial = Constantes.STRING_FALSO
                                         gg_ldElementos.TxtLineaResEspecial.Text = Constantes.STRING_SIN_CATEGORIA
-                                        gg_ldElementos.res_especial = Constantes.STRING_FALSO
+                                        gg_ldElementos.res_especial = Constantes.STRING_SIN_CATEGORIA
                                         SaveLineChanges(gg_ldElementos, False, True, False, False, False)
                                     End If
                                 Else
