@@ -61,7 +61,7 @@ Partial Public Class Lannerix
                                         If gg_ldElementos.punto <> gg_ldElementos.importe_punto - gg_ldElementos.importe_especial Then
                                             SaveLineChanges(CType(gg_ldElementos, Control), False, True, True, False, True)
                                         Else
-                                            SaveLineChanges(CType(gg_ldElementos, Control), True, True, True, False, False)
+                                            SaveLineChanges(CType(gg_ldElementos, Control), False, True, True, False, False)
                                         End If
                                     End If
                                     Exit Sub
@@ -367,7 +367,7 @@ Partial Public Class Lannerix
                             gg_ldElementos = DirectCast(LayoutGrid.Controls(g_idFilaMarcada), LineaDetalleElementos)
                             ' This is the row-inside-block case, and no catalogue rates are
                             ' applied here.
-                            If DirectCast(sender, TextBox).Name = "txb_ldElemento_ref" Or DirectCast(sender, TextBox).Name = "importe_punto" Or DirectCast(sender, TextBox).Name = "txb_ldElemento_uds" Then
+                            If DirectCast(sender, TextBox).Name = "precio" Or DirectCast(sender, TextBox).Name = "importe_punto" Or DirectCast(sender, TextBox).Name = "txb_ldElemento_uds" Then
                                 If Not gg_restriccion_modificar_importes And Not g_presupuestoConPedido Then
                                     If DirectCast(sender, TextBox).Name = "precio" Then
                                         'NO APLICAR TARIFAS
