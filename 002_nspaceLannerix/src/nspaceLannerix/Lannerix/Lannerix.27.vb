@@ -50,10 +50,10 @@ Namespace nspaceLannerix.Lannerix
                         If Not IsNothing(LayoutGrid.Controls(g_idFilaMarcada)) Then
                             Select Case LayoutGrid.Controls(g_idFilaMarcada).GetType.Name
                                 Case gc_CTL_LINEADETALLEELEMENTOSGRUPOS
-                                    'Cargar gg_ldElementos
-                                    AppGlobals.AppData.gg_ldElementos = DirectCast(LayoutGrid.Controls(g_idFilaMarcada), LineaDetalleElementos)
+                                    'Cargar ldElementosGrupos
+                                    ldElementosGrupos = DirectCast(LayoutGrid.Controls(g_idFilaMarcada), LineaDetalleElementosGrupos)
 
-                                    SaveLineChanges(AppGlobals.AppData.gg_ldElementos, False, True, True, True, False)
+                                    SaveLineChanges(ldElementosGrupos, False, True, True, True, False)
 
                                 Case gc_CTL_LINEADETALLEGRUPOS
                                     'Cargar gg_ldGrupos
