@@ -128,7 +128,7 @@ Partial Public Class Lannerix
             If AppData.gg_dsPresupuesto.Tables("Lineas").Rows.Count = 0 Then Exit Sub
 
             existePresupuestoBBDD = AppData.gg_dsPresupuesto.Tables("Presupuestos").Select("Id_Presupuesto=" & g_id_presupuesto)
-            If existePresupuestoBBDD.Length = 0 And existePresupuestoBBDD.Length > 1 Then
+            If existePresupuestoBBDD.Length = 0 Or existePresupuestoBBDD.Length > 1 Then
                 Exit Sub
             End If
             dsPresupuesto = New DataSet
@@ -209,7 +209,7 @@ Partial Public Class Lannerix
             ' continuation line further down reuses it. The starting value "1" only applies if the
             ' first copied line is already a continuation.
             estadoAnterior = "1"
-            For Each dr As DataRow In dsPresupuesto.Tables("Lineas").Rows
+            For Each dr As DataRow In AppData.gg_dsPresupuesto.Tables("Lineas").Rows
                 activo = False
                 cambioB = False
                 cambioA = False
@@ -225,10 +225,11 @@ Partial Public Class Lannerix
 
                 ' A line with this code has no group of its own. It joins the order of the line
                 ' before it. In one case it instead takes its group from the first row of another
-                ' table whose code differs from the excluded value. That search must set
-                ' codigo_pre, because its Length is read right after.
+                ' table whose code differs from the excluded value. That search replaces
+                ' codigo_pre, which starts from the line's own code if no row qualifies.
                 If codArt = PromptTexts.GetString(741581188) Then
                     If estadoAnterior = CaptionTexts.GetString(741581123) Then
+                        codigo_pre = codArt.Trim.Split("_"c)
                         For Each drPedido As DataRow In dsPresupuesto.Tables(TitleTexts.GetString(741581191)).Rows
                             codArt = CStr(drPedido(TitleTexts.GetString(741581154)))
                             If codArt <> ErrorTexts.GetString(741581275) Then
@@ -733,12 +734,12 @@ Partial Public Class Lannerix
                     End If
                     lector.Close()
                 End If
-                ' The order totals start from the header's own stored values and are kept as text
-                ' between steps. The lines loop then adds each line's nuevoA and nuevoB. For
-                ' example, a header value of 100 and lines of 20 and 30 add 150 to the starting
+                ' The order totals start from their initial values, not the header's stored ones,
+                ' and are kept as text between steps. The lines loop then adds each line's nuevoA
+                ' and nuevoB. For example, lines of 20 and 30 add 150 to the starting
                 ' value.
-                sumaA = CStr(CDec(sumaA) + CDbl(parcialA))
-                sumaB = CStr(CDec(sumaB) + CDbl(parcialB))
+                sumaA = CStr(CDec(sumaA))
+                sumaB = CStr(CDec(sumaB))
 
                 AppData.gg_ad = New OleDbDataAdapter(PromptTexts.GetString(741581218) & idPedido & ErrorTexts.GetString(741581232), AppData.gg_cnLanneRix)
                 AppData.gg_ad.Fill(dsLineasPedido, QueryTexts.GetString(741581078))
