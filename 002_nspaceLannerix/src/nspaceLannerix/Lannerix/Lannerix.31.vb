@@ -91,6 +91,7 @@ Partial Public Class Lannerix
 
                     Catch ex As Exception
                         tr_eliminarPedido.Rollback()
+                        Throw
                     End Try
 
                     g_presupuestoConPedido = False
@@ -109,6 +110,7 @@ Partial Public Class Lannerix
         Try
             frm = New frmListadoPedidos(Me)
             frm.ShowDialog()
+            frm.Dispose()
 
         Catch ex As Exception
 
@@ -134,11 +136,12 @@ Partial Public Class Lannerix
             ElseIf SecondOptionRadio.Checked Then
                 cargarPedidosFabrica(CStr(g_id_presupuesto), "PEDIDOS")
             End If
+        Catch ex As Exception
+            escribirFicheroLog(gc_SEPARADOR_ERROR & ex.TargetSite.Name & gc_SEPARADOR_ERRORES & ex.ToString)
+        Finally
             AddHandler SecondOptionRadio.CheckedChanged, AddressOf OnOrderFilterChanged
             AddHandler OptionRadio.CheckedChanged, AddressOf OnOrderFilterChanged
             AddHandler ThirdOptionRadio.CheckedChanged, AddressOf OnOrderFilterChanged
-        Catch ex As Exception
-            escribirFicheroLog(gc_SEPARADOR_ERROR & ex.TargetSite.Name & gc_SEPARADOR_ERRORES & ex.ToString)
         End Try
     End Sub
 
@@ -159,7 +162,7 @@ Partial Public Class Lannerix
 
 
     Private Sub OnWorkerProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs)
-        _progressForm.ProgressBar.Step = e.ProgressPercentage
+        _progressForm.ProgressBar.Value = e.ProgressPercentage
     End Sub
 
     Private Sub OnWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
@@ -211,6 +214,7 @@ Partial Public Class Lannerix
 
         Catch ex As Exception
             Dim nombreLog As String = "frmLannerix"
+            escribirFicheroLog(gc_SEPARADOR_ERROR & ex.TargetSite.Name & gc_SEPARADOR_ERRORES & ex.ToString)
         End Try
 
     End Sub
@@ -234,7 +238,7 @@ Partial Public Class Lannerix
                 SaveDetailLine(gg_ldElementos)
             End If
         Catch ex As Exception
-
+            escribirFicheroLog(gc_SEPARADOR_ERROR & ex.TargetSite.Name & gc_SEPARADOR_ERRORES & ex.ToString)
         End Try
     End Sub
 
@@ -313,7 +317,9 @@ Partial Public Class Lannerix
                         blBorrado = False
                         ' For a composition that is not itself checked, each child line is checked
                         ' and removed individually.
-                        For Each ctrl In gg_ldCompo.TableLayoutPanel22.Controls
+                        Dim hijos(gg_ldCompo.TableLayoutPanel22.Controls.Count - 1) As Control
+                        gg_ldCompo.TableLayoutPanel22.Controls.CopyTo(hijos, 0)
+                        For Each ctrl In hijos
                             tipoHijo = ctrl.GetType.Name
                             If tipoHijo = "LineaDetalleElementos" Then
                                 gg_ldElementos = ctrl
@@ -336,7 +342,6 @@ Partial Public Class Lannerix
                                     gg_ldCompo.TxtLineaImporteNeto.Text = soloEnteros(importeElementos)
                                     gg_ldCompo.TableLayoutPanel22.Controls.RemoveByKey(gg_ldElementos.Name)
                                     blBorrado = True
-                                    i = i - 1
                                 End If
                             ElseIf tipoHijo = "LineaDetalleGrupos" Then
                                 gg_ldGrupos = ctrl
@@ -355,7 +360,6 @@ Partial Public Class Lannerix
                                     gg_ldCompo.TxtLineaImporteNeto.Text = soloEnteros(importeGrupos)
                                     gg_ldCompo.TableLayoutPanel22.Controls.RemoveByKey(gg_ldGrupos.Name)
                                     blBorrado = True
-                                    i = i - 1
                                 End If
                             End If
                         Next
@@ -363,6 +367,7 @@ Partial Public Class Lannerix
                         ' A composition left with no children is removed from the grid.
                         If gg_ldCompo.TableLayoutPanel22.Controls.Count = 0 Then
                             LayoutGrid.Controls.RemoveByKey(gg_ldCompo.Name)
+                            i = i - 1
                         ElseIf blBorrado Then
                             If Preview.Tag = "cerrado" Then
                                 gg_ldCompo.Height += gg_ldCompo.Height * gg_ldCompo.TableLayoutPanel22.Controls.Count
