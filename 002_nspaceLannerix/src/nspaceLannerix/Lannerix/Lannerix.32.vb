@@ -98,9 +98,9 @@ Partial Public Class Lannerix
                 ld_cabecera.GetDiscountLabel.Text = DataLayer.DL_General.traducir(ld_cabecera.GetDiscountLabel.Text)
                 ld_cabecera.GetAmountLabel.Text = DataLayer.DL_General.traducir(ld_cabecera.GetAmountLabel.Text) & Resource2.logtxt & gg_simbolo_moneda & Resource2.logtxt1
                 ld_cabecera.GetNetAmountLabel.Text = DataLayer.DL_General.traducir(ld_cabecera.GetNetAmountLabel.Text) & Resource2.logtxt2 & gg_simbolo_moneda & Resource2.logtxt3
-                ld_cabecera.GetHints.SetToolTip(ld_cabecera.GetSpecialPriceAmountLabel, DataLayer.DL_General.traducir(Resource1.ayudaLinea1))
-                ld_cabecera.GetHints.SetToolTip(ld_cabecera.GetSpecialPriceAmountLabel, DataLayer.DL_General.traducir(Resource1.ayudaLinea2))
-                ld_cabecera.GetHints.SetToolTip(ld_cabecera.GetSpecialPriceAmountLabel, DataLayer.DL_General.traducir(Resource1.ayudaLinea3))
+                ld_cabecera.GetHints.SetToolTip(ld_cabecera.GetQuantityLabel, DataLayer.DL_General.traducir(Resource1.ayudaLinea1))
+                ld_cabecera.GetHints.SetToolTip(ld_cabecera.GetSpecialLabel, DataLayer.DL_General.traducir(Resource1.ayudaLinea2))
+                ld_cabecera.GetHints.SetToolTip(ld_cabecera.GetSpecialAmountLabel, DataLayer.DL_General.traducir(Resource1.ayudaLinea3))
                 ld_cabecera.GetHints.SetToolTip(ld_cabecera.GetSpecialPriceAmountLabel, DataLayer.DL_General.traducir(Resource1.ayudaLinea4))
 
                 Me.HoverLayout.Controls.Add(ld_cabecera)
@@ -355,7 +355,7 @@ Partial Public Class Lannerix
             gg_ldElementos.codigo_fabricante = Resource1.AddLineaPresupuesto3
             gg_ldElementos.codigo_catalogo = codigo_catalogo
             gg_ldElementos.codigo_fabricante = Resource1.dbfDescripcion
-            gg_ldElementos.codigo_catalogo = Resource1.base
+            gg_ldElementos.codigo_catalogo = codigo_catalogo
             gg_ldElementos.nombre_catalogo = nombre_catalogo
             gg_ldElementos.ref = Ref
             gg_ldElementos.refDBF = refDBF
