@@ -62,10 +62,10 @@ Partial Public Class Lannerix
                     gg_cnLanneRix.Open()
                 End If
                 Dim m_cmUpdate As OleDb.OleDbCommand = gg_cnLanneRix.CreateCommand
-                ' Every line of the quote whose id is at least m_ordenacion moves up by
+                ' Every line of the quote whose orden is at least m_ordenacion moves up by
                 ' p_incremento, which opens a gap at the returned position. For example, with
                 ' m_ordenacion 5 and increment 1, orden 7 becomes 8.
-                m_cmUpdate.CommandText = "UPDATE 2_lineas SET orden = orden + " & p_incremento & " WHERE id_presupuesto = " & p_idPresupuesto & " AND id >= " & m_ordenacion
+                m_cmUpdate.CommandText = "UPDATE 2_lineas SET orden = orden + " & p_incremento & " WHERE id_presupuesto = " & p_idPresupuesto & " AND orden >= " & m_ordenacion
                 m_cmUpdate.ExecuteNonQuery()
             Else
                 If gg_cnLanneRix.State = ConnectionState.Closed Then
@@ -79,7 +79,7 @@ Partial Public Class Lannerix
 
                 m_cmUpdate = gg_cnLanneRix.CreateCommand
 
-                m_cmUpdate.CommandText = "UPDATE 2_lineas SET orden = orden + " & p_incremento & " WHERE id_presupuesto = " & p_idPresupuesto & " AND id >= " & m_ordenacion
+                m_cmUpdate.CommandText = "UPDATE 2_lineas SET orden = orden + " & p_incremento & " WHERE id_presupuesto = " & p_idPresupuesto & " AND orden >= " & m_ordenacion
                 m_cmUpdate.ExecuteNonQuery()
 
             End If
@@ -169,22 +169,22 @@ Partial Public Class Lannerix
             End If
             ' Index 0 stores an empty compo_dbf, any other index stores the selected value, and an
             ' empty combo leaves compo_dbf unchanged.
+            DiscountPercent = If(ValueBox.Text.Trim.Length > 0, CDbl(ValueBox.Text), 0)
             If FilterCombo.Items.Count > 0 Then
                 If FilterCombo.SelectedIndex = 0 Then
-                    ' DiscountPercent is only refreshed further down, after this save, so this
-                    ' UPDATE writes the percentage left by the previous call.
-                    CurrentCommand = New OleDb.OleDbCommand("UPDATE complin SET complin.cantidad = " & m_mto_cant & ", complin.bruto = " & m_mto_bruto & ", complin.descontado = " & m_mto_dto & ", complin.importe = " & m_importe _
-                                                   & ", complin.descuento = " & DiscountPercent & ", complin.compo_dbf = '" & "', complin.descompuesto = " & m_dto _
+                    ' DiscountPercent is refreshed just above, before this save.
+                    CurrentCommand = New OleDb.OleDbCommand("UPDATE complin SET complin.cantidad = " & ValorSql(m_mto_cant) & ", complin.bruto = " & ValorSql(m_mto_bruto) & ", complin.descontado = " & ValorSql(m_mto_dto) & ", complin.importe = " & ValorSql(m_importe) _
+                                                   & ", complin.descuento = " & ValorSql(DiscountPercent) & ", complin.compo_dbf = '" & "', complin.descompuesto = " & ValorSql(m_dto) _
                                                    & " WHERE complin.id_linea_presupuesto = " & g_id_presupuesto, gg_cnLanneRix)
                 Else
-                    CurrentCommand = New OleDb.OleDbCommand("UPDATE complin SET complin.cantidad = " & m_mto_cant & ", complin.bruto = " & m_mto_bruto & ", complin.descontado = " & m_mto_dto & ", complin.importe = " & m_importe _
-                                                   & ", complin.descuento = " & DiscountPercent & ", complin.compo_dbf = ?, complin.descompuesto = " & m_dto _
+                    CurrentCommand = New OleDb.OleDbCommand("UPDATE complin SET complin.cantidad = " & ValorSql(m_mto_cant) & ", complin.bruto = " & ValorSql(m_mto_bruto) & ", complin.descontado = " & ValorSql(m_mto_dto) & ", complin.importe = " & ValorSql(m_importe) _
+                                                   & ", complin.descuento = " & ValorSql(DiscountPercent) & ", complin.compo_dbf = ?, complin.descompuesto = " & ValorSql(m_dto) _
                                                    & " WHERE complin.id_linea_presupuesto = " & g_id_presupuesto, gg_cnLanneRix)
                     CurrentCommand.Parameters.AddWithValue("?", Convert.ToString(FilterCombo.SelectedValue))
                 End If
             Else
-                CurrentCommand = New OleDb.OleDbCommand("UPDATE complin SET complin.cantidad = " & m_mto_cant & ", complin.bruto = " & m_mto_bruto & ", complin.descontado = " & m_mto_dto & ", complin.importe = " & m_importe _
-                                               & ", complin.descuento = " & DiscountPercent & ", complin.descompuesto = " & m_dto _
+                CurrentCommand = New OleDb.OleDbCommand("UPDATE complin SET complin.cantidad = " & ValorSql(m_mto_cant) & ", complin.bruto = " & ValorSql(m_mto_bruto) & ", complin.descontado = " & ValorSql(m_mto_dto) & ", complin.importe = " & ValorSql(m_importe) _
+                                               & ", complin.descuento = " & ValorSql(DiscountPercent) & ", complin.descompuesto = " & ValorSql(m_dto) _
                                                & " WHERE complin.id_linea_presupuesto = " & g_id_presupuesto, gg_cnLanneRix)
             End If
             CurrentCommand.ExecuteNonQuery()
@@ -193,9 +193,6 @@ Partial Public Class Lannerix
             PathBox.Text = DataLayer.DL_General.soloEnteros(m_mto_dto)
             EmailBox.Text = DataLayer.DL_General.soloEnteros(m_mto_dto)
             AmountBox.Text = DataLayer.DL_General.soloEnteros(m_importe)
-            ' In filter mode ValueBox is empty, so CDbl throws. The cached totals and
-            ' SaveLineDelivery are then skipped.
-            DiscountPercent = CDbl(ValueBox.Text)
             BaseAmount = DataLayer.DL_General.soloEnteros(m_mto_bruto)
             DiscountedAmount = DataLayer.DL_General.soloEnteros(m_mto_dto)
             BaseAmount2 = DataLayer.DL_General.soloEnteros(m_importe)
@@ -206,6 +203,10 @@ Partial Public Class Lannerix
             DataLayer.DL_General.escribirFicheroLog("Error en la función " & ex.TargetSite.Name & ". Error: " & ex.ToString)
         End Try
     End Sub
+
+    Private Function ValorSql(ByVal p_valor As Object) As String
+        Return Convert.ToString(p_valor, System.Globalization.CultureInfo.InvariantCulture)
+    End Function
 
     Private Sub HandleTotalChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         _isLoading = True
