@@ -177,6 +177,8 @@ Partial Public Class Lannerix
             SharedState.gg_cnLanneRix.Close()
         Catch ex As Exception
             DataLayer.DL_General.escribirFicheroLog("Error en calculaImportes, Error: " & ex.TargetSite.Name & ", " & ex.ToString)
+        Finally
+            If SharedState.gg_cnLanneRix.State = ConnectionState.Open Then SharedState.gg_cnLanneRix.Close()
         End Try
     End Sub
 
@@ -464,6 +466,8 @@ Partial Public Class Lannerix
             DataLayer.DL_General.escribirFicheroLog("Error en eliminarLineaEC, " & ex.TargetSite.Name & ": " & ex.ToString)
         Catch ex As Exception
             DataLayer.DL_General.escribirFicheroLog("Error en eliminarLineaEC, " & ex.TargetSite.Name & ": " & ex.ToString)
+        Finally
+            If SharedState.gg_cnLanneRix.State = ConnectionState.Open Then SharedState.gg_cnLanneRix.Close()
         End Try
     End Sub
 
