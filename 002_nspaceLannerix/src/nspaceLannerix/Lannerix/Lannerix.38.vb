@@ -20,7 +20,7 @@ Partial Public Class Lannerix
             ' row of any other type, or a renamed control class, moves nothing, but the button
             ' update and the reload in Finally still run.
             Select Case DirectCast(Me.LayoutGrid.Controls(g_indice_fila_marcada), Object).GetType.Name
-                Case "LineaDetallePartidas"
+                Case "LineaDetalleElementos"
                     Dim numero_hijos As Integer = 0
                     Dim existe_hijo As Boolean = False
                     ' The last row has nothing beneath it. Exit Sub inside Try still runs the
@@ -448,7 +448,7 @@ Partial Public Class Lannerix
             ' OleDbDataAdapter.Fill opens the connection itself when it is closed, so the reload
             ' also works after an exit that happened before the connection was opened.
             Dim miAdapterLineasPresupuesto As New OleDbDataAdapter("Select * from " & NOMBRE_TABLA_LINEAS_DETALLE_PRESUPUESTO & " where ID_PPTO = " & g_id_presupuesto & TERMINACION_FILTRO_SELECT_DATA_ROW, gg_cnLanneRix)
-            miAdapterLineasPresupuesto.Fill(gg_dsLineasDetalle, NOMBRE_TABLA_LINEAS_DETALLE_COMPOSICION)
+            miAdapterLineasPresupuesto.Fill(gg_dsLineasDetalle, NOMBRE_TABLA_LINEAS_DETALLE_PRESUPUESTO)
         End Try
     End Sub
 
