@@ -10,6 +10,8 @@ Namespace nspaceLannerix.Lannerix
         Private Sub ResizeDetailControls(ByVal tipoResize As String)
             Dim cabeceraEntrega As LineaCabeceraEntregaCuenta
             Dim lineaEntrega As LineaEntregaCuenta
+            Dim seleccionGrupos As Object = gg_ldGrupos
+            Dim seleccionElementos As Object = gg_ldElementos
 
             Try
 
@@ -17,9 +19,9 @@ Namespace nspaceLannerix.Lannerix
                     For i As Integer = 0 To HoverLayout.Controls.Count - 1
                         Select Case HoverLayout.Controls(i).GetType().Name
                             Case NombreControlCab
-                                ' The gg_ld* fields are also read by OpenCatalogEditor; each
-                                ' assignment in these loops leaves them pointing at the last
-                                ' matching control found.
+                                ' The gg_ld* fields are also read by OpenCatalogEditor; the
+                                ' assignments in these loops move them, but the group and element
+                                ' selections are restored when the resize ends.
                                 gg_ldCabecera = HoverLayout.Controls(i)
                                 ' Rows are matched by runtime type name and sized to the form
                                 ' width minus 110. With a 1000 px form, rows get 890 and the
@@ -93,6 +95,9 @@ Namespace nspaceLannerix.Lannerix
                 ' Errors are logged and swallowed, so controls already resized keep their new
                 ' width.
                 escribirFicheroLog(CadenaBuscarControResize + ex.TargetSite.Name + CadenaPuntoDosPuntos + ex.ToString)
+            Finally
+                gg_ldGrupos = seleccionGrupos
+                gg_ldElementos = seleccionElementos
             End Try
         End Sub
 
@@ -228,16 +233,16 @@ Namespace nspaceLannerix.Lannerix
                         ' lookup falls back to case-insensitive matching when there is no exact
                         ' match.
                         For Each row_vari_gn As DataRow In ds_vari.Tables("Variables").Rows
-                            If (row_vari_gn("res") IsNot DBNull.Value AndAlso row_vari_gn("style") IsNot Nothing) Then
-                                If IsNumeric(row_vari_gn("res")) Then
-                                    ' The ratio is computed as a Double and CInt rounds half to
-                                    ' even: 6 / 4 = 1.5 gives 2, 5 / 2 = 2.5 gives 2. A quantity
+                            If (row_vari_gn("res") IsNot DBNull.Value AndAlso row_vari_gn("style") IsNot DBNull.Value) Then
+                                If IsNumeric(row_vari_gn("res")) AndAlso IsNumeric(row_vari_gn("selectorincremento")) Then
+                                    ' The ratio is an integer division that drops the remainder:
+                                    ' 6 / 4 gives 1, 7 / 2 gives 3. A quantity
                                     ' of 0 or non-numeric text throws, so the error is logged and
                                     ' no editor opens.
-                                    Dim resultado_grupo As Integer = CInt(row_vari_gn("selectorincremento")) / CInt(gg_ldGrupos.GetLineaCantidadTextBox.Text)
+                                    Dim resultado_grupo As Integer = CInt(row_vari_gn("selectorincremento")) \ CInt(gg_ldGrupos.GetLineaCantidadTextBox.Text)
                                     For i As Integer = 0 To resultado_grupo - 1
 
-                                        If row_vari_gn("codigoFabricante") IsNot DBNull.Value AndAlso row_vari_gn("codigoCatalogo") IsNot Nothing Then
+                                        If row_vari_gn("codigoFabricante") IsNot DBNull.Value AndAlso row_vari_gn("codigoCatalogo") IsNot DBNull.Value Then
 
                                             ' The style is added once per unit of that ratio, so
                                             ' with selectorincremento 6 and quantity 2 the same
@@ -261,7 +266,8 @@ Namespace nspaceLannerix.Lannerix
                         cmd.CommandText = "Select posiciones from Grupos_ElementosGrupos where id = ?"
                         cmd.Parameters.AddWithValue("@id", CInt(gg_ldGrupos.id))
 
-                        Dim posiciones_gn As String = cmd.ExecuteScalar
+                        Dim posicionesValor As Object = cmd.ExecuteScalar
+                        Dim posiciones_gn As String = If(IsDBNull(posicionesValor), Nothing, posicionesValor)
 
                         Dim frmGrupo As frmElementoGrupoCatalogo
                         frmGrupo = New frmElementoGrupoCatalogo
