@@ -172,15 +172,17 @@ Namespace nspaceLannerix.Lannerix
 
                 If Conexion(ruta_catalogo, False) IsNot Nothing Then
 
+                    Try
+
                     CurrentCommand = gg_cnCatalogo.CreateCommand()
 
                     ' A finish type of 1 reads image kind 2, and 0 reads image kind 3.
-                    If acabado_ent = 1 Then
+                    If IsNumeric(acabado_ent) AndAlso acabado_ent = 1 Then
 
                         CurrentCommand.CommandText = "select imagen from imagenes where referencia=? and tipo=" & 2
                         CurrentCommand.Parameters.AddWithValue("@referencia", ref_gen)
 
-                    ElseIf acabado_ent = 0 Then
+                    ElseIf IsNumeric(acabado_ent) AndAlso acabado_ent = 0 Then
 
                         CurrentCommand.CommandText = "select imagen from imagenes where referencia=? and tipo=" & 3
                         CurrentCommand.Parameters.AddWithValue("@referencia", ref_gen)
@@ -189,7 +191,7 @@ Namespace nspaceLannerix.Lannerix
 
                     Dim resultado As Object = Nothing
 
-                    resultado = CurrentCommand.ExecuteScalar()
+                    If CurrentCommand.CommandText <> String.Empty Then resultado = CurrentCommand.ExecuteScalar()
 
                     If resultado IsNot Nothing AndAlso Not IsDBNull(resultado) Then
 
@@ -216,6 +218,8 @@ Namespace nspaceLannerix.Lannerix
 
                     End If
 
+                    Finally
+
                     ' The catalogue connection is closed after each lookup, whether or not an
                     ' image was found.
                     If gg_cnCatalogo.State = ConnectionState.Open Then
@@ -223,6 +227,8 @@ Namespace nspaceLannerix.Lannerix
                         gg_cnCatalogo.Close()
 
                     End If
+
+                    End Try
 
                 Else
 
@@ -307,7 +313,7 @@ Namespace nspaceLannerix.Lannerix
 
                 ' Rows are filtered by the shared g_id_presupuesto and by p_fila's id_acabado. The
                 ' budget line id does not come from p_fila.
-                gg_ad = New OleDbDataAdapter("select imagen, nombre_acabado,des_part_ref from linea_detalle_acabado where linea_detalle_pres=" & g_id_presupuesto & " and entidad_acabado=?", gg_cnLanneRix)
+                gg_ad = New OleDbDataAdapter("select * from linea_detalle_acabado where linea_detalle_pres=" & g_id_presupuesto & " and entidad_acabado=?", gg_cnLanneRix)
                 gg_ad.SelectCommand.Parameters.AddWithValue("@entidad_acabado", p_fila("id_acabado"))
 
                 gg_ad.Fill(DS, "linea_detalle_acabado")
