@@ -31,7 +31,7 @@ Partial Public Class Lannerix
             If gg_ldElementos IsNot Nothing Then
                 ref = gg_ldElementos.codigo_fabricante & "-" & gg_ldElementos.codigo_catalogo
             ElseIf gg_ldGrupos IsNot Nothing Then
-                ref = gg_ldElementos.codigo_fabricante & "-" & gg_ldElementos.codigo_catalogo
+                ref = gg_ldGrupos.codigo_fabricante & "-" & gg_ldGrupos.codigo_catalogo
             End If
 
             Dim txtMaxCat As String
@@ -71,6 +71,10 @@ Partial Public Class Lannerix
             End If
 
             '-------------------------------------------------------------------------------
+            For i As Integer = Me.FinishesPanel.Controls.Count - 1 To 0 Step -1
+                ' The bitmap is not disposed: a chosen finish's bitmap is also shown by its entity panel.
+                Me.FinishesPanel.Controls(i).Dispose()
+            Next
             Me.FinishesPanel.Controls.Clear()
             Me.FinishesPanel.Refresh()
 
@@ -86,7 +90,7 @@ Partial Public Class Lannerix
             'Pasamos la información a nuestras variables a manejar.
             m_ide_opcion = m_pae.m_ide_acabado
             ds = New DataSet()
-            m_da = New OleDbDataAdapter("SELECT imagen_acabada, imagen_comprimida, ide_acabado, Nombre_Acabado, ide_opcion_acabado, Codigo_entidad, posicion_Acabado FROM Union_Opciones_Acabados WHERE ide_opcion_acabado =" & m_ide_opcion & " ORDER BY posicion_acabado ASC ", gg_cnCatalogo)
+            m_da = New OleDbDataAdapter("SELECT * FROM Union_Opciones_Acabados WHERE ide_opcion_acabado =" & m_ide_opcion & " ORDER BY posicion_acabado ASC ", gg_cnCatalogo)
             m_da.Fill(ds, "Acabados")
 
             For Each Fila As DataRow In ds.Tables("Acabados").Rows
@@ -106,7 +110,7 @@ Partial Public Class Lannerix
                 ' stream open for its whole life.
                 lms = New MemoryStream(array)
                 imagenBitmap = New Bitmap(lms)
-                m_tempAccesory.m_ide_opcion = CInt(Fila("ide_opcion_acabado"))
+                m_tempAccesory.m_ide_opcion = CInt(Fila("ide_acabado"))
                 ' This is a consecutive 0-based display position, separate from posicion_acabado,
                 ' which may have gaps.
                 m_tempAccesory.m_posicion = m_posicion_Acabado
