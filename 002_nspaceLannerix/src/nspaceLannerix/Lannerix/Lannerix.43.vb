@@ -98,7 +98,7 @@ Namespace nspaceLannerix.Lannerix
                                 Dim isSelected As Boolean = False
                                 catalogCommand = gg_cnCatalogo.CreateCommand
                                 catalogCommand.CommandText = "SELECT * FROM presupuestoAcabados WHERE id=" & entityPanel.m_ide_acabado
-                                Dim reader As OleDbDataReader = catalogCommand.ExecuteReader(CommandBehavior.SingleRow)
+                                Using reader As OleDbDataReader = catalogCommand.ExecuteReader(CommandBehavior.SingleRow)
                                 If reader.Read Then
                                     order = reader.Item("orden")
                                     If reader.Item("ref_original") Is DBNull.Value Then
@@ -111,6 +111,7 @@ Namespace nspaceLannerix.Lannerix
                                     End If
                                     reader.Close()
                                 End If
+                                End Using
                                 If isActive Then
                                     If Not IsDBNull(order) AndAlso order IsNot Nothing Then
                                         If IsNumeric(order) Then
@@ -305,7 +306,7 @@ Namespace nspaceLannerix.Lannerix
                         ' below.
                         CurrentCommand = New OleDbCommand("UPDATE detalle_catalogo SET res_original=?,ref_original=?,punto_original=?,precio_original=?,pvp_original=?,siguiente_precio_original=?,neto=?,total_neto_original=?,precio_total_original=?,importe=?,id_presupuesto=" & g_id_presupuesto & " WHERE id=" & gg_ldElementos.id, gg_cnLanneRix)
                         CurrentCommand.Parameters.Add(New OleDbParameter("res_original", OleDbType.VarChar)).Value = If(description, "")
-                        CurrentCommand.Parameters.Add(New OleDbParameter("ref_original", OleDbType.VarChar)).Value = If(price, "")
+                        CurrentCommand.Parameters.Add(New OleDbParameter("ref_original", OleDbType.VarChar)).Value = If(gg_ldElementos.ref, "")
                         CurrentCommand.Parameters.Add(New OleDbParameter("punto_original", OleDbType.VarChar)).Value = If(price, "")
                         CurrentCommand.Parameters.Add(New OleDbParameter("precio_original", OleDbType.VarChar)).Value = If(price, "")
                         CurrentCommand.Parameters.Add(New OleDbParameter("pvp_original", OleDbType.VarChar)).Value = If(price, "")
