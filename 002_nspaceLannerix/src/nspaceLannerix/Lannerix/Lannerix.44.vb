@@ -79,7 +79,13 @@ Partial Public Class Lannerix
             Dim boComprobar_columnas As Boolean = comprobarColumnasBBDD(gg_cnCatalogo, "tb_acabado_entidad", "valor_texto_codificado")
 
             If boComprobar_columnas Then boConsultaConCodificacionTextos = True Else boConsultaConCodificacionTextos = False
+            Dim panelesViejos(Me.FinishesPanel.Controls.Count - 1) As Control
+            Me.FinishesPanel.Controls.CopyTo(panelesViejos, 0)
             Me.FinishesPanel.Controls.Clear()
+            ' The bitmaps are not disposed: a chosen finish's bitmap is also shown by its entity panel.
+            For Each panelViejo As Control In panelesViejos
+                panelViejo.Dispose()
+            Next
             Me.FinishesPanel.Refresh()
             Me.AllFinishesPanel.Location = New System.Drawing.Point((Me.Size.Width / 2) - (Me.AllFinishesPanel.Size.Width / 2), Me.Size.Height / 3)
             Me.AllFinishesPanel.Visible = True
@@ -92,7 +98,7 @@ Partial Public Class Lannerix
                                                              " ORDER BY ide_opcion ASC", gg_cnCatalogo)
 
             Dim ds As New System.Data.DataSet
-            da.Fill(ds, "catalogoRestringido")
+            da.Fill(ds, "tb_acabado_entidad")
 
 
             For Each row As DataRow In ds.Tables("tb_acabado_entidad").Rows()
