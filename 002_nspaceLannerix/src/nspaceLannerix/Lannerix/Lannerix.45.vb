@@ -218,7 +218,7 @@ Partial Public Class Lannerix
 
 
 
-                cm_detalle_acabados.CommandText = "UPDATE LineasDetalle SET " & "Ide_Acabado=" & panelEntityDes.m_id_linea_detalle_acabado
+                cm_detalle_acabados.CommandText = leerFrase(771413878) & panelEntityDes.m_id_linea_detalle_acabado
                 cm_detalle_acabados.ExecuteNonQuery()
 
 
@@ -510,8 +510,8 @@ Partial Public Class Lannerix
                                         flagVisibilidad = CBool(drInfo(leerFrase(771424286)))
                                     End If
 
-                                    drInfo.Close()
                                 End If
+                                drInfo.Close()
 
                                 If flagVisibilidad Then
 
@@ -620,7 +620,7 @@ Partial Public Class Lannerix
                             If clave.EndsWith("-") Then
                                 clave = clave.Substring(0, clave.Length - 1).Trim
                             End If
-                            cm_detalle_acabados.CommandText = leerFrase(806033705) & precio_acabado & leerFrase(806032697) & precio_Calc & leerFrase(806058298) & precio_Calc & leerFrase(806059321) & precio_Calc * ldr_ins_elem(leerFrase(741581183)) & leerFrase(741580840) & precio_Calc * ldr_ins_elem(leerFrase(741581198)) & leerFrase(741580849) & style.Trim & leerFrase(806059329) & clave & leerFrase(806058313) & cadena.Trim & leerFrase(806058312) & ldr_ins_elem(leerFrase(809364157))
+                            cm_detalle_acabados.CommandText = leerFrase(806033705) & precio_acabado & leerFrase(806032697) & precio_Calc & leerFrase(806058298) & precio_Calc & leerFrase(806059321) & precio_Calc * ldr_ins_elem(leerFrase(741581183)) & leerFrase(741580840) & precio_Calc * ldr_ins_elem(leerFrase(741581198)) & leerFrase(741580849) & style.Trim & leerFrase(806059329) & clave.Replace("'", "''") & leerFrase(806058313) & cadena.Trim.Replace("'", "''") & leerFrase(806058312) & ldr_ins_elem(leerFrase(809364157))
                             cm_detalle_acabados.ExecuteNonQuery()
 
                             If ldr_ins_elem(leerFrase(761833330)) = gg_ldElemGrupos.id Then
