@@ -68,11 +68,13 @@ Partial Public Class Lannerix
 
         Try
 
-            Dim cerrar_form As New frmDatosFabricantes
+            Using cerrar_form As New frmDatosFabricantes
 
             cerrar_form.Owner = Me
             ' This blocks until the dialog closes.
             cerrar_form.ShowDialog()
+
+            End Using
 
         Catch ex As Exception
 
