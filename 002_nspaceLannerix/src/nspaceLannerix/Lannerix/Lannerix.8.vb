@@ -67,7 +67,7 @@ Partial Public Class Lannerix
             ' is read as the last reference used. If that row does not exist, the count starts
             ' from cEstrElemento.
             gg_ad = New OleDbDataAdapter("SELECT Presupuestos.* FROM Presupuestos WHERE Presupuestos.Id=" & g_id_presupuesto - 1, gg_cnLanneRix)
-            gg_ad.Fill(ds, cEstrPedido)
+            gg_ad.Fill(ds, cEstrTabla)
             If ds.Tables(cEstrTabla).Rows.Count = 0 Then
                 numPre = cEstrElemento
             Else
@@ -273,7 +273,7 @@ Partial Public Class Lannerix
             ' its text.
             If g_fpagoSelecc <> -1 Then
                 Me.CmbFPago.SelectedIndex = g_fpagoSelecc
-            Else
+            ElseIf selectedRowFPago IsNot Nothing Then
                 Me.CmbFPago.SelectedIndex = Me.CmbFPago.FindString(selectedRowFPago.Row(1))
             End If
             AddHandler CmbFPago.SelectedIndexChanged, AddressOf SaveComboSelection
@@ -305,7 +305,7 @@ Partial Public Class Lannerix
             ' its text.
             If g_fenvioSelecc <> -1 Then
                 Me.CmbFEnvio.SelectedIndex = g_fenvioSelecc
-            Else
+            ElseIf selectedRowFEnvio IsNot Nothing Then
                 Me.CmbFEnvio.SelectedIndex = Me.CmbFEnvio.FindString(selectedRowFEnvio.Row(1))
             End If
 
@@ -385,7 +385,7 @@ Partial Public Class Lannerix
             CurrentCommand = gg_cnLanneRix.CreateCommand()
             ' The code entered for this quotation is looked up against the stored references. If
             ' it is found, the user chooses in frmPresupuestoDuplicado how to continue.
-            CurrentCommand.CommandText = "SELECT Count(*) FROM Presupuestos WHERE NPresupuesto=? and Id <>" & gg_id_usuario
+            CurrentCommand.CommandText = "SELECT Count(*) FROM Presupuestos WHERE NPresupuesto=? and Id <>" & g_id_presupuesto
             CurrentCommand.Parameters.Add(New OleDbParameter("NPresupuesto", OleDbType.VarChar)).Value = valor
             If gg_cnLanneRix.State = ConnectionState.Closed Then gg_cnLanneRix.Open()
             resp = CurrentCommand.ExecuteScalar()
