@@ -84,9 +84,8 @@ Partial Public Class Lannerix
                         SharedState.gg_ad = New OleDbDataAdapter("Select Max([ORDEN]) As MAX_ORDEN From LINEAS_DETALLE Where ID_PRESUPUESTO = " & v_id_presupuesto, SharedState.gg_cnLanneRix)
                         SharedState.gg_ad.Fill(ds, "LINEAS_DETALLE")
 
-                        ' A budget with no detail lines gives DBNull here. The conversion then
-                        ' throws and ends up in the Catch.
-                        i = ds.Tables("LINEAS_DETALLE").Rows(0)("MAX_ORDEN")
+                        ' A budget with no detail lines gives DBNull here, and i then stays at 0.
+                        If Not IsDBNull(ds.Tables("LINEAS_DETALLE").Rows(0)("MAX_ORDEN")) Then i = ds.Tables("LINEAS_DETALLE").Rows(0)("MAX_ORDEN")
                         j = ds.Tables("PRESUPUESTOS").Rows(0)("ID")
 
                         If SharedState.gg_cnLanneRix.State = ConnectionState.Closed Then SharedState.gg_cnLanneRix.Open()
@@ -95,7 +94,8 @@ Partial Public Class Lannerix
                                                  "POBLACION = ?, " & _
                                                  "MAXIMO_ORDEN = " & i & ", " & _
                                                  "ULTIMA_CLAVE = " & j & ", " & _
-                                                 "ID_PRESUPUESTO_CLAVE = " & g_id_presupuesto & ";", SharedState.gg_cnLanneRix)
+                                                 "ID_PRESUPUESTO_CLAVE = " & g_id_presupuesto & " " & _
+                                                 "WHERE ID = " & g_id_presupuesto & ";", SharedState.gg_cnLanneRix)
                         SharedState.CurrentCommand.Parameters.Add("?", OleDbType.VarChar).Value = v_titulo
                         SharedState.CurrentCommand.Parameters.Add("?", OleDbType.VarChar).Value = v_poblacion
                         SharedState.CurrentCommand.ExecuteNonQuery()
@@ -141,9 +141,9 @@ Partial Public Class Lannerix
                         'Buscamos si hay lineas con "CONCEPTO_OCULTO" = True
                         For Each r As DataRow In SharedState.gg_dsLineasDetalle.Tables("LINEAS_DETALLE").Rows
 
-                            ' And binds tighter than Or. Every PARTIDA and CAPITULO row is added,
-                            ' but SUBPARTIDA rows only when NIVEL is "1".
-                            If r("TIPO_CONCEPTO") = "PARTIDA" Or r("TIPO_CONCEPTO") = "CAPITULO" Or r("TIPO_CONCEPTO") = "SUBPARTIDA" And r("NIVEL") = "1" Then
+                            ' And binds tighter than Or. CAPITULO rows are added at any level,
+                            ' but PARTIDA rows only when NIVEL is "1".
+                            If r("TIPO_CONCEPTO") = "CAPITULO" Or r("TIPO_CONCEPTO") = "PARTIDA" And r("NIVEL") = "1" Then
 
                                 v_total_materiales = CDbl(v_total_materiales) + r("COSTES_MATERIALES")
                                 v_total_mano_obra = CDbl(v_total_mano_obra) + r("COSTES_MANO_OBRA")
@@ -176,26 +176,30 @@ Partial Public Class Lannerix
                         If SharedState.gg_id_cliente = -1 Then
 
                             SharedState.CurrentCommand = New OleDbCommand("Update PRESUPUESTOS " & _
-                                                     "Set COSTES_MATERIALES =" & v_total_materiales & "," & _
-                                                     "COSTES_MANO_OBRA =" & v_total_mano_obra & "," & _
-                                                     "TOTAL_CON_IVA =" & v_total_datos_generales & "," & _
-                                                     "PORCENTAJE_IVA =" & RoundedTotal & "," & _
+                                                     "Set COSTES_MATERIALES = ?," & _
+                                                     "COSTES_MANO_OBRA = ?," & _
+                                                     "TOTAL_CON_IVA = ?," & _
+                                                     "PORCENTAJE_IVA = ?," & _
                                                      "ORDEN = " & v_indice & " " & _
                                                      "Where Id=" & g_id_presupuesto, SharedState.gg_cnLanneRix)
 
                         Else
 
                             SharedState.CurrentCommand = New OleDbCommand("Update PRESUPUESTOS " & _
-                                                     "Set COSTES_MATERIALES =" & v_total_materiales & "," & _
-                                                     "COSTES_MANO_OBRA =" & v_total_mano_obra & "," & _
-                                                     "TOTAL_CON_IVA =" & v_total_datos_generales & "," & _
-                                                     "PORCENTAJE_IVA =" & RoundedTotal & "," & _
+                                                     "Set COSTES_MATERIALES = ?," & _
+                                                     "COSTES_MANO_OBRA = ?," & _
+                                                     "TOTAL_CON_IVA = ?," & _
+                                                     "PORCENTAJE_IVA = ?," & _
                                                      "ORDEN = " & v_indice & "," & _
                                                      "ID_CLIENTE = " & SharedState.gg_id_cliente & " " & _
                                                      "Where Id=" & g_id_presupuesto, SharedState.gg_cnLanneRix)
 
                         End If
 
+                        SharedState.CurrentCommand.Parameters.Add("?", OleDbType.Double).Value = CDbl(v_total_materiales)
+                        SharedState.CurrentCommand.Parameters.Add("?", OleDbType.Double).Value = CDbl(v_total_mano_obra)
+                        SharedState.CurrentCommand.Parameters.Add("?", OleDbType.Double).Value = CDbl(v_total_datos_generales)
+                        SharedState.CurrentCommand.Parameters.Add("?", OleDbType.Double).Value = CDbl(RoundedTotal)
                         SharedState.CurrentCommand.ExecuteNonQuery()
 
                         LoadBudget(g_id_presupuesto, "Borrar")
