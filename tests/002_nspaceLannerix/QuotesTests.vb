@@ -106,6 +106,25 @@ Public Class QuotesTests
     End Sub
 
     <Fact>
+    Public Sub ElementLinePriceTakesOneDecimalSeparatorAMinusAndOnlyDigitsWhenWholeAmounts()
+        Dim box = Find(Of TextBox)(New LineaDetalleElementos, "txtLineaPrecio")
+        Dim accepted = Function(c As Char)
+                           Dim e As New KeyPressEventArgs(c)
+                           Raise(box, "OnKeyPress", e)
+                           Return Not e.Handled
+                       End Function
+        AppData.gg_separadorDecimal = ","c
+        AppData.gg_soloEnteros = False
+        box.Text = "12,5"
+        Assert.False(accepted(","c))
+        box.Text = "12"
+        Assert.True(accepted("-"c))
+        AppData.gg_soloEnteros = True
+        Assert.False(accepted(","c))
+        Assert.True(accepted(ChrW(8)))
+    End Sub
+
+    <Fact>
     Public Sub DuplicateCodeOfAQuoteWithAnOpenOrderCannotBeUpdatedOverAFreeCodeCan()
         AppData.gg_id_usuario = 1
         Run("INSERT INTO presupuestos_cab VALUES ('P-1', 1, 'C1');" & vbLf & "INSERT INTO pedidos_cab VALUES ('O-1', 'P-1', 1, 0);" & vbLf &

@@ -187,7 +187,7 @@ Public Class LineaDetalleElementos
     Private Sub TxtLineaPrecio_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TxtLineaPrecio.KeyPress
         Try
             If gg_soloEnteros Then
-                If InStr("1234567890", e.KeyChar) = -1 Then
+                If InStr("1234567890", e.KeyChar) = 0 And Not (e.KeyChar = ControlChars.Back) Then
                     e.Handled = True
                     Exit Sub
                 End If
@@ -251,8 +251,8 @@ Public Class LineaDetalleElementos
     End Sub
 
     Private Sub TxtLineaPrecio_KeyPress_1(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TxtLineaPrecio.KeyPress
-        If (e.KeyChar >= "0"c And e.KeyChar <= "9"c Or e.KeyChar = ControlChars.Back Or e.KeyChar = ","c Or e.KeyChar = "."c) Then
-            e.Handled = False
+        If (e.KeyChar >= "0"c And e.KeyChar <= "9"c Or e.KeyChar = ControlChars.Back Or e.KeyChar = ","c Or e.KeyChar = "."c Or e.KeyChar = "-"c) Then
+            ' Se mantiene la decisión tomada por TxtLineaPrecio_KeyPress
         Else
             e.Handled = True
         End If
