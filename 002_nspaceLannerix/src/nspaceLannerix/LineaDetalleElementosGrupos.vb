@@ -44,9 +44,9 @@ Public Class LineaDetalleElementosGrupos
 
     Private Sub txtLineaCantidad_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtLineaCantidad.KeyPress
 
-        ' Accepts '/' through ':' (the digits plus '/' and ':') and backspace; every other key is
+        ' Accepts the digits and backspace; every other key is
         ' swallowed.
-        If (e.KeyChar >= "/"c And e.KeyChar <= ":"c Or e.KeyChar = ControlChars.Back) Then
+        If (e.KeyChar >= "0"c And e.KeyChar <= "9"c Or e.KeyChar = ControlChars.Back) Then
             e.Handled = False
         Else
             e.Handled = True
@@ -66,9 +66,8 @@ Public Class LineaDetalleElementosGrupos
                     e.Handled = True
                 End If
             Else
-                ' Rejects another decimal separator once the text holds one after its first
-                ' character.
-                If (e.KeyChar = gg_separadorDecimal And txtLineaPrecio.Text.IndexOf(gg_separadorDecimal) > 0) Then
+                ' Rejects another decimal separator once the text holds one anywhere.
+                If (e.KeyChar = gg_separadorDecimal And txtLineaPrecio.Text.IndexOf(gg_separadorDecimal) >= 0) Then
                     e.Handled = True
                     Exit Sub
                 End If

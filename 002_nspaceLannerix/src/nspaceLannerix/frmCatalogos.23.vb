@@ -281,7 +281,7 @@ Partial Public Class frmCatalogos
                     e.Handled = True
                 End If
             Else
-                If e.KeyChar = AppGlobals.AppData.gg_separadorDecimal And SearchBox.Text.IndexOf(AppGlobals.AppData.gg_separadorDecimal) > 0 Then
+                If e.KeyChar = AppGlobals.AppData.gg_separadorDecimal And SearchBox.Text.IndexOf(AppGlobals.AppData.gg_separadorDecimal) >= 0 Then
                     e.Handled = True
                 Else
                     If (e.KeyChar >= "0"c And e.KeyChar <= "9"c) Or e.KeyChar = ControlChars.Back Or e.KeyChar = AppGlobals.AppData.gg_separadorDecimal Then

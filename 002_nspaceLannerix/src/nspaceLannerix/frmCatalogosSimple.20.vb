@@ -300,7 +300,7 @@ Partial Public Class frmCatalogosSimple
                     e.Handled = True
                 End If
             Else
-                If e.KeyChar = gg_separadorDecimal And SearchTextBox.Text.IndexOf(gg_separadorDecimal) > 0 Then
+                If e.KeyChar = gg_separadorDecimal And SearchTextBox.Text.IndexOf(gg_separadorDecimal) >= 0 Then
                     e.Handled = True
                 Else
                     If (e.KeyChar >= "0"c And e.KeyChar <= "9"c) Or e.KeyChar = Microsoft.VisualBasic.ChrW(8) Or e.KeyChar = gg_separadorDecimal Then
