@@ -74,11 +74,11 @@ Public Class LineaDetalleElementosGruposPedidos
     End Sub
 
     ''' <summary>
-    ''' Only characters from "/" to ":" and Backspace get through. Text pasted in does not pass
+    ''' Only digits from "0" to "9" and Backspace get through. Text pasted in does not pass
     ''' through KeyPress.
     ''' </summary>
     Private Sub onlyENTERO(sender As Object, e As KeyPressEventArgs) Handles TxtLineaCantidad.KeyPress
-        If (e.KeyChar >= "/"c And e.KeyChar <= ":"c) Or e.KeyChar = ControlChars.Back Then
+        If (e.KeyChar >= "0"c And e.KeyChar <= "9"c) Or e.KeyChar = ControlChars.Back Then
             e.Handled = False
         Else
             e.Handled = True
@@ -98,7 +98,7 @@ Public Class LineaDetalleElementosGruposPedidos
             Else
                 ' The separator comes from AppGlobals.AppData and is checked against the text
                 ' already in the price box.
-                If e.KeyChar = AppGlobals.AppData.gg_separadorDecimal And TxtLineaPrecio.Text.IndexOf(AppGlobals.AppData.gg_separadorDecimal) > 0 Then
+                If e.KeyChar = AppGlobals.AppData.gg_separadorDecimal And TxtLineaPrecio.Text.IndexOf(AppGlobals.AppData.gg_separadorDecimal) >= 0 Then
                     e.Handled = True
                 Else
                     If (e.KeyChar >= "0"c And e.KeyChar <= "9"c) Or e.KeyChar = ControlChars.Back Or e.KeyChar = AppGlobals.AppData.gg_separadorDecimal Then

@@ -133,8 +133,8 @@ Public Class LineaDetalleGruposPedidos
 					e.Handled = True
 				End If
 			Else
-				' Blocks another separator once the text holds one after its first character.
-				If e.KeyChar = gg_separadorDecimal And LineaPrecio.Text.IndexOf(gg_separadorDecimal) > 0 Then
+				' Blocks another separator once the text holds one anywhere.
+				If e.KeyChar = gg_separadorDecimal And LineaPrecio.Text.IndexOf(gg_separadorDecimal) >= 0 Then
 					e.Handled = True
 				Else
 					If (e.KeyChar >= "0" And e.KeyChar <= "9") Or e.KeyChar = ControlChars.Back Or e.KeyChar = gg_separadorDecimal Then
