@@ -103,9 +103,9 @@ Public Class LineaDetalleElementosPedidos
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub validar(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles CantidadTextBox.KeyPress
-        ' The range "/" to ":" admits the ten digits plus "/" and ":"; Backspace is let through so
+        ' The range "0" to "9" admits the ten digits; Backspace is let through so
         ' the user can still delete.
-        If (e.KeyChar >= "/"c And e.KeyChar <= ":"c) Or e.KeyChar = ControlChars.Back Then
+        If (e.KeyChar >= "0"c And e.KeyChar <= "9"c) Or e.KeyChar = ControlChars.Back Then
             e.Handled = False
         Else
             e.Handled = True
@@ -124,9 +124,9 @@ Public Class LineaDetalleElementosPedidos
                 End If
             Else
                 ' Checked before the general filter so a repeated separator is refused even though
-                ' the next test would accept it; an existing separator at index 0 is not counted
+                ' the next test would accept it; an existing separator at any index is counted
                 ' here.
-                If (e.KeyChar = AppGlobals.AppData.gg_separadorDecimal) And Me.PrecioTextBox.Text.IndexOf(AppGlobals.AppData.gg_separadorDecimal) > 0 Then
+                If (e.KeyChar = AppGlobals.AppData.gg_separadorDecimal) And Me.PrecioTextBox.Text.IndexOf(AppGlobals.AppData.gg_separadorDecimal) >= 0 Then
                     e.Handled = True
                     Exit Sub
                 End If
