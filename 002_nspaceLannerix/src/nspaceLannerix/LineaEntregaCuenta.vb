@@ -48,7 +48,7 @@ Public Class LineaEntregaCuenta
             ds.Tables("cmb").Rows.Add(oRow)
 
             AppGlobals.AppData.gg_ad = New System.Data.OleDb.OleDbDataAdapter("SELECT `es_entregas_a_cuenta`.`id` AS 'id', `es_entregas_a_cuenta`.`nombre` AS 'texto', 1,GROUPING_ID(`es_entregas_a_cuenta`.`id`) AS Grouped FROM `dl_mmto_empresa`.es_entregas_a_cuenta GROUP BY CONCAT(`es_entregas_a_cuenta`.`id`);", AppGlobals.AppData.gg_cnLanneRix)
-            AppGlobals.AppData.gg_ad.Fill(ds, "es_entregas_a_cuenta")
+            AppGlobals.AppData.gg_ad.Fill(ds, "cmb")
             For Each oRow In ds.Tables("cmb").Rows
                 oRow("texto") = oRow("texto").ToString
             Next
