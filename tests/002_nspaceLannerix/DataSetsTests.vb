@@ -23,6 +23,18 @@ Public Class DataSetsTests
     End Sub
 
     <Fact>
+    Public Sub AQuoteHoldsMoreThanOneDetailLine()
+        Dim lines As New dsListadoPresupuestos.lineas_detalleDataTable()
+        For id = 1 To 2
+            Dim line = lines.NewRow()
+            line("id") = id
+            line("id_presupuesto") = 7
+            lines.Rows.Add(line)
+        Next
+        Assert.Equal(2, lines.Rows.Count)
+    End Sub
+
+    <Fact>
     Public Sub CompanyRowReadsBackItsTaxIdAndPostcode()
         Dim companies As New dsListadoPresupuestos.empresaDataTable()
 

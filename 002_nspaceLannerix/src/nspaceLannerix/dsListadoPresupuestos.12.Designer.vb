@@ -474,7 +474,7 @@ Partial Public Class dsListadoPresupuestos
             Me.firstColumn.AllowDBNull = false
             Me.firstColumn.Unique = true
             Me.detailColumn12.AllowDBNull = false
-            Me.detailColumn12.Unique = true
+            Me.detailColumn12.Unique = false
             Me.Namespace = "http://www.tempuri.org/dsListadoPresupuestos.xsd"
         End Sub
         
