@@ -153,17 +153,24 @@ Partial Public Class frmAgregarCliente
                 ' Every selected field yields exactly one column, so this loop writes as many
                 ' cells as there are headers.
                 For i As Integer = 0 To ds_Fuente.Tables("clientes").Columns.Count - 1
-                    cadena &= "<td>" & elRegistro(i) & "</td>"
+                    cadena &= "<td>" & System.Net.WebUtility.HtmlEncode("" & elRegistro(i)) & "</td>"
                 Next
                 cadena += "</tr>"
             Next
 
             cadena += "</table></html>"
 
-            Dim v_Listado As New frmVisorListadoClientes
-            v_Listado.ListingBrowser.DocumentText = cadena
-            v_Listado.ListingBrowser.ShowPrintPreviewDialog()
-            v_Listado.ShowDialog()
+            Using v_Listado As New frmVisorListadoClientes
+                Dim vistaPreviaMostrada As Boolean = False
+                AddHandler v_Listado.ListingBrowser.DocumentCompleted,
+                    Sub(s As Object, ev As WebBrowserDocumentCompletedEventArgs)
+                        If vistaPreviaMostrada Then Exit Sub
+                        vistaPreviaMostrada = True
+                        v_Listado.ListingBrowser.ShowPrintPreviewDialog()
+                    End Sub
+                v_Listado.ListingBrowser.DocumentText = cadena
+                v_Listado.ShowDialog()
+            End Using
 
         Catch ex As Exception
             ' Errors are only written to the log file, and the user gets no message.
