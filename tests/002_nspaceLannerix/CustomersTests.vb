@@ -211,6 +211,15 @@ Public Class CustomersTests
     End Sub
 
     <Fact>
+    Public Sub CustomersListShowsHowManyThereAre()
+        Run("INSERT INTO CLIENTES (cod_cli, nom_cli) VALUES ('C1', 'Ana');")
+        Using frm As New frmAgregarCliente
+            frm.Show()
+            Assert.EndsWith("(1)", Find(Of Label)(frm, "StatusLabel").Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CustomersExportToExcelAndClosingQuitsIt()
         Run("INSERT INTO CliPresClientes (cli_cod, cli_dna) VALUES ('C1', 'Ana');" & vbLf & "INSERT INTO CliPresClientes (cli_cod, cli_dna) VALUES ('C2', 'Zoe');")
         Dim csv = Path.Combine(Path.GetTempPath(), "Criterios.csv")

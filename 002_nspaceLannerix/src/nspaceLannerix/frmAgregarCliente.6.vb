@@ -237,9 +237,11 @@ Partial Public Class frmAgregarCliente
             ' The selection runs after the sort, so Index refers to the sorted order.
             If selectCode.Trim.Length > 0 Then
                 ' FindItemWithText selects the first item whose text or any subitem starts with
-                ' selectCode. When nothing matches, it returns Nothing, and reading .Index then
-                ' throws into the Catch.
-                ClientList.Items(ClientList.FindItemWithText(selectCode).Index).Selected = True
+                ' selectCode. When nothing matches, it returns Nothing, and no item is selected.
+                Dim match As ListViewItem = ClientList.FindItemWithText(selectCode)
+                If match IsNot Nothing Then
+                    ClientList.Items(match.Index).Selected = True
+                End If
             End If
 
             StatusLabel.Text = traducir("--Todos los Clientes--") + " (" + CStr(ds.Tables("clientes").Rows.Count) + ")"
