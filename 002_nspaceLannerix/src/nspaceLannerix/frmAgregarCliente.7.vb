@@ -205,9 +205,9 @@ Partial Public Class frmAgregarCliente
                     lvi.SubItems.Add(p1)
                     lvi.SubItems.Add(p2)
                     lvi.SubItems.Add(p3)
-                    lvi.EnsureVisible()
                     ClientList.Items.Add(lvi)
-                    ClientList.Items(ClientList.FindItemWithText(p1).Index).Selected = True
+                    lvi.EnsureVisible()
+                    lvi.Selected = True
                 End If
             End If
             ' This is also reached when the user declines adding a new client, so that answer
@@ -266,6 +266,7 @@ Partial Public Class frmAgregarCliente
                 gg_cm.Transaction = trans
                 gg_cm.ExecuteNonQuery()
                 trans.Commit()
+                trans = Nothing
                 ' The list is rebuilt from the database after the commit, so indexes from before
                 ' the delete refer to a list one item shorter.
                 LoadCustomers(False, SqlTexts.GetText(741581131))
@@ -296,7 +297,7 @@ Partial Public Class frmAgregarCliente
                     ClientList.Items(indice - 1).Selected = True
                 End If
             Catch ex As Exception
-                    trans.Rollback()
+                    If trans IsNot Nothing Then trans.Rollback()
                     escribirFicheroLog(MessageTexts.GetText(741581121) & ex.TargetSite.Name & LabelTexts.GetText(741581163) & ex.ToString)
             End Try
         End If 'end if return value si
