@@ -26,11 +26,11 @@ Partial Public Class frmAgregarCliente
                 RemoveHandler StateCombo.SelectedIndexChanged, AddressOf RefreshDependentComboBoxes
                 RemoveHandler CityCombo.SelectedIndexChanged, AddressOf RefreshDependentComboBoxes
                 'Borrar validaciones existentes
-                Validator.SetError(CodeTextBox, My.Resources.str_codPostIncorrec)
-                Validator.SetError(EmailTextBox, My.Resources.str_obligRelleno)
-                Validator.SetError(SearchInput, My.Resources.str_obligRelleno)
-                Validator.SetError(PhoneInput, My.Resources.str_obligRelleno)
-                Validator.SetError(RemarksTextBox, My.Resources.str_provNoCorresp)
+                Validator.SetError(CodeTextBox, My.Resources.str_cadenaVacia)
+                Validator.SetError(EmailTextBox, My.Resources.str_cadenaVacia)
+                Validator.SetError(SearchInput, My.Resources.str_cadenaVacia)
+                Validator.SetError(PhoneInput, My.Resources.str_cadenaVacia)
+                Validator.SetError(RemarksTextBox, My.Resources.str_cadenaVacia)
                 'Actualizar ID cliente antes de limpiar
                 gg_id_cliente = getMaxID(My.Resources.str_tclien, My.Resources.str_id_cliente, gg_cnLanneRix)
                 'Limpia y Establece valor inicial de los controles
@@ -178,9 +178,9 @@ Partial Public Class frmAgregarCliente
                 gg_ad.Fill(dsProvinLocali, My.Resources.str_tlocal)
                 'Actualiza el valor del combo tras Aceptar
                 If dsProvinLocali.Tables(My.Resources.str_tlocal).Rows.Count > 0 Then
-                    CountryCombo.DataSource = dsProvinLocali.Tables(My.Resources.str_ttreeLocal).DefaultView
+                    CountryCombo.DataSource = dsProvinLocali.Tables(My.Resources.str_tlocal).DefaultView
                     CountryCombo.ValueMember = dsProvinLocali.Tables(My.Resources.str_tlocal).Columns(0).ToString
-                    CountryCombo.DisplayMember = dsProvinLocali.Tables(My.Resources.str_ttreeLocal).Columns(1).ToString
+                    CountryCombo.DisplayMember = dsProvinLocali.Tables(My.Resources.str_tlocal).Columns(1).ToString
                     CountryCombo.Text = dsProvinLocali.Tables(My.Resources.str_tlocal).Rows(0).Item(1)
                 End If
                 'Siempre se inserta una localidad y, en la posición, siguiente a la del usuario, pero si es la primera selecciona la primera
@@ -247,7 +247,7 @@ Partial Public Class frmAgregarCliente
                     drProv2.Item(My.Resources.str_nombre) = My.Resources.coma + traducir(My.Resources.str_pleaseSelect) & ")"
                     dsProvinLocali2.Tables(My.Resources.str_tlocal).Rows.Add(drProv2)
 
-                    gg_ad = New OleDbDataAdapter(My.Resources.str_getAllLocalidades & frmLocali.g_id_provincia & My.Resources.parentesis, gg_cnLanneRix)
+                    gg_ad = New OleDbDataAdapter(My.Resources.str_getAllLocalidades & frmLocali.g_id_provincia & My.Resources.comillaRParentesis, gg_cnLanneRix)
                     gg_ad.Fill(dsProvinLocali2, My.Resources.str_tlocal)
                     'Actualiza el valor del combo tras Aceptar
                     If dsProvinLocali2.Tables(My.Resources.str_tlocal).Rows.Count > 0 Then
@@ -317,9 +317,9 @@ Partial Public Class frmAgregarCliente
             gg_ad.Fill(dsProvinLocali, My.Resources.str_tlocal)
             'Actualiza el valor del combo tras Aceptar
             If dsProvinLocali.Tables(My.Resources.str_ttreeProv).Rows.Count > 0 Then
-                StateCombo.DataSource = dsProvinLocali.Tables(My.Resources.str_telemdep).DefaultView
+                StateCombo.DataSource = dsProvinLocali.Tables(My.Resources.str_ttreeProv).DefaultView
                 StateCombo.ValueMember = dsProvinLocali.Tables(My.Resources.str_ttreeProv).Columns(0).ToString
-                StateCombo.DisplayMember = dsProvinLocali.Tables(My.Resources.str_tlocal).Columns(1).ToString
+                StateCombo.DisplayMember = dsProvinLocali.Tables(My.Resources.str_ttreeProv).Columns(1).ToString
                 StateCombo.Text = dsProvinLocali.Tables(My.Resources.str_ttreeProv).Rows(0).Item(1)
             End If
             'Mantiene el valor del combo normalmente porque en ambo estará primera posición para cuando hay que insertar
@@ -401,10 +401,10 @@ Partial Public Class frmAgregarCliente
             dtFEnvio.Columns.Add(New DataColumn(My.Resources.str_nombre))
             formaEnvioTable.Tables.Add(dtFEnvio)
             'La primera línea tiene que ser la seleccione
-            Dim drEA As DataRow = formaEnvioTable.Tables(My.Resources.str_tfenvio).NewRow()
+            Dim drEA As DataRow = formaEnvioTable.Tables(My.Resources.str_testadoCliente).NewRow()
             drEA.Item(My.Resources.str_id_fenvio) = My.Resources.cero
             drEA.Item(My.Resources.str_nombre) = My.Resources.coma + traducir(My.Resources.str_pleaseSelect) & ")"
-            formaEnvioTable.Tables(My.Resources.str_nombre).Rows.Add(drEA)
+            formaEnvioTable.Tables(My.Resources.str_testadoCliente).Rows.Add(drEA)
             gg_ad = New OleDbDataAdapter(My.Resources.str_listadoFEnvio, gg_cnLanneRix)
             gg_ad.Fill(formaEnvioTable, My.Resources.str_testadoCliente)
             'Traducir los nombres de las formas de envio
@@ -415,17 +415,17 @@ Partial Public Class frmAgregarCliente
             Next
             'Rellenar Combo
             If formaEnvioTable.Tables(My.Resources.str_testadoCliente).Rows.Count > 0 Then
-                TypeCombo.DataSource = formaEnvioTable.Tables(My.Resources.str_FEnvio).DefaultView
+                TypeCombo.DataSource = formaEnvioTable.Tables(My.Resources.str_testadoCliente).DefaultView
                 TypeCombo.ValueMember = formaEnvioTable.Tables(My.Resources.str_testadoCliente).Columns(0).ToString
-                TypeCombo.DisplayMember = formaEnvioTable.Tables(My.Resources.str_FPago).Columns(1).ToString
-                TypeCombo.Text = formaEnvioTable.Tables(My.Resources.str_id_fpago).Rows(0).Item(1)
+                TypeCombo.DisplayMember = formaEnvioTable.Tables(My.Resources.str_testadoCliente).Columns(1).ToString
+                TypeCombo.Text = formaEnvioTable.Tables(My.Resources.str_testadoCliente).Rows(0).Item(1)
             End If
             'Cargar combos asociados a la forma de envio
             gg_ad = New OleDbDataAdapter(My.Resources.str_faEnvioPorCliente & gg_id_cliente, gg_cnLanneRix)
             ' Only the first stored shipping method of gg_id_cliente is selected, and only when
             ' the client has one.
             gg_ad.Fill(formaEnvioTable, My.Resources.str_tfactu)
-            If formaEnvioTable.Tables(My.Resources.str_faenvio).Rows.Count > 0 Then
+            If formaEnvioTable.Tables(My.Resources.str_tfactu).Rows.Count > 0 Then
                 TypeCombo.SelectedValue = formaEnvioTable.Tables(My.Resources.str_tfactu).Rows(0).Item(My.Resources.str_idfenvio).ToString
             End If
             ' Cancel puts back the index saved before the dialog, undoing the selection made by
