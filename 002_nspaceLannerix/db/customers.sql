@@ -32,8 +32,8 @@ CREATE TABLE IF NOT EXISTS Poblaciones (Id INTEGER PRIMARY KEY, Descripcion TEXT
 CREATE TABLE IF NOT EXISTS EMPRESA (Id INTEGER PRIMARY KEY, Nombre TEXT, CIF TEXT, Localidad TEXT, Cp TEXT, TelefonoEmpresa TEXT,
   TelefonoPedidos TEXT, Provincia TEXT, Poblacion TEXT, EmailEmpresa TEXT, EmailPedidos TEXT, Web TEXT, Logo BLOB);
 -- Salespeople's sign-ups, users (Admin marks the administrators) and their products.
--- ComercialesAltas: the salespeople signed up, a view of COMERCIALES (the form takes new ids from it
--- and deletes through it before it deletes from COMERCIALES).
+-- ComercialesAltas: the salespeople signed up, a view of COMERCIALES (the form suggests the next code
+-- from it and deletes through it before it deletes from COMERCIALES).
 CREATE VIEW IF NOT EXISTS ComercialesAltas AS SELECT * FROM COMERCIALES;
 CREATE TRIGGER IF NOT EXISTS ComercialesAltasDelete INSTEAD OF DELETE ON ComercialesAltas
   BEGIN DELETE FROM COMERCIALES WHERE idComercial = OLD.idComercial; END;

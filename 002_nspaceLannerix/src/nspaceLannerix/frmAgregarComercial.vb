@@ -235,9 +235,8 @@ Public Class frmAgregarComercial
                     Dim Codigo As String = PhoneTextBox.Text
                     Dim Nombre As String = MobilePhoneTextBox.Text
                     Dim Email As String = EmailTextBox.Text
-                    ' The new id is taken from ComercialesAltas, the same table getNextCodigo
-                    ' reads and Eliminar deletes from.
-                    SharedState.gg_id_comercial = DataLayer.DL_General.getMaxID("ComercialesAltas", "idComercial", SharedState.gg_cnLanneRix)
+                    ' The new id is taken from Comerciales, the same table the row is inserted into.
+                    SharedState.gg_id_comercial = DataLayer.DL_General.getMaxID("Comerciales", "idComercial", SharedState.gg_cnLanneRix)
                     '
                     ' Insertamos el elemento
                     '
@@ -333,7 +332,7 @@ Public Class frmAgregarComercial
                     MerchantsListView.Items(indice - 1).Selected = True
                 End If
             Catch excepc As Exception
-                trans.Rollback()
+                If trans IsNot Nothing Then trans.Rollback()
                 DataLayer.DL_General.escribirFicheroLog("frmAgregarComercial.Eliminar " & excepc.TargetSite.Name & ":" & excepc.ToString)
             End Try
         End If
@@ -359,6 +358,7 @@ Public Class frmAgregarComercial
             DataLayer.DL_General.desbloquearRegistro("Comerciales")
             AddHandler MerchantsListView.SelectedIndexChanged, AddressOf ltwComerciales_SelectedIndexChanged
             CodeTextBox.Text = getNextCodigo()
+            cambiosRealizados = False
             NameTextBox.Focus()
 
         Catch excepc As Exception
@@ -383,7 +383,7 @@ Public Class frmAgregarComercial
             cmdReadCodigo = SharedState.gg_cnLanneRix.CreateCommand
             cmdReadCodigo.CommandText = "SELECT idComercial " &
                                         "FROM ComercialesAltas " &
-                                        "ORDER BY idComercial"
+                                        "ORDER BY idComercial DESC"
 
             ' ExecuteScalar returns only the first column of the first row of this ordered result.
             UltimoCodigo = cmdReadCodigo.ExecuteScalar
@@ -547,11 +547,13 @@ Public Class frmAgregarComercial
                 If filasReg.Length = 0 Then    'No existe
                     'Si no existe, no debería ser posible, a menos que el usuario lo esté modificando desde fuera
                     DataLayer.DL_General.Msg("El Comercial seleccionado no existe", "Ha ocurrido un error", DataLayer.DL_General.botones.OKOnly, DataLayer.DL_General.iconos.Exclamacion, DataLayer.DL_General.tipoMsg.msgGeneral, "", 0, True)
+                    MerchantsListView.Items.Clear()
                     For Each dr In dsComer.Tables("Comerciales").Rows
                         lvi = New ListViewItem()
                         lvi.Text = dr("idComercial")
                         lvi.SubItems.Add(dr("Telefono"))
                         lvi.SubItems.Add(dr("Apellidos"))
+                        lvi.SubItems.Add(dr("Email"))
                         MerchantsListView.Items.Add(lvi)
                     Next
                     Exit Sub
