@@ -189,6 +189,21 @@ Public Class CustomersTests
     End Sub
 
     <Fact>
+    Public Sub ATownIsRenamedWithNoInsertBeforeIt()
+        Run("INSERT INTO tblProvincias VALUES (1, 'Teruel');" & vbLf & "INSERT INTO tblPoblaciones VALUES (5, 'Alcañiz', 1);")
+        Using frm As New frmAgregarLocalidad
+            frm.g_indice_provincia = 1
+            frm.Show()
+            Find(Of ListBox)(frm, "ltbLocalidades").SelectedIndex = -1
+            Find(Of ListBox)(frm, "ltbLocalidades").SelectedIndex = 0
+            Find(Of TextBox)(frm, "txtLocalidad").Text = "Calanda"
+            [Call](frm, "GuardarRecord")
+            Assert.Equal("Calanda", Scalar("SELECT poblacionNombre FROM tblPoblaciones WHERE PoblacionID = 5"))
+            [Call](frm, "NuevoFrmLocalidad") ' F5: the last name is Shared and would turn the next opening's insert into a rename
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CustomersAreListedByNameAndAnEmptyNameIsRefused()
         Run("INSERT INTO CLIENTES (cod_cli, nom_cli, prov_cli, loc_cli) VALUES ('C2', 'Zoe', 'Teruel', 'Alcañiz');" & vbLf &
             "INSERT INTO CLIENTES (cod_cli, nom_cli, prov_cli, loc_cli) VALUES ('C1', 'Ana', 'Huesca', 'Jaca');")

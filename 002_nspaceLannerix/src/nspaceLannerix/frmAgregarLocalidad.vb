@@ -10,7 +10,7 @@ Public Class frmAgregarLocalidad
     Friend Shared _localityData As New DataSet
     Friend Shared _lastText As String = New [String]("".ToCharArray())
     ''' <summary>
-    ''' Set only by a confirmed delete in this class; the class never clears it.
+    ''' Set by a confirmed delete in this class; cleared each time the form loads.
     ''' </summary>
     Friend Shared _hasDeletions As Boolean = False
     Friend Shared _defaultValue As String = ""
@@ -83,6 +83,7 @@ Public Class frmAgregarLocalidad
     Private Sub FrmLocalidades_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             traducir(Me)
+            _hasDeletions = False
             cmbProvincias()
             Me.txtLocalidad.Focus()
             mstrOrigen = "NOKCLOSEFORM"
@@ -162,9 +163,14 @@ Public Class frmAgregarLocalidad
                 If _lastText <> _kgLiteralesGlobales.iLiteralVacio Then
                     intCodigo = CInt(CType(ltbLocalidades.SelectedItem, System.Data.DataRowView).Row.Item(0))
                     ' Rows.Find needs PrimaryKey set on the table.
+                    Dim pkLocalidades(0) As DataColumn
+                    pkLocalidades(0) = _localityData.Tables(_kgLiteralesGlobales.iTableLocalidades).Columns(_kgLiteralesGlobales.iCadenaId)
+                    _localityData.Tables(_kgLiteralesGlobales.iTableLocalidades).PrimaryKey = pkLocalidades
                     _localityData.Tables(_kgLiteralesGlobales.iTableLocalidades).Rows.Find(intCodigo)(_kgLiteralesGlobales.iCadenaNombre) = Me.txtLocalidad.Text
                     gg_adLocalidades.Update(_localityData, _kgLiteralesGlobales.iTableLocalidadesSafeName)
-                    ltbLocalidades.Sorted = True
+                    If ltbLocalidades.DataSource Is Nothing Then
+                        ltbLocalidades.Sorted = True
+                    End If
                     ' Selection follows the entry by its text. With no match, FindStringExact
                     ' gives -1 and the selection is cleared.
                     intPosicion = ltbLocalidades.FindStringExact(txtLocalidad.Text)

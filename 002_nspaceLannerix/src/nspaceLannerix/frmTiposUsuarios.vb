@@ -251,7 +251,9 @@ Public Class frmTiposUsuarios
                     UserTypesDataSet.Tables(txtTiposusTabla.Text).Rows.Find(iIDTipo).Item(txtRestText.Text) = txtTipoUsuario.Text
                     gg_adTiposUsuario.Update(UserTypesDataSet, cadena_tablaTiposUsuariosCopy)
 
-                    ltbTiposUsuarios.Sorted = True
+                    If ltbTiposUsuarios.DataSource Is Nothing Then
+                        ltbTiposUsuarios.Sorted = True
+                    End If
                     ' Sorting can move the renamed item. FindStringExact returns -1 when the name
                     ' is not found, and assigning -1 clears the selection.
                     posicionFind = ltbTiposUsuarios.FindStringExact(txtTipoUsuario.Text)
