@@ -354,6 +354,24 @@ Public Class CustomersTests
     End Sub
 
     <Fact>
+    Public Sub APromotionIsSavedStraightAfterOpeningAndTheSelectedOneIsEdited()
+        Using frm As New frmAgregarPromocion
+            frm.Show()
+            Dim name = Find(Of TextBox)(frm, "DescriptionTextBox")
+            name.Text = "Verano"
+            Find(Of TextBox)(frm, "DiscountTextBox").Text = "10"
+            [Call](frm, "ejecutarAccion")
+            Assert.Equal(1L, Scalar("SELECT COUNT(*) FROM Promociones WHERE Descripcion = 'Verano'"))
+
+            Find(Of ListView)(frm, "PromotionListView").Items(0).Selected = True
+            name.Text = "Otoño"
+            [Call](frm, "ejecutarAccion")
+            Assert.Equal("Otoño", Scalar("SELECT Descripcion FROM Promociones"))
+            Assert.Equal(1L, Scalar("SELECT COUNT(*) FROM Promociones"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CompanyDataAndLogoAreSavedAndReadBack()
         Run("INSERT INTO Provincias (id, Descripcion) VALUES (44, 'Teruel');" & vbLf & "INSERT INTO Poblaciones (Id, Descripcion, Provincia) VALUES (7, 'Alcañiz', 44);")
         Using frm As New frmDatosEmpresa

@@ -76,7 +76,7 @@ Public Class frmAgregarPromocion
             DescriptionTextBox.Focus()
             DescriptionTextBox.Text = "0"
             DiscountTextBox.Text = "0"
-            EditState = "No hay acción seleccionada"
+            EditState = ""
             accionCierre = "salir"
         Catch ex As Exception
             DataLayer.DL_General.escribirFicheroLog("frmEntregaCta_Load" & ex.TargetSite.Name & " - Error-> " & ex.ToString())
@@ -84,8 +84,7 @@ Public Class frmAgregarPromocion
     End Sub
 
     ''' <summary>
-    ''' Reloads promotions into the shared DataSet and rebuilds the list in ID_PROMOCIONES order,
-    ''' which loadData relies on when it indexes rows by list position.
+    ''' Reloads promotions into the shared DataSet and rebuilds the list in ID_PROMOCIONES order.
     ''' </summary>
     Private Sub dataLoad()
         Try
@@ -162,7 +161,8 @@ Public Class frmAgregarPromocion
                     For Each rows As DataRow In DataSet.Tables("Promociones").Rows
                         Dim elemento As New ListViewItem
                         elemento.Text = rows("DESCRIPCION")
-                        elemento.SubItems.Add(rows("DTO"))
+                        elemento.SubItems.Add(DataLayer.DL_General.soloEnteros(rows("DTO")))
+                        elemento.SubItems.Add(DataLayer.DL_General.soloEnteros(rows("IMPORTE")))
                         elemento.Tag = rows("ID_PROMOCIONES")
                         PromotionListView.Items.Add(elemento)
                     Next
@@ -177,14 +177,13 @@ Public Class frmAgregarPromocion
                     Exit Sub
 
                 Else
-                    ' The list index is used as the row index; this holds only while both come
-                    ' from the same ORDER BY ID_PROMOCIONES query with no rows added or removed in
-                    ' between.
-                    DescriptionTextBox.Text = DataSet.Tables("Promociones").Rows(selectedid)("Descripcion").ToString
-                    DiscountTextBox.Text = DataLayer.DL_General.soloEnteros(DataSet.Tables("Promociones").Rows(selectedid)("DTO").ToString)
-                    AmountTextBox.Text = DataLayer.DL_General.soloEnteros(DataSet.Tables("Promociones").Rows(selectedid)("IMPORTE").ToString)
-                    ' A DBNull FK_Promociones gives "", which leaves the form in insert mode.
-                    EditState = DataSet.Tables("Promociones").Rows(selectedid)("FK_Promociones").ToString
+                    ' The row matched by ID above is shown, so the list and the table may differ
+                    ' in order.
+                    DescriptionTextBox.Text = row(0)("Descripcion").ToString
+                    DiscountTextBox.Text = DataLayer.DL_General.soloEnteros(row(0)("DTO").ToString)
+                    AmountTextBox.Text = DataLayer.DL_General.soloEnteros(row(0)("IMPORTE").ToString)
+                    ' The selected ID puts the form in edit mode.
+                    EditState = row(0)("ID_PROMOCIONES").ToString
                 End If
             Else
                 PromotionListView.Items.Clear()
@@ -327,7 +326,7 @@ Public Class frmAgregarPromocion
             Else
                 ' Single quotes are doubled for the filter expression, so O'Neil becomes
                 ' 'O''Neil'. The check only sees rows loaded by the last dataLoad.
-                Dim row() As DataRow = DataSet.Tables("Promociones").Select("NOMBRE='" & DescriptionTextBox.Text.Replace("'", "''") & "'")
+                Dim row() As DataRow = DataSet.Tables("Promociones").Select("DESCRIPCION='" & DescriptionTextBox.Text.Replace("'", "''") & "'")
                 If row.Length > 0 Then
                     DataLayer.DL_General.Msg("La promoción ya existe", "Atención!", DataLayer.DL_General.botones.OKOnly, DataLayer.DL_General.iconos.Exclamacion, DataLayer.DL_General.tipoMsg.msgGeneral, "", 0, True)
                     DescriptionTextBox.Focus()
