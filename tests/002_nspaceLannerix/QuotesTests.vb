@@ -83,6 +83,17 @@ Public Class QuotesTests
     End Sub
 
     <Fact>
+    Public Sub SearchListsTheSalespeopleWhoseNameStartsWithTheTypedText()
+        Run("INSERT INTO t_comerciales VALUES (1, 'Luis');" & vbLf & "INSERT INTO t_comerciales VALUES (2, 'Ana');")
+        AppData.gg_busca_por = "comercial"
+        AppData.gg_busca_nombre = "An"
+        Using frm As New frmBuscar
+            frm.Show()
+            Assert.Equal({"Ana"}, Find(Of ListView)(frm, "lstListado").Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PaymentAmountTakesDigitsAndOneDecimalSeparatorUnlessOnlyWholeAmounts()
         Dim line As New LineaEntregaCuenta
         Dim box = Find(Of TextBox)(line, "txtLineaImporte")

@@ -32,7 +32,7 @@ Public Class frmBuscar
                     gg_ad = New OleDb.OleDbDataAdapter(sSQL, gg_cnLanneRix)
                     ' OLE DB binds "?" marks by position, so the "@nombre" name is not used for
                     ' matching. Parameters must be added in the same order as the marks.
-                    If gg_busca_nombre <> "" Then gg_ad.SelectCommand.Parameters.AddWithValue("@nombre", gg_busca_nombre & "*")
+                    If gg_busca_nombre <> "" Then gg_ad.SelectCommand.Parameters.AddWithValue("@nombre", gg_busca_nombre & "%")
                     Dim ds As New DataSet
 
                     gg_ad.Fill(ds, "t_comerciales")
@@ -68,7 +68,7 @@ Public Class frmBuscar
                     sSQL = sSQL & " ORDER BY nombre"
 
                     gg_ad = New OleDb.OleDbDataAdapter(sSQL, gg_cnLanneRix)
-                    If gg_busca_nombre <> "" Then gg_ad.SelectCommand.Parameters.AddWithValue("@nombre", gg_busca_nombre & "*")
+                    If gg_busca_nombre <> "" Then gg_ad.SelectCommand.Parameters.AddWithValue("@nombre", gg_busca_nombre & "%")
                     Dim ds As New DataSet
                     gg_ad.Fill(ds, "t_poblaciones")
 
@@ -101,7 +101,7 @@ Public Class frmBuscar
                     sSQL = sSQL & " ORDER BY nombre"
 
                     gg_ad = New OleDb.OleDbDataAdapter(sSQL, gg_cnLanneRix)
-                    If gg_busca_nombre <> "" Then gg_ad.SelectCommand.Parameters.AddWithValue("@nombre", gg_busca_nombre & "*")
+                    If gg_busca_nombre <> "" Then gg_ad.SelectCommand.Parameters.AddWithValue("@nombre", gg_busca_nombre & "%")
                     Dim ds As New DataSet
                     gg_ad.Fill(ds, "t_prescriptores")
 
@@ -135,7 +135,7 @@ Public Class frmBuscar
                     sSQL = sSQL & " ORDER BY nombre"
 
                     gg_ad = New OleDb.OleDbDataAdapter(sSQL, gg_cnLanneRix)
-                    If gg_busca_nombre <> "" Then gg_ad.SelectCommand.Parameters.AddWithValue("@nombre", gg_busca_nombre & "*")
+                    If gg_busca_nombre <> "" Then gg_ad.SelectCommand.Parameters.AddWithValue("@nombre", gg_busca_nombre & "%")
                     Dim ds As New DataSet
                     gg_ad.Fill(ds, "t_clientes")
 
