@@ -110,7 +110,7 @@ Public Class frmBuscarRefCatalogos
                 End If
             Next Dr
         Else
-            For Each Dr As DataRow In dtDataSet.Tables("Palets").Rows
+            For Each Dr As DataRow In dtDataSet.Tables("Referencias").Rows
                 'Pasaremos el cursor "caja" de fila, por cada fila...
                 'y con cada uno de estos podemos tener acceso a las columnas por su nombre de campo.
                 If CType(Me.Owner, frmCatalogosSimple).g_hash_entidades.ContainsKey(CStr(Dr.Item(1)) & "," & CStr(Dr.Item(2)) & "," & CStr(Dr.Item("fecha_caducidad"))) Then
