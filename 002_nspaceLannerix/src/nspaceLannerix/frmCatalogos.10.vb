@@ -48,7 +48,7 @@ Partial Public Class frmCatalogos
                 ' A finish with zero or one option row counts as having no options.
                 If rowo_tmp.Length <= 1 Then bl_No_Tiene_Opciones = True
 
-                If g_posiciones.Trim.Length > 0 And cont_acabados <= array_posiciones.Length Then
+                If g_posiciones.Trim.Length > 0 And cont_acabados < array_posiciones.Length Then
                     ' primero compruebo si no lo he insertado ya, caso en el que no hace falta comprobar si hay que ponerlo, ya que esta el primero insertado 
                     Dim rows() As DataRow = dt_acabados.Select("indice_grupo_bloque = " & rs_datos.Item("indice_grupo_bloque") & "")
                     If rows.Length = 0 Then
@@ -89,7 +89,7 @@ Partial Public Class frmCatalogos
                 panel.m_ide_opcion = CInt(r_acabados.Item("idade_acabados_element_Asig"))
 
                 If (array_posiciones.Length > 0) Then
-                    If (g_posiciones.Trim.Length > 0) Then
+                    If (g_posiciones.Trim.Length > 0 AndAlso cont_load_acabados < array_posiciones.Length) Then
                         ' The position entry is taken by the same ordinal as the panel, so
                         ' array_posiciones must stay in step with the rows of dt_acabados.
                         panel.m_indice = array_posiciones(cont_load_acabados).Split("|")(0)
@@ -120,7 +120,7 @@ Partial Public Class frmCatalogos
 
 
                 ' TIPO ACABADO
-                If r_acabados.Item("tipo_acabado") Is Nothing Then
+                If IsDBNull(r_acabados.Item("tipo_acabado")) Then
                     If p_fila.Item("tipo_elemento").ToString = "AC" Then
                         ' por defecto se pone el icono de sin imagen a false 
                         img = CType(LargeImages.Images.Item(1), Bitmap)
@@ -129,8 +129,8 @@ Partial Public Class frmCatalogos
                         img = CType(LargeImages.Images.Item(0), Bitmap)
                     End If
                 Else
-                    Dim img_array As Byte()
-                    img_array = descomprimir(CType(r_acabados.Item("imagen_comprimida"), Byte()))
+                    Dim img_array As Byte() = Nothing
+                    If Not IsDBNull(r_acabados.Item("imagen_comprimida")) Then img_array = descomprimir(CType(r_acabados.Item("imagen_comprimida"), Byte()))
                     ' If decompression gives Nothing, the uncompressed image column is used
                     ' instead.
                     If img_array Is Nothing Then img_array = CType(r_acabados.Item("imagen"), Byte())
@@ -235,7 +235,7 @@ Partial Public Class frmCatalogos
             Next
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
