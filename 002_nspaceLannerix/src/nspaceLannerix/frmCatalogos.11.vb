@@ -68,8 +68,8 @@ Partial Public Class frmCatalogos
                         If UseGrouping = True Then
                             Dim rows_ref_resol() As DataRow = _catalogDataSet.Tables("diseños_tipo").Select("ide_diseño = " & f("des_res_orig"))
                             If rows_ref_resol.Length > 0 Then
-                                If lista_id_elemento.ContainsKey(rows_ref_resol(0)("ide_elemento")) Then
-                                    lista_id_elemento(rows_ref_resol(0)("ide_diseno")) = lista_id_elemento(rows_ref_resol(0)("ide_diseno")) & "," & f("ide_diseno")
+                                If lista_id_elemento.ContainsKey(rows_ref_resol(0)("referencia_diseno")) Then
+                                    lista_id_elemento(rows_ref_resol(0)("referencia_diseno")) = lista_id_elemento(rows_ref_resol(0)("referencia_diseno")) & "|" & f("ide_elemento")
                                 Else
                                     lista_id_elemento.Add(rows_ref_resol(0)("referencia_diseno"), f("ide_elemento"))
                                 End If
@@ -118,7 +118,7 @@ Partial Public Class frmCatalogos
                             End If
 
                         End If
-                        des_ref_resol = f("des_elemento")
+                        des_ref_resol = f("desc_elemento")
                         des_res_orig = des_ref_resol.Trim + " - " + str_descripcion_grupo.Trim
 
                         Dim pa_preaca As New PanelAcabadoSel
@@ -137,11 +137,11 @@ Partial Public Class frmCatalogos
                         pa_preaca.lblAcabado.Text = str_descripcion_grupo
 
                         pa_preaca.m_ide_acabado = f("ide_elemento")
-                        pa_preaca.m_tipo_acabado = f("tipo_resolucion")
+                        pa_preaca.m_tipo_acabado = f("res_orig")
                         pa_preaca.m_posicion = 0
                         pa_preaca.m_ide_opcion = des_resolucion
                         pa_preaca.m_posicion_opcion = pos_opcion
-                        pa_preaca.m_acabado_style = f("tipo_resolucion") & f("des_elemento")
+                        pa_preaca.m_acabado_style = f("res_orig") & f("desc_elemento")
 
                         pa_preaca.m_indice_mueble = cantidad_resol
 
@@ -180,10 +180,10 @@ Partial Public Class frmCatalogos
                         ' and row 1 the ide_res, one column per finish.
                         ReDim Preserve m_impres_Codes(1, id_das)
                         des_resolucion_aux = des_resolucion_aux + CStr(pos_opcion) + "|"
-                        lista_estilos_aux.Add(f("des_res") & f("des_elemento"))
+                        lista_estilos_aux.Add(f("res_orig") & f("desc_elemento"))
 
                         m_impres_Codes(0, id_das) = f("ide_elemento")
-                        m_impres_Codes(1, id_das) = f("ide_res")
+                        m_impres_Codes(1, id_das) = f("des_res_orig")
                         cantidad_resol = cantidad_resol + 1
                         id_das = id_das + 1
 
