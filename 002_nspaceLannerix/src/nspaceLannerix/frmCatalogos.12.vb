@@ -89,6 +89,8 @@ Partial Public Class frmCatalogos
                     Dim ide_opcion As Integer = 0
                     Dim var_cod_ref As Integer = 0
                     Dim es_multi As Boolean = False
+                    img = Nothing
+                    c_referencia = "?"
 
 
                     Dim rowp_tab2() As DataRow
@@ -311,7 +313,7 @@ Partial Public Class frmCatalogos
 
 
         Catch excp As Exception
-
+            DL_General.escribirFicheroLog("CARGA DESPIECE " & excp.ToString)
         End Try
     End Sub
 
@@ -349,6 +351,9 @@ Partial Public Class frmCatalogos
                 num_variables = False
             End If
 
+            Do While GetCatalogFlowPanel.Controls.Count > 0
+                GetCatalogFlowPanel.Controls(0).Dispose()
+            Loop
             GetCatalogFlowPanel.Controls.Clear()
             GetCatalogFlowPanel.Refresh()
             ListPanel.Visible = True

@@ -181,6 +181,9 @@ Partial Public Class frmCatalogos
     Private Sub LoadFinishOptions(sender As Object, e As EventArgs)
         Try
             Dim conta As Integer = 0
+            Do While GetCatalogFlowPanel.Controls.Count > 0
+                GetCatalogFlowPanel.Controls(0).Dispose()
+            Loop
             GetCatalogFlowPanel.Controls.Clear()
 
             Dim p_panelAcabadoSel As PanelAcabadoSel = CType(sender, Control).Parent
