@@ -228,6 +228,9 @@ Partial Public Class frmCatalogos
                 Dim contadorFlowUI As Integer = 0
                 Dim dicAcabadosPartesFiltradas_UI As New Hashtable
                 ' The summary panel is rebuilt from scratch from every piece's Tag list.
+                For k As Integer = ucGrupoActual.flPanelMueble.Controls.Count - 1 To 0 Step -1
+                    ucGrupoActual.flPanelMueble.Controls(k).Dispose()
+                Next
                 ucGrupoActual.flPanelMueble.Controls.Clear()
                 ucGrupoActual.flPanelMueble.Refresh()
 
@@ -241,9 +244,9 @@ Partial Public Class frmCatalogos
 
                             If resQueryDT.Length > 0 Then
                                 If dicAcabadosPartesFiltradas_UI.ContainsKey(resQueryDT(0)(tb_COM_ACABADO_IDE_ACABADO_AGR)) Then
-                                    dicAcabadosPartesFiltradas_UI(resQueryDT(0)(tb_COM_ACABADO_IDE_ACABADO)) = dicAcabadosPartesFiltradas_UI(resQueryDT(0)(tb_COM_ACABADO_IDE_ACABADO)) & "," & opcionMueble_edit.m_ide_acabado
+                                    dicAcabadosPartesFiltradas_UI(resQueryDT(0)(tb_COM_ACABADO_IDE_ACABADO_AGR)) = dicAcabadosPartesFiltradas_UI(resQueryDT(0)(tb_COM_ACABADO_IDE_ACABADO_AGR)) & "|" & opcionMueble_edit.m_ide_acabado
                                 Else
-                                    dicAcabadosPartesFiltradas_UI.Add(resQueryDT(0)(tb_COM_ACABADO_IDE_ACABADO), opcionMueble_edit.m_ide_acabado)
+                                    dicAcabadosPartesFiltradas_UI.Add(resQueryDT(0)(tb_COM_ACABADO_IDE_ACABADO_AGR), opcionMueble_edit.m_ide_acabado)
                                 End If
 
 
@@ -443,6 +446,9 @@ Partial Public Class frmCatalogos
                 Dim dicAcabadosPartesFiltradas_UI As New Hashtable
                 'Actualizar Panel de Acabados para que muestre el nuevo valor de posición tras hacer click en foto*
                 '------------------------------------------------------------------------------------------------------------
+                For k As Integer = ucGrupoActual.flPanelMueble.Controls.Count - 1 To 0 Step -1
+                    ucGrupoActual.flPanelMueble.Controls(k).Dispose()
+                Next
                 ucGrupoActual.flPanelMueble.Controls.Clear()
                 ucGrupoActual.flPanelMueble.Refresh()
                 ' The summary is rebuilt from every piece as on the first tab, without the group
@@ -455,9 +461,9 @@ Partial Public Class frmCatalogos
 
                             If resQueryDT.Length > 0 Then
                                 If dicAcabadosPartesFiltradas_UI.ContainsKey(resQueryDT(0)(tb_COM_ACABADO_IDE_PRIN)) Then
-                                    dicAcabadosPartesFiltradas_UI(resQueryDT(0)(tb_COM_IDE_ACABADO)) = dicAcabadosPartesFiltradas_UI(resQueryDT(0)(tb_COM_IDE_ACABADO)) & " ," & opcionMueble_edit.m_ide_acabado
+                                    dicAcabadosPartesFiltradas_UI(resQueryDT(0)(tb_COM_ACABADO_IDE_PRIN)) = dicAcabadosPartesFiltradas_UI(resQueryDT(0)(tb_COM_ACABADO_IDE_PRIN)) & " ," & opcionMueble_edit.m_ide_acabado
                                 Else
-                                    dicAcabadosPartesFiltradas_UI.Add(resQueryDT(0)(tb_COM_IDE_ACABADO), opcionMueble_edit.m_ide_acabado)
+                                    dicAcabadosPartesFiltradas_UI.Add(resQueryDT(0)(tb_COM_ACABADO_IDE_PRIN), opcionMueble_edit.m_ide_acabado)
                                 End If
 
 

@@ -275,7 +275,7 @@ Partial Public Class frmElementoGrupoCatalogo
                                         ' The table is keyed by part description, and its value is
                                         ' the "|"-joined list of finish ids.
                                         If lhtaAgrupandoAcabados.ContainsKey(drrAcabado(0)("GLPPA_DESCRIPCION")) Then
-                                            lhtaAgrupandoAcabados(drrAcabado(0)("GLPPA_POSICION_CADENA")) = lhtaAgrupandoAcabados(drrAcabado(0)("GLPPA_DESCRIPCION")) & "|" & CType(l_elementoMueble, PanelAcabadoSel).m_ide_acabado
+                                            lhtaAgrupandoAcabados(drrAcabado(0)("GLPPA_DESCRIPCION")) = lhtaAgrupandoAcabados(drrAcabado(0)("GLPPA_DESCRIPCION")) & "|" & CType(l_elementoMueble, PanelAcabadoSel).m_ide_acabado
                                         Else
                                             lhtaAgrupandoAcabados.Add(drrAcabado(0)("GLPPA_DESCRIPCION"), CType(l_elementoMueble, PanelAcabadoSel).m_ide_acabado)
                                         End If
