@@ -33,7 +33,7 @@ Partial Public Class frmCatalogos
                     posiciones.Add(indice & "_" & posicion)
                     textos.Add(CType(ctrl, PanelAcabadoSel).lblParte.Text & ";" & CType(ctrl, PanelAcabadoSel).lblAcabado.Text)
                 Next
-                detalle = New ArrayList
+                If detalle Is Nothing Then detalle = New ArrayList
                 precio = obtenerPrecio(grupo.id_entidad, grupo.codigo, grupo.resumen, grupo.descripcion, 3, posiciones, textos, grupo.ancho, grupo.fondo, grupo.alto, cmd, caracteristicas, g_catalogoDLS, detalle)
                 If precio = 0 Or _accumulateGroupPrices = True Then
                     'Acabados grupo acabado
@@ -232,7 +232,9 @@ Partial Public Class frmCatalogos
                             imagen = New Bitmap(stream)
                         End If
 
+                        Dim imagenAnterior As Image = panelGrupo.PboxImagen.Image
                         panelGrupo.PboxImagen.Image = imagen
+                        If imagenAnterior IsNot Nothing AndAlso imagenAnterior IsNot panelGrupo.imagen_entidad AndAlso imagenAnterior IsNot imagen Then imagenAnterior.Dispose()
 
                         panelGrupo.LblAlto.Text = CType(panelAcabado, PanelAcabadoSel).m_alto
                         panelGrupo.LblAncho.Text = CType(panelAcabado, PanelAcabadoSel).m_ancho
