@@ -17,6 +17,7 @@ Partial Public Class frmCatalogos
             RemoveHandler Me.CategoryTree.AfterSelect, AddressOf Me.OnNodeSelected
             Me.CategoryTree.SelectedNode = Me.CategoryTree.SelectedNode.Parent
             If Me.CategoryTree.SelectedNode Is Nothing Then
+                AddHandler Me.CategoryTree.AfterSelect, AddressOf Me.OnNodeSelected
                 Exit Sub
             End If
             AddHandler Me.CategoryTree.AfterSelect, AddressOf Me.OnNodeSelected
@@ -32,6 +33,8 @@ Partial Public Class frmCatalogos
                 Me.CategoryTree.SelectedNode.Collapse()
             End If
         Catch exception As Exception
+            RemoveHandler Me.CategoryTree.AfterSelect, AddressOf Me.OnNodeSelected
+            AddHandler Me.CategoryTree.AfterSelect, AddressOf Me.OnNodeSelected
             DataLayer.DL_General.escribirFicheroLog(("Error en " & exception.TargetSite.Name & Chr(13) & exception.ToString))
         End Try
     End Sub
@@ -191,9 +194,9 @@ Partial Public Class frmCatalogos
                         For Each campo In arr_par
                             If campo.Trim.StartsWith("'") Then Continue For
                             If campo.Trim.Length = 0 Then Continue For
-                            ' Every kept field is prefixed with ", ". For "a;'b;;c" this builds
-                            ' "SELECT , a , c ".
-                            l_select = l_select & ", " & campo & " "
+                            ' Kept fields are separated by ", ". For "a;'b;;c" this builds
+                            ' "SELECT a , c ".
+                            l_select = l_select & If(l_select = "SELECT ", "", ", ") & campo & " "
 
                             ' The "ÝÝÝ" sequence becomes "!" before the prefix checks. The checks
                             ' are case-sensitive, so "Ref" matches none of them.
@@ -261,7 +264,7 @@ Partial Public Class frmCatalogos
 
                 Dim ds As New DataSet
 
-                Dim da As New OleDb.OleDbDataAdapter("SELECT cat_dls_comp, cat_dls FROM TABLA_ENTIDAD WHERE ide_entidad = " & p_ide_entidad, SharedState.gg_cnCatalogo)
+                Dim da As New OleDb.OleDbDataAdapter("SELECT cat_dls_comp, cat_dls, cat_dls_nombre FROM TABLA_ENTIDAD WHERE ide_entidad = " & p_ide_entidad, SharedState.gg_cnCatalogo)
                 da.Fill(ds, "TABLA_ENTIDAD")
 
                 ' The compressed column is tried first. Any decompression failure makes
@@ -270,14 +273,14 @@ Partial Public Class frmCatalogos
                 If arr Is Nothing Then
                     arr = CType(ds.Tables("TABLA_ENTIDAD").Rows(0).Item("cat_dls"), Byte())
                 End If
-                Dim bin As IO.FileStream = IO.File.Create(CStr(SharedState.gg_rutaTmpLanneRix & ds.Tables("TABLA_ENTIDAD").Rows(0).Item("ide_depo")))
                 nombreFich_DLS = CStr(ds.Tables("TABLA_ENTIDAD").Rows(0).Item("cat_dls_nombre"))
+                Dim bin As IO.FileStream = IO.File.Create(SharedState.gg_rutaTmpLanneRix & nombreFich_DLS)
                 bin.Write(arr, 0, arr.Length)
                 bin.Close()
 
                 Dim nombreFich_GARANTIA As String = Nothing
 
-                da = New OleDb.OleDbDataAdapter("SELECT cat_garantia_comp, cat_garantia FROM TABLA_ENTIDAD WHERE ide_entidad = " & p_ide_entidad, SharedState.gg_cnCatalogo)
+                da = New OleDb.OleDbDataAdapter("SELECT cat_garantia_comp, cat_garantia, cat_garantia_nombre, cat_dls_nombre, cat_pathCatalogo FROM TABLA_ENTIDAD WHERE ide_entidad = " & p_ide_entidad, SharedState.gg_cnCatalogo)
                 Dim ds_garantia As New DataSet
                 da.Fill(ds_garantia, "TABLA_ENTIDAD")
 
@@ -285,8 +288,8 @@ Partial Public Class frmCatalogos
                 If arr Is Nothing Then
                     arr = CType(ds_garantia.Tables("TABLA_ENTIDAD").Rows(0).Item("cat_garantia"), Byte())
                 End If
-                Dim bin_garantia As IO.FileStream = IO.File.Create(CStr(SharedState.gg_rutaTmpLanneRix & ds_garantia.Tables("TABLA_ENTIDAD").Rows(0).Item("ide_depo")))
                 nombreFich_GARANTIA = CStr(ds_garantia.Tables("TABLA_ENTIDAD").Rows(0).Item("cat_garantia_nombre"))
+                Dim bin_garantia As IO.FileStream = IO.File.Create(SharedState.gg_rutaTmpLanneRix & nombreFich_GARANTIA)
                 bin_garantia.Write(arr, 0, arr.Length)
                 bin_garantia.Close()
 
@@ -309,7 +312,7 @@ Partial Public Class frmCatalogos
 
             ' A non-empty p_valores takes priority over what GetSize returned. Each of its first
             ' three fields is used only when it is above zero, otherwise a fixed word is used.
-            ' Fewer than three fields, or a non-numeric one, throws, and the empty catch leaves
+            ' Fewer than three fields, or a non-numeric one, throws, and the catch logs it and leaves
             ' the ByRef outputs unchanged.
             If p_valores.Trim.Length > 0 Then
                 Dim words() As String = p_valores.Split("|"c)
@@ -360,7 +363,7 @@ Partial Public Class frmCatalogos
                 End If
             End If
         Catch ex As Exception
-
+            DataLayer.DL_General.escribirFicheroLog(("Error en " & ex.TargetSite.Name & ControlChars.CrLf & ex.ToString))
 
         End Try
     End Sub
@@ -452,6 +455,8 @@ Partial Public Class frmCatalogos
                     DataLayer.DL_General.Msg("El " & nombreTipo & " no puede ser modificado directamente." _
                     , "g_cbo_estilos_SelectedIndexChanged", DataLayer.DL_General.botones.OKOnly, DataLayer.DL_General.iconos.Exclamacion _
                     , DataLayer.DL_General.tipoMsg.msgGeneral, "", 0, True)
+                    If ucPIE IsNot Nothing Then ucPIE.g_tlpBotones.Enabled = True
+                    If ucPIG IsNot Nothing Then ucPIG.BtnAnadirAlPresupuesto.Enabled = True
                     Exit Sub
                 End If
 
@@ -474,12 +479,13 @@ Partial Public Class frmCatalogos
             ' The catalogue connection is reset after either path, before the buttons are
             ' re-enabled.
             DataLayer.DL_General.Conexion(Me.g_catalogoDLS, False)
-            If (CType(sender, Button).Tag = "bla") Then
+            If (CType(sender, Button).Tag = "ucPIE") Then
                 ucPIE.g_tlpBotones.Enabled = True
                 Exit Sub
             End If
 
-            If (CType(sender, Button).Tag = "bla_bla") Then
+            If (CType(sender, Button).Tag = "ucPIG") Then
+
                 ucPIG.BtnAnadirAlPresupuesto.Enabled = True
             End If
 
