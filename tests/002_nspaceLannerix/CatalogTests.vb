@@ -156,6 +156,23 @@ Public Class CatalogTests
     End Sub
 
     <Fact>
+    Public Sub RebuildingAGroupLineFillsStyleAndIdEstiloAsApplyingAPanelDoes()
+        ' The selected quote line of a group copied from the catalogue ("copiar", add to order).
+        AppData.gg_dsLineasDetalle = New DataSet
+        Dim lines = AppData.gg_dsLineasDetalle.Tables.Add("lineas_detalle")
+        For Each c In {"FABRICANTE", "REF", "RES", "posiciones", "numero_linea", "style", "id_estilo", "codigo_articulo"}
+            lines.Columns.Add(c)
+        Next
+        Dim line = lines.Rows.Add("PRUEBA", "G001", "Grupo", "1|1", "1", "", "", "G001")
+        Using f As New frmCatalogos With {.g_fabricante_catalogo = "PRUEBA", .g_ref = "G001", .g_res = "Grupo", .g_posiciones = "1|1"}
+            f.GetType().GetMethod("RebuildPositionRows", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+        End Using
+        ' As ApplyPanelSelection writes them: the "+ " list to style, the style string to id_estilo.
+        Assert.Equal("+", line("style"))
+        Assert.Equal("00NN", line("id_estilo"))
+    End Sub
+
+    <Fact>
     Public Sub PrintingTheCatalogueListsItsReferencesInTheViewer()
         OpenMainDatabase()
         MakeCatalogue("PRUEBA_X_01.mdb")

@@ -82,8 +82,8 @@ Partial Public Class frmCatalogos
                 If g_posiciones <> l_posiciones Then
                     ' Drops a trailing separator so the stored style does not end in an empty
                     ' entry.
-                    If style.Trim.Length > 0 AndAlso (style.Trim.LastIndexOf(TABULADOR) + 1) = style.Trim.Length Then
-                        style = style.Trim.Substring(0, style.Trim.Length - 1).Trim
+                    If style.Length > 0 AndAlso (style.LastIndexOf(TABULADOR) + 1) = style.Length Then
+                        style = style.Substring(0, style.Length - 1).Trim
                     End If
 
                     ref = fil(0)(4)
@@ -151,7 +151,6 @@ Partial Public Class frmCatalogos
                     precio_orig = 1
                     ptj_desc = 1
 
-                    anyadido = CBool(fil(0).Item("a"))
                     codgen = CStr(fil(0)(""))
                     codprov = gg_frm_lannerix.txtFabricanteLinea.Text
                     costes = CStr(fil(0)(""))
@@ -281,8 +280,8 @@ Partial Public Class frmCatalogos
                     ' si el estilo recuperado es distinto del registrado en el área de detalle
                     If style <> posiciones Then
 
-                        fil(0)(IDX_IDESTILO) = acabados
-                        fil(0)(IDX_STYLE) = style
+                        fil(0)(IDX_STYLE) = acabados
+                        fil(0)(IDX_IDESTILO) = style
 
                         rowCat = gg_dsLineasDetalle.Tables(TABLA_CATALOGO).Select("" & fil(0).Item(IDX_CODIGO_ARTICULO))
 
