@@ -122,8 +122,10 @@ Partial Public Class frmCatalogos
             Dim lv_medidas As String
             lv_medidas = row.Item(AppGlobals.MessageTexts.GetString(741581290))
 
-            Dim lv_img_kit() As Byte
-            lv_img_kit = row.Item(AppGlobals.CaptionTexts.GetString(741581230))
+            Dim lv_img_kit() As Byte = Nothing
+            If Not IsDBNull(row.Item(AppGlobals.CaptionTexts.GetString(741581230))) Then
+                lv_img_kit = row.Item(AppGlobals.CaptionTexts.GetString(741581230))
+            End If
 
             Dim lv_resumen_kit As String
             lv_resumen_kit = row.Item(AppStrings.SqlTexts.GetString(741581096))
