@@ -310,8 +310,8 @@ Namespace nspaceLannerix
                 ' Totals are recalculated only after the detail lines have been reloaded.
                 AppGlobals.AppData.gg_frm_lannerix.LoadDetailLines(_budgetId, True, g_control, False)
                 AppGlobals.AppData.gg_frm_lannerix.LoadBudgetTotals(False)
-                ' The confirmation text includes a column value from sourceRow.
-                DataLayer.DL_General.Msg(AppGlobals.QueryTexts.GetString(741581429) & sourceRow(AppGlobals.PromptTexts.GetString(741581251)) & AppStrings.MiscTexts.GetString(741581380),
+                ' The confirmation text includes a column value from sourceRow, or from the new row for a default entry.
+                DataLayer.DL_General.Msg(AppGlobals.QueryTexts.GetString(741581429) & If(sourceRow, newRow).Item(AppGlobals.PromptTexts.GetString(741581251)) & AppStrings.MiscTexts.GetString(741581380),
                                          AppGlobals.PromptTexts.GetString(741581382),
                                          DataLayer.DL_General.botones.OKOnly,
                                          DataLayer.DL_General.iconos.AñadirAlPre,
