@@ -354,10 +354,17 @@ Partial Public Class frmCatalogos
                 escalado = ""
                 codAuxiliar = ""
 
-                precio = CDbl(CType(de.Value, Acabados).Texture)
-                coste = CDbl(CType(de.Value, Acabados).Texture)
-                costeCompra = CDbl(CType(de.Value, Acabados).Texture)
-                pvp = CDbl(CType(de.Value, Acabados).Texture)
+                If Trim(CStr(CType(de.Value, Acabados).Texture)) = "" Then
+                    precio = 0
+                    coste = 0
+                    costeCompra = 0
+                    pvp = 0
+                Else
+                    precio = CDbl(CType(de.Value, Acabados).Texture)
+                    coste = CDbl(CType(de.Value, Acabados).Texture)
+                    costeCompra = CDbl(CType(de.Value, Acabados).Texture)
+                    pvp = CDbl(CType(de.Value, Acabados).Texture)
+                End If
 
                 dtoEstandarProveedor = ""
                 dtoUnidadesProveedor = ""
@@ -379,6 +386,7 @@ Partial Public Class frmCatalogos
                 Dim imagenObj As Object
                 imagenObj = Nothing
                 imagenObj = gg_cm.ExecuteScalar()
+                imagen = Nothing
                 ' If descomprimir returns Nothing, imagen takes fotoAux, which is still Nothing
                 ' here, so the row stores DBNull.
                 If imagenObj IsNot Nothing AndAlso Not IsDBNull(imagenObj) Then
@@ -401,9 +409,9 @@ Partial Public Class frmCatalogos
                             decoAcabadoInsertar += pos_array(0) & "|" & pos_array(1) & ","
                         End If
                     Next
-                    If descuento1.Trim.Length > 0 Then
-                        If descuento1.Trim.LastIndexOf(",") + 1 = descuento1.Trim.Length Then
-                            descuento1 = descuento1.Trim.Substring(0, descuento1.Trim.Length - 1).Trim
+                    If decoAcabadoInsertar.Trim.Length > 0 Then
+                        If decoAcabadoInsertar.Trim.LastIndexOf(",") + 1 = decoAcabadoInsertar.Trim.Length Then
+                            decoAcabadoInsertar = decoAcabadoInsertar.Trim.Substring(0, decoAcabadoInsertar.Trim.Length - 1).Trim
                         End If
                     End If
                 End If
@@ -490,15 +498,19 @@ Partial Public Class frmCatalogos
             Next
 
             servido = ""
-            ' The served state is read only when a line is marked. When no row matches, CStr gives
-            ' Nothing, which the check after Agrupar treats as nothing to copy.
+            ' The served state is read only when a line is marked. When no row matches, or its
+            ' column is NULL, servido stays empty, which the check after Agrupar treats as nothing
+            ' to copy.
             If CDbl(gg_frm_lannerix.g_idFilaMarcada) <> 0 Then
                 cm = gg_cnLanneRix.CreateCommand()
                 cm.CommandText = "select tbl_pedido_cli_det.servido from tbl_pedido_cli_det where " & _
                                 "tbl_pedido_cli_det.id_pedido_li_det=" & _budgetId & _
                                 " and tbl_pedido_cli_det.id_pedido_cli_det=?"
                 cm.Parameters.AddWithValue("@id_pedido_cli_det", gg_frm_lannerix.g_idFilaMarcada)
-                servido = CStr(cm.ExecuteScalar())
+                Dim servidoObj As Object = cm.ExecuteScalar()
+                If Not IsDBNull(servidoObj) Then
+                    servido = CStr(servidoObj)
+                End If
             End If
 
             Agrupar(dsLineasAux.Tables("tbl_pedido_cli_det"))
