@@ -3,7 +3,6 @@ Imports System.Data.OleDb
 Imports System.Data.Common
 Imports System.Reflection
 Imports System.IO
-Imports System.Globalization
 Imports System.Drawing.Printing
 Imports CrystalDecisions.ReportSource
 Imports CrystalDecisions.CrystalReports.Engine
@@ -228,7 +227,7 @@ Partial Public Class Lannerix
                 If cantCabeza Is DBNull.Value Then cantCabeza = 0
                 If importeCabeza Is DBNull.Value Then importeCabeza = 0
 
-                SharedState.CurrentCommand = New OleDbCommand("update " & LineasDetalle.tabla & " set " & Grupos.cantidad & "=" & Convert.ToString(cantCabeza, CultureInfo.InvariantCulture) & ", " & LineasDetalle.importe & "=" & Convert.ToString(importeCabeza, CultureInfo.InvariantCulture) & " where " & LineasDetalle.id_presupuesto & "=" & id_presupuesto & " and " & LineasDetalle.id_grupo & "=" & id_padre, SharedState.gg_cnLanneRix)
+                SharedState.CurrentCommand = New OleDbCommand("update " & LineasDetalle.tabla & " set " & Grupos.cantidad & "=" & ValorSql(cantCabeza) & ", " & LineasDetalle.importe & "=" & ValorSql(importeCabeza) & " where " & LineasDetalle.id_presupuesto & "=" & id_presupuesto & " and " & LineasDetalle.id_grupo & "=" & id_padre, SharedState.gg_cnLanneRix)
                 SharedState.CurrentCommand.ExecuteNonQuery()
 
             End If
@@ -254,7 +253,7 @@ Partial Public Class Lannerix
 
             SharedState.CurrentCommand = Nothing
             ' This writes the totals onto every group row of the quote, not just one line.
-            SharedState.CurrentCommand = New OleDbCommand("update " & Globales.tablaGrupos & " set " & Grupos.cantidad & "=" & Convert.ToString(cantBase, CultureInfo.InvariantCulture) & ", " & LineasDetalle.importe & "=" & Convert.ToString(impBase, CultureInfo.InvariantCulture) & ", " & Grupos.importe_iva & "=" & Convert.ToString(impIVABase, CultureInfo.InvariantCulture) & " where " & Grupos.id_presupuesto & "=" & id_presupuesto, SharedState.gg_cnLanneRix)
+            SharedState.CurrentCommand = New OleDbCommand("update " & Globales.tablaGrupos & " set " & Grupos.cantidad & "=" & ValorSql(cantBase) & ", " & LineasDetalle.importe & "=" & ValorSql(impBase) & ", " & Grupos.importe_iva & "=" & ValorSql(impIVABase) & " where " & Grupos.id_presupuesto & "=" & id_presupuesto, SharedState.gg_cnLanneRix)
             SharedState.CurrentCommand.ExecuteNonQuery()
 
             ' The table is cleared before each Fill so that rows are not appended twice.

@@ -320,8 +320,8 @@ Partial Public Class Lannerix
             If gg_cnLanneRix.State = ConnectionState.Closed Then gg_cnLanneRix.Open()
             'También actualizamos el total del presupuesto
             CurrentCommand = gg_cnLanneRix.CreateCommand
-            CurrentCommand = New OleDb.OleDbCommand("UPDATE PRESUPUESTOS SET importe_fich = " & CDbl(presu_fich).ToString(System.Globalization.CultureInfo.InvariantCulture) & ",importe_proveedor =" _
-                    & CDbl(presu_proveedor).ToString(System.Globalization.CultureInfo.InvariantCulture) & ", importe_total=" & CDbl(total_presupuesto).ToString(System.Globalization.CultureInfo.InvariantCulture) & ",descuento_general =" & descuento_general.ToString(System.Globalization.CultureInfo.InvariantCulture) & " WHERE id_presupuesto=" & g_id_presupuesto, gg_cnLanneRix)
+            CurrentCommand = New OleDb.OleDbCommand("UPDATE PRESUPUESTOS SET importe_fich = " & ValorSql(CDbl(presu_fich)) & ",importe_proveedor =" _
+                    & ValorSql(CDbl(presu_proveedor)) & ", importe_total=" & ValorSql(CDbl(total_presupuesto)) & ",descuento_general =" & ValorSql(descuento_general) & " WHERE id_presupuesto=" & g_id_presupuesto, gg_cnLanneRix)
             CurrentCommand.ExecuteNonQuery()
             ' The quote is reloaded in PENDIENTE state so the screen shows the totals just
             ' written.
