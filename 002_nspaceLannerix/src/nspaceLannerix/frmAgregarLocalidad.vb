@@ -168,9 +168,6 @@ Public Class frmAgregarLocalidad
                     _localityData.Tables(_kgLiteralesGlobales.iTableLocalidades).PrimaryKey = pkLocalidades
                     _localityData.Tables(_kgLiteralesGlobales.iTableLocalidades).Rows.Find(intCodigo)(_kgLiteralesGlobales.iCadenaNombre) = Me.txtLocalidad.Text
                     gg_adLocalidades.Update(_localityData, _kgLiteralesGlobales.iTableLocalidadesSafeName)
-                    If ltbLocalidades.DataSource Is Nothing Then
-                        ltbLocalidades.Sorted = True
-                    End If
                     ' Selection follows the entry by its text. With no match, FindStringExact
                     ' gives -1 and the selection is cleared.
                     intPosicion = ltbLocalidades.FindStringExact(txtLocalidad.Text)

@@ -318,10 +318,7 @@ Public Class frmAgregarProvincia
                         AppGlobals.AppData.gg_adProvincias.Update(Dataset, "Provincias")
 
                         'Indicar que se tiene que seleccionar el elemento ListBox seleccionado.
-                        If ltbProvincias.DataSource Is Nothing Then
-                            ltbProvincias.Sorted = True
-                        End If
-                        ' After a rename the sorted list can move the row, so its new position is
+                        ' After a rename the row's new position is
                         ' found by name and selected again. The handler is detached at this point,
                         ' so the text box is not reloaded.
                         newIndex = ltbProvincias.FindStringExact(txtProvincia.Text)

@@ -251,10 +251,7 @@ Public Class frmTiposUsuarios
                     UserTypesDataSet.Tables(txtTiposusTabla.Text).Rows.Find(iIDTipo).Item(txtRestText.Text) = txtTipoUsuario.Text
                     gg_adTiposUsuario.Update(UserTypesDataSet, cadena_tablaTiposUsuariosCopy)
 
-                    If ltbTiposUsuarios.DataSource Is Nothing Then
-                        ltbTiposUsuarios.Sorted = True
-                    End If
-                    ' Sorting can move the renamed item. FindStringExact returns -1 when the name
+                    ' The renamed item is found by name. FindStringExact returns -1 when the name
                     ' is not found, and assigning -1 clears the selection.
                     posicionFind = ltbTiposUsuarios.FindStringExact(txtTipoUsuario.Text)
                     If posicionFind <> ltbTiposUsuarios.SelectedIndex Then
