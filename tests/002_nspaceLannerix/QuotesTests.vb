@@ -29,6 +29,13 @@ Public Class QuotesTests
         target.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {args})
     End Sub
 
+    ''' <summary>Whether the box's KeyPress handlers let the character through.</summary>
+    Private Shared Function KeyAccepted(box As TextBox, c As Char) As Boolean
+        Dim e As New KeyPressEventArgs(c)
+        Raise(box, "OnKeyPress", e)
+        Return Not e.Handled
+    End Function
+
     ''' <summary>A key pressed in a focused control, through the form's key processing (ProcessCmdKey).</summary>
     Private Shared Sub Press(target As Control, key As Keys)
         target.Focus()
@@ -97,11 +104,7 @@ Public Class QuotesTests
     Public Sub PaymentAmountTakesDigitsAndOneDecimalSeparatorUnlessOnlyWholeAmounts()
         Dim line As New LineaEntregaCuenta
         Dim box = Find(Of TextBox)(line, "txtLineaImporte")
-        Dim accepted = Function(c As Char)
-                           Dim e As New KeyPressEventArgs(c)
-                           Raise(box, "OnKeyPress", e)
-                           Return Not e.Handled
-                       End Function
+        Dim accepted = Function(c As Char) KeyAccepted(box, c)
         AppData.gg_separadorDecimal = ","c
         AppData.gg_soloEnteros = True
         Assert.True(accepted("7"c))
@@ -119,11 +122,7 @@ Public Class QuotesTests
     <Fact>
     Public Sub ElementLinePriceTakesOneDecimalSeparatorAMinusAndOnlyDigitsWhenWholeAmounts()
         Dim box = Find(Of TextBox)(New LineaDetalleElementos, "txtLineaPrecio")
-        Dim accepted = Function(c As Char)
-                           Dim e As New KeyPressEventArgs(c)
-                           Raise(box, "OnKeyPress", e)
-                           Return Not e.Handled
-                       End Function
+        Dim accepted = Function(c As Char) KeyAccepted(box, c)
         AppData.gg_separadorDecimal = ","c
         AppData.gg_soloEnteros = False
         box.Text = "12,5"
