@@ -177,22 +177,12 @@ Public Class CatalogTests
         OpenMainDatabase()
         MakeCatalogue("PRUEBA_X_01.mdb")
         AppData.gg_cnCatalogo = DataLayer.DL_General.Conexion("PRUEBA_X_01.mdb")
-        Dim shown As String = Nothing
-        ' As the catalogue window's print button opens it; the listing runs on its own thread and
-        ' shows the viewer from there.
+        Dim shown As String
+        ' As the catalogue window's print button opens it.
         Using listing As New frmImprimirCatalogo With {.g_nombre_catalogo = "PRUEBA: CATALOGO 01", .g_catalogoDLS = "PRUEBA_X_01.mdb"}
             listing.Show()
             Find(Of CheckBox)(listing, "chkMostrarImagenes").Checked = False ' the test catalogue has no images
-            Find(Of Button)(listing, "btnImprimir").PerformClick()
-            Do While listing.g_hilo.IsAlive
-                Dim viewer = Application.OpenForms.OfType(Of frmImprimir)().FirstOrDefault()
-                If viewer IsNot Nothing Then
-                    shown = viewer.Controls.Find("crvImprimir", True)(0).Controls(0).Text
-                    viewer.Invoke(Sub() viewer.Close())
-                End If
-                Application.DoEvents()
-                Threading.Thread.Sleep(20)
-            Loop
+            shown = PrintingTests.ViewerText(listing, Sub() Find(Of Button)(listing, "btnImprimir").PerformClick())
         End Using
         Assert.Contains("remite = PRUEBA: CATALOGO 01", shown)
         Assert.Matches("\tM001\t.*\tMesa de comedor\t", shown)

@@ -151,27 +151,35 @@ INSERT INTO LINEAS_DETALLE (id, id_presupuesto, ref, des, cantidad, precio, impo
         Run("CREATE TABLE catalogo_tipos_filtros (id INTEGER, mostrar INTEGER);
 CREATE TABLE catalogo_elementos_filtros_valores (id INTEGER, visible INTEGER);
 CREATE TABLE catalogo_filtros (nivel INTEGER, orden_visualizacion INTEGER, filtro INTEGER, no_mostrar INTEGER, g_elemento INTEGER, DESCRIPCION TEXT, ncivel INTEGER);")
-        Dim shown As String = Nothing
+        Dim shown As String
         Using listing As New frmImprimirCatalogo With {.g_nombre_fabricante = "Muebles Sur", .g_nombre_catalogo = "Salones"}
-            ' The listing runs on its own thread and shows the viewer from there.
-            Dim answer As EventHandler =
-                Sub(s, e)
-                    Dim viewer = Application.OpenForms.OfType(Of frmImprimir).FirstOrDefault()
-                    If viewer Is Nothing Then Return
-                    shown = viewer.Controls.Find("crvImprimir", True)(0).Controls(0).Text
-                    viewer.Invoke(Sub() viewer.Close())
-                End Sub
-            AddHandler Application.Idle, answer
             listing.Show()
-            Click(listing, "btnImprimir")
-            Do While listing.g_hilo.IsAlive
-                Application.DoEvents()
-                Threading.Thread.Sleep(20)
-            Loop
-            RemoveHandler Application.Idle, answer
+            shown = ViewerText(listing, Sub() Click(listing, "btnImprimir"))
         End Using
         Assert.Contains("remite = Muebles Sur Salones", shown)
     End Sub
+
+    ''' <summary>Runs print, which starts the listing's own thread; that thread shows the report viewer.
+    ''' The viewer's text is read, and the viewer closed, on the viewer's own thread when its loop is idle:
+    ''' Mono's forms are not safe to touch from a second thread. Gives the text.</summary>
+    Friend Shared Function ViewerText(listing As frmImprimirCatalogo, print As Action) As String
+        Dim shown As String = Nothing
+        Dim answer As EventHandler =
+            Sub(s, e)
+                Dim viewer = Application.OpenForms.OfType(Of frmImprimir).FirstOrDefault()
+                If viewer Is Nothing OrElse viewer.InvokeRequired Then Return
+                shown = viewer.Controls.Find("crvImprimir", True)(0).Controls(0).Text
+                viewer.Close()
+            End Sub
+        AddHandler Application.Idle, answer
+        print()
+        Do While listing.g_hilo.IsAlive
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        RemoveHandler Application.Idle, answer
+        Return shown
+    End Function
 
     <Fact>
     Public Sub MailLogListsTheSendsOfTheOrderOnly()
