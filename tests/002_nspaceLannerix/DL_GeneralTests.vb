@@ -45,6 +45,17 @@ Public Class DL_GeneralTests
         End Using
     End Sub
 
+    Private Shared Sub WriteFolderKeys(ByVal installdir As String, ByVal data As String, ByVal tmp As String, ByVal catalogues As String)
+        WriteLanneRixKey(installdir)
+        Using key = Registry.LocalMachine.CreateSubKey(LanneRixKey)
+            key.SetValue(CStr(1000), data)
+            key.SetValue(CStr(1025), tmp)
+        End Using
+        Using key = Registry.LocalMachine.CreateSubKey("SOFTWARE\LorraTro\LanneRix\Catalogos")
+            key.SetValue(CStr(1004), catalogues)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub LogLinesAreAppendedToTheFileTheStoreNamesAndAFailureIsSwallowed()
         ' Set under one name of the store, written through DL_General, which reads the other.
@@ -74,14 +85,7 @@ Public Class DL_GeneralTests
         Dim install = Directory.CreateDirectory(Path.Combine(_dir, "install")).FullName
         Dim data = Directory.CreateDirectory(Path.Combine(_dir, "data")).FullName
         Dim tmp = Directory.CreateDirectory(Path.Combine(_dir, "tmp")).FullName
-        WriteLanneRixKey(install)
-        Using key = Registry.LocalMachine.CreateSubKey(LanneRixKey)
-            key.SetValue(CStr(1000), data)
-            key.SetValue(CStr(1025), tmp)
-        End Using
-        Using key = Registry.LocalMachine.CreateSubKey("SOFTWARE\LorraTro\LanneRix\Catalogos")
-            key.SetValue(CStr(1004), Path.Combine(_dir, "catalogos"))
-        End Using
+        WriteFolderKeys(install, data, tmp, Path.Combine(_dir, "catalogos"))
 
         ' The folder checks after these reads compare against hidden text and stop the start there.
         WithMessagesClosed(AddressOf DataLayer.DL_General.getDatosClavesRegLanneRix)
@@ -96,14 +100,7 @@ Public Class DL_GeneralTests
         ' As start.sh lays it out: the install folder holds the suffix folder the program appends.
         Dim install = Directory.CreateDirectory(Path.Combine(_dir, "install")).FullName
         Directory.CreateDirectory(Path.Combine(install, CStr(1005)))
-        WriteLanneRixKey(install & "/")
-        Using key = Registry.LocalMachine.CreateSubKey(LanneRixKey)
-            key.SetValue(CStr(1000), install)
-            key.SetValue(CStr(1025), install)
-        End Using
-        Using key = Registry.LocalMachine.CreateSubKey("SOFTWARE\LorraTro\LanneRix\Catalogos")
-            key.SetValue(CStr(1004), Path.Combine(_dir, "no-catalogos"))
-        End Using
+        WriteFolderKeys(install & "/", install, install, Path.Combine(_dir, "no-catalogos"))
 
         Assert.False(WithMessagesClosed(AddressOf DataLayer.DL_General.getDatosClavesRegLanneRix))
         Assert.Equal(1, _shown)
