@@ -148,7 +148,7 @@ Partial Public Class frmCatalogos
                 If archivos.Length Then
                     'Si el catálogo tiene fichero asociado en disco, lo mostramos
                     Dim lv As New ListViewItem()
-                    If Not IsNothing(fila("nombre")) Then
+                    If Not IsDBNull(fila("nombre")) Then
                         If Not IsDBNull(fila("nombreTr")) Then
                             If fila("nombreTr").ToString.Length > 0 Then
                                 lv.Text = fila("nombreTr").ToString.Trim.ToUpper
@@ -163,7 +163,7 @@ Partial Public Class frmCatalogos
                     End If
                     ' The Tag holds the untranslated name, upper-cased but not trimmed, and later
                     ' lookups compare against it.
-                    lv.Tag = CType(fila("nombre"), String).ToUpper
+                    lv.Tag = fila("nombre").ToString.ToUpper
                     ItemList.Items.Add(lv)
                 End If
             Next
@@ -178,7 +178,7 @@ Partial Public Class frmCatalogos
                 Next
             End If
         Catch ex As Exception
-
+            escribirFicheroLog("frmCatalogos." & ex.TargetSite.Name & " " & ex.ToString)
         End Try
     End Sub
     Private Sub OnCatalogSelected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ItemList.SelectedIndexChanged
@@ -209,7 +209,7 @@ Partial Public Class frmCatalogos
                         Continue For
                     End If
                     Dim li As New ListViewItem()
-                    If Not IsNothing(fila("nombre")) Then
+                    If Not IsDBNull(fila("nombre")) Then
                         If Not IsDBNull(fila("nombreTr")) Then
                             If fila("nombreTr").ToString.Length > 0 Then
                                 li = New ListViewItem(fila("nombreTr").ToString.Trim.ToUpper)
@@ -236,7 +236,7 @@ Partial Public Class frmCatalogos
             Me.DetailTab.Text = traducir("Ent.")
             If Not _preferredCatalogRecord Is Nothing Then
                 For Each li As ListViewItem In Me.DetailList.Items
-                    If li.Tag.Codent.Trim = CType(_preferredCatalogRecord, String).Trim.ToUpper Then
+                    If CStr(li.Tag).Trim = CType(_preferredCatalogRecord, String).Trim.ToUpper Then
                         li.Selected = True
                         OpenSelectedCatalog(Me.DetailList, New EventArgs)
                         Exit For
