@@ -71,7 +71,7 @@ Partial Public Class frmCatalogos
                 Lv_cmd.Parameters.Clear()
 
                 If Ip_elementoTipo = 1 Then
-                    Lv_cmd.CommandText = "UPDATE ELEMENTO SET LE_elpadre=" + CStr(Ln_codelemento) + ";"
+                    Lv_cmd.CommandText = "UPDATE ELEMENTO SET LE_elpadre=" + CStr(Ln_codelemento) + " WHERE LE_codelemento=" + CStr(Ln_codelemento) + ";"
                     Lv_cmd.ExecuteNonQuery()
 
                 ElseIf Ip_elementoTipo = 2 Then
@@ -107,7 +107,7 @@ Partial Public Class frmCatalogos
                 If Lv_origen = My.Resources.txtNombreNuevo Then
                     If CategoryTree.SelectedNode IsNot Nothing Then
                         ' Node names are expected as "code·type". Any other shape, or no selected
-                        ' node, returns False, and the ELEMENTO rows written above stay in the
+                        ' node, returns False after the rows written above are removed from the
                         ' database.
                         Lv_partesNombre = CategoryTree.SelectedNode.Name.Split("·"c)
                         If Lv_partesNombre.Length = 2 Then
@@ -129,9 +129,11 @@ Partial Public Class frmCatalogos
                                 Lv_cmd.Parameters.Clear()
                             End If
                         Else
+                            borrarElementoNuevo(Lv_cmd, Ln_codelemento)
                             Return False
                         End If
                     Else
+                        borrarElementoNuevo(Lv_cmd, Ln_codelemento)
                         Return False
                     End If
                 ElseIf Lv_origen = My.Resources.todas Then
@@ -177,7 +179,7 @@ Partial Public Class frmCatalogos
                         Lv_cmd.Parameters.Add(New System.Data.OleDb.OleDbParameter("@LE_objeto", OleDbType.LongVarBinary, Lv_ImageBytes.Length)).Value = Lv_ImageBytes
 
                         Lv_cmd.Parameters.Add(New System.Data.OleDb.OleDbParameter("@LE_codfuentes", OleDbType.VarChar)).Value = ImageBox.Tag
-                        Lv_cmd.CommandText = "UPDATE ELEMENTO SET LE_codigo=@LE_nombre, LE_objeto=@LE_objeto, LE_codfuentes=@LE_codfuentes"
+                        Lv_cmd.CommandText = "UPDATE ELEMENTO SET LE_codigo=@LE_nombre, LE_objeto=@LE_objeto, LE_codfuentes=@LE_codfuentes WHERE LE_codelemento=" + CStr(Ln_codelemento)
 
                         Lv_cmd.ExecuteNonQuery()
                         Lv_cmd.CommandText = "SELECT @@IDENTITY "
@@ -212,7 +214,7 @@ Partial Public Class frmCatalogos
                         Lv_cmd.Parameters.Add(New System.Data.OleDb.OleDbParameter("@LE_objeto", OleDbType.LongVarBinary, Lv_ImageBytes.Length)).Value = Lv_ImageBytes
 
                         Lv_cmd.Parameters.Add(New System.Data.OleDb.OleDbParameter("@LE_codfuentes", OleDbType.VarChar)).Value = ThumbnailPicture.Tag
-                        Lv_cmd.CommandText = "UPDATE ELEMENTO SET LE_codigo=@LE_codigo, LE_objeto=@LE_objeto, LE_codfuentes=@LE_codfuentes"
+                        Lv_cmd.CommandText = "UPDATE ELEMENTO SET LE_codigo=@LE_codigo, LE_objeto=@LE_objeto, LE_codfuentes=@LE_codfuentes WHERE LE_codelemento=" + CStr(Ln_codelemento)
 
                         Lv_cmd.ExecuteNonQuery()
                         Lv_cmd.CommandText = "SELECT @@IDENTITY "
@@ -326,6 +328,17 @@ Partial Public Class frmCatalogos
         End Try
     End Function
 
+    Private Sub borrarElementoNuevo(ByVal Lv_cmd As System.Data.OleDb.OleDbCommand, ByVal Ln_codelemento As Integer)
+        Lv_cmd.Parameters.Clear()
+        Lv_cmd.Parameters.Add(New System.Data.OleDb.OleDbParameter("@codelemento", OleDbType.Integer)).Value = Ln_codelemento
+        Lv_cmd.CommandText = "DELETE FROM NOMBRES WHERE NO_codelemento=@codelemento"
+        Lv_cmd.ExecuteNonQuery()
+        Lv_cmd.CommandText = "DELETE FROM DIMENSIONES WHERE DI_codelemento=@codelemento"
+        Lv_cmd.ExecuteNonQuery()
+        Lv_cmd.CommandText = "DELETE FROM ELEMENTO WHERE LE_codelemento=@codelemento"
+        Lv_cmd.ExecuteNonQuery()
+    End Sub
+
 
     ''' <summary>
     ''' Desaparece la imagen no válida si existe al cargar una imágen en el Picture
@@ -410,9 +423,8 @@ Partial Public Class frmCatalogos
 
     Private Sub OnCodeValidating(ByVal sender As Object, ByVal e As EventArgs)
 
-        ' Unlike the name check, the box text is not trimmed here, so trailing spaces alone count
-        ' as a change.
-        Do While ((_panelSubtitle.Trim.Length > 0) And Not (_panelSubtitle = CType(sender, TextBox).Text)) = True
+        ' As in the name check, the box text is trimmed, so trailing spaces alone are no change.
+        Do While ((_panelSubtitle.Trim.Length > 0) And Not (_panelSubtitle = CType(sender, TextBox).Text.Trim)) = True
 
             SaveChanges("codigo", sender)
 
@@ -423,8 +435,8 @@ Partial Public Class frmCatalogos
 
     Private Sub OnValueValidating(ByVal sender As Object, ByVal e As EventArgs)
 
-        ' As with the code, the stored value is compared against the untrimmed box text.
-        Do While ((_panelFooter.Trim.Length > 0) And Not (_panelFooter = CType(sender, TextBox).Text)) = True
+        ' As with the code, the stored value is compared against the trimmed box text.
+        Do While ((_panelFooter.Trim.Length > 0) And Not (_panelFooter = CType(sender, TextBox).Text.Trim)) = True
             SaveChanges("descripcion", sender)
             Exit Do
         Loop
