@@ -40,7 +40,7 @@ Partial Public Class frmCatalogos
             Me.FooterPanel.Visible = True
 
             'Se ponen los datos generales del fabricante
-            Me.SearchTextBox.Text = l_nodoArbolSeleccionado.Tag.fabricante_catalogo
+            Me.SearchTextBox.Text = CStr(l_nodoArbolSeleccionado.Tag)
             Me.NameTextBox.Text = l_nodoArbolSeleccionado.Text.Trim
             ' These snapshots are the baseline SaveCatalogEntry compares against to pick its
             ' update branch, so they must be taken before the user can edit either box.
@@ -52,17 +52,17 @@ Partial Public Class frmCatalogos
 
             ' Single quotes are doubled so a key with an apostrophe stays inside the SQL literal;
             ' for example, O'Neil becomes O''Neil.
-            da = New OleDb.OleDbDataAdapter("select fabricante_catalogo FROM c_catalogo_fabricantes where fabricante_catalogo = '" & _originalKey.Replace("'", "''") & "';", gg_cnCatalogo) 'Carga la información del Fabricante de la BD
+            da = New OleDb.OleDbDataAdapter("select * FROM c_catalogo_fabricantes where fabricante_catalogo = '" & _originalKey.Replace("'", "''") & "';", gg_cnCatalogo) 'Carga la información del Fabricante de la BD
             da.Fill(dt, "c_catalogo_fabricantes")
 
             'Si no hay imagen, carga una por defecto
-            If dt.Tables("imagen fabricantes").Rows.Count = 0 Then
+            If dt.Tables("c_catalogo_fabricantes").Rows.Count = 0 Then
                 ' With no stored row, the first LargeImages entry is shown and the logo box stays
                 ' hidden.
                 l_elImagenLogo = Me.LargeImages.Images.Item(0)
                 Me.LogoBox.Visible = False
             Else
-                l_byte_imagen = descomprimir(dt.Tables("imagen fabricantes").Rows(0).Item("imagen_fabricante")) 'Se captura la imagen y se decomprimen los datos
+                l_byte_imagen = descomprimir(dt.Tables("c_catalogo_fabricantes").Rows(0).Item("imagen_fabricante")) 'Se captura la imagen y se decomprimen los datos
                 ' When descomprimir gives Nothing, the stored bytes are used as they are.
                 If l_byte_imagen Is Nothing Then
                     l_byte_imagen = dt.Tables("c_catalogo_fabricantes").Rows(0).Item("imagen_fab")
@@ -74,7 +74,7 @@ Partial Public Class frmCatalogos
                 l_elImagenLogo = New System.Drawing.Bitmap(ms)
                 Me.LogoBox.Visible = True
 
-                Me.ImageBox.Tag = dt.Tables("imagen").Rows(0).Item("id_imagen_fabricante")
+                Me.ImageBox.Tag = dt.Tables("c_catalogo_fabricantes").Rows(0).Item("id_imagen_fabricante")
             End If
             Me.ImageBox.Image = l_elImagenLogo
             ' The key box is read-only in view mode, and the grey background marks it as not
@@ -162,6 +162,8 @@ Partial Public Class frmCatalogos
                             If l_nodo.Length > 0 Then
                                 Me.CategoryTree.SelectedNode = l_nodo(0)
                             End If
+                        Else
+                            Return False
                         End If
                     Else
                         MessageBox.Show("El Acrónimo del Fabricante ya existe en la BD. Cambielo para continuar", "Nombre Duplicado", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -270,7 +272,11 @@ Partial Public Class frmCatalogos
                     cm.ExecuteNonQuery()
 
                     cm.CommandText = "update cat_material set fabricante_cat= '" & strFabricante.Replace("'", "''") & "' where fabricante= '" & strNombreCorto.Replace("'", "''") & "';"
+                    cm.ExecuteNonQuery()
+                    cm.CommandText = "select fab_cat_catalogo from c_catalogo_fabricantes where fabricante_catalogo = @fabricante_catalogo"
+                    cm.Parameters.Add("@fabricante_catalogo", OleDb.OleDbType.VarChar).Value = strFabricante
                     l_valor = cm.ExecuteScalar()
+                    cm.Parameters.Clear()
 
                     l_Imagen = Me.ImageBox.Image
                     ' The logo is re-encoded as JPEG and then compressed before it is stored.
@@ -280,10 +286,10 @@ Partial Public Class frmCatalogos
 
                     ' Tag holds the file name set by BrowseImage or the "SinImagen" marker set by
                     ' ClearImage; an empty value takes the default-image branch.
-                    l_strImagen = Me.ImageBox.Tag
+                    l_strImagen = Convert.ToString(Me.ImageBox.Tag)
 
                     If l_strImagen.Trim.Length = 0 Then
-                        cm.CommandText = "update cat_material set logotipo = " & l_valor & ";"
+                        cm.CommandText = "update cat_material set logotipo = " & l_valor & " where fabricante_cat = '" & strFabricante.Replace("'", "''") & "';"
                         cm.ExecuteNonQuery()
                     Else
                         'se comprueba si la imagen que se va a introducir y que esta en la tabla de imagenes, ya estaba anteriormente en la BD, si lo esta, hay que modificar el valor de la tabla artitulos por el indice de la imagen que la representaba
@@ -303,7 +309,7 @@ Partial Public Class frmCatalogos
                             cm.ExecuteNonQuery()
 
 
-                            cm.CommandText = "update cat_material set logotipo= " & l_valor & ";"
+                            cm.CommandText = "update cat_material set logotipo= " & l_valor & " where fabricante_cat = '" & strFabricante.Replace("'", "''") & "';"
                             cm.ExecuteNonQuery()
 
                             'se busca el indice de la imagen que se ha metido en la tabla de imagenes (el campo de autoincremento)
@@ -322,7 +328,7 @@ Partial Public Class frmCatalogos
                             Dim l_indice_imagen As Integer
                             l_indice_imagen = cm.ExecuteScalar()
 
-                            cm.CommandText = "update cat_material set logotipo= " & l_valor & ";"
+                            cm.CommandText = "update cat_material set logotipo= " & l_valor & " where fabricante_cat = '" & strFabricante.Replace("'", "''") & "';"
                             cm.ExecuteNonQuery()
 
                             cm.CommandText = "update cat_material set id_imagen_fabricante= " & l_valor & " where logotipo = " & l_indice_imagen & ";"
@@ -347,7 +353,7 @@ Partial Public Class frmCatalogos
                 Me.CategoryTree.SelectedNode.Tag = strFabricante
                 cm.CommandText = "update c_catalogo_fabricantes set fabricante = '" & strNombreCorto.Replace("'", "''") & "' where fabricante_catalogo= '" & strFabricante.Replace("'", "''") & "';"
                 cm.ExecuteNonQuery()
-                Me._currentMode = "nuevo"
+                Me._currentMode = "sinCambios"
             Else 'Ninguno de los dos campos ha cambiado.
                 Me._currentMode = "sinCambios"
 
@@ -362,10 +368,10 @@ Partial Public Class frmCatalogos
             l_arrayImagen = ms.ToArray()
             l_arrayImagen = comprimir(l_arrayImagen)
 
-            l_strImagen = Me.ImageBox.Tag
+            l_strImagen = Convert.ToString(Me.ImageBox.Tag)
 
             If l_strImagen.Trim.Length = 0 Then 'Hay imagen por defecto.
-                cm.CommandText = "update c_catalogo_fabricantes set logotipo = " & l_valor & ";"
+                cm.CommandText = "update c_catalogo_fabricantes set logotipo = " & l_valor & " where fabricante_catalogo = '" & strFabricante.Replace("'", "''") & "';"
                 cm.ExecuteNonQuery()
             Else 'El usuario ha escogido una imagen
                 cm.CommandText = "select count(*) from c_catalogo_fabricantes where imagen = '" & l_strImagen.Replace("'", "''") & "';" 'Se comprueba si la imagen que se va a introducir y que esta en la tabla de imagenes, ya estaba anteriormente en la BD, 1º Vez y 2º Nombre
@@ -383,7 +389,7 @@ Partial Public Class frmCatalogos
                     cm.CommandText = "insert into c_catalogo_fabricantes (fabricante_catalogo, imagen_fab, url) values (@fabricante_catalogo, @imagen_fab, @url);"
                     cm.ExecuteNonQuery()
 
-                    cm.CommandText = "update c_catalogo_fabricantes set imagen_fab= " & l_valor & ";"
+                    cm.CommandText = "update c_catalogo_fabricantes set imagen_fab= " & l_valor & " where fabricante_catalogo = '" & strFabricante.Replace("'", "''") & "';"
                     cm.ExecuteNonQuery()
 
                     ' Same rule as above: the insert into c_catalogo_fabricantes must be the last
@@ -404,7 +410,7 @@ Partial Public Class frmCatalogos
                     Dim l_indice_fabricante_anterior As Integer
                     l_indice_fabricante_anterior = cm.ExecuteScalar()
 
-                    cm.CommandText = "update c_catalogo_fabricantes set imagen_fab= " & l_valor & ";"
+                    cm.CommandText = "update c_catalogo_fabricantes set imagen_fab= " & l_valor & " where fabricante_catalogo = '" & strFabricante.Replace("'", "''") & "';"
                     cm.ExecuteNonQuery()
 
                     cm.CommandText = "update imagen_fabricantes set imagen_fabricante_catalogo = " & l_valor & " where imagen_fabricante_catalogo= " & l_indice_fabricante_anterior & ";"
@@ -458,6 +464,7 @@ Partial Public Class frmCatalogos
                     l_memImagenJPEGRedimensionada = AddImage(myimage, 100, 170, True)
 
                     l_miNewImagen = Bitmap.FromStream(l_memImagenJPEGRedimensionada)
+                    myimage.Dispose()
 
                     Me.ImageBox.Image = l_miNewImagen
 
@@ -566,7 +573,8 @@ Partial Public Class frmCatalogos
 
             cm.ExecuteNonQuery()
 
-            cm.Parameters("@nombre_corto").Value = Me.TitleTextBox.Text
+            cm.Parameters.Clear()
+            cm.Parameters.Add("@nombre_corto", OleDb.OleDbType.VarChar).Value = Me.TitleTextBox.Text
 
             cm.CommandText = "Update " & l_venlace_fabricante & " set fabricante = @nombre_corto"
 
