@@ -185,7 +185,7 @@ Namespace nspaceLannerix
 
 
             Catch ex As Exception
-
+                DataLayer.DL_General.escribirFicheroLog(App.Text.LookupTables.GetString(741581127) & ex.TargetSite.Name & Lookup.Delimiters.GetString(741581145) & ex.ToString())
             End Try
 
         End Sub
@@ -207,7 +207,7 @@ Namespace nspaceLannerix
 
 
             Catch ex As Exception
-
+                DataLayer.DL_General.escribirFicheroLog(App.Text.LookupTables.GetString(741581127) & ex.TargetSite.Name & Lookup.Delimiters.GetString(741581145) & ex.ToString())
             End Try
 
         End Sub
