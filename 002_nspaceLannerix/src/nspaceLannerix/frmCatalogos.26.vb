@@ -80,7 +80,7 @@ Partial Public Class frmCatalogos
             Me.GalleryPanel.Refresh()
             ds = New DataSet
             adaptador = New OleDbDataAdapter("SELECT * FROM " & _catalogFilter & " order by campo2", AppGlobals.AppData.gg_cnCatalogo)
-            adaptador.Fill(ds, "sql")
+            adaptador.Fill(ds, "TablaFILAS")
             cmd = AppGlobals.AppData.gg_cnCatalogo.CreateCommand
             For Each ctl As Control In Me.GalleryPanel.Controls
                 ' At most num_paneles (two) panels are filled per call. The rest stay empty for
@@ -129,6 +129,7 @@ Partial Public Class frmCatalogos
                                 precio_total_grupo = Me.recuperarComposicion(pic.codigo, 2, pic)
                                 pps_precio_todas_filas = New ArrayList
                                 pps_precio_todas_filas.Add(precio_total_grupo)
+                                arraylist_ref = New ArrayList
                             Else
                                 Me.recuperarAcabadosGrupo(ds, fila(0), pic)
                                 array_acabados_grupo = New ArrayList
@@ -368,6 +369,7 @@ Partial Public Class frmCatalogos
         f_impresion.g_acum_prec_ele_gru = Me._accumulateGroupPrices
         f_impresion.g_partes_agrupadas = Me.UseGrouping
         f_impresion.ShowDialog()
+        f_impresion.Dispose()
     End Sub
 
     Private Sub SaveCheckPreference(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -377,7 +379,7 @@ Partial Public Class frmCatalogos
             DataLayer.DL_General.borrarRegistroTablaPreferencias("en_catalogo")
             If Me.GetActiveCheckBox.Checked Then
                 'si estaba desactivado se almacena en la tabla de preferencias
-                DataLayer.DL_General.insertarRegistroTablaPreferencias("SI", "en_catalogo")
+                DataLayer.DL_General.insertarRegistroTablaPreferencias("en_catalogo", "SI")
 
             Else
                 DataLayer.DL_General.insertarRegistroTablaPreferencias("en_catalogo", NO)
@@ -433,9 +435,9 @@ Partial Public Class frmCatalogos
                             lvi.ForeColor = Color.Black
                         End If
                         ' The display text falls back from largodescripcion to descripcion to
-                        ' referencia, and to id when referencia is Nothing. It is always trimmed
+                        ' referencia, and to id when referencia is null. It is always trimmed
                         ' and upper-cased.
-                        If Not IsNothing(drcon("referencia")) Then
+                        If Not IsDBNull(drcon("referencia")) Then
                             If Not IsDBNull(drcon("Descripcion")) Then
                                 If drcon("largodescripcion").ToString.Length > 0 Then
                                     lvi.Text = drcon("largodescripcion").ToString.Trim.ToUpper
@@ -450,7 +452,7 @@ Partial Public Class frmCatalogos
                         End If
                         ' The Tag is the trimmed, upper-cased reference. The comparison with
                         ' _preferredCatalogRecord below needs the same form.
-                        lvi.Tag = CStr(drcon("referencia")).Trim.ToUpper
+                        lvi.Tag = drcon("referencia").ToString.Trim.ToUpper
                         Me.DetailList.Items.Add(lvi)
                     End If
                 Next
@@ -466,7 +468,7 @@ Partial Public Class frmCatalogos
                 ' cleared, the tree and gallery are emptied. With it set, the entry is selected
                 ' and opened directly.
                 If Not Me._preferredCatalogRecord Is Nothing Then
-                    lista_nodos_selec_producto = Me._listDataSet.Tables("TABLAFILAS").Select("CODIGO=" & "'" & Me.ItemList.SelectedItems(0).Tag & "'" & " AND campo2=" & Me._preferredCatalogRecord & "'" & NOMBRE_APLICACION)
+                    lista_nodos_selec_producto = Me._listDataSet.Tables("TABLAFILAS").Select("CODIGO=" & "'" & Me.ItemList.SelectedItems(0).Tag & "'" & " AND campo2='" & Me._preferredCatalogRecord & "'" & NOMBRE_APLICACION)
                     If Not Me.GetActiveCheckBox.Checked Then
                         If lista_nodos_selec_producto.Length > 0 Then
                             If Not lista_nodos_selec_producto(0).Item("mostrar") Then
