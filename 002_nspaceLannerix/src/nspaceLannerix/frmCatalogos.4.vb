@@ -137,6 +137,7 @@ Partial Public Class frmCatalogos
                                             apd += 1
                                         Catch ex As Exception
                                             Dim sError As String = Lookup.DelimiterTable.Ⴍ(741581131)
+                                            DL_General.escribirFicheroLog(sError & ex.ToString)
                                         End Try
                                     End If
 
