@@ -111,7 +111,7 @@ Namespace nspaceLannerix
                             End If
 
                             i += 1
-                            ToolProgress.Value = i
+                            ToolProgress.Value = Math.Min(i, ToolProgress.Maximum)
                             ToolProgress.ProgressBar.Refresh()
 
                             DataLayer.DL_General.liberaMemoria()
@@ -200,8 +200,8 @@ Namespace nspaceLannerix
 
                 Dim imgBmp As Bitmap
                 'Creacion del bitmap
-                If readerM Is Nothing Then
-                    If fila.Item("Semantic").ToString = "Elemento" Then
+                If readerM Is Nothing OrElse readerM Is DBNull.Value Then
+                    If fila.Item("Tipo").ToString = "Elemento" Then
                         imgBmp = LargeImages.Images(1)
                     Else
                         imgBmp = LargeImages.Images(0)
@@ -325,7 +325,7 @@ Namespace nspaceLannerix
             Dim tipo As Integer
             Dim found As Integer = 0
 
-            ' Any failure in this handler is swallowed without logging.
+            ' Any failure in this handler is logged.
             Try
                 ' The dispatch uses the exact type name. Only a plain PictureBox or Label is
                 ' mapped to its Parent, and any other sender is cast directly to
@@ -364,7 +364,7 @@ Namespace nspaceLannerix
                     'selección del panel-info creado
                     RemoveHandler CategoryTree.AfterSelect, AddressOf OnNodeSelected
                     ' This needs a selected node with at least found + 1 children. Otherwise it
-                    ' throws, and the Catch below swallows the error without a log entry.
+                    ' throws, and the Catch below logs the error.
                     CategoryTree.SelectedNode = CategoryTree.SelectedNode.Nodes(found)
                     AddHandler CategoryTree.AfterSelect, AddressOf OnNodeSelected
                     CategoryTree.SelectedNode.Expand()
@@ -411,6 +411,7 @@ Namespace nspaceLannerix
                 End If
 
             Catch ex As Exception
+                DataLayer.DL_General.escribirFicheroLog("Error en " + ex.TargetSite.Name + ": " + ex.ToString)
             End Try
         End Sub
 
