@@ -50,7 +50,7 @@ Partial Public Class frmCatalogos
                 p_cmd.Parameters.AddWithValue("@identificador_imagen", p_fila.Item("id_imagen"))
                 myData = p_cmd.ExecuteScalar()
                 p_cmd.Parameters.Clear()
-                If myData Is Nothing Then
+                If myData Is Nothing OrElse myData Is DBNull.Value Then
                     ' With no stored image, "Nucleo" elements get the second placeholder and every
                     ' other type the first.
                     If p_fila.Item("tipo").ToString = "Nucleo" Then
@@ -385,16 +385,12 @@ Partial Public Class frmCatalogos
             recuperarCondicionados(c_listap, ArrayOpciones, ls_salida.Trim, ArrayCondicionados, ArrayCondicionados2)
 
             ' "Parte" selectors are checked against the first returned list and "estilo" ones
-            ' against the second. This loop only sets m_oculto_condicionado and never clears it.
+            ' against the second. This loop sets or clears m_oculto_condicionado on each pass.
             For Each co3 In pPanel.Controls 'Actualizar 
                 If CType(co3, PanelAcabadoSel).m_tipo_acabado = "Parte" Then
-                    If Not ArrayCondicionados.Contains(CType(co3, PanelAcabadoSel).m_acabado_style) Then
-                        CType(co3, PanelAcabadoSel).m_oculto_condicionado = True
-                    End If
+                    CType(co3, PanelAcabadoSel).m_oculto_condicionado = Not ArrayCondicionados.Contains(CType(co3, PanelAcabadoSel).m_acabado_style)
                 ElseIf CType(co3, PanelAcabadoSel).m_tipo_acabado = "estilo" Then
-                    If Not ArrayCondicionados2.Contains(CType(co3, PanelAcabadoSel).m_acabado_style) Then
-                        CType(co3, PanelAcabadoSel).m_oculto_condicionado = True
-                    End If
+                    CType(co3, PanelAcabadoSel).m_oculto_condicionado = Not ArrayCondicionados2.Contains(CType(co3, PanelAcabadoSel).m_acabado_style)
                 End If
             Next
 
@@ -429,6 +425,7 @@ Partial Public Class frmCatalogos
             result_prec = obtenerPrecio(miOpcCom.id_entidad, miOpcCom.codigo, resumen_nuevo, miOpcCom.descripcion, 2,
                                         Array2Descrip, Array3Descrip, miOpcCom.ancho, miOpcCom.fondo, miOpcCom.alto, mcmds, ArrayListaOpciones,
                                          g_catalogoDLS, Nothing)
+            mcmds.Dispose()
 
 
             miOpcCom.GetFlowLayoutPanel1.Controls.Clear()
@@ -450,7 +447,9 @@ Partial Public Class frmCatalogos
     ''' </summary>
     Private Sub HideFinishPanel(sender As Object, e As EventArgs)
         ListPanel.Visible = False
-        GetCatalogFlowPanel.Controls.Clear()
+        Do While GetCatalogFlowPanel.Controls.Count > 0
+            GetCatalogFlowPanel.Controls(0).Dispose()
+        Loop
     End Sub
     ''' <summary>
     ''' Returns the picture of a finish: the first _Acabados row whose id_imagen matches exactly one
