@@ -41,7 +41,7 @@ Partial Public Class frmCatalogos
             If Not p_panel_vacio Then
                 p_cmd.CommandText = gc_sql_recupera_imagen_x_id & p_fila.Item("id_imagen")
                 Dim o_imagen As Object = p_cmd.ExecuteScalar
-                If o_imagen Is Nothing Then
+                If o_imagen Is Nothing OrElse o_imagen Is DBNull.Value Then
                     If p_fila.Item("Tipo").ToString = "Componible" Then
                         bm_grupo = LargeImages.Images.Item(1)
                     Else
@@ -89,7 +89,7 @@ Partial Public Class frmCatalogos
             panel.LblRef.Text = p_fila.Item(gc_campo_bbdd_codigo)
             panel.LblPanelInfo.Text = p_fila.Item(gc_campo_bbdd_codigo) & gc_s_guion & p_fila.Item(gc_campo_bbdd_descripcion)
             panel.TxtCodigo.Text = p_fila.Item(gc_campo_panel_codigo)
-            panel.TxtResumen.Text = p_fila.Item(gc_campo_panel_descripcion)
+            panel.TxtResumen.Text = p_fila.Item(gc_campo_panel_descripcion).ToString
 
             If p_panel_vacio Then
                 panel.panel_vacio = True
