@@ -51,12 +51,13 @@ Partial Public Class frmCatalogos
             Return False
 
         Catch ex As Exception
+            DL_General.escribirFicheroLog(ex.ToString)
             Return False
         End Try
     End Function
 
-    Public Function exportarArchivo(ByVal p_cmd As OleDbCommand, ByVal p_ref As String, ByVal p_ruta As String, ByVal p_tipo As Integer) As Boolean
-        Dim archivo As FileStream
+    Public Function exportarArchivo(ByVal p_cmd As OleDbCommand, ByRef p_ref As String, ByVal p_ruta As String, ByVal p_tipo As Integer) As Boolean
+        Dim archivo As FileStream = Nothing
         Dim doc_xml As Byte() = Nothing
         Dim doc_xml_cabe As Byte() = Nothing
 
@@ -130,7 +131,8 @@ Partial Public Class frmCatalogos
 
         Catch ex As Exception
             DL_General.escribirFicheroLog(ex.ToString)
-
+            If archivo IsNot Nothing Then archivo.Close()
+            Return False
         End Try
 
         Return True
