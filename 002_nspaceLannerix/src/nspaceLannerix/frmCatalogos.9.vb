@@ -159,7 +159,7 @@ Partial Public Class frmCatalogos
 
                         If (g_posiciones.Trim().Length > 0) Then
                             ls_grupos = New SortedList
-                            Dim ob_aux2() As String = CStr(ob_columnas(m_cont)).Split("|"c)
+                            Dim ob_aux2() As String = CStr(ob_columnas(m_cont - 1)).Split("|"c)
 
                             Dim v_cadAux_csv As String = AppGlobals.ErrorTexts.GetString(741581146)
                             For Each estilo As String In g_style
