@@ -37,6 +37,8 @@ Partial Public Class frmCatalogosSimple
             ' with "traducciones".
             adaptador = New OleDbDataAdapter("select * from " & gt_Traduccion, gg_cnCatalogo)
             adaptador.Fill(dsTraduccion, "traducciones")
+            adaptador = New OleDbDataAdapter("select * from " & gt_Catalogo, gg_cnCatalogo)
+            adaptador.Fill(dsTraduccion, gt_Catalogo)
             co = gg_cnCatalogo.CreateCommand
 
             Select Case pGrupo
@@ -75,7 +77,7 @@ Partial Public Class frmCatalogosSimple
 
                     SecondaryProgressBar.Maximum = dsTraduccion.Tables(gt_finales).Rows.Count
 
-                    For Each fila As DataRow In dsTraduccion.Tables(gt_Relaciones).Rows
+                    For Each fila As DataRow In dsTraduccion.Tables(gt_finales).Rows
                         Dim add As Boolean = True
                         If cmbBusq Then
                             ' Variable-price rows are still added, but hidden, so their control
@@ -102,7 +104,7 @@ Partial Public Class frmCatalogosSimple
                             GridLayoutPanel.ColumnStyles.Add(New ColumnStyle(SizeType.AutoSize))
 
                             'la primera vez que entra
-                            CompA = DL_General.traducir(gt_grupoCatalogo, fila(gc_gc_idioma_ID), fila(gc_gc_texto), gg_cnCatalogo, gg_idiomaBBDDPreferencias & gc_gc_texto)
+                            CompA = nomA
                             columna = columna + 1
                             numFila = 0
                         ElseIf CompA <> nomA Then
@@ -110,7 +112,7 @@ Partial Public Class frmCatalogosSimple
                             GridLayoutPanel.ColumnStyles.Add(New ColumnStyle(SizeType.AutoSize))
 
                             'muestro los elementos de la nueva fila
-                            CompA = DL_General.traducir(gt_Componente, fila(gc_c_idioma_ID), fila(gc_c_text), gg_cnCatalogo, gg_idiomaBBDDPreferencias & gc_c_text)
+                            CompA = nomA
                             columna = columna + 1
                             numFila = 0
                         End If
@@ -214,7 +216,7 @@ Partial Public Class frmCatalogosSimple
                                 CType(GridLayoutPanel.Controls(ga & "_icono" & vector(1) + 1), PanelAcabadosSimple).BackColor = Color.DarkGray
                                 CType(GridLayoutPanel.Controls(ga & "_icono" & vector(1) + 1), PanelAcabadosSimple).GetTextoAcabadoLabel().Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                                 CType(GridLayoutPanel.Controls(ga & "_icono" & vector(1) + 1), PanelAcabadosSimple).BorderStyle = BorderStyle.FixedSingle
-                                If Not CType(GridLayoutPanel.Controls(ga + 1 & "_finales"), PanelAcabadosSimple).Visible Then
+                                If Not CBool(CType(GridLayoutPanel.Controls(ga & "_icono" & vector(1) + 1), PanelAcabadosSimple).Tag) Then
                                     peAc.Visible = False
                                 End If
 
@@ -223,9 +225,9 @@ Partial Public Class frmCatalogosSimple
                                 ' branch.
                                 peAc.Tag = vector(1) + 1
                                 peAc.posicion = CType(GridLayoutPanel.Controls(ga & "_icono" & vector(1) + 1), PanelAcabadosSimple).posicion
-                                peAc.GetParteLabel().Text = GridLayoutPanel.Controls(ga & "_cabecera1").Text
+                                peAc.GetParteLabel().Text = GridLayoutPanel.Controls(ga & "_cabecera0").Text
 
-                                peAc.GetAcabadoLabel().Text = CType(GridLayoutPanel.Controls(ga & "_cabecera" & vector(1) + 1), PanelAcabadosSimple).GetTextoAcabadoLabel().Text
+                                peAc.GetAcabadoLabel().Text = CType(GridLayoutPanel.Controls(ga & "_icono" & vector(1) + 1), PanelAcabadosSimple).GetTextoAcabadoLabel().Text
                                 peAc.GetPictureBox1().Image = CType(GridLayoutPanel.Controls(ga & "_icono" & vector(1) + 1), PanelAcabadosSimple).GetPictureBox1().Image
 
                                 TopFlowPanel.Controls.Add(peAc)
@@ -247,16 +249,16 @@ Partial Public Class frmCatalogosSimple
 
                             CType(GridLayoutPanel.Controls(ga + 1 & "_icono1"), PanelAcabadosSimple).BackColor = Color.DarkGray
                             CType(GridLayoutPanel.Controls(ga + 1 & "_icono1"), PanelAcabadosSimple).GetTextoAcabadoLabel().Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-                            CType(GridLayoutPanel.Controls(ga + 1 & "_Final"), PanelAcabadosSimple).BorderStyle = BorderStyle.FixedSingle
-                            If Not CType(GridLayoutPanel.Controls(ga + 1 & "_finales"), PanelAcabadosSimple).Visible Then
+                            CType(GridLayoutPanel.Controls(ga + 1 & "_icono1"), PanelAcabadosSimple).BorderStyle = BorderStyle.FixedSingle
+                            If Not CBool(CType(GridLayoutPanel.Controls(ga + 1 & "_icono1"), PanelAcabadosSimple).Tag) Then
                                 peAc.Visible = False
                             End If
 
                             peAc.Name = ga + 1
                             peAc.Tag = "0"
-                            peAc.posicion = CType(GridLayoutPanel.Controls(ga + 1 & "_cabecera1"), PanelAcabadosSimple).posicion
-                            peAc.GetParteLabel().Text = GridLayoutPanel.Controls(ga + 1 & "_cabecera1").Text
-                            peAc.GetAcabadoLabel().Text = CType(GridLayoutPanel.Controls(ga + 1 & "_Final"), PanelAcabadosSimple).GetTextoAcabadoLabel().Text
+                            peAc.posicion = CType(GridLayoutPanel.Controls(ga + 1 & "_icono1"), PanelAcabadosSimple).posicion
+                            peAc.GetParteLabel().Text = GridLayoutPanel.Controls(ga + 1 & "_cabecera0").Text
+                            peAc.GetAcabadoLabel().Text = CType(GridLayoutPanel.Controls(ga + 1 & "_icono1"), PanelAcabadosSimple).GetTextoAcabadoLabel().Text
 
                             peAc.GetPictureBox1().Image = CType(GridLayoutPanel.Controls(ga + 1 & "_icono1"), PanelAcabadosSimple).GetPictureBox1().Image
 
@@ -354,7 +356,7 @@ Partial Public Class frmCatalogosSimple
                         cmbBusq = False
                     End If
 
-                    adaptador.Fill(dsTraduccion, gt_Categorias)
+                    adaptador.Fill(dsTraduccion, gt_Relaciones)
 
                     SecondaryProgressBar.Maximum = dsTraduccion.Tables(gt_Relaciones).Rows.Count
 
@@ -410,7 +412,7 @@ Partial Public Class frmCatalogosSimple
                     Next
 
                     'pintar las cabeceras con las categorias
-                    For Each filaElem As DataRow In dsTraduccion.Tables(gt_finales).Rows
+                    For Each filaElem As DataRow In dsTraduccion.Tables(gt_Relaciones).Rows
                         Dim add As Boolean = True
                         If cmbBusq Then
                             If CBool(filaElem(gc_fs_precio_variable)) Then
@@ -456,7 +458,7 @@ Partial Public Class frmCatalogosSimple
                             ' part. Any other row adds its finish to the current dato.
                             If ite = -1 Then
                                 Dim categoria_prec As String = ""
-                                ite = filaElem(gc_groot_ID)
+                                ite = filaElem(gc_fs_ID_Categoria)
                                 Dim opciones As New ArrayList
                                 opciones.Add(filaElem(gc_icono) & ":" & CompA)
                                 dato = New Acabados(CInt(filaElem(gc_fg_Tag)))
@@ -487,7 +489,7 @@ Partial Public Class frmCatalogosSimple
 
                                     colFinales = New SortedList
 
-                                    Dim arrayNodos As String() = CStr(listaSelPos(columna)).Split("|")
+                                    Dim arrayNodos As String() = CStr(listaSelPos(indice)).Split("|")
 
                                     Dim linea As String = ""
                                     ' Each g_style entry is prefixed with "$", then the whole text
@@ -682,9 +684,9 @@ Partial Public Class frmCatalogosSimple
 
                         For Each llav As CatalogItem In arrAcabados
                             For Each textPS As String In llav.Finishes.Finishes
-                                ' Every Finishes entry must contain a "|". The part after the
-                                ' first "|" is paired with the part's Code.
-                                Dim pos_sust() As String = textPS.Split("|")
+                                ' Every Finishes entry must contain a ":" or a "|". The part after
+                                ' the first one is paired with the part's Code.
+                                Dim pos_sust() As String = textPS.Split(New Char() {":"c, "|"c})
                                 arrTextoCatalogo.Add(pos_sust(1) & gt_option & llav.Finishes.Code)
                             Next
                         Next
@@ -753,7 +755,7 @@ Partial Public Class frmCatalogosSimple
                         ' An empty uni_precio builds the size string from the loaded values with
                         ' dots as decimals. For example, "1,5", "0,6" and "150" give "largo=1.5
                         ' ancho=0.6 fondo=150;".
-                        If resScalar.Trim.Length = 0 Then
+                        If resScalar Is Nothing OrElse resScalar Is DBNull.Value OrElse CStr(resScalar).Trim.Length = 0 Then
                             LoadLanneRixData(pCategoria, nombreBase, WidthImg, HeightImg, TamWHImg)
                             cadE = "largo=" & WidthImg & " ancho=" & HeightImg & " fondo=" & TamWHImg & ";"
                             cadE = cadE.Replace(",", ".")
