@@ -60,6 +60,7 @@ Namespace nspaceLannerix
                     indiceGrupo = indiceGrupo + 1
                     columna = columna + 1
                     fila = 0
+                    If seleccionados IsNot Nothing Then seleccionados.Add(Nothing)
                     Dim texto As String = grupo
                     separadores = New [Char](0) {}
                     separadores(0) = "|"c
@@ -108,7 +109,7 @@ Namespace nspaceLannerix
 
                         'segun las posiciones de los elementos cargamos uno u otro acabado
                         If posiciones IsNot Nothing AndAlso (posiciones.Length > 0 And posiciones.Length >= columna) AndAlso posiciones(columna - 1) = registro.Item(AppGlobals.CaptionTexts.GetString(741581402)) Then
-                            seleccionados.Add(fila)
+                            seleccionados(columna - 1) = fila
                         End If
 
                         imagenBytes = CType(registro.Item(AppGlobals.QueryTexts.GetString(741580884)), Byte())
@@ -176,10 +177,11 @@ Namespace nspaceLannerix
                             Next
                         Else
                             ' Without a stored selection, the rows matched from Style are used.
-                            ' Item i - 1 is the matched row in column i, so a column without a
-                            ' match shifts or overruns the list.
+                            ' Item i - 1 is the matched row in column i, or Nothing when column
+                            ' i has no match.
                             If seleccionados IsNot Nothing Then
                                 For i = 1 To columna
+                                    If seleccionados.Item(i - 1) Is Nothing Then Continue For
                                     panelSeleccion = New PanelAcabadoSelSimple()
                                     CType(GridLayoutPanel.Controls(CStr(i) & AppGlobals.LabelTexts.GetString(741580932) & seleccionados.Item(i - 1)), PanelAcabadosSimple).BackColor = System.Drawing.Color.DarkGray
                                     CType(GridLayoutPanel.Controls(CStr(i) & AppStrings.MiscTexts.GetText(741581138) & seleccionados.Item(i - 1)), PanelAcabadosSimple).GetTextoAcabadoLabel().Font = New System.Drawing.Font(AppGlobals.ErrorTexts.GetString(741581350), 7.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -223,7 +225,7 @@ Namespace nspaceLannerix
 
                                     panelSeleccion.Name = claves(0)
                                     panelSeleccion.Tag = claves(1)
-                                    panelSeleccion.GetParteLabel().Text = GridLayoutPanel.Controls(CStr(contador) & AppGlobals.ErrorTexts.GetString(741581405)).Text
+                                    panelSeleccion.GetParteLabel().Text = GridLayoutPanel.Controls(CStr(indice + 1) & AppGlobals.ErrorTexts.GetString(741581405)).Text
                                     panelSeleccion.GetAcabadoLabel().Text = CType(GridLayoutPanel.Controls(entrada.Key), PanelAcabadosSimple).GetTextoAcabadoLabel().Text
                                     panelSeleccion.GetPictureBox1().Image = CType(GridLayoutPanel.Controls(entrada.Key), PanelAcabadosSimple).GetPictureBox1().Image
                                     panelSeleccion.ide = CType(GridLayoutPanel.Controls(entrada.Key), PanelAcabadosSimple).ide
