@@ -237,6 +237,10 @@ Partial Public Class frmCatalogosSimple
 
             Return False
         Catch ex As Exception
+            If fs IsNot Nothing Then
+                fs.Close()
+                File.Delete(fs.Name)
+            End If
             Return False
         End Try
 
@@ -306,7 +310,8 @@ Partial Public Class frmCatalogosSimple
             ' Reached after every branch except the early Return and exceptions.
             DL_General.Conexion(g_catalogoDLS, False)
         Catch ex As Exception
-
+            DL_General.Msg(ex.Message, AppGlobals.QueryTexts.Ⴍ(741581130), DL_General.botones.OKOnly, DL_General.iconos.Exclamacion, DL_General.tipoMsg.msgGeneral, AppGlobals.ErrorTexts.Ⴍ(741581146), 0, True)
+            DL_General.Conexion(g_catalogoDLS, False)
         End Try
 
     End Sub
