@@ -140,8 +140,8 @@ Partial Public Class frmCatalogosSimple
                         If categoryParts.Length = 2 Then
                             allPositions = allPositions & CStr(CDbl(categoryParts(0)) - 1) & AppGlobals.CaptionTexts.GetString(741580807) & CStr(CDbl(categoryParts(1)) - 1) & AppStrings.ConfigTexts.GetString(741581088)
                         End If
-                        allStyles = allStyles & AppGlobals.TitleTexts.GetString(741581155) & CType(categoryNode.Tag, Acabados).Style()
                     Next
+                    allStyles = allStyles & AppGlobals.TitleTexts.GetString(741581155) & CType(categoryNode.Tag, Acabados).Style()
                 End If
             Next
 
