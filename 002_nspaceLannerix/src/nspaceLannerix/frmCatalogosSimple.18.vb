@@ -114,8 +114,6 @@ Partial Public Class frmCatalogosSimple
         Dim gc_CmdCatalogo As OleDbCommand
 
         Try
-            _selectedMode = gc_Presentacion
-
             Me.CodeTextBox.Text = Me.CodeTextBox.Text.Trim
             Me.NameTextBox.Text = Me.NameTextBox.Text.Trim
 
@@ -173,6 +171,8 @@ Partial Public Class frmCatalogosSimple
 
                 End If
             End If
+
+            _selectedMode = gc_Presentacion
 
 
         Catch ex As Exception
@@ -448,6 +448,7 @@ Partial Public Class frmCatalogosSimple
             End If
         Catch ex As Exception
             escribirFicheroLog(gc_eventoBorrarEntidad & ex.TargetSite.Name & gc_descripEvento & ex.ToString)
+            Throw
         End Try
     End Sub
 #End Region
