@@ -116,12 +116,12 @@ Namespace nspaceLannerix
 								nodeType = nodeParts(1)
 								Select Case nodeType
 									Case 2, 3
-										command.CommandText = AppGlobals.QueryTexts.GetString(741581363) & CategoryTree.SelectedNode.Tag & AppGlobals.PromptTexts.GetString(741581101)
+										command.CommandText = AppGlobals.QueryTexts.GetString(741581363) & CStr(CategoryTree.SelectedNode.Tag).Replace("'", "''") & AppGlobals.PromptTexts.GetString(741581101)
 										' If the type matches neither case, parentId stays 0 and
 										' the log line is written under parent 0.
 										parentId = command.ExecuteScalar
 									Case 1
-										command.CommandText = AppGlobals.PromptTexts.GetString(741581355) & CategoryTree.SelectedNode.Tag & AppStrings.ConfigTexts.GetString(741581340)
+										command.CommandText = AppGlobals.PromptTexts.GetString(741581355) & CStr(CategoryTree.SelectedNode.Tag).Replace("'", "''") & AppStrings.ConfigTexts.GetString(741581340)
 										parentId = command.ExecuteScalar
 								End Select
 							Else
@@ -332,17 +332,17 @@ Namespace nspaceLannerix
 		End Sub
 
 		Private Sub ValidateCodeChanged(ByVal sender As Object, ByVal e As EventArgs)
-			' This compares against the untrimmed text, so added trailing spaces count as a
+			' This compares against the trimmed text, so trailing spaces do not count as a
 			' change.
-			If LastCodeInput.Trim.Length > 0 And Not LastCodeInput = DescriptionTextBox.Text Then
+			If LastCodeInput.Trim.Length > 0 And Not LastCodeInput = DescriptionTextBox.Text.Trim Then
 				SaveRecord(AppGlobals.QueryTexts.GetString(741581332))
 			End If
 		End Sub
 
 		Private Sub ValidateDetailChanged(ByVal sender As Object, ByVal e As EventArgs)
-			' This compares against the untrimmed text, so added trailing spaces count as a
+			' This compares against the trimmed text, so trailing spaces do not count as a
 			' change.
-			If LastDetailInput.Trim.Length > 0 And Not LastDetailInput = FilterTextBox.Text Then
+			If LastDetailInput.Trim.Length > 0 And Not LastDetailInput = FilterTextBox.Text.Trim Then
 				SaveRecord(AppStrings.MiscTexts.GetText(741581428))
 			End If
 		End Sub
