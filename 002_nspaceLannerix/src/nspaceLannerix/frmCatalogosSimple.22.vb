@@ -69,8 +69,8 @@ Partial Public Class frmCatalogosSimple
 
                 ' Text priority: if nombre1 has a value, use nombre3 when cod_prov is non-empty,
                 ' else nombre2; if nombre1 is DBNull, use the tag; the desc branch runs only when
-                ' c_resumen is Nothing. Every choice is trimmed and uppercased.
-                If Not IsNothing(dr.Item("c_resumen")) Then
+                ' c_resumen is DBNull. Every choice is trimmed and uppercased.
+                If Not IsDBNull(dr.Item("c_resumen")) Then
                     If Not IsDBNull(dr.Item("nombre1")) Then
 
                         If dr.Item("cod_prov").ToString.Length > 0 Then
@@ -110,7 +110,7 @@ Partial Public Class frmCatalogosSimple
             ' Looks up the previously chosen item within the newly selected catalog; an empty
             ' result leaves the views as reset above.
             Dim rows As DataRow() = _catalogDataSet.Tables("mano_catalogo").Select("catalogo='" & _
-                                  ItemsListView.SelectedItems.Item(0).Tag & "' and id=" & _lastSelectedCatalog & "'")
+                                  ItemsListView.SelectedItems.Item(0).Tag & "' and id='" & _lastSelectedCatalog & "'")
 
             ' With only company items shown, a previous item whose tipo is false is not
             ' reselected; instead every detail view is cleared and the status reports it as not
@@ -149,11 +149,12 @@ Partial Public Class frmCatalogosSimple
 
             End If
 
-            ' Any exception ends the method without a message; DetailListView keeps the items
+            ' Any exception ends the method and is logged; DetailListView keeps the items
             ' added before the failure, and the later resets may not have run.
             Exit Sub
 
         Catch ex As Exception
+            DataLayer.DL_General.escribirFicheroLog("frmCatalogosSimple_PopulateCatalogList: " & ex.TargetSite.Name & " " & ex.ToString)
         End Try
 
     End Sub
