@@ -22,7 +22,7 @@ Partial Public Class frmCatalogosSimple
 
             Dim manufacturer As String = ItemsListView.SelectedItems(0).Tag
 
-            SecondTabPage.Text = "TC_General"
+            SecondTabPage.Text = traducir("TC_General")
             StatusLabel.Text = "null"
             CategoryTree.Nodes.Clear()
             ButtonFlowPanel.Controls.Clear()
@@ -55,9 +55,9 @@ Partial Public Class frmCatalogosSimple
                 ' Rows with TC_Info false are shown in red.
                 If Not row("TC_Info") Then listItem.ForeColor = Color.Red Else listItem.ForeColor = Color.Black
 
-                ' The shown text comes from TC_Descripcion_Cast when TC_Nombre_HTML holds a value,
-                ' otherwise from TC_Descripcion.
-                If Not IsNothing(row("TC_Descripcion_Cast")) Then
+                ' The shown text comes from TC_Descripcion_Cast when it and TC_Nombre_HTML both
+                ' hold a value, otherwise from TC_Descripcion.
+                If Not IsDBNull(row("TC_Descripcion_Cast")) Then
                     If Not IsDBNull(row("TC_Nombre_HTML")) Then
                         If row("TC_Descripcion").ToString.Length > 0 Then
                             listItem.Text = row("TC_Descripcion_Cast").ToString.Trim.ToUpper
@@ -100,6 +100,7 @@ Partial Public Class frmCatalogosSimple
             End If
 
         Catch ex As Exception
+            escribirFicheroLog("frmCatalogosSimple_LoadItemsForSelection: " & ex.TargetSite.Name & " " & ex.ToString)
         End Try
     End Sub
 
@@ -155,7 +156,7 @@ Partial Public Class frmCatalogosSimple
             manufacturerCode = ItemsListView.SelectedItems(0).Tag
             catalogCode = DetailListView.SelectedItems(0).Tag
 
-            Dim catalogFiles() As IO.FileInfo = catalogDirectory.GetFiles(manufacturerCode & "_" & catalogCode & "_*.xml")
+            Dim catalogFiles() As IO.FileInfo = catalogDirectory.GetFiles(manufacturerCode & "_" & catalogCode & "_PRICE_LIST.ini")
 
             If catalogFiles.Length = 0 Then
                 DL_General.Msg("No existe el archivo " & Path.Combine(catalogDirectory.FullName, manufacturerCode & "_" & catalogCode & "_PRICE_LIST.ini") & "", "Requerido", botones.OKOnly, iconos.Exclamacion, tipoMsg.msgGeneral, "null", 0, True)
@@ -211,6 +212,7 @@ Partial Public Class frmCatalogosSimple
             ' manufacturer list is reloaded.
             _lastSelectedCatalog = catalogCode
         Catch ex As Exception
+            escribirFicheroLog("frmCatalogosSimple_SelectCatalogItem: " & ex.TargetSite.Name & " " & ex.ToString)
         End Try
     End Sub
 
@@ -255,7 +257,7 @@ Partial Public Class frmCatalogosSimple
             fileBaseName = catalogFiles(0).Name.Substring(0, catalogFiles(0).Name.IndexOf(catalogFiles(0).Extension))
             Dim nameParts() As String = fileBaseName.Split("_")
 
-            If nameParts.Length = 3 Then
+            If nameParts.Length = 4 Then
 
                 ' Evitamos recarga de catalogo si es el mismo
                 If CategoryTree.Nodes.Count > 0 Then
@@ -276,8 +278,8 @@ Partial Public Class frmCatalogosSimple
                     Dim matriculaOK = CurrentCommand.ExecuteScalar()
 
 
-                    If _catalogDataSet.Tables.Contains("Articulos") Then
-                        _catalogDataSet.Tables("Articulos").Clear()
+                    If _catalogDataSet.Tables.Contains("Tc_Catalogo") Then
+                        _catalogDataSet.Tables("Tc_Catalogo").Clear()
                     End If
 
                     ' The adapter is created on gg_cnCatalogo, the connection of the catalogue
