@@ -16,7 +16,7 @@ Partial Public Class frmCatalogosSimple
             Dim cbTabla As New OleDb.OleDbCommandBuilder()
             cbTabla.QuotePrefix = "["
             cbTabla.QuoteSuffix = "]"
-            Dim da As OleDb.OleDbDataAdapter = New OleDb.OleDbDataAdapter(Chr(34) & "select * from " & cbTabla.QuoteIdentifier(codigo) & " where tipo = " & tipo & Chr(34), gg_cnCatalogo)
+            Dim da As OleDb.OleDbDataAdapter = New OleDb.OleDbDataAdapter("select * from " & cbTabla.QuoteIdentifier(codigo) & " where tipo = " & tipo, gg_cnCatalogo)
             Dim ds = New DataSet
             da.Fill(ds, "tabla")
             Dim i As Integer
@@ -59,6 +59,7 @@ Partial Public Class frmCatalogosSimple
                     ' A row whose IDPadre equals the next row's ID adds no node and is passed
                     ' over.
                     If ds.Tables("datos").Rows(i).Item("IDPadre") = ds.Tables("datos").Rows(i + 1).Item("ID") Then
+                        saltarse = False
                         i = i + 1
                     Else
                         If Not saltarse Then
@@ -81,7 +82,7 @@ Partial Public Class frmCatalogosSimple
                             ' Hashtable.Add throws on a duplicate key. Once the table has entries,
                             ' a key check runs first.
                             If g_hash_entidades.Count > 0 Then
-                                If Not g_hash_entidades.ContainsKey(ds.Tables("datos").Rows(i).Item(1) & "_" & ds.Tables("DATOS").Rows(i).Item(2) & " - " & ds.Tables("datos").Rows(i).Item("Nombre")) Then
+                                If Not g_hash_entidades.ContainsKey(ds.Tables("trad").Rows(i).Item(1) & "_" & ds.Tables("trad").Rows(i).Item(2) & " [HISTO]" & ds.Tables("datos").Rows(i).Item("Nivel")) Then
                                     g_hash_entidades.Add(ds.Tables("trad").Rows(i).Item(1) & "_" & ds.Tables("trad").Rows(i).Item(2) & " [HISTO]" & ds.Tables("datos").Rows(i).Item("Nivel"), Nothing)
                                 End If
                             Else
@@ -144,7 +145,7 @@ Partial Public Class frmCatalogosSimple
 
                                             drow("ClaseEquipo") = "historico"
                                             drow("Tabla") = "historico"
-                                            ds.Tables("datos").Rows.Add(drow)
+                                            ds.Tables("tblEquipos").Rows.Add(drow)
                                             nifectado = nifectado + 1
                                         Catch ex As Exception
                                             Dim err_msg As String = "Error insertando un nuevo Equipo de tipo: "
@@ -177,7 +178,7 @@ Partial Public Class frmCatalogosSimple
                         nodo_hijo_otro.ImageIndex = CInt(ds.Tables("trad").Rows(i).Item(4))
                         CategoryTree.SelectedNode.Nodes.Add(nodo_hijo_otro)
                         If g_hash_entidades.Count > 0 Then
-                            If Not g_hash_entidades.ContainsKey(ds.Tables("trad").Rows(i).Item("ID") & "_" & ds.Tables("datos").Rows(i).Item("IDAreaPadre") & " [HISTO]" & ds.Tables("datos").Rows(i).Item("Nivel")) Then
+                            If Not g_hash_entidades.ContainsKey(ds.Tables("trad").Rows(i).Item(1) & "_" & ds.Tables("trad").Rows(i).Item(2) & " - " & ds.Tables("Datos").Rows(i).Item("Tipo_Servicio")) Then
                                 g_hash_entidades.Add(ds.Tables("trad").Rows(i).Item(1) & "_" & ds.Tables("trad").Rows(i).Item(2) & " - " & ds.Tables("Datos").Rows(i).Item("Tipo_Servicio"), Nothing)
                             End If
 
