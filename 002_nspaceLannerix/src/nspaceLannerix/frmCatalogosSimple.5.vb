@@ -308,7 +308,7 @@ Partial Public Class frmCatalogosSimple
                                 _currentEntity.Summary = precioTotal
                             End If
 
-                            DirectCast(Me.SecondaryTree.Nodes(0).Tag, Acabados).Notes = _currentEntity.Thumbnail
+                            DirectCast(Me.SecondaryTree.Nodes(0).Tag, Acabados).Notes = precioTotal
                         End If
                     Else
                         _currentEntity.Summary = _accumulatedTotal
