@@ -14,7 +14,7 @@ Partial Public Class frmCatalogosSimple
     Public Sub crearPanelInfo(p_codigo As String, p_tipo As String)
 
         Dim l_comando As OleDbCommand
-        Dim l_drCapParaSub As OleDbDataReader
+        Dim l_drCapParaSub As OleDbDataReader = Nothing
 
         Dim l_capitulo As String = csNO_CAPITULO
         Dim l_resumen_capitulo As String = ""
@@ -29,6 +29,7 @@ Partial Public Class frmCatalogosSimple
         Dim l_precio As Boolean = False
         Dim l_mantenimiento As Boolean = False
         Dim l_tieneImagen As String = "False"
+        Dim l_unidad As String = ""
 
         Try
 
@@ -64,6 +65,9 @@ Partial Public Class frmCatalogosSimple
                     End If
                     If l_dr.Item(csCOL_TEXTO) IsNot DBNull.Value Then
                         l_capitulo = CStr(l_dr.Item(csCOL_TEXTO))
+                    End If
+                    If l_dr.Item("Unidad") IsNot DBNull.Value Then
+                        l_unidad = CStr(l_dr.Item("Unidad"))
                     End If
                 End If
                 l_dr.Close()
@@ -118,7 +122,7 @@ Partial Public Class frmCatalogosSimple
                         Dim l_imagen_capitulo() As Byte = descomprimir(l_drCapParaSub(csCOL_IMAGEN))
                         l_tieneImagen = l_drCapParaSub.Item(csCOL_TIENE_IMAGEN)
                         If l_imagen_capitulo Is Nothing Then
-                            l_imagen_capitulo = l_drCapParaSub(0)(csCOL_IMAGEN)
+                            l_imagen_capitulo = l_drCapParaSub(csCOL_IMAGEN)
                         End If
 
                         Dim l_ms As New MemoryStream(l_imagen_capitulo)
@@ -150,7 +154,7 @@ Partial Public Class frmCatalogosSimple
                                   l_tieneImagen, l_mantenimiento)
                 _currentEntity.SetPrecioOculto(l_precio)
 
-                _currentEntity.SetUnidad(p_codigo.ToUpper)
+                _currentEntity.SetUnidad(l_unidad)
 
                 If _isReadOnly = True Then
                     AcceptButton.Enabled = False
@@ -265,6 +269,9 @@ Partial Public Class frmCatalogosSimple
             liberaMemoria()
 
         Catch ex As Exception
+            If l_drCapParaSub IsNot Nothing AndAlso Not l_drCapParaSub.IsClosed Then
+                l_drCapParaSub.Close()
+            End If
             DL_General.escribirFicheroLog(nspace_FORMS & g_NombreClase & csMCH_Separador & ex.TargetSite.Name & g_msgFinMetodo & ex.ToString)
         End Try
     End Sub
@@ -505,12 +512,12 @@ Partial Public Class frmCatalogosSimple
                 End If
                 l_codElemComp = fila.Item(csCOL_CODIGO_ELEMENTO)
                 If l_rs_Elem.Trim.Length = 0 Then
-                    l_rs_Elem = fila.Item(csCOL_RESUMEN)
+                    l_rs_Elem = l_codElemComp
                     l_idx_huerfanoCod = l_idx_huerfanoCod + 1
                     l_idx_huerfanoRes = 0
                     l_tempCodCapitulo.Add(fila.Item(csCOL_IDCAPITULO_HIJO))
                     l_tempResumenCapitulo.Add((l_idx_huerfanoCod & csPARENTESIS_DER))
-                    l_tempMedidas.Add(l_rs_Elem & csT_GUION & fila.Item(csCOL_TEXTO))
+                    l_tempMedidas.Add(fila.Item(csCOL_RESUMEN) & csT_GUION & fila.Item(csCOL_TEXTO))
 
                 ElseIf l_rs_Elem <> l_codElemComp Then
                     l_rs_Elem = fila.Item(csCOL_CODIGO_ELEMENTO)
