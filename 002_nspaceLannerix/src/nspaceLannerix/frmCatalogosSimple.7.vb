@@ -168,10 +168,9 @@ Partial Public Class frmCatalogosSimple
                         If g_posiciones.Trim.Length > 0 Then
 
                             arrayPosiciones = New SortedList
-                            ' contColsOf has already been incremented, so this index is one past
-                            ' the current column. When valoresPosiciones is shorter than that, the
-                            ' ArrayList throws and the price becomes 0.
-                            Dim d() As String = valoresPosiciones(contColsOf).Split("|")
+                            ' The index is the current counted row. When valoresPosiciones is
+                            ' shorter than that, the ArrayList throws and the price becomes 0.
+                            Dim d() As String = valoresPosiciones(contColsCombi).Split("|")
                             Dim cambio As String = gc_STR
 
                             For Each kg As String In g_style
