@@ -16,7 +16,7 @@ Partial Public Class frmCatalogosSimple
                                    , ByVal p_ref As String, ByVal p_ruta As String _
                                    , ByVal p_tipo As Integer) As Boolean
 
-        Dim fs As IO.FileStream
+        Dim fs As IO.FileStream = Nothing
         Dim array_pdf() As Byte = Nothing
         Dim array_pdf_countries() As Byte = Nothing
         Dim l_idioma As String = "ESP"
@@ -96,6 +96,7 @@ Partial Public Class frmCatalogosSimple
             Return True
 
         Catch Ex As Exception
+            If fs IsNot Nothing Then fs.Close()
             escribirFicheroLog(Ex.ToString())
             Return False
         End Try
@@ -377,7 +378,8 @@ Partial Public Class frmCatalogosSimple
                         CurrentCommand = gg_cnCatalogo.CreateCommand
 
                         CurrentCommand.CommandText = "select " + gc_colCompCabPdfCombinado + " from " _
-                            + gc_tablaCompCabecera
+                            + gc_tablaCompCabecera + " where cn_codigo = ?"
+                        CurrentCommand.Parameters.AddWithValue("?", id)
 
                         Dim pPdfCombinado As Object = CurrentCommand.ExecuteScalar
 
@@ -407,7 +409,8 @@ Partial Public Class frmCatalogosSimple
             cmd.CommandText = "SELECT cn_nombrePdf_countries FROM " & gc_tablaCompCabecera & " WHERE cn_codigo = " _
                                    & CType(id, String)
 
-            l_pdf_combinado = cmd.ExecuteScalar
+            obj = cmd.ExecuteScalar
+            l_pdf_combinado = obj IsNot Nothing AndAlso obj IsNot DBNull.Value AndAlso CStr(obj).Trim() <> ""
 
             _currentEntity = New Entidad(id, g_fabricante_catalogo, codigo, resumen, descripcion, tipo, imagen_grande, nbnombreArchivo, pdf_combinado)
             _currentEntity.setTienePdfCombinadoCountries(l_tieneHijos)
@@ -455,6 +458,8 @@ Partial Public Class frmCatalogosSimple
             FooterPanel.Visible = True
 
         Catch ex As Exception
+            escribirFicheroLog(gc_TAB_ARCHIVOS_TEXTO & "|" & ex.TargetSite.Name _
+                           & gc_TAB_ARCHIVOS_TEXTO & "|" & ex.ToString)
         End Try
 
     End Sub
@@ -595,12 +600,13 @@ Partial Public Class frmCatalogosSimple
             _currentEntity = Nothing
             AcceptButton.Enabled = False
             ' The handler is detached so that moving up doesn't trigger OnCatalogNodeSelected. It
-            ' is attached again only when a parent node exists.
+            ' is attached again in both branches below.
             RemoveHandler CategoryTree.AfterSelect, AddressOf OnCatalogNodeSelected
             CategoryTree.SelectedNode = CategoryTree.SelectedNode.Parent
 
             ' At the root, Parent is Nothing and the method leaves here.
             If CategoryTree.SelectedNode Is Nothing Then
+                AddHandler CategoryTree.AfterSelect, AddressOf OnCatalogNodeSelected
                 Exit Sub
             Else
                 AddHandler CategoryTree.AfterSelect, AddressOf OnCatalogNodeSelected
