@@ -81,11 +81,12 @@ Partial Public Class frmCatalogosSimple
                 crearPanelInfo(ind_cat, indAdd)
             End If
 
-            'Volvemos a activar el enter al salir del treeview.
-            AddHandler ValueTextBox.Enter, AddressOf CaptureNameInput
         Catch ex As System.Exception
             escribirFicheroLog("TreeView1_AfterSelect " + ex.TargetSite.Name + vbNewLine + ex.ToString())
 
+        Finally
+            'Volvemos a activar el enter al salir del treeview.
+            AddHandler ValueTextBox.Enter, AddressOf CaptureNameInput
         End Try
     End Sub
 
@@ -224,7 +225,7 @@ Partial Public Class frmCatalogosSimple
                     ' one query runs per finish shown.
                     daMaterial = New OleDbDataAdapter("SELECT * from " & catalogoSeleccionado & id_Catalogo & " order by id_catalogo,posici", gg_cnCatalogo)
 
-                    daMaterial.Fill(ds, "IDCatalogo" & id_Catalogo)
+                    daMaterial.Fill(ds, catalogoSeleccionado & id_Catalogo)
 
                     ' posIni is 1-based and relies on the "order by id_catalogo,posici" query,
                     ' e.g. position 3 reads Rows(2).
@@ -267,6 +268,7 @@ Partial Public Class frmCatalogosSimple
         Catch ex As Exception
             ' Any failure stops the loop. Panels already added stay in TopFlowPanel.
             Dim mensaje As String = idiomas.Items(23)
+            escribirFicheroLog("LoadAcabadoPanels " + mensaje + vbNewLine + ex.ToString())
             'Justo por que se cierra la estructura
 
         End Try
