@@ -70,8 +70,8 @@ Public Class frmConfiguracion
         Try
             If CheckConnectionType.Checked Then
                 'Quitamos la marca de envio por ftp
-                borrarRegistroTablaPreferencias("activarFtp")
-                insertarRegistroTablaPreferencias("activarFtp", gc_activado)
+                borrarRegistroTablaPreferencias("ConexionFTP")
+                insertarRegistroTablaPreferencias("ConexionFTP", gc_desactivado)
                 gg_conexion_activa_ftp = False
             Else
                 'Ponemos la marca de envio por ftp
@@ -97,8 +97,8 @@ Public Class frmConfiguracion
 
                 gg_soloEnteros = True
             Else
-                borrarRegistroTablaPreferencias("CantidadDecimales")
-                insertarRegistroTablaPreferencias("CantidadDecimales", gc_activado)
+                borrarRegistroTablaPreferencias("DecimalesImportes")
+                insertarRegistroTablaPreferencias("DecimalesImportes", "2")
                 gg_decimales_importes = 2
 
                 gg_soloEnteros = False
