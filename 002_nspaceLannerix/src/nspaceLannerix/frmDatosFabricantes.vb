@@ -52,7 +52,7 @@ Public Class frmDatosFabricantes
             ' Enter clicks that button instead.
             Case Keys.Return
                 'Si no estamos sobre los botones de añadir, guardamos
-                If Not btnAnadirProvincia.Focused And Not btnAnadirLocalidad.Focused Then
+                If Not btnAnadirProvincia.Focused And Not btnAnadirLocalidad.Focused And PanelControles.Enabled Then
                     Me.ss_btnGuardarFabricante(True)
                 End If
                 ' Returning False leaves the key unhandled, so the focused control still processes
@@ -205,6 +205,8 @@ Public Class frmDatosFabricantes
                 ' changed.
                 img.Save(ms, System.Drawing.Imaging.ImageFormat.Jpeg)
                 imageData = ms.ToArray()
+                If img IsNot picFabricante.Image Then img.Dispose()
+                ms.Dispose()
 
                 gdtComandoSql.Parameters.Add(New OleDb.OleDbParameter(str_portadaLogotipo, OleDb.OleDbType.LongVarBinary, imageData.Length)).Value = imageData
             Else
@@ -245,7 +247,7 @@ Public Class frmDatosFabricantes
         Try
             nombreBtn = CType(sender, System.Windows.Forms.Button).Name
 
-            Dim provSelecc As String = cmbPro.SelectedValue
+            Dim provSelecc As String = Convert.ToString(cmbPro.SelectedValue)
 
             ' The dialog runs first and the province list is rebuilt whatever it returns, so a
             ' province added by the dialog appears even on Cancel.
@@ -324,7 +326,7 @@ Public Class frmDatosFabricantes
 
         Try
             nombreBtn = CType(sender, System.Windows.Forms.Button).Name
-            locSelecc = cmbLoc.SelectedValue
+            locSelecc = Convert.ToString(cmbLoc.SelectedValue)
 
             Dim frmLocalidad As New frmAgregarLocalidad
             ' The dialog receives the current province index and may change it; on OK it is
@@ -505,7 +507,7 @@ Public Class frmDatosFabricantes
                     AddHandler cmbPro.SelectedIndexChanged, AddressOf ef_cargarComboLocalidad
 
                     'Si la provincia no cambia, cargamos las localidades a mano
-                    If cmbPro.SelectedValue = drFiltro(0).Item(str_nomColumnaPro).ToString Then
+                    If Convert.ToString(cmbPro.SelectedValue) = drFiltro(0).Item(str_nomColumnaPro).ToString Then
                         ' If the stored province equals the placeholder value, the assignment
                         ' below leaves the index unchanged and no event fires, so the localities
                         ' are loaded by hand.
@@ -729,7 +731,7 @@ Public Class frmDatosFabricantes
 
             ' Pending edits are saved before the lock is released, so no other user can take the
             ' record in between.
-            If _modificado Then
+            If _modificado AndAlso PanelControles.Enabled Then
 
                 'Guardamos los cambios
                 ss_btnGuardarFabricante(False)
