@@ -45,7 +45,7 @@ Partial Public Class frmElementoGrupoCatalogo
             Dim ancho As String = lin.Item("ancho")
             Dim alto As String = lin.Item("alto")
             Dim fondo As String = lin.Item("fondo")
-            Dim tree_img As Byte() = lin.Item("tree_img")
+            Dim tree_img As Byte() = If(IsDBNull(lin.Item("tree_img")), Nothing, CType(lin.Item("tree_img"), Byte()))
             Dim tipo_linea_capitulo As String = lin.Item("tipo_linea_capitulo")
             Dim tipo_tabla As String = "0"
             Dim tipoUnidadMedida As String = lin.Item("tipoUnidadMedida")
