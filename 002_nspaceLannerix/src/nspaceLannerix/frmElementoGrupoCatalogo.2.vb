@@ -112,7 +112,8 @@ Partial Public Class frmElementoGrupoCatalogo
                 m_path = New DirectoryInfo(gg_rutaCatalogosLanneRix)
                 ' Exactly one catalogue file must match the maker and catalogue codes. No match,
                 ' or more than one, gives no panel.
-                m_files = m_path.GetFiles(gg_ldElementos.codigo_fabricante & "_" & gg_ldElementos.codigo_catalogo & "*.*")
+                m_files = m_path.GetFiles(gg_ldElementos.codigo_fabricante & "_" & gg_ldElementos.codigo_catalogo & "*.mdb")
+                m_files = Array.FindAll(m_files, Function(f) Path.GetFileNameWithoutExtension(f.Name).Equals(gg_ldElementos.codigo_fabricante & "_" & gg_ldElementos.codigo_catalogo, StringComparison.OrdinalIgnoreCase) OrElse Path.GetFileNameWithoutExtension(f.Name).StartsWith(gg_ldElementos.codigo_fabricante & "_" & gg_ldElementos.codigo_catalogo & "_", StringComparison.OrdinalIgnoreCase))
 
                 'Si no existe el catalogo activo
                 If m_files.Length = 0 Then
@@ -271,6 +272,7 @@ Partial Public Class frmElementoGrupoCatalogo
 
         Catch ex As Exception
             'Si el elemento no existe pasamos al siguiente
+            escribirFicheroLog("nuevoPanelElemento" & ex.TargetSite.Name & vbCrLf & ex.ToString)
             Return Nothing
         End Try
 
@@ -374,6 +376,7 @@ Partial Public Class frmElementoGrupoCatalogo
 
             m_path = New DirectoryInfo(gg_rutaCatalogosLanneRix)
             m_files = m_path.GetFiles(m_catalogo.Trim.ToLower & "*.mdb")
+            m_files = Array.FindAll(m_files, Function(f) Path.GetFileNameWithoutExtension(f.Name).Equals(m_catalogo.Trim, StringComparison.OrdinalIgnoreCase) OrElse Path.GetFileNameWithoutExtension(f.Name).StartsWith(m_catalogo.Trim & "_", StringComparison.OrdinalIgnoreCase))
 
             m_aText = Nothing
             m_catalogo_activo = "NODEF"
@@ -418,6 +421,9 @@ Partial Public Class frmElementoGrupoCatalogo
                 m_ok_ref_comercial = False
             End If
 
+            While Me.PanelAcabados.Controls.Count > 0
+                Me.PanelAcabados.Controls(0).Dispose()
+            End While
             Me.PanelAcabados.Controls.Clear()
             Me.PanelAcabados.Refresh()
 
@@ -448,9 +454,13 @@ Partial Public Class frmElementoGrupoCatalogo
                 ' the second finish.
                 m_opcion_uc.Name = m_panel_acabado.m_indice & "_" & m_indice
 
-                m_opcion_bytes = m_datarow("imagen_comp")
+                If m_datarow("imagen_comp") Is System.DBNull.Value Then
+                    m_opcion_bytes = Nothing
+                Else
+                    m_opcion_bytes = m_datarow("imagen_comp")
 
-                m_opcion_bytes = descomprimir(m_opcion_bytes)
+                    m_opcion_bytes = descomprimir(m_opcion_bytes)
+                End If
 
                 If m_opcion_bytes Is Nothing Then
                     m_opcion_bytes = m_datarow("imagen")
