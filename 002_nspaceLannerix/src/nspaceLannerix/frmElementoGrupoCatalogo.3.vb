@@ -222,6 +222,9 @@ Partial Public Class frmElementoGrupoCatalogo
                     precio = DataLayer.DL_General.obtenerPrecio(ucPanelInfoElem.id_entidad, AppGlobals.AppData.gg_ldElementos.ref, resumenElem, AppGlobals.AppData.gg_ldElementos.des, 2, ldAcabadosSel, ldAcabadosDBsel, ucPanelInfoElem.ancho, ucPanelInfoElem.fondo, ucPanelInfoElem.alto, comandoTmp, pvs, g_catalogoDLS, Nothing)
 
                     ' Clearing first stops repeated clicks from stacking price panels.
+                    For iPanel As Integer = ucPanelInfoElem.GetFlowLayoutPanel1().Controls.Count - 1 To 0 Step -1
+                        ucPanelInfoElem.GetFlowLayoutPanel1().Controls(iPanel).Dispose()
+                    Next
                     ucPanelInfoElem.GetFlowLayoutPanel1().Controls.Clear()
                     ucPanelInfoElem.GetFlowLayoutPanel1().Controls.Add(Me.BuildPriceHeaderPanel(CDbl(precio), pvs))
                     ucPanelInfoElem.precio = CDbl(precio)
@@ -245,7 +248,9 @@ Partial Public Class frmElementoGrupoCatalogo
     ''' </summary>
     Private Sub OnCloseClick(ByVal sender As Object, ByVal e As System.EventArgs)
         Me.PanelTodosAcabados.Visible = False
-        Me.PanelAcabados.Controls.Clear()
+        While Me.PanelAcabados.Controls.Count > 0
+            Me.PanelAcabados.Controls(0).Dispose()
+        End While
     End Sub
 
     ''' <summary>
