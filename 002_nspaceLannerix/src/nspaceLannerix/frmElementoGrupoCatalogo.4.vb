@@ -131,7 +131,7 @@ Partial Public Class frmElementoGrupoCatalogo
                     PVParancel = panelElemento.precio
                     c_ancho = 0
                     c_alto = 0
-                    esderecho = CType(dr(0)(KEY_esderecho), Boolean)
+                    esderecho = esderecho Or CType(dr(0)(KEY_esderecho), Boolean)
                     descripcion = CType(dr(0)(KEY_descripcion), String)
                     fijo = CType(Owner, Lannerix.Lannerix).CodeBox.Text
                     id_padre = CType(dr(0)(KEY_id_padre), String)
@@ -282,7 +282,7 @@ Partial Public Class frmElementoGrupoCatalogo
 
                     ' When descomprimir yields Nothing, the raw stored bytes are decoded as the
                     ' image.
-                    If oImagen Is Nothing = False Then
+                    If oImagen Is Nothing = False AndAlso Not oImagen Is DBNull.Value Then
                         byteImagen = DL_General.descomprimir(oImagen)
                         If byteImagen Is Nothing Then
                             byteImagen = CType(oImagen, Byte())
@@ -299,8 +299,8 @@ Partial Public Class frmElementoGrupoCatalogo
                     End If
 
                     .LblPanelInfo.Text = p_fila(CAMPO_posx) & CARACTER_SEPARADOR & p_fila(CAMPO_posy)
-                    .TxtCodigo.Text = p_fila(CAMPO_Ancho)
-                    .TxtResumen.Text = p_fila(CAMPO_Alto)
+                    .TxtCodigo.Text = gg_ldGrupos.ref
+                    .TxtResumen.Text = .resumen
                     .LblRef.Text = gg_ldGrupos.ref
 
                     .LblAncho.Text = gg_ldGrupos.largo
@@ -373,6 +373,7 @@ Partial Public Class frmElementoGrupoCatalogo
             End If
 
         Catch ex As Exception
+            DL_General.escribirFicheroLog(CLASS_NAME & ex.TargetSite.Name & " " & ex.ToString)
             Return Nothing
         End Try
 
