@@ -38,7 +38,8 @@ Partial Public Class frmElementoGrupoCatalogo
             gg_ad = New OleDb.OleDbDataAdapter("SELECT * FROM lin_pres WHERE ide_presupuesto=" & CStr(g_id_Presupuesto), gg_cnLanneRix)
             gg_ad.Fill(l_ds, "lin_pres")
 
-            gg_ad = New OleDb.OleDbDataAdapter("SELECT * FROM ficha WHERE " & p_fila("id_linea_detalle_acabado") & "true", gg_cnLanneRix)
+            gg_ad = New OleDb.OleDbDataAdapter("SELECT * FROM ficha WHERE id_linea_detalle_acabado=?", gg_cnLanneRix)
+            gg_ad.SelectCommand.Parameters.AddWithValue("@id_linea_detalle_acabado", p_fila("id_linea_detalle_acabado"))
             gg_ad.Fill(l_ds, "ficha")
             listaAgrupadosModelosAcabados = New ArrayList
             l_ht = New Hashtable
@@ -46,6 +47,7 @@ Partial Public Class frmElementoGrupoCatalogo
             For Each fila As DataRow In l_ds.Tables("ficha").Rows()
                 gg_ad = New OleDb.OleDbDataAdapter("SELECT * FROM lin_pres WHERE ide_presupuesto=" & CStr(g_id_Presupuesto) & " AND ref_prov=?", gg_cnLanneRix)
                 gg_ad.SelectCommand.Parameters.AddWithValue("@ref_prov", fila("Referencia_Pro"))
+                l_ds.Tables("lin_pres").Clear()
                 gg_ad.Fill(l_ds, "lin_pres")
 
                 l_indice = 0
@@ -54,12 +56,12 @@ Partial Public Class frmElementoGrupoCatalogo
                 For i = 0 To l_ds.Tables("lin_pres").Rows.Count - 1
                     Dim filaModeloAcabadoAgrupado As DataRow = l_ds.Tables("lin_pres").Rows(i)
                     If listaAgrupadosModelosAcabados.Contains(filaModeloAcabadoAgrupado("Des_Mueble")) Then Continue For
-                    Dim dr_mueble_agrupado As DataRow() = CatalogData.Tables("categoria").Select("CatDescripcion0_" & filaModeloAcabadoAgrupado("Des_Mueble"))
+                    Dim dr_mueble_agrupado As DataRow() = CatalogData.Tables("categoria").Select("CatDescripcion0_ = '" & filaModeloAcabadoAgrupado("Des_Mueble").ToString().Replace("'", "''") & "'")
                     If dr_mueble_agrupado.Length > 0 Then
                         If (l_ht.ContainsKey(dr_mueble_agrupado(0)("Nombre"))) Then
-                            l_ht(dr_mueble_agrupado(0)("codigo")) = l_ht(dr_mueble_agrupado(0)("id")) & "|" & filaModeloAcabadoAgrupado("name_acabado")
+                            l_ht(dr_mueble_agrupado(0)("Nombre")) = l_ht(dr_mueble_agrupado(0)("Nombre")) & "|" & filaModeloAcabadoAgrupado("ide_acabado")
                         Else
-                            l_ht.Add(dr_mueble_agrupado(0)("id"), filaModeloAcabadoAgrupado("ide_acabado"))
+                            l_ht.Add(dr_mueble_agrupado(0)("Nombre"), filaModeloAcabadoAgrupado("ide_acabado"))
                         End If
                     End If
 
@@ -225,7 +227,7 @@ Partial Public Class frmElementoGrupoCatalogo
 
                     Else
 
-                        For Each dr_grupo As DataRow In l_ds.Tables("detalle_grupo").Rows
+                        For Each dr_grupo As DataRow In l_ds.Tables("lin_pres").Rows
                             l_foto = descomprimir(dr_grupo("imagen"))
                             If l_foto Is Nothing Then
                                 l_foto = dr_grupo("pfoto")
@@ -300,7 +302,7 @@ Partial Public Class frmElementoGrupoCatalogo
                 Next
 
                 If l_ds.Tables.IndexOf("lin_pres") <> -1 Then
-                    l_ds.Tables("detalle_grupo").Clear()
+                    l_ds.Tables("lin_pres").Clear()
                 End If
 
             Next
