@@ -96,8 +96,9 @@ Partial Public Class frmElementoGrupoCatalogo
                 p_precio = p_precio + l_suma_precio_acabado
             End If
         Catch ex As Exception
-            ' Errors are only logged, so p_precio may keep its previous value.
+            ' Errors are logged and passed on to the caller, since p_precio and p_res_grupo may be incomplete.
             escribirFicheroLog(gc_me_calcularPrecioGrupoAcabado & ex.TargetSite.Name & gc_me_catch & ex.ToString)
+            Throw
         End Try
 
     End Sub
