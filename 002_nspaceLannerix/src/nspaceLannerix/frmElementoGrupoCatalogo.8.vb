@@ -113,7 +113,7 @@ Partial Public Class frmElementoGrupoCatalogo
 
                         rFilas(0).Item("cbq") = indice_subgrupo
                         Dim rFilasControles As DataRow()
-                        rFilasControles = SharedState.gg_dsLineasDetalle.Tables("Controles_Presupuestos").Select("pk_ide_partidas_presupuestos in (" & rFilas(0).Item("pk_ide_partidas_presupuestos"))
+                        rFilasControles = SharedState.gg_dsLineasDetalle.Tables("Controles_Presupuestos").Select("pk_ide_partidas_presupuestos in (" & rFilas(0).Item("pk_ide_partidas_presupuestos") & ")")
                         Dim nuevo_indice As Integer = 0
                         Dim veces_repetido As Integer
                         Dim i_contador As Integer
@@ -144,7 +144,7 @@ Partial Public Class frmElementoGrupoCatalogo
                                             fila_copia("num_lineas") = lineStyles(nivel)
                                             fila_copia("idel_emento") = linePositions(nivel)
 
-                                            row_contoller.Item("alto") = lineOptions.Item(nivel).ToString.Replace("-", "").Trim
+                                            fila_copia("alto") = lineOptions.Item(nivel).ToString.Replace("-", "").Trim
                                             ' The suffix is the 1-based piece number, padded to
                                             ' three digits: nivel 0 gives "-001" and nivel 11
                                             ' gives "-012".
