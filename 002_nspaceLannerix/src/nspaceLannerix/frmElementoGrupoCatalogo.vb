@@ -293,8 +293,10 @@ Partial Public Class frmElementoGrupoCatalogo
 
 
             ' The pattern is manufacturer, underscore, catalog code, then any text, so codes "12"
-            ' and "7" match both "12_7.mdb" and "12_70.mdb".
+            ' and "7" match both "12_7.mdb" and "12_70.mdb"; only "12_7" and names starting
+            ' "12_7_" are kept.
             vfi_catalogos = vd_directorio.GetFiles(vc_fabricante_catalogo & "_" & vc_catalogo & "*.mdb")
+            vfi_catalogos = Array.FindAll(vfi_catalogos, Function(f) IO.Path.GetFileNameWithoutExtension(f.Name).Equals(vc_fabricante_catalogo & "_" & vc_catalogo, StringComparison.OrdinalIgnoreCase) OrElse IO.Path.GetFileNameWithoutExtension(f.Name).StartsWith(vc_fabricante_catalogo & "_" & vc_catalogo & "_", StringComparison.OrdinalIgnoreCase))
 
             '' Si no hubiera catalogo, debemos avisarle. 
             If vfi_catalogos.Length = 0 Then
@@ -377,9 +379,11 @@ Partial Public Class frmElementoGrupoCatalogo
 
 
         Catch ex As Exception
-            ' Errors are only logged and the user is not told, so a failed load shows an empty
-            ' form.
+            ' Errors are logged and the user is told that the load failed.
             DataLayer.DL_General.escribirFicheroLog("Form: elementoGrupoCatalogo - Rutina: " & ex.TargetSite.Name & vbCrLf & ex.ToString)
+            DataLayer.DL_General.Msg("No se ha podido cargar el catálogo." & vbCrLf & ex.Message, "Información",
+                                    DataLayer.DL_General.botones.OKOnly, DataLayer.DL_General.iconos.Alerta, DataLayer.DL_General.tipoMsg.msgGeneral,
+                                    "", 0, True)
         End Try
 
 
