@@ -49,6 +49,7 @@ Public Class frmEntregasCuenta
             AccountTextBox.Focus()
             AccountTextBox.Text = ENMODO_CONSULTANDO
             EditState = ENMODO_CONSULTANDO
+            HasChanges = False
             Me.m_Origen = "E"
 
         Catch ex As Exception
@@ -73,6 +74,7 @@ Public Class frmEntregasCuenta
             For Each fila As DataRow In AccountData.Tables(TAB_ENTREGASACUENTA).Rows
                 fila.Item(COL_DESCRIPCION) = traducir(fila.Item(COL_DESCRIPCION).ToString)
             Next
+            AccountData.Tables(TAB_ENTREGASACUENTA).AcceptChanges()
 
             If AccountData.Tables(TAB_ENTREGASACUENTA).Rows.Count > 0 Then
                 AccountListBox.DataSource = AccountData.Tables(TAB_ENTREGASACUENTA)
@@ -120,8 +122,8 @@ Public Class frmEntregasCuenta
 
             If AccountListBox.SelectedItem Is Nothing Then Exit Sub
 
-            ' This index is found in the list before the reload and is reused against the reloaded
-            ' table's rows, so both must come back in the same order.
+            ' This index is found in the list before the reload; after the reload it is taken
+            ' again from the row found by id.
             indice = AccountListBox.FindStringExact(CType(AccountListBox.SelectedItem, DataRowView).Row.Item(FLD_DESCRIPCION))
             seleccionadoId = AccountListBox.SelectedValue
             ' A non-empty owner name means another user holds the entry; editing is then disabled
@@ -141,6 +143,7 @@ Public Class frmEntregasCuenta
             For Each fila In AccountData.Tables(TAB_ENTREGASACUENTA).Rows
                 fila.Item(COL_DESCRIPCION) = traducir(fila.Item(COL_DESCRIPCION).ToString)
             Next
+            AccountData.Tables(TAB_ENTREGASACUENTA).AcceptChanges()
 
             ' Detached again before rebinding; every path below reattaches it exactly once before
             ' leaving, including the early exit.
@@ -166,16 +169,17 @@ Public Class frmEntregasCuenta
                     AccountTextBox.Text = ""
                     LockedByLabel.Text = CONST_INSERTANDO
                     EditState = CONST_INSERTANDO
-                    desbloquearRegistro(TAB_ENTREGASACUENTA)
+                    desbloquearRegistro(CONST_ENTREGASCUENTA)
                     Exit Sub
                 Else
+                    indice = AccountData.Tables(TAB_ENTREGASACUENTA).Rows.IndexOf(foundRows(0))
                     AccountTextBox.Text = AccountData.Tables(TAB_ENTREGASACUENTA).Rows(indice)(COL_DESCRIPCION).ToString
                     EditState = AccountData.Tables(TAB_ENTREGASACUENTA).Rows(indice)(FLD_DESCRIPCION).ToString
                     AccountListBox.DataSource = AccountData.Tables(TAB_ENTREGASACUENTA)
                     AccountListBox.ValueMember = AccountData.Tables(TAB_ENTREGASACUENTA).Columns(FLD_ID).ToString
                     AccountListBox.DisplayMember = AccountData.Tables(TAB_ENTREGASACUENTA).Columns(FLD_DESCRIPCION).ToString
-                    ' Rebinding the source resets the selection, so the previous position is
-                    ' restored here.
+                    ' Rebinding the source resets the selection, so the selected entry's position
+                    ' is restored here.
                     AccountListBox.SelectedIndex = indice
                 End If
             Else
@@ -184,7 +188,7 @@ Public Class frmEntregasCuenta
                 AccountTextBox.Text = CONST_INSERTANDO
                 LockedByLabel.Text = ENMODO_CONSULTANDO
                 EditState = ENMODO_CONSULTANDO
-                desbloquearRegistro(TAB_ENTREGASACUENTA)
+                desbloquearRegistro(CONST_ENTREGASCUENTA)
             End If
             AddHandler AccountListBox.SelectedIndexChanged, AddressOf mostrarRegistros
         Catch ex As Exception
@@ -196,8 +200,9 @@ Public Class frmEntregasCuenta
         Try
             If AccountTextBox.Text.Trim.Length > 0 Then
                 ' EditState holds either the insert marker or the description of the selected
-                ' entry; anything other than the insert marker means renaming an existing row.
-                If Not EditState = CONST_INSERTANDO Then
+                ' entry; anything other than the insert marker, with an entry selected, means
+                ' renaming that row.
+                If Not EditState = CONST_INSERTANDO AndAlso AccountListBox.SelectedIndex >= 0 Then
                     ' Editing the bound row may clear the list's selection (and raise mostrarRegistros,
                     ' which puts the stored name back in the box): the id is read first, the handler
                     ' detached until the row is saved.
@@ -230,7 +235,7 @@ Public Class frmEntregasCuenta
                     nuevoRegistro.Item(COL_DESCRIPCION) = AccountTextBox.Text
 
                     'comprobamos que el nombre de la entrada de la tabla a insertar está duplicado primero en la tabla entargcuenta
-                    Dim resultado() As DataRow = AccountData.Tables(TAB_ENTREGASACUENTA).Select(CONST_SELECTECUENTA & AccountTextBox.Text & CONST_COMILLAS)
+                    Dim resultado() As DataRow = AccountData.Tables(TAB_ENTREGASACUENTA).Select(CONST_SELECTECUENTA & AccountTextBox.Text.Replace("'", "''") & CONST_COMILLAS)
                     If resultado.Length > 0 Then
                         'Exsiste el nombre en la tabla introducido es duplicado
                         Msg(CONST_FILAEXISTENTE, STR_ERROR, botones.OKOnly, iconos.Exclamacion, tipoMsg.msgGeneral, CONST_INSERTANDO, 0, 1)
