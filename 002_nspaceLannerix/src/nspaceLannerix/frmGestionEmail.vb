@@ -71,8 +71,9 @@ Public Class frmGestionEmail
             End If
 
         Catch ex As Exception
-            ' Errors are only logged, so the list may stay empty or partly filled.
+            ' Errors are logged and shown, since the list may stay empty or partly filled.
             DataLayer.DL_General.escribirFicheroLog("Error " + ex.TargetSite.Name + ": " + ex.ToString())
+            MessageBox.Show(DataLayer.DL_General.traducir("Error al cargar los emails"), Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
