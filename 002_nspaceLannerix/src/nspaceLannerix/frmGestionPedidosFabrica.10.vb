@@ -14,7 +14,7 @@ Partial Public Class frmGestionPedidosFabrica
     ''' shifted up by the size of the moving line.
     ''' </summary>
     Private Sub MoveDetailLine()
-        Dim cmd As OleDbCommand
+        Dim cmd As OleDbCommand = Nothing
         Dim lineRows As DataRow()
         Dim compoLine, nextCompoLine As LineaDetalleComposicionPedidos
         Dim elementLine, nextElementLine As LineaDetalleElementosPedidos
@@ -35,6 +35,8 @@ Partial Public Class frmGestionPedidosFabrica
         Dim nextCompoSize As Integer
         Dim nextCompoRows As DataRow()
         Dim adapter As OleDbDataAdapter
+        Dim trans As OleDbTransaction = Nothing
+        Dim startIndex As Integer = _childIndex
         Try
             ' The branches match on the runtime class name of the control. If one of the line
             ' control classes is renamed, the looked-up text it is compared with must change too,
@@ -60,6 +62,8 @@ Partial Public Class frmGestionPedidosFabrica
                     AppGlobals.AppData.gg_cnLanneRix.Open()
                 End If
                 cmd = AppGlobals.AppData.gg_cnLanneRix.CreateCommand()
+                trans = AppGlobals.AppData.gg_cnLanneRix.BeginTransaction()
+                cmd.Transaction = trans
                 Dim nextType As String = TableLayoutPanel1.Controls(_childIndex + 1).GetType().Name
                 If nextType = AppGlobals.MessageTexts.GetString(741581564) Then
                     nextElementLine = CType(TableLayoutPanel1.Controls(_childIndex + 1), LineaDetalleElementosPedidos)
@@ -71,8 +75,8 @@ Partial Public Class frmGestionPedidosFabrica
                     ' When this value is below 1, the two controls are still swapped, but no row
                     ' or database value changes.
                     If lineRows(0)(AppStrings.ConfigTexts.GetString(741581252)) >= 1 Then
-                        ' If no row matches, indexing (0) throws and the Catch block logs it. The
-                        ' controls have already been swapped by then.
+                        ' If no row matches, indexing (0) throws and the Catch block logs it and
+                        ' puts the swapped controls back.
                         nextElementRows = _dataSet.Tables(AppGlobals.QueryTexts.GetString(741580802)).Select(AppGlobals.QueryTexts.GetString(741582184) & CInt(lineRows(0)(AppGlobals.ErrorTexts.GetString(741581116)) + 1))
                         lineRows(0)(AppGlobals.LabelTexts.GetString(741581248)) = CInt(lineRows(0)(AppStrings.ConfigTexts.GetString(741581252)) + 1)
                         nextElementRows(0)(AppStrings.ConfigTexts.GetString(741581252)) = CInt(nextElementRows(0)(AppStrings.MiscTexts.GetString(741581096)) - 1)
@@ -168,6 +172,8 @@ Partial Public Class frmGestionPedidosFabrica
                     AppGlobals.AppData.gg_cnLanneRix.Open()
                 End If
                 cmd = AppGlobals.AppData.gg_cnLanneRix.CreateCommand()
+                trans = AppGlobals.AppData.gg_cnLanneRix.BeginTransaction()
+                cmd.Transaction = trans
                 Dim nextType As String = TableLayoutPanel1.Controls(_childIndex + 1).GetType().Name
                 If nextType = AppGlobals.CaptionTexts.GetString(741581549) Then
                     nextElementLine = CType(TableLayoutPanel1.Controls(_childIndex + 1), LineaDetalleElementosPedidos)
@@ -307,6 +313,8 @@ Partial Public Class frmGestionPedidosFabrica
                     AppGlobals.AppData.gg_cnLanneRix.Open()
                 End If
                 cmd = AppGlobals.AppData.gg_cnLanneRix.CreateCommand()
+                trans = AppGlobals.AppData.gg_cnLanneRix.BeginTransaction()
+                cmd.Transaction = trans
                 Dim nextType As String = TableLayoutPanel1.Controls(_childIndex + 1).GetType().Name
                 If nextType = AppGlobals.LabelTexts.GetString(741581500) Then
                     nextElementLine = CType(TableLayoutPanel1.Controls(_childIndex + 1), LineaDetalleElementosPedidos)
@@ -385,7 +393,9 @@ Partial Public Class frmGestionPedidosFabrica
                     For Each compoRow As DataRow In nextCompoRows
                         compoRow(AppGlobals.CaptionTexts.GetString(741581271)) = CInt(compoRow(AppStrings.ConfigTexts.GetString(741581252)) - compoLineCount)
                     Next
+                    cmd.Dispose()
                     cmd = AppGlobals.AppData.gg_cnLanneRix.CreateCommand()
+                    cmd.Transaction = trans
                     For Each compoRow As DataRow In compoRows
                         With cmd
                             .CommandText = AppGlobals.CaptionTexts.GetString(741581563) & CInt(compoRow(AppGlobals.PromptTexts.GetString(741581309))) & AppGlobals.QueryTexts.GetString(741582182) & _orderId & AppGlobals.LabelTexts.GetString(741581212) & CInt(compoRow(AppGlobals.CaptionTexts.GetString(741581155)))
@@ -399,6 +409,11 @@ Partial Public Class frmGestionPedidosFabrica
                         cmd.ExecuteNonQuery()
                     Next
                 End If
+            End If
+            If trans IsNot Nothing Then
+                trans.Commit()
+                trans.Dispose()
+                trans = Nothing
             End If
             ' After a move, _childIndex is at least 1, so moving up is always possible. Moving
             ' down is allowed unless the line is now the last control. The 0 and negative cases
@@ -419,16 +434,35 @@ Partial Public Class frmGestionPedidosFabrica
                 BtnBajarLineaDetalle.Enabled = False
             End If
         Catch ex As Exception
-            ' Errors are logged and not rethrown, so the caller sees a normal return. Any UPDATEs
-            ' already executed stay applied.
+            ' Errors are logged, shown and not rethrown, so the caller sees a normal return. Any
+            ' UPDATEs already executed are rolled back and the swapped controls are put back.
             DataLayer.DL_General.escribirFicheroLog(AppGlobals.ErrorTexts.GetString(741581138) & ex.TargetSite.Name & AppGlobals.CaptionTexts.GetString(741581128) & ex.ToString())
+            If trans IsNot Nothing Then
+                trans.Rollback()
+            End If
+            If _childIndex <> startIndex Then
+                TableLayoutPanel1.Controls.SetChildIndex(TableLayoutPanel1.Controls(_childIndex), startIndex)
+                _childIndex = startIndex
+            End If
+            System.Windows.Forms.MessageBox.Show(ex.Message)
         Finally
+            If cmd IsNot Nothing Then
+                cmd.Dispose()
+            End If
+            If trans IsNot Nothing Then
+                trans.Dispose()
+            End If
             ' This always runs: after a move, after an early Return and after an error. The table
             ' is cleared and filled again from the database for _orderId, so the in-memory rows
             ' match what was actually stored.
             _dataSet.Tables(AppGlobals.CaptionTexts.GetString(741580830)).Clear()
             adapter = New OleDbDataAdapter(AppGlobals.QueryTexts.GetString(741582107) & _orderId & AppGlobals.PromptTexts.GetString(741581342), AppGlobals.AppData.gg_cnLanneRix)
-            adapter.Fill(_dataSet, AppGlobals.PromptTexts.GetString(741580836))
+            Try
+                adapter.Fill(_dataSet, AppGlobals.PromptTexts.GetString(741580836))
+            Finally
+                adapter.SelectCommand.Dispose()
+                adapter.Dispose()
+            End Try
         End Try
     End Sub
 
