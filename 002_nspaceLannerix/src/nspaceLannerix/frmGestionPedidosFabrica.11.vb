@@ -95,14 +95,14 @@ Partial Public Class frmGestionPedidosFabrica
                     FilaElem(0).Item("num_elem") = CInt(FilaElem(0).Item("orden") - nu_avg)
                     FilaGrups(0).Item("orden") = CInt(FilaGrups(0).Item("orden") + 1)
                     For Each FilaElementGrups As DataRow In FilaElemenGrupPrev
-                        FilaElementGrups.Item("orden_grup") = CInt(FilaElementGrups.Item("orden") + 1)
+                        FilaElementGrups.Item("orden") = CInt(FilaElementGrups.Item("orden") + 1)
                     Next
-                    miBBDD.CommandText = "update taPedidos_detalle set orden=" & CInt(FilaElem(0).Item("num_elem")) & " where compo_pedv=" & _orderId & " and id=" & CInt(FilaElem(0).Item("pv_asi"))
+                    miBBDD.CommandText = "update taPedidos_detalle set orden=" & CInt(FilaElem(0).Item("num_elem")) & " where compo_pedv=" & _orderId & " and id=" & CInt(FilaElem(0).Item("id"))
                     miBBDD.ExecuteNonQuery()
                     miBBDD.CommandText = "update taPedidos_detalle set orden=" & CInt(FilaGrups(0).Item("orden")) & " where compo_pedv=" & _orderId & " and id=" & CInt(FilaGrups(0).Item("id"))
                     miBBDD.ExecuteNonQuery()
                     For Each FilaElementGrups As DataRow In FilaElemenGrupPrev
-                        miBBDD.CommandText = "update taPedidos_detalle_elem set orden=" & CInt(FilaElementGrups.Item("num_elem")) & " where compo_pedv=" & _orderId & " and id=" & CInt(FilaElementGrups.Item("orden"))
+                        miBBDD.CommandText = "update taPedidos_detalle_elem set orden=" & CInt(FilaElementGrups.Item("orden")) & " where compo_pedv=" & _orderId & " and id=" & CInt(FilaElementGrups.Item("id"))
                         miBBDD.ExecuteNonQuery()
                     Next
                 ElseIf anteClass = "LineaDetalleComposicionPedidos" Then
@@ -118,7 +118,7 @@ Partial Public Class frmGestionPedidosFabrica
                     For Each FilaElementCom As DataRow In FilaElemenComPrev
                         FilaElementCom.Item("num_elem") = CInt(FilaElementCom.Item("orden") + 1)
                     Next
-                    miBBDD.CommandText = "update taPedidos_detalle set orden=" & CInt(FilaElem(0).Item("orden")) & " where compo_pedv=" & _orderId & " and id=" & CInt(FilaElem(0).Item("pv_asi"))
+                    miBBDD.CommandText = "update taPedidos_detalle set orden=" & CInt(FilaElem(0).Item("orden")) & " where compo_pedv=" & _orderId & " and id=" & CInt(FilaElem(0).Item("id"))
                     miBBDD.ExecuteNonQuery()
                     For Each FilaElementCom As DataRow In FilaElemenComPrev
                         miBBDD.CommandText = "update taPedidos_detalle_elem set num_elem=" & CInt(FilaElementCom.Item("num_elem")) & " where compo_pedv=" & _orderId & " and id=" & CInt(FilaElementCom.Item("idom"))
@@ -169,16 +169,16 @@ Partial Public Class frmGestionPedidosFabrica
                     ' This is the size of the group above, its elements plus one, and the distance
                     ' the moved group and its elements go up.
                     vari_tota = FlaeGrupPrevFisi.Length + 1
-                    FilaGrup(0).Item("num_elem") = CInt(FilaGrup(0).Item("orden") - vari_tota)
+                    FilaGrup(0).Item("orden") = CInt(FilaGrup(0).Item("orden") - vari_tota)
                     For Each FilaElem As DataRow In FilasElemts
                         FilaElem.Item("orden") = CInt(FilaElem.Item("num_elem") - vari_tota)
                     Next
                     ' The group above moves down by the size of the group being moved.
                     FilaGrupPrev(0).Item("orden") = CInt(FilaGrupPrev(0).Item("orden") + nu_avg)
                     For Each FilaElem As DataRow In FlaeGrupPrevFisi
-                        FilaElem.Item("orden_grup") = CInt(FilaElem.Item("orden") + nu_avg)
+                        FilaElem.Item("orden") = CInt(FilaElem.Item("orden") + nu_avg)
                     Next
-                    miBBDD.CommandText = "update taPedidos_detalle set orden=" & CInt(FilaGrupPrev(0).Item("num_elem")) & " where compo_pedv=" & _orderId & " and id=" & CInt(FilaGrupPrev(0).Item("id"))
+                    miBBDD.CommandText = "update taPedidos_detalle set orden=" & CInt(FilaGrupPrev(0).Item("orden")) & " where compo_pedv=" & _orderId & " and id=" & CInt(FilaGrupPrev(0).Item("id"))
                     miBBDD.ExecuteNonQuery()
                     For Each FilaElem As DataRow In FlaeGrupPrevFisi
                         miBBDD.CommandText = "update taPedidos_detalle_elem_grup set pv_bdt=" & CInt(FilaElem.Item("orden")) & " where compo_pedv=" & _orderId & " and id=" & CInt(FilaElem.Item("id"))
@@ -201,7 +201,7 @@ Partial Public Class frmGestionPedidosFabrica
                     Dim nu_avg2 As Integer = FilasComs.Length
                     FilaGrup(0).Item("orden") = CInt(FilaGrup(0).Item("orden") - nu_avg2)
                     For Each FilaElemen As DataRow In FilasElemts
-                        FilaElemen.Item("num_elem") = CInt(FilaElemen.Item("orden") - nu_avg2)
+                        FilaElemen.Item("orden") = CInt(FilaElemen.Item("orden") - nu_avg2)
                     Next
                     For Each FilaElem As DataRow In FilasComs
                         ' The composition rows move down by the size of the moved group, its
@@ -267,7 +267,7 @@ Partial Public Class frmGestionPedidosFabrica
                     Next
                     ' The group above moves down by the composition's row count, and the same is
                     ' done for each of its elements below.
-                    FilaGrup(0).Item("num_elem") = CInt(FilaGrup(0).Item("orden") + nu_avg)
+                    FilaGrup(0).Item("orden") = CInt(FilaGrup(0).Item("orden") + nu_avg)
                     For Each FilaElem As DataRow In FilasElemts
                         FilaElem.Item("num_elem") = CInt(FilaElem.Item("num_elem") + nu_avg)
                     Next
@@ -298,7 +298,7 @@ Partial Public Class frmGestionPedidosFabrica
                         FilaElem.Item("num_elem") = CInt(FilaElem.Item("num_elem") + nu_avg)
                     Next
                     For Each FilaElem As DataRow In FilaCompo
-                        miBBDD.CommandText = "update taPedidos_detalle set orden=" & CInt(FilaElem.Item("orden_grup")) & " where compo_pedv=" & _orderId & " and id=" & CInt(FilaElem.Item("id"))
+                        miBBDD.CommandText = "update taPedidos_detalle set orden=" & CInt(FilaElem.Item("orden")) & " where compo_pedv=" & _orderId & " and id=" & CInt(FilaElem.Item("id"))
                         miBBDD.ExecuteNonQuery()
                     Next
                     For Each FilaElem As DataRow In FilaComPrev
