@@ -18,7 +18,8 @@ Partial Public Class frmGestionPedidosFabrica
             End If
             ImportLanneRix()
         Catch ex As Exception
-            ' Import errors are only written to the log; the user is not shown a message.
+            ' Import errors are shown to the user and written to the log.
+            DL_General.Msg(ex.Message, StringsGestionPedidosFabrica.Error, DL_General.botones.OKOnly, DL_General.iconos.Exclamacion, DL_General.tipoMsg.msgGeneral, StringsGestionPedidosFabrica.Info, 0, True)
             DL_General.escribirFicheroLog(StringsGestionPedidosFabrica.txtCodigoClienteKeyDown + ex.TargetSite.Name + "-" + ex.ToString)
         End Try
     End Sub
