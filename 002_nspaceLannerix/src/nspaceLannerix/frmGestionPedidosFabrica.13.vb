@@ -86,7 +86,7 @@ Partial Public Class frmGestionPedidosFabrica
                     gg_cm.Parameters.Add(New OleDb.OleDbParameter("IDMANPF", OleDb.OleDbType.VarChar)).Value = row("IDMANPF")
                     gg_cm.Parameters.Add(New OleDb.OleDbParameter("IDHOA", OleDb.OleDbType.VarChar)).Value = row("IDHOA")
                     gg_cm.Parameters.Add(New OleDb.OleDbParameter("CODHOA", OleDb.OleDbType.VarChar)).Value = row("CODHOA")
-                    gg_cm.Parameters.Add(New OleDb.OleDbParameter("NUMOP", OleDb.OleDbType.Integer)).Value = row("NUMOP")
+                    gg_cm.Parameters.Add(New OleDb.OleDbParameter("NUMOP", OleDb.OleDbType.Integer)).Value = strCountPF
                     gg_cm.Parameters.Add(New OleDb.OleDbParameter("SUFOP", OleDb.OleDbType.Integer)).Value = row("SUFOP")
                     gg_cm.Parameters.Add(New OleDb.OleDbParameter("VOLCUBOCLI", OleDb.OleDbType.Double)).Value = row("VOLCUBO")
                     gg_cm.Parameters.Add(New OleDb.OleDbParameter("VOLCUBO", OleDb.OleDbType.Double)).Value = row("VOLCUBO")
@@ -144,7 +144,7 @@ Partial Public Class frmGestionPedidosFabrica
                         gg_cm.Parameters.Add(New OleDb.OleDbParameter("VOLCUBOUNIT", OleDb.OleDbType.Double)).Value = rowDet("VOLCUBOUNIT")
                         gg_cm.Parameters.Add(New OleDb.OleDbParameter("PESOUNIT", OleDb.OleDbType.Double)).Value = rowDet("PESOUNIT")
                         gg_cm.Parameters.Add(New OleDb.OleDbParameter("PRECIOREF", OleDb.OleDbType.Double)).Value = rowDet("PRECIOREF")
-                        gg_cm.Parameters.Add(New OleDb.OleDbParameter("IMPORTREFCLI", OleDb.OleDbType.Double)).Value = rowDet("VOLCUBO")
+                        gg_cm.Parameters.Add(New OleDb.OleDbParameter("IMPORTREFCLI", OleDb.OleDbType.Double)).Value = rowDet("IMPORTREFCLI")
                         gg_cm.Parameters.Add(New OleDb.OleDbParameter("VOLCUBOCLI", OleDb.OleDbType.Double)).Value = rowDet("VOLCUBO")
                         gg_cm.Parameters.Add(New OleDb.OleDbParameter("IDPROV", OleDb.OleDbType.Integer)).Value = rowDet("IDPROV")
                         gg_cm.Parameters.Add(New OleDb.OleDbParameter("IDPRO", OleDb.OleDbType.Integer)).Value = rowDet("IDPRO")
@@ -180,7 +180,7 @@ Partial Public Class frmGestionPedidosFabrica
                         gg_cm.Parameters.Add(New OleDb.OleDbParameter("CODHO", OleDb.OleDbType.VarChar)).Value = rowDet("CODHO")
                         gg_cm.Parameters.Add(New OleDb.OleDbParameter("CODHOX", OleDb.OleDbType.VarChar)).Value = rowDet("CODHOX")
                         gg_cm.Parameters.Add(New OleDb.OleDbParameter("COSTECOMERCIAL", OleDb.OleDbType.Double)).Value = rowDet("IMPORTREFCLI")
-                        gg_cm.Parameters.Add(New OleDb.OleDbParameter("IMPORTREF", OleDb.OleDbType.Double)).Value = rowDet("VOLCUBO")
+                        gg_cm.Parameters.Add(New OleDb.OleDbParameter("IMPORTREF", OleDb.OleDbType.Double)).Value = rowDet("IMPORTREF")
                         gg_cm.Parameters.Add(New OleDb.OleDbParameter("VOLCUBO", OleDb.OleDbType.Double)).Value = rowDet("VOLCUBO")
                         gg_cm.Parameters.Add(New OleDb.OleDbParameter("PESOEST", OleDb.OleDbType.Double)).Value = rowDet("PESOEST")
                         gg_cm.Parameters.Add(New OleDb.OleDbParameter("PORCOM", OleDb.OleDbType.Double)).Value = rowDet("PORCOM")
@@ -214,6 +214,7 @@ Partial Public Class frmGestionPedidosFabrica
                     Next
                     'Realizamos el commit o fijamos los cambios, es decir, insertamos los datos
                     tx.Commit()
+                    tx = Nothing
                 Next
             Next
 
@@ -225,6 +226,8 @@ Partial Public Class frmGestionPedidosFabrica
             If tx IsNot Nothing Then tx.Rollback()
             ' The log entry records the failing method's name and the full exception text.
             Call DataLayer.DL_General.escribirFicheroLog("Error en " & ex.TargetSite.Name & ". Mensaje de error: " & ex.ToString())
+            ' Rethrown so that OnSubmitClick shows the failure to the user.
+            Throw
         Finally
             ' The button is re-enabled after both success and failure.
             Me.btnDuplicarPedido.Enabled = True
