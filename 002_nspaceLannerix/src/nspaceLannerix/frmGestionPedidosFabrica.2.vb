@@ -71,15 +71,15 @@ Partial Public Class frmGestionPedidosFabrica
 
             adaptador = New OleDb.OleDbDataAdapter("SELECT * FROM Pedidos WHERE id_pedido = " & p_id_pedido, gg_cnLanneRix)
 
-            adaptador.Fill(ds_datos, "datos_pedido")
+            adaptador.Fill(ds_datos, "Pedidos")
 
             'recorrer datos
 
             For Each row As DataRow In ds_datos.Tables("Pedidos").Rows
 
                 'Rellenar el Presupuesto
-                TxtNumPed.Text = ds_datos.Tables("datos_pedido").Rows(0)("presupuesto")
-                _orderCode = ds_datos.Tables("datos_pedido").Rows(0)("num_pedido")
+                TxtNumPed.Text = ds_datos.Tables("Pedidos").Rows(0)("presupuesto")
+                _orderCode = ds_datos.Tables("Pedidos").Rows(0)("num_pedido")
 
 
                 ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
@@ -221,13 +221,13 @@ Partial Public Class frmGestionPedidosFabrica
             ' raises SelectedIndexChanged.
             RemoveHandler LstSubPedidosFabrica.SelectedIndexChanged, AddressOf OnOrderSelected
 
-            If ds_tabla_errores.Tables("").Rows.Count > 0 Then
+            If ds_tabla_errores.Tables("errores_pedidos").Rows.Count > 0 Then
 
-                LstSubPedidosFabrica.DataSource = ds_tabla_errores.Tables("mensajes_errores")
+                LstSubPedidosFabrica.DataSource = ds_tabla_errores.Tables("errores_pedidos")
 
                 LstSubPedidosFabrica.ValueMember = ds_tabla_errores.Tables("errores_pedidos").Columns("clave_caja").ToString
 
-                LstSubPedidosFabrica.DisplayMember = ds_tabla_errores.Tables("mensajes_errores").Columns("descripcion_mensaje").ToString
+                LstSubPedidosFabrica.DisplayMember = ds_tabla_errores.Tables("errores_pedidos").Columns("descripcion_mensaje").ToString
 
             Else
                 LstSubPedidosFabrica.DataSource = Nothing
