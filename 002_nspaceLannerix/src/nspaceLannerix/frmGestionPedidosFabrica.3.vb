@@ -88,7 +88,13 @@ Partial Public Class frmGestionPedidosFabrica
             Me.GetTableCabeceraLineasDetalle().Visible = False
             Me.TableLayoutPanel1.Visible = False
 
-            ' Clear detaches the previous rows without disposing them.
+            ' The previous rows are disposed before the panels are cleared.
+            For i As Integer = Me.GetTableCabeceraLineasDetalle().Controls.Count - 1 To 0 Step -1
+                Me.GetTableCabeceraLineasDetalle().Controls(i).Dispose()
+            Next
+            For i As Integer = Me.TableLayoutPanel1.Controls.Count - 1 To 0 Step -1
+                Me.TableLayoutPanel1.Controls(i).Dispose()
+            Next
             Me.GetTableCabeceraLineasDetalle().Controls.Clear()
             Me.TableLayoutPanel1.Controls.Clear()
 
@@ -104,14 +110,14 @@ Partial Public Class frmGestionPedidosFabrica
                 Me._headerLine.lblUd.Text = DL_General.traducir(Me._headerLine.lblUd.Text)
                 Me._headerLine.lblFila.Text = DL_General.traducir(Me._headerLine.lblFila.Text)
                 Me._headerLine.lblRef.Text = DL_General.traducir(Me._headerLine.lblRef.Text)
-                Me._headerLine.lblImporte.Text = DL_General.traducir(Me._headerLine.lblImporte.Text)
+                Me._headerLine.lblImporte.Text = DL_General.traducir(Me._headerLine.lblImporte.Text) & " (" & gg_simbolo_moneda & ")"
                 Me._headerLine.lblRes.Text = DL_General.traducir(Me._headerLine.lblRes.Text)
                 Me._headerLine.lblcant.Text = DL_General.traducir(Me._headerLine.lblcant.Text) & " (" & gg_simbolo_moneda & ")"
 
                 Me._headerLine.lblCantidad.Visible = False
                 Me._headerLine.lblDto.Text = DL_General.traducir(Me._headerLine.lblDto.Text) & " (" & gg_simbolo_moneda & ")"
 
-                Me._headerLine.lblFabr.Text = DL_General.traducir(Me._headerLine.lblFabr.Text) & " (" & gg_simbolo_moneda & ")"
+                Me._headerLine.lblFabr.Text = DL_General.traducir(Me._headerLine.lblFabr.Text)
 
                 Me._headerLine.DetailToolTip.SetToolTip(Me._headerLine.lblRef, DL_General.traducir("Referencia del catálogo. Al marcar esta casilla, el sistema buscará una referencia propia del sistema."))
                 Me._headerLine.DetailToolTip.SetToolTip(Me._headerLine.lblImporte, DL_General.traducir("Importe correspondiente al elemento cuyo código está seleccionado mas arriba."))
@@ -186,11 +192,11 @@ Partial Public Class frmGestionPedidosFabrica
 
                     ' Sums the amount of every element row in the composition. Rows of 100, 250.5
                     ' and 49.5 give 400, which is shown through soloEnteros in the header.
-                    For Each myChildRow2 As DataRow In Me._dataSet.Tables(0).Select(CAMPO_ELEMENTOS_CODIGO_COMPO & "=" & myFilaCompo.Item(CAMPO_COMPOS_CODIGO_COMPO) & "")
+                    For Each myChildRow2 As DataRow In Me._dataSet.Tables(0).Select(CAMPO_ELEMENTOS_CODIGO_COMPO & "= '" & myFilaCompo.Item(CAMPO_COMPOS_CODIGO_COMPO) & "'")
                         importe_compo += myChildRow2.Item(CAMPO_ELEMENTOS_IMPORTE)
                         ' Header text, image and ids are assigned inside this loop from the
                         ' composition's element rows, guarded by ArrayComposiciones.
-                        If Not ArrayComposiciones.Contains(myFilaCompo.Item(CAMPO_COMPOS__BBDD_COMPOS).ToString.Trim.ToUpper) Then
+                        If Not ArrayComposiciones.Contains(myFilaCompo.Item(CAMPO_COMPOS_CODIGO_COMPO).ToString.Trim.ToUpper) Then
                             ' The composition code is cut before the first gg_separador_compo. For
                             ' example, "AB" & separator & "7" gives "AB". If the separator is
                             ' missing, IndexOf returns -1, Substring throws, and the outer Catch
@@ -210,6 +216,7 @@ Partial Public Class frmGestionPedidosFabrica
                             Dim Fabri As String = String.Empty
                             Dim Cata As String = String.Empty
 
+                            previousCatalogo = "0"
                             For Each nombrefich As FileInfo In getCatalogo
                                 textfich = nombrefich.Name.Split(New [Char]() {"_"c})
                                 If (textfich.Length = 3) Then _
@@ -217,9 +224,8 @@ Partial Public Class frmGestionPedidosFabrica
                             Next
 
 
-                            ' previousCatalogo is declared outside the loops and never reset. When
-                            ' no file matches, it keeps the value found for an earlier
-                            ' composition.
+                            ' previousCatalogo is reset to "0" before the file search, so it stays
+                            ' "0" when no file matches.
                             If previousCatalogo <> "0" Then
                                 ' This replaces the shared gg_cnCatalogo connection, so later code
                                 ' using it talks to this catalogue.
@@ -250,16 +256,19 @@ Partial Public Class frmGestionPedidosFabrica
                                 Me.g_ldCompoPedidos.txtLineasRes.Text = codigoCompo
                                 Me.g_ldCompoPedidos.imagen = Nothing
                             End If
-                            Me.g_ldCompoPedidos.id = myFilaCompo.Item("id")
+                            ' The distinct table holds only the code, so the id and database code
+                            ' are read from the composition's own row.
+                            Dim filaComposicion As DataRow = Me._dataSet.Tables(TBL_COMPOSICIONES).Select(CAMPO_COMPOS_CODIGO_COMPO & "= '" & myFilaCompo.Item(CAMPO_COMPOS_CODIGO_COMPO) & "'")(0)
+                            Me.g_ldCompoPedidos.id = filaComposicion.Item("id")
                             Me.g_ldCompoPedidos.id_pedido = myChildRow2.Item(CAMPO_ELEMENTOS_ID_PEDIDO)
                             Me.g_ldCompoPedidos.compo = codigoCompo
-                            Me.g_ldCompoPedidos.compo_dbf = myFilaCompo.Item(CAMPO_COMPOS__BBDD_COMPOS)
+                            Me.g_ldCompoPedidos.compo_dbf = filaComposicion.Item(CAMPO_COMPOS__BBDD_COMPOS)
                             Me.g_ldCompoPedidos.orden_linea = IIf(myChildRow2.Item(CAMPO_ELEMENTOS_ORDEN_LINEA) Is DBNull.Value, "0", myChildRow2.Item(CAMPO_ELEMENTOS_ORDEN_LINEA))
-                            Me.g_ldCompoPedidos.Name = myFilaCompo.Item(CAMPO_COMPOS__BBDD_COMPOS)
+                            Me.g_ldCompoPedidos.Name = filaComposicion.Item(CAMPO_COMPOS__BBDD_COMPOS)
                             Me.g_ldCompoPedidos.ref = codigoCompo
                             Me.g_ldCompoPedidos.txtLineasRef.Text = codigoCompo
 
-                            ArrayComposiciones.Add(myFilaCompo.Item(CAMPO_COMPOS_CODIGO_COMPO).ToString.Trim)
+                            ArrayComposiciones.Add(myFilaCompo.Item(CAMPO_COMPOS_CODIGO_COMPO).ToString.Trim.ToUpper)
                         End If
                     Next
 
@@ -284,7 +293,7 @@ Partial Public Class frmGestionPedidosFabrica
 
                         ' A row whose composition code equals the code prefix before the separator
                         ' is not rendered as a line.
-                        Dim idCompo As String = myFilaCompo.Item(CAMPO_COMPOS_CODIGO_COMPO).ToString.Substring(0, myFilaCompo.Item("id").ToString.IndexOf(gg_separador_compo))
+                        Dim idCompo As String = myFilaCompo.Item(CAMPO_COMPOS_CODIGO_COMPO).ToString.Substring(0, myFilaCompo.Item(CAMPO_COMPOS_CODIGO_COMPO).ToString.IndexOf(gg_separador_compo))
 
                         If myRowElem.Item(CAMPO_ELEMENTOS_CODIGO_COMPO) = idCompo Then
                             Continue For
@@ -504,10 +513,10 @@ Partial Public Class frmGestionPedidosFabrica
                         End If
 
 
-                        ' This test reads CAMPO_ELEMENTOS_DESC_ESPECIAL from the composition row.
-                        ' A non-empty value puts the element inside the composition panel;
+                        ' This test reads the composition code from the composition row.
+                        ' A non-empty code puts the element inside the composition panel;
                         ' otherwise it goes straight into the main list.
-                        If myFilaCompo.Item(CAMPO_ELEMENTOS_DESC_ESPECIAL).ToString.Length > 0 Then
+                        If myFilaCompo.Item(CAMPO_COMPOS_CODIGO_COMPO).ToString.Length > 0 Then
                             AddHandler g_ldElementosPedidos.ResTextBox.Enter, AddressOf Me.HighlightSelectedRow
                             AddHandler g_ldElementosPedidos.ResParamTextBox.Enter, AddressOf Me.HighlightSelectedRow
                             AddHandler g_ldElementosPedidos.ResEspecialTextBox.Enter, AddressOf Me.HighlightSelectedRow
@@ -911,7 +920,7 @@ Partial Public Class frmGestionPedidosFabrica
                             AddHandler g_ldElementosGruposPedidos.TxtLineaCantidad.Enter, AddressOf HighlightSelectedRow
                             AddHandler g_ldElementosGruposPedidos.TxtLineaPrecio.Enter, AddressOf HighlightSelectedRow
 
-                            AddHandler g_ldElementosGruposPedidos.TxtLineaPrecio.Enter, AddressOf HighlightSelectedRow
+                            AddHandler g_ldElementosGruposPedidos.TxtLineaDto.Enter, AddressOf HighlightSelectedRow
 
                             AddHandler g_ldElementosGruposPedidos.TxtLineaImporte.Enter, AddressOf HighlightSelectedRow
                             AddHandler g_ldElementosGruposPedidos.TxtLineaImporteNeto.Enter, AddressOf HighlightSelectedRow
@@ -922,7 +931,7 @@ Partial Public Class frmGestionPedidosFabrica
                             AddHandler g_ldElementosGruposPedidos.TxtLineaCantidad.Enter, AddressOf HighlightSelectedRow
                             AddHandler g_ldElementosGruposPedidos.TxtLineaPrecio.Enter, AddressOf HighlightSelectedRow
 
-                            AddHandler g_ldElementosGruposPedidos.TxtLineaPrecio.Enter, AddressOf HighlightSelectedRow
+                            AddHandler g_ldElementosGruposPedidos.TxtLineaDto.Enter, AddressOf HighlightSelectedRow
 
                             AddHandler g_ldElementosGruposPedidos.TxtLineaImporte.Enter, AddressOf HighlightSelectedRow
                             AddHandler g_ldElementosGruposPedidos.TxtLineaImporteNeto.Enter, AddressOf HighlightSelectedRow
@@ -1057,9 +1066,6 @@ Partial Public Class frmGestionPedidosFabrica
                         controles(controles.Length - 1) = g_ldElementosPedidos
                         ReDim Preserve controles(controles.Length)
 
-                        index += 1
-                        controles(controles.Length - 1) = g_ldElementosPedidos
-                        ReDim Preserve controles(controles.Length)
                         index += 1
 
                     End If
