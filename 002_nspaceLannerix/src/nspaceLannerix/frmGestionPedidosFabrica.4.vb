@@ -44,9 +44,9 @@ Namespace nspaceLannerix
                 gg_ad.Fill(_dataSet, "orden_items")
                 i_insert = 0
                 For Each dr As DataRow In _dataSet.Tables("orden_items").Rows
-                    ' Only lines whose num_item reads as empty are renumbered; lines that already
+                    ' Only lines whose num_item is null or zero are renumbered; lines that already
                     ' have a number keep it.
-                    If dr("num_item").ToString.Trim.Length <= 0 AndAlso dr("num_item") = 0 Then
+                    If dr("num_item") Is DBNull.Value OrElse dr("num_item") = 0 Then
                         i_existe = 0
                         ' i_insert is not reset between lines, so each blank line searches upward
                         ' from the last number handed out. With 1 and 3 taken and two blank lines,
@@ -217,6 +217,12 @@ Namespace nspaceLannerix
                 End If
             Catch ex As Exception
                 escribirFicheroLog("frmGestionPedidosFabrica.OnFieldLostFocus" & vbNewLine & ex.TargetSite.Name & ": " & vbNewLine & ex.ToString)
+                If textBox.Name = "t_ref_pedido" Then
+                    RemoveHandler TxtRefPed.LostFocus, AddressOf OnFieldLostFocus
+                    RemoveHandler TxtRefPed.GotFocus, AddressOf RememberReferenceText
+                    AddHandler TxtRefPed.LostFocus, AddressOf OnFieldLostFocus
+                    AddHandler TxtRefPed.GotFocus, AddressOf RememberReferenceText
+                End If
             End Try
         End Sub
         Private Sub OnCloseClicked(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -232,6 +238,7 @@ Namespace nspaceLannerix
                 Dim f_opciones As New frmOpcionesImpresion(_orderId, "DEP", TxtResumen.Text)
                 f_opciones.Owner = Me
                 f_opciones.ShowDialog()
+                f_opciones.Dispose()
                 ' The closed flag is read again because the print dialog may have closed the
                 ' order.
                 _isDirty = GetOrderFlag()
