@@ -89,12 +89,13 @@ Partial Public Class frmGestionPedidosFabrica
                 Case Else
 
 
-                    CurrentCommand = New OleDbCommand("INSERT INTO decogrids(pedido, decoentity, gr_tipogrid) VALUES(?,?", gg_cnLanneRix)
+                    CurrentCommand = New OleDbCommand("INSERT INTO decogrids(pedido, decoentity, gr_tipogrid) VALUES(?,?,?)", gg_cnLanneRix)
                     CurrentCommand.Parameters.Add("?", OleDbType.Integer).Value = p_intIdPedido
                     CurrentCommand.Parameters.Add("?", OleDbType.VarWChar).Value = p_strDecoentity
+                    CurrentCommand.Parameters.Add("?", OleDbType.Integer).Value = p_intTipo
                     CurrentCommand.ExecuteNonQuery()
 
-                    CurrentCommand = New OleDbCommand("INSERT INTO decoack(pedido, decoentity) VALUES(?,?", gg_cnLanneRix)
+                    CurrentCommand = New OleDbCommand("INSERT INTO decoack(pedido, decoentity) VALUES(?,?)", gg_cnLanneRix)
                     CurrentCommand.Parameters.Add("?", OleDbType.Integer).Value = p_intIdPedido
                     CurrentCommand.Parameters.Add("?", OleDbType.VarWChar).Value = p_strDecoentity
                     CurrentCommand.ExecuteNonQuery()
@@ -107,8 +108,8 @@ Partial Public Class frmGestionPedidosFabrica
                 gg_ad = New OleDbDataAdapter("SELECT alto, ancho FROM decoventanas WHERE pedido = " & p_intIdPedido & " and ventanal=" & p_intIdPadre, gg_cnLanneRix)
                 gg_ad.Fill(l_ds, "decoventanas")
 
-                p_lat_suj = l_ds.Tables("decoentities").Rows(0).Item("ancho")
-                p_Long = l_ds.Tables("decoentities").Rows(0).Item("alto")
+                p_lat_suj = l_ds.Tables("decoventanas").Rows(0).Item("ancho")
+                p_Long = l_ds.Tables("decoventanas").Rows(0).Item("alto")
                 ' A NULL size becomes 0 so the concatenated UPDATE gets a number instead of an
                 ' empty value.
                 If p_lat_suj Is DBNull.Value Then p_lat_suj = 0
@@ -119,11 +120,11 @@ Partial Public Class frmGestionPedidosFabrica
 
             'si estamos marcando un  GRUPO
             p_ds = New DataSet
-            gg_ad = New OleDbDataAdapter("SELECT ventanal FROM decoventanas WHERE pedido = " & p_intIdPedido & " and ventanal=", gg_cnLanneRix)
+            gg_ad = New OleDbDataAdapter("SELECT alto, ancho FROM decoventanas WHERE pedido = " & p_intIdPedido & " and ventanal=" & p_intIdentificador, gg_cnLanneRix)
             gg_ad.Fill(p_ds, "decoventanas")
 
-            p_lat_suj = p_ds.Tables("decoentities").Rows(0).Item("ancho")
-            p_Long = p_ds.Tables("decoentities").Rows(0).Item("alto")
+            p_lat_suj = p_ds.Tables("decoventanas").Rows(0).Item("ancho")
+            p_Long = p_ds.Tables("decoventanas").Rows(0).Item("alto")
             If p_lat_suj Is DBNull.Value Then p_lat_suj = 0
             If p_Long Is DBNull.Value Then p_Long = 0
             CurrentCommand = Nothing
@@ -134,7 +135,7 @@ Partial Public Class frmGestionPedidosFabrica
             '------------------------------------------------
 
             _dataSet = New DataSet
-            ad = New OleDbDataAdapter("SELECT num_linea FROM decogrids WHERE pedido = " & p_intIdPedido & " ORDER BY num_linea", gg_cnLanneRix)
+            ad = New OleDbDataAdapter("SELECT lannerix_id, num_linea FROM decogrids WHERE pedido = " & p_intIdPedido & " ORDER BY num_linea", gg_cnLanneRix)
             ad.Fill(_dataSet, "decogrids")
             Dim i As Integer = 1
             'Grabar tablas relacionadas con la Base de datos Access en mi PC
