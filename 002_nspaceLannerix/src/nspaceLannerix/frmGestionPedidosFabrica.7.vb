@@ -9,7 +9,7 @@ Partial Public Class frmGestionPedidosFabrica
     ''' </summary>
     Private Sub AddDetailLineClick(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            Dim drInnerGrupoElemento As DataRow = _dataSet.Tables("tb_gruposElementos").NewRow
+            Dim drInnerGrupoElemento As DataRow = _dataSet.Tables("TB_PedidosFabrica_GruposElementos").NewRow
             Dim lc_id_pedido As Int32 = _orderId
             Dim lc_codigo_catalogo As String = ""
             Dim lc_id_primario As Int32 = 0
@@ -83,7 +83,7 @@ Partial Public Class frmGestionPedidosFabrica
             drInnerGrupoElemento("origlargo") = lc_origlargo
             drInnerGrupoElemento("origfondo") = lc_origfondo
             drInnerGrupoElemento("cantidad") = lc_cantidad
-            drInnerGrupoElemento("id_presupuesto") = lc_id_padre
+            drInnerGrupoElemento("id_presupuesto") = _budgetId
             drInnerGrupoElemento("grupo_elemento") = lc_grupo_elemento
             drInnerGrupoElemento("id_grupo") = lc_grupo_elemento
             drInnerGrupoElemento("orden_grupo") = lc_orden_grupo
@@ -304,7 +304,7 @@ Partial Public Class frmGestionPedidosFabrica
             adpGetLineas.Fill(dsGetLineas, "lineasGrupos")
 
             Dim orden_libre As Int32 = 1
-            Dim lineas_grupos() As DataRow = dsGetLineas.Tables("detallepedido").Select("grupo_elemento = " & lc_grupo)
+            Dim lineas_grupos() As DataRow = dsGetLineas.Tables("lineasGrupos").Select("grupo_elemento = " & lc_grupo)
 
             ' Each qualifying line overwrites orden_libre, so the result comes from the last
             ' qualifying row in the table's order, not the largest one. If no row qualifies, the
@@ -314,7 +314,7 @@ Partial Public Class frmGestionPedidosFabrica
                 ' id_primario among its children (rows whose id_padre is its id). Children at 2, 5
                 ' and 3 give 6, and no children gives 1.
                 If (lineaPresupuesto("tipo") = 0 And lineaPresupuesto("especial") = 0) Then
-                    Dim lineas_grupo() As DataRow = dsGetLineas.Tables("pedido1").Select("id_padre = " & lineaPresupuesto("id"))
+                    Dim lineas_grupo() As DataRow = dsGetLineas.Tables("lineasGrupos").Select("id_padre = " & lineaPresupuesto("id"))
 
                     Dim orden_mayor As Int32 = 0
                     For Each l_linea_grupo As DataRow In lineas_grupo
@@ -323,7 +323,7 @@ Partial Public Class frmGestionPedidosFabrica
                         End If
                     Next
                     orden_libre = orden_mayor + 1
-                ElseIf (lineaPresupuesto("tipo") = 0 And (lineaPresupuesto("especial") = 1 Or lineaPresupuesto("tipo") = 2)) Then
+                ElseIf ((lineaPresupuesto("tipo") = 0 And lineaPresupuesto("especial") = 1) Or lineaPresupuesto("tipo") = 2) Then
                     orden_libre = CInt(lineaPresupuesto("id_primario")) + 1
                 End If
             Next
@@ -341,6 +341,7 @@ Partial Public Class frmGestionPedidosFabrica
             Return orden_libre
         Catch ex As Exception
             DataLayer.DL_General.escribirFicheroLog("frmGestionPedidosFabrica-" + ex.TargetSite.Name + "-" + ex.ToString())
+            Throw
         End Try
     End Function
 
