@@ -98,8 +98,8 @@ Partial Public Class frmGestionPedidosFabrica
         Dim g_importe_especial As Double = 0
         Dim g_medicion As Double = 0
 
-        ' These two are not reassigned anywhere in this method, so the values written to the row
-        ' and the database are always these initial texts.
+        ' These two are read back from the stored row before it is written, so the row and the
+        ' database keep the values they already hold.
         Dim g_tipo_localizacion As String = AppGlobals.CaptionTexts.GetText(741581123)
         Dim g_observaciones As String = AppStrings.ConfigTexts.GetText(741581135)
         Dim g_id_elemento As String = AppGlobals.PromptTexts.GetText(741581147)
@@ -114,6 +114,7 @@ Partial Public Class frmGestionPedidosFabrica
 
                 g_ldElementosPedidos = CType(p_control, LineaDetalleElementosPedidos)
                 g_id_linea = g_ldElementosPedidos.decoentity
+                Dim g_cantidad_anterior As String = g_ldElementosPedidos.cantidad
                 ' The early save writes only res and quantity. The full save further down writes
                 ' them again along with the amounts.
                 If _needsEarlySave = True Then
@@ -150,8 +151,11 @@ Partial Public Class frmGestionPedidosFabrica
                         gg_cnLanneRix.Open()
                     End If
 
-                    gg_cm.ExecuteNonQuery()
-                    gg_cnLanneRix.Close()
+                    Try
+                        gg_cm.ExecuteNonQuery()
+                    Finally
+                        gg_cnLanneRix.Close()
+                    End Try
 
                     ' Cleared only after the early save succeeds. If an exception occurs before
                     ' this point, the flag stays set and the next recalculation repeats the save.
@@ -222,12 +226,12 @@ Partial Public Class frmGestionPedidosFabrica
                 End If
 
                 ' Incremento de la medición
-                If IsNumeric(_lastValue) AndAlso CType(_lastValue, Double) > 0 Then
+                If IsNumeric(g_cantidad_anterior) AndAlso CType(g_cantidad_anterior, Double) > 0 Then
                     ' Scales the measurement in proportion to the change in quantity. For example,
                     ' a measurement of 6 for a previous quantity of 3, with a new quantity of 5,
-                    ' gives 6 * 5 / 3 = 10. It is skipped when the previous value is not a number
+                    ' gives 6 * 5 / 3 = 10. It is skipped when the previous quantity is not a number
                     ' or is not above zero, which avoids dividing by zero.
-                    g_medicion = g_medicion * CType(g_cantidad, Double) / CType(_lastValue, Double)
+                    g_medicion = g_medicion * CType(g_cantidad, Double) / CType(g_cantidad_anterior, Double)
                 End If
 
                 If g_tipo = AppGlobals.LabelTexts.GetText(741581299) Then
@@ -316,6 +320,8 @@ Partial Public Class frmGestionPedidosFabrica
                 dr = _dataSet.Tables(AppGlobals.ErrorTexts.GetText(741580859)).Select(AppGlobals.ErrorTexts.GetText(741582161) & g_id_linea)
 
                 dr(0).Item(AppStrings.MiscTexts.GetText(741581071)) = g_res
+                g_tipo_localizacion = dr(0).Item(AppGlobals.LabelTexts.GetText(741581192)).ToString
+                g_observaciones = dr(0).Item(AppGlobals.QueryTexts.GetText(741580990)).ToString
 
                 If g_tipo = AppGlobals.CaptionTexts.GetText(741581198) Then
                     ' This sets the reference on gg_ldElementos, not on the line being
@@ -389,8 +395,11 @@ Partial Public Class frmGestionPedidosFabrica
                     gg_cnLanneRix.Open()
                 End If
 
-                gg_cm.ExecuteNonQuery()
-                gg_cnLanneRix.Close()
+                Try
+                    gg_cm.ExecuteNonQuery()
+                Finally
+                    gg_cnLanneRix.Close()
+                End Try
 
             End If
         Catch ex As Exception
