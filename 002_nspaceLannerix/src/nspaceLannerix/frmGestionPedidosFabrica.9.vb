@@ -36,6 +36,7 @@ Partial Public Class frmGestionPedidosFabrica
                         ' it.
                         SaveOrderDetail(g_ldGruposPedidos)
                         TableLayoutPanel1.Controls.RemoveByKey(g_ldGruposPedidos.Name)
+                        g_ldGruposPedidos.Dispose()
                         ' Removing a control shifts the later ones down one index, so stepping
                         ' back here and forward at the end of the pass checks the same index
                         ' again.
@@ -49,6 +50,7 @@ Partial Public Class frmGestionPedidosFabrica
                         If _selectedLineKey = g_ldElementosPedidos.Name Then _selectedLineKey = CStr(0)
                         SaveOrderDetail(g_ldElementosPedidos)
                         TableLayoutPanel1.Controls.RemoveByKey(g_ldElementosPedidos.Name)
+                        g_ldElementosPedidos.Dispose()
                         c = c - 1
                     End If
                 ElseIf v_tipoObj = "LineaDetalleComposicionPedidos" Then
@@ -59,6 +61,7 @@ Partial Public Class frmGestionPedidosFabrica
                         If _selectedLineKey = g_ldCompoPedidos.Name Then _selectedLineKey = CStr(0)
                         SaveOrderDetail(g_ldCompoPedidos)
                         TableLayoutPanel1.Controls.RemoveByKey(g_ldCompoPedidos.Name)
+                        g_ldCompoPedidos.Dispose()
                         c = c - 1
                     Else
 
@@ -88,8 +91,8 @@ Partial Public Class frmGestionPedidosFabrica
                                     g_ldCompoPedidos.txtLineaImporteNeto.Text = DL_General.soloEnteros(ge_SumaImportes)
                                     'FIN MODIFICACION 20111105
                                     g_ldCompoPedidos.TableLayoutPanel2.Controls.RemoveByKey(AppGlobals.AppData.gg_ldElementosPedidos.Name)
+                                    AppGlobals.AppData.gg_ldElementosPedidos.Dispose()
                                     v_hayCambios = True
-                                    c = c - 1
                                 End If
                             ElseIf v_tipoObjinterno = "LineaDetalleGruposPedidos" Then
 
@@ -106,7 +109,7 @@ Partial Public Class frmGestionPedidosFabrica
                                     'Sumamos los importes de los grupos existentes
                                     ge_tabladatos = AppGlobals.AppData.gg_dsLineasDetalle.Tables(0).Select("tipo = 'G' and compo_dbf = " & g_ldCompoPedidos.compo_dbf & " AND borrado is null")
                                     For Each ge_FilaEncontrada In ge_tabladatos
-                                        ge_SumaImportes += ge_FilaEncontrada.Item("impor")
+                                        ge_SumaImportes += ge_FilaEncontrada.Item("importe")
                                     Next
                                     ' This replaces the composition amount with the group sum
                                     ' alone.
@@ -115,8 +118,8 @@ Partial Public Class frmGestionPedidosFabrica
                                     'FIN MODIFICACION 20111105
 
                                     g_ldCompoPedidos.TableLayoutPanel2.Controls.RemoveByKey(AppGlobals.AppData.gg_ldGruposPedidos.Name)
+                                    AppGlobals.AppData.gg_ldGruposPedidos.Dispose()
                                     v_hayCambios = True
-                                    c = c - 1
                                 End If
 
                             End If
@@ -125,12 +128,14 @@ Partial Public Class frmGestionPedidosFabrica
                         ' A composition left with no inner lines is removed from the outer panel.
                         If g_ldCompoPedidos.TableLayoutPanel2.Controls.Count = 0 Then
                             TableLayoutPanel1.Controls.RemoveByKey(g_ldCompoPedidos.Name)
+                            g_ldCompoPedidos.Dispose()
+                            c = c - 1
                         Else
                             If v_hayCambios Then
                                 If PictureBox1.Tag = "abajo" Then
-                                    ' The height grows by its current height times the remaining
-                                    ' inner lines, so a height of 27 with 2 lines left becomes 81.
-                                    g_ldCompoPedidos.Height += g_ldCompoPedidos.Height * g_ldCompoPedidos.TableLayoutPanel2.Controls.Count
+                                    ' The height is rebuilt as 27 for the header plus 27 per
+                                    ' remaining inner line, so 2 lines left give 81.
+                                    g_ldCompoPedidos.Height = 27 + 27 * g_ldCompoPedidos.TableLayoutPanel2.Controls.Count
                                 Else
                                     ' Otherwise the height is rebuilt as 27 for the header plus 27
                                     ' per line. A group whose toggle tag is "arriba" adds 27 per
