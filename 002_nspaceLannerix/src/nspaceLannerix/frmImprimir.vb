@@ -126,7 +126,7 @@ Public Class frmImprimir
             Dim mensaje_email As Object = CurrentCommand.ExecuteScalar
             Dim mensajeTexto As String = ""
             Dim Asunto As String = ""
-            If Not (mensaje_email Is DBNull.Value) AndAlso mensaje_email.ToString.Trim.Length > 0 Then
+            If mensaje_email IsNot Nothing AndAlso Not (mensaje_email Is DBNull.Value) AndAlso mensaje_email.ToString.Trim.Length > 0 Then
                 mensaje_email = CStr(mensaje_email).Replace(rec_empresa, p_empresa_nombre)
                 mensaje_email = CStr(mensaje_email).Replace(rec_num_pres, p_pedidos_fabrica_num_ped)
                 mensaje_email = CStr(mensaje_email).Replace(rec_empresa_comercial, p_empresa_email)
@@ -271,7 +271,8 @@ Public Class frmImprimir
                 End If
             End If
         Catch ex As Exception
-
+            escribirFicheroLog(vbTab & ex.TargetSite.Name & vbTab & ex.ToString)
+            MessageBox.Show(ex.Message, g_Aviso_Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
 
     End Sub
@@ -299,7 +300,8 @@ Public Class frmImprimir
                 End If
             End If
         Catch ex As Exception
-
+            escribirFicheroLog(vbTab & ex.TargetSite.Name & vbTab & ex.ToString)
+            MessageBox.Show(ex.Message, g_Aviso_Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
     End Sub
     Public Sub mostrarListadoSimple()
@@ -319,7 +321,9 @@ Public Class frmImprimir
                 Exit Sub
             Else
                 'comentario cuando no se quiera tratar la imagen del plano
-                guardarPlanos(dsSubInforme_tmp.Tables(g_TablaDatosAdjunto)(0)(g_Fichero_Tmp), p_id_presupuesto, Me.CreateGraphics())
+                Using grPlanos As System.Drawing.Graphics = Me.CreateGraphics()
+                    guardarPlanos(dsSubInforme_tmp.Tables(g_TablaDatosAdjunto)(0)(g_Fichero_Tmp), p_id_presupuesto, grPlanos)
+                End Using
             End If
 
             Dim ds As DataSet = New DataSet
