@@ -1,5 +1,6 @@
 Imports System
 Imports System.Data
+Imports System.Linq
 Imports System.Windows.Forms
 Imports DataLayer.DL_General
 
@@ -65,7 +66,7 @@ Public Class frmListadoFabricantes
             Try
                 ' Forms are matched by Name, so every open quotation list is closed, not only one
                 ' opened from here.
-                For Each formulario As Form In System.Windows.Forms.Application.OpenForms
+                For Each formulario As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().ToList()
                     If Trim(formulario.Name) = Trim("frmListadoPresupuestos") Then
                         formulario.Close()
                     End If
