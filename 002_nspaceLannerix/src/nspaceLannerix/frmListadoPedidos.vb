@@ -182,7 +182,7 @@ Public Class frmListadoPedidos
     Private Sub abrirPresupuesto()
         Dim idPresupuesto As Integer = 0
         Try
-            If Me.OrdersList.Items.Count > 0 Then
+            If Me.OrdersList.SelectedItems.Count > 0 Then
                 ' SubItems(1) holds IDpres, in the hidden PreIdColumn. This index depends on the
                 ' order of the SubItems.Add calls in cargarPedidosFabrica.
                 idPresupuesto = CInt(Me.OrdersList.SelectedItems.Item(0).SubItems(1).Text)
@@ -195,6 +195,7 @@ Public Class frmListadoPedidos
             If frm Is Nothing Then
                 'Inicializamos la variables de clase Lannerix 
                 frm = New Lannerix.Lannerix(idPresupuesto)
+                Try
                 'Escondemos la rutina de descarga de serv. de imágenes
                 frm.btnImportarImagenes.Hide()
                 'Ajustamos el botón aceptar
@@ -205,8 +206,11 @@ Public Class frmListadoPedidos
                 frm.LoadBudget(idPresupuesto, "Lannerix")
                 frm.LoadBudget(idPresupuesto, False, Nothing, True, True)
                 frm.ShowDialog()
-                ' The reference is dropped so that the next double-click builds a fresh window.
-                frm = Nothing
+                Finally
+                    ' The reference is dropped so that the next double-click builds a fresh window.
+                    frm.Dispose()
+                    frm = Nothing
+                End Try
             Else
                 ' With a calling window, the shared budget id is set before the budget is loaded
                 ' into that window.
