@@ -14,10 +14,11 @@ Namespace nspaceLannerix
                     Me.Close()
                     Return True
                 Case Keys.Delete
-                    ' With the delete restriction set, Delete is not consumed here and False is
-                    ' returned, so the key goes on to the focused control. FormLoad also turns off
-                    ' row deletion in the grid in that case.
-                    If Not SharedState.gg_restriccion_borrar_presupuestos Then
+                    ' With the delete restriction set, or in a text box or a cell being edited,
+                    ' Delete is not consumed here and False is returned, so the key goes on to the
+                    ' focused control. FormLoad also turns off row deletion in the grid when the
+                    ' restriction is set.
+                    If Not SharedState.gg_restriccion_borrar_presupuestos AndAlso Not TypeOf ActiveControl Is TextBox AndAlso Not dgListadoPresupuestos2.IsCurrentCellInEditMode Then
                         DeleteSelectedBudgets()
                         Return True
                     End If
@@ -201,6 +202,7 @@ Namespace nspaceLannerix
             Key = Registry.LocalMachine.OpenSubKey(LookupTables2.GetString(741581561), False)
 
             Dim VersionLannerix As String = CType(Key.GetValue(Lookup.Delimiters.GetString(741582182)), String)
+            Key.Close()
 
             txtRuta2.Text = VersionLannerix
 
@@ -216,8 +218,8 @@ Namespace nspaceLannerix
 
         Private Sub OnStartClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
             Try
-                ' The batch runs on its own thread so the form's message loop keeps running during
-                ' the database work. Exceptions from starting the thread are swallowed.
+                ' The batch is started on its own thread, which hands the work to the form's
+                ' thread. Exceptions from starting the thread are swallowed.
                 Dim hilo As New Threading.Thread(AddressOf RunBackgroundUpdate)
                 hilo.Start()
             Catch ex As Exception
@@ -225,6 +227,10 @@ Namespace nspaceLannerix
         End Sub
 
         Private Sub RunBackgroundUpdate()
+            If Me.InvokeRequired Then
+                Me.Invoke(New System.Windows.Forms.MethodInvoker(AddressOf RunBackgroundUpdate))
+                Return
+            End If
             Dim id_presupuesto As Integer
             Dim dsDetalle As DataSet
             Dim totalProgreso As Integer = 0
@@ -233,7 +239,7 @@ Namespace nspaceLannerix
 
             Try
                 ' The form stays disabled while the batch runs. If an exception occurs, control
-                ' jumps to the log call and the restore steps after the loops do not run.
+                ' jumps to the log call and the Finally block restores the form.
                 pbImportarBBD.Visible = True
                 lblTitComentario.Visible = True
                 Me.Enabled = False
@@ -322,6 +328,10 @@ Namespace nspaceLannerix
 
             Catch ex As Exception
                 escribirFicheroLog(Lexicon.GetString(741581143) & ex.TargetSite.Name & Lookup.LookupTables.GetString(741581287) & ex.ToString)
+            Finally
+                pbImportarBBD.Visible = False
+                lblTitComentario.Visible = False
+                Me.Enabled = True
             End Try
         End Sub
 
