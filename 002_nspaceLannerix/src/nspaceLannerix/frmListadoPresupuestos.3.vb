@@ -449,8 +449,8 @@ Partial Public Class frmListadoPresupuestos
                 End If
 
                 ' The line ID is split on underscores, for example "AB_12" gives "AB" and "12".
-                ' Reference and extension change only when there are exactly two parts. Otherwise
-                ' they keep the values from the previous line, because they are not reset per row.
+                ' Reference and extension are taken from the parts only when there are exactly two
+                ' parts. Otherwise they go back to their initial values for this row.
                 Dim auxiliarID As String = v_idLinea.Trim
                 Dim delimitadores() As Char = {"_"}
 
@@ -458,6 +458,9 @@ Partial Public Class frmListadoPresupuestos
                 If auxID.Length = 2 Then
                     l_referenciaArchivo = auxID(0)
                     l_extensionArchivo = auxID(1)
+                Else
+                    l_referenciaArchivo = Lookup.LookupTables.GetString(741581125)
+                    l_extensionArchivo = Tables.GetString(741581146)
                 End If
 
                 ' The new Hashtable is replaced straight away by the catalogue lookup result.
@@ -527,8 +530,8 @@ Partial Public Class frmListadoPresupuestos
                 v_importeTotal = v_puntos + v_suplemento
 
                 ' A header line becomes the target for the following children. Its running totals
-                ' restart at zero only when it has neither prefix nor suffix. Otherwise its own
-                ' amounts are added to totals that are not cleared here.
+                ' restart at zero only when it has neither prefix nor suffix. Otherwise they
+                ' restart from its own amounts.
                 If v_tipoLinea = Delimiters.GetString(741581167) And v_codigoPadre = App.Text.LookupTables.GetString(741581133) Then
                     v_idCabecera = CStr(v_idNuevo)
                     v_codigoCabecera = v_codigoModulo
@@ -538,10 +541,10 @@ Partial Public Class frmListadoPresupuestos
                         v_totalVenta = 0
                         v_totalPVP = 0
                     Else
-                        v_totalPuntos += v_puntos
-                        v_totalCompra += v_importeCompra
-                        v_totalVenta += v_importeVenta
-                        v_totalPVP += v_importePVP
+                        v_totalPuntos = v_puntos
+                        v_totalCompra = v_importeCompra
+                        v_totalVenta = v_importeVenta
+                        v_totalPVP = v_importePVP
                     End If
                 End If
 
