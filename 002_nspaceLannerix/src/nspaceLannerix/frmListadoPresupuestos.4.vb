@@ -51,6 +51,7 @@ Partial Public Class frmListadoPresupuestos
             ' clears the text of the others.
             If rbX_telefono.Checked Then
                 txtTelefono.Enabled = True
+                txtNumero2.Enabled = False
                 dtpFechaV1.Enabled = False
                 dtpFechaV2.Enabled = False
                 txtCliente.Enabled = False
@@ -292,12 +293,13 @@ Partial Public Class frmListadoPresupuestos
                 ' The shared budget id is set before LoadBudget runs.
                 Lannerix.Lannerix.g_id_presupuesto = idPresupuesto
                 ' Both calls run only when a budget grid instance is attached. Any exception in
-                ' this handler is swallowed without logging.
+                ' this handler is written to the log.
                 _budgetGrid.LoadBudget(idPresupuesto, "")
 
                 _budgetGrid.LoadBudget(idPresupuesto, False, Nothing, True, True)
             End If
         Catch ex As Exception
+            DataLayer.DL_General.escribirFicheroLog("Error producido en el evento " & ex.TargetSite.Name & " -> " & ex.ToString)
         End Try
     End Sub
 
@@ -325,7 +327,7 @@ Partial Public Class frmListadoPresupuestos
             btnEnviar = False
 
             ' Stops at the first ticked row. One ticked row is enough to enable showing budgets.
-            For i As Integer = 1 To (dgListadoPresupuestos2.RowCount - 1)
+            For i As Integer = 0 To (dgListadoPresupuestos2.RowCount - 1)
                 clPresupuesto = CType(dgListadoPresupuestos2.Rows(i).Cells(0).Value, Boolean)
 
                 If clPresupuesto = True Then
