@@ -114,9 +114,17 @@ Partial Public Class frmListadoPresupuestos
             Else
 
                 txtRuta2.Text = folderR
-                Dim registryKey As Microsoft.Win32.RegistryKey
-                registryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(AppGlobals.ErrorTexts.GetString(741582109), True)
-                registryKey.SetValue(AppStrings.MiscTexts.GetString(741582151), folderR)
+                Dim registryKey As Microsoft.Win32.RegistryKey = Nothing
+                Try
+                    registryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(AppGlobals.ErrorTexts.GetString(741582109), True)
+                    If registryKey IsNot Nothing Then
+                        registryKey.SetValue(AppStrings.MiscTexts.GetString(741582151), folderR)
+                    End If
+                Catch ex As Exception
+                    DataLayer.DL_General.escribirFicheroLog(ex.ToString)
+                Finally
+                    If registryKey IsNot Nothing Then registryKey.Close()
+                End Try
             End If
         End If
     End Sub
@@ -153,7 +161,11 @@ Partial Public Class frmListadoPresupuestos
         _reportBox.Text = AppGlobals.PromptTexts.GetString(741582202)
 
 
-        LoadBudgetDetails(idpresupuesto)
+        Try
+            LoadBudgetDetails(idpresupuesto)
+        Catch ex As Exception
+            Exit Sub
+        End Try
 
         idCliente = BuildBudgetReport(idpresupuesto)
         BuildReport(idpresupuesto, idCliente)
@@ -294,7 +306,8 @@ Partial Public Class frmListadoPresupuestos
             End If
 
         Catch ex As Exception
-
+            DataLayer.DL_General.escribirFicheroLog(ex.ToString)
+            Throw
 
         Finally
             _reportBox.Text = _reportBox.Text + AppStrings.MiscTexts.GetString(741582163)
