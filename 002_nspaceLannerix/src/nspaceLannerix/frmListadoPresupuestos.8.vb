@@ -90,7 +90,7 @@ Partial Public Class frmListadoPresupuestos
                     _reportBox.Text = _reportBox.Text & "<TD colspan=""3"" rowspan=""1"" class=""xl68"" style='mso-ignore:colspan'></TD>"
                 End If
 
-                Dim Importe_Descuento As Double = fila_Subfases("Precio") * fila_Subfases("Descuento") / 100
+                Dim Importe_Descuento As Double = 0
                 If Not fila_Subfases("Precio") Is DBNull.Value And Not fila_Subfases("Descuento") Is DBNull.Value Then
                     ' The discount is a percentage of Precio. For example, Precio 120 and
                     ' Descuento 15 give 18, rounded to two decimals.
@@ -133,7 +133,7 @@ Partial Public Class frmListadoPresupuestos
                 ' show that number. This depends on each parent coming before its children in the
                 ' query result. A child with no earlier parent shows 0 or the last parent's
                 ' number.
-                If fila_Subfases("Nivel") = 0 And fila_Subfases("Orden") = 0 Then
+                If Not fila_Subfases("Nivel") Is DBNull.Value AndAlso fila_Subfases("Nivel") = 0 AndAlso fila_Subfases("Orden") = 0 Then
                     _reportBox.Text = _reportBox.Text & "<TD colspan=""1"" rowspan=""1"" class=""xl64""> </TD>"
                     contador_Acumulativo = contador + 1
                 Else
@@ -216,6 +216,7 @@ Partial Public Class frmListadoPresupuestos
             End While
 
         Catch ex As Exception
+            DataLayer.DL_General.escribirFicheroLog(ex.ToString)
         End Try
     End Sub
 #End Region
