@@ -861,13 +861,17 @@ Namespace nspaceLannerix
                     If byte_logo IsNot Nothing Then
                         Dim img_logo As Image
                         Using stream_logo As New IO.MemoryStream(byte_logo)
-                            img_logo = Image.FromStream(stream_logo)
+                            Dim img_origen As Image = Image.FromStream(stream_logo)
+                            Using g_logo As Graphics = Me.CreateGraphics()
+                                img_logo = redimensionarImagenContenedor(img_origen, 250, 135, CInt(g_logo.DpiX))
+                            End Using
+                            Using bm_logo As New Bitmap(img_logo, img_logo.Size), stream_bmp As New IO.MemoryStream()
+                                bm_logo.Save(stream_bmp, Imaging.ImageFormat.Bmp)
+                                byte_logo = stream_bmp.ToArray()
+                            End Using
+                            If img_logo IsNot img_origen Then img_logo.Dispose()
+                            img_origen.Dispose()
                         End Using
-                        img_logo = redimensionarImagenContenedor(img_logo, 250, 135, CInt(Me.CreateGraphics().DpiX))
-                        Dim bm_logo As New Bitmap(img_logo, img_logo.Size)
-                        Dim stream_bmp As New IO.MemoryStream()
-                        bm_logo.Save(stream_bmp, Imaging.ImageFormat.Bmp)
-                        byte_logo = stream_bmp.ToArray()
                         Ds_Datos.Tables(ErrorTexts.GetText(741581665)).Rows(0)(TitleTexts.GetText(741581431)) = byte_logo
                     End If
                 End If
@@ -1003,7 +1007,7 @@ Namespace nspaceLannerix
                             Dim imgFondo As Graphics = Me.CreateGraphics
                             Dim imgcatalogoc As Image
                             Using stream As New IO.MemoryStream(byte_imagen_org)
-                                imgcatalogoc = Image.FromStream(stream)
+                                imgcatalogoc = New Bitmap(Image.FromStream(stream))
                             End Using
                             ' The inner CInt rounds pixels first, and the factor is applied
                             ' afterwards. At 96 DPI the width is CInt(793.7) = 794 px; 794 * 0.72
@@ -1028,6 +1032,8 @@ Namespace nspaceLannerix
                             Else
                                 mirow(ConfigTexts.GetText(741582298)) = AddTop(mirow(TitleTexts.GetText(741582202)), i_alto)
                             End If
+                            imgcatalogoc.Dispose()
+                            imgFondo.Dispose()
                         End If
                     Next
                 End If
@@ -1204,6 +1210,7 @@ Namespace nspaceLannerix
                 Dim b_mostrar_acabados As Boolean = ShowFinishesCheck.Checked
                 valorFD2_10.Value = b_mostrar_acabados
                 parametroF2_10.CurrentValues.Add(valorFD2_10)
+                ListadoDeParametros2.Add(parametroF2_10)
 
                 Dim b_mostrar_planos As Boolean = False
                 ' Plans are shown only if one of the two options is checked and the plans table
@@ -1587,6 +1594,8 @@ Namespace nspaceLannerix
                 frm_imprimir.g_num_Listado = FileNameTextBox.Text.Trim
                 frm_imprimir.g_listadoOfertaAceptada = reporte
                 frm_imprimir.ShowDialog()
+                frm_imprimir.Dispose()
+                reporte.Dispose()
                 liberaMemoria()
 
             Catch ex As Exception
