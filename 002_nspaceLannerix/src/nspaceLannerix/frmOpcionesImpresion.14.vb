@@ -340,7 +340,7 @@ Namespace nspaceLannerix
                                 If ultimoPrecio > 0 Then
                                     precioUnico = False
                                 End If
-                                ultimoPrecio = CDbl(rowFotos("Importe_Precio_Pvp"))
+                                ultimoPrecio = CDbl(rowFotos("Precio_Pvp"))
                             End If
                         Else
                             rowFotos("Precio_Pvp") = DBNull.Value
@@ -738,11 +738,14 @@ Namespace nspaceLannerix
                     Dim bytes() As Byte = CType(elDataSet.Tables("Empresa").Rows(0)("Logo_empresa"), Byte())
                     If bytes IsNot Nothing Then
                         Dim imagen As Image
+                        Dim logo As Bitmap
                         Using MStream As New MemoryStream(bytes)
                             imagen = Image.FromStream(MStream)
+                            Using graphicLogo As Graphics = Me.CreateGraphics
+                                imagen = redimensionarImagenContenedor(imagen, 250, 135, CInt(graphicLogo.DpiX))
+                            End Using
+                            logo = New Bitmap(imagen, imagen.Size)
                         End Using
-                        imagen = redimensionarImagenContenedor(imagen, 250, 135, CInt(Me.CreateGraphics.DpiX))
-                        Dim logo As New Bitmap(imagen, imagen.Size)
                         Dim logoStream As New MemoryStream
                         logo.Save(logoStream, Imaging.ImageFormat.Bmp)
                         bytes = logoStream.ToArray
@@ -883,7 +886,7 @@ Namespace nspaceLannerix
                             Dim graphic As Graphics = Me.CreateGraphics
                             Dim imagen As Image
                             Using MStream As New MemoryStream(byt_image)
-                                imagen = Image.FromStream(MStream)
+                                imagen = New Bitmap(Image.FromStream(MStream))
                             End Using
                             Dim int_ancho As Integer
                             Dim int_alto As Integer
@@ -905,6 +908,7 @@ Namespace nspaceLannerix
                             Else
                                 fila("Foto_Logo") = AddTop(CType(fila("Imagen_Blanco"), Byte()), int_alto)
                             End If
+                            graphic.Dispose()
                             '
                         End If
                     Next
@@ -1115,10 +1119,11 @@ Namespace nspaceLannerix
                 Dim Valoracion_Descuentos_Aplicados As String = soloEnteros(redondeo(CDbl(importe_bruto) * (CDbl(dtoAplicado) / 100), gg_decimales_importes))
                 '
                 Dim Texto_Valoración As String = String.Empty
-                If CDbl(dtoLocal) = 0 And ShowTotalWithTaxCheck.CheckState = CheckState.Checked Then
+                Dim dtoLocalNum As Double = If(dtoLocal.Trim.Length = 0, 0.0, CDbl(dtoLocal))
+                If dtoLocalNum = 0 And ShowTotalWithTaxCheck.CheckState = CheckState.Checked Then
                     Texto_Valoración = "Sin oferta"
                 End If
-                If CDbl(dtoLocal) > 0 And ShowTotalWithTaxCheck.CheckState = CheckState.Checked Then
+                If dtoLocalNum > 0 And ShowTotalWithTaxCheck.CheckState = CheckState.Checked Then
                     If SecondaryCheckBox.CheckState = CheckState.Checked Then
                         Texto_Valoración = "Oferta con descuento"
                     Else
@@ -1128,14 +1133,14 @@ Namespace nspaceLannerix
                 If CDbl(dtoAplicado) > 0 And ShowTotalCheck.CheckState = CheckState.Checked And SecondaryCheckBox.CheckState = CheckState.Checked Then
                     Texto_Valoración = "SDA"
                 End If
-                If CDbl(dtoAplicado) = 0 And CDbl(dtoLocal) = 0 And ShowTotalCheck.CheckState = CheckState.Checked Then
+                If CDbl(dtoAplicado) = 0 And dtoLocalNum = 0 And ShowTotalCheck.CheckState = CheckState.Checked Then
                     If SecondaryCheckBox.CheckState = CheckState.Checked Then
                         Texto_Valoración = ""
                     Else
                         Texto_Valoración = "Sin oferta"
                     End If
                 End If
-                If CDbl(dtoAplicado) = 0 And CDbl(dtoLocal) > 0 And ShowTotalCheck.CheckState = CheckState.Checked Then
+                If CDbl(dtoAplicado) = 0 And dtoLocalNum > 0 And ShowTotalCheck.CheckState = CheckState.Checked Then
                     Texto_Valoración = "Oferta"
                 End If
                 If CDbl(dtoAplicado) > 0 And ShowTotalCheck.CheckState = CheckState.Checked And SecondaryCheckBox.CheckState = CheckState.Unchecked Then
@@ -1432,6 +1437,8 @@ Namespace nspaceLannerix
 
                 frm_imprimir.g_listadoNotasEntrega = informe
                 frm_imprimir.ShowDialog()
+                frm_imprimir.Dispose()
+                informe.Dispose()
                 liberaMemoria()
             Catch ex As Exception
                 ' Errors are only logged. The user sees no message and no preview.
