@@ -34,7 +34,7 @@ Partial Public Class frmOpcionesImpresion
         Try
             Dim dsCargaDatos As New DataSet
 
-            daDatosArticulo = New OleDbDataAdapter("SELECT Id, Name FROM Articles WHERE Id< " & _documentId & "order by cdate desc", SharedState.gg_cnLanneRix)
+            daDatosArticulo = New OleDbDataAdapter("SELECT Id, Name, Cdate, Description FROM Articles WHERE Id< " & _documentId & " order by cdate desc", SharedState.gg_cnLanneRix)
             daDatosArticulo.Fill(dsCargaDatos, "datos")
 
             ' Cleared only once, so the promotions below are appended after the articles.
@@ -59,7 +59,7 @@ Partial Public Class frmOpcionesImpresion
             Next
 
 
-            daDatosArticulo = New OleDbDataAdapter("SELECT Id, Name, Cdate, Description FROM Promotions WHERE Id< " & _documentId & "order by cdate desc", SharedState.gg_cnLanneRix)
+            daDatosArticulo = New OleDbDataAdapter("SELECT Id, Name, Cdate, Description FROM Promotions WHERE Id< " & _documentId & " order by cdate desc", SharedState.gg_cnLanneRix)
 
             daDatosArticulo.Fill(dsCargaDatos, "datosPromociones")
 
@@ -75,8 +75,8 @@ Partial Public Class frmOpcionesImpresion
                 dato.promocion = True
                 itm.Tag = dato
 
-                itm.SubItems.Add(fila("Cdate"))
                 itm.SubItems.Add(fila("Description"))
+                itm.SubItems.Add(fila("Cdate"))
                 DeliveriesList.Items.Add(itm)
 
 
