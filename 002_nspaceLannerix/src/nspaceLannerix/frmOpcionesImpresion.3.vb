@@ -326,8 +326,8 @@ Partial Public Class frmOpcionesImpresion
                     Else
                         ' When no usable size is found, an 8-point default is written. The
                         ' trackbar, label and sample keep their design-time values for this load.
-                        borrarRegistroTablaPreferencias(gs_PREFIJO_TC + "TC")
-                        insertarRegistroTablaPreferencias(gs_PREFIJO_TC + "TC", 8.0F)
+                        borrarRegistroTablaPreferencias(gs_PREFIJO_NS + "TC")
+                        insertarRegistroTablaPreferencias(gs_PREFIJO_NS + "TC", 8.0F)
                     End If
                 Else
                     borrarRegistroTablaPreferencias(gs_PREFIJO_NS + "TC")
