@@ -59,7 +59,7 @@ Partial Public Class frmOpcionesImpresion
                     Next
                 ' The same six panels are visited in the same order as above, but with this case's
                 ' prefixes.
-                Case SharedState.gg_constPresupuestos
+                Case SharedState.gg_constPedid
                     SharedState.CurrentCommand = SharedState.gg_cnLanneRix.CreateCommand
                     SharedState.CurrentCommand.CommandText = SharedState.gg_constPreferencePedid
                     SharedState.CurrentCommand.ExecuteNonQuery()
