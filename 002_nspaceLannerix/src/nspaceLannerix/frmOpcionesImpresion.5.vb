@@ -52,10 +52,10 @@ Partial Public Class frmOpcionesImpresion
                 ' Until the first type-1 row is seen, rows are filed under their phase and not
                 ' under a chapter.
                 If Not l_first_sub Then 'Si NO está la primera sub de la fase en el string, la meto fuera del CAPITULO
-                    If Not l_hash_acabados.ContainsKey(l_row("id_fase")) Then
-                        l_hash_acabados.Add(l_row("fase"), l_row("id_acabado"))
+                    If Not l_hash_acabados.ContainsKey(l_row("fase")) Then
+                        l_hash_acabados.Add(l_row("fase"), l_row("acabado_resumen"))
                     Else
-                        Dim l_array() As String = l_hash_acabados(l_row("id_fase")).ToString.Split("|")
+                        Dim l_array() As String = Split(l_hash_acabados(l_row("fase")).ToString, " - ")
                         Dim l_encontrado As Boolean = False
                         For Each l_item As String In l_array
                             If l_item.Trim.ToUpper = l_row("acabado_resumen").ToString.Trim.ToUpper Then
@@ -64,7 +64,7 @@ Partial Public Class frmOpcionesImpresion
                             End If
                         Next
                         If Not l_encontrado Then
-                            l_hash_acabados(l_row("fase")) &= " - " & l_row("id_acabado")
+                            l_hash_acabados(l_row("fase")) &= " - " & l_row("acabado_resumen")
                         End If
                     End If
                 Else 'Si SÍ está, la meto dentro
@@ -75,7 +75,7 @@ Partial Public Class frmOpcionesImpresion
                         If l_string_fases.Trim.Length = 0 Then
                             l_string_fases &= l_row("nombre_subcap")
                         Else
-                            l_string_fases &= " | " & l_row("id_acabado")
+                            l_string_fases &= " | " & l_row("acabado_resumen")
                         End If
                     Else
                         If l_row("id_tipo_presupuesto") = "1" Then
@@ -104,10 +104,10 @@ Partial Public Class frmOpcionesImpresion
                             ' A row outside the current chapter that is not type 1 ends chapter
                             ' filing, so the rows that follow go under their phase.
                             l_first_sub = False
-                            If Not l_hash_acabados.ContainsKey(l_row("id_fase")) Then
-                                l_hash_acabados.Add(l_row("id_fase"), l_row("nombre_subcap"))
+                            If Not l_hash_acabados.ContainsKey(l_row("fase")) Then
+                                l_hash_acabados.Add(l_row("fase"), l_row("nombre_subcap"))
                             Else
-                                Dim l_array() As String = l_hash_acabados(l_row("id_fase")).ToString.Split("|")
+                                Dim l_array() As String = Split(l_hash_acabados(l_row("fase")).ToString, " , ")
                                 Dim l_encontrado As Boolean = False
                                 For Each l_item As String In l_array
                                     If l_item.Trim.ToUpper = l_row("acabado_resumen").ToString.Trim.ToUpper Then
@@ -116,7 +116,7 @@ Partial Public Class frmOpcionesImpresion
                                     End If
                                 Next
                                 If Not l_encontrado Then
-                                    l_hash_acabados(l_row("id_fase")) &= " , " & l_row("id_acabado")
+                                    l_hash_acabados(l_row("fase")) &= " , " & l_row("acabado_resumen")
                                 End If
                             End If
                         End If
