@@ -235,10 +235,11 @@ Partial Public Class frmOpcionesImpresion
                     End If
                 End If
             Next
-            gg_cnCatalogo.Close()
             Return resultado
         Catch ex As Exception
             Return SqlTexts.Ⴍ(741581131)
+        Finally
+            gg_cnCatalogo.Close()
         End Try
     End Function
 
