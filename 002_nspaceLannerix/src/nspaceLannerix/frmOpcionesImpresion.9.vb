@@ -109,7 +109,7 @@ Namespace nspaceLannerix
 
                     'CODIGO OPCIONAL O CODIGO BC_UC
                     descripcion = ""
-                    If filaElem.Item("codigo_obra") IsNot DBNull.Value AndAlso filaElem.Item("descripcion").Trim.Length > 0 Then
+                    If filaElem.Item("codigo_obra") IsNot DBNull.Value AndAlso filaElem.Item("descripcion").ToString.Trim.Length > 0 Then
                         If ShowOriginalSummaryCheck.Checked Then
                             If filaElem.Item("cod_corto") IsNot DBNull.Value Then
                                 descripcion = filaElem.Item("cod_corto")
@@ -552,6 +552,8 @@ Namespace nspaceLannerix
                 ' ShowDialog blocks until the preview is closed, so the temporary listing rows are
                 ' deleted only afterwards.
                 reporteListado.ShowDialog()
+                reporteListado.Dispose()
+                listadoOpciones.Dispose()
 
                 DataLayer.DL_General.liberaMemoria()
 
