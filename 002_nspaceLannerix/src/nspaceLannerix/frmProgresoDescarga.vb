@@ -34,6 +34,7 @@ Public Class frmProgresoDescarga
 
     Private Sub frmProgresoDescarga_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
+        If gf_valor_max > 0 Then Me.ProgressBar.Maximum = CInt(gf_valor_max)
         ' Runs the download on its own thread so Load returns and the window shows during the
         ' transfer.
         Me.fhilo = New Thread(AddressOf descargar)
@@ -57,12 +58,14 @@ Public Class frmProgresoDescarga
             Else
                 gg_fichero_descargado = False
             End If
-            Me.Close()
         Catch ex As Exception
-            ' On an exception the error is only logged; Close is not reached and
-            ' gg_fichero_descargado keeps its earlier value.
+            ' On an exception the error is logged and gg_fichero_descargado is set to False.
             escribirFicheroLog("Error en " + ex.TargetSite.Name + ": " + ex.ToString)
+            gg_fichero_descargado = False
+        Finally
+            If Me.timer IsNot Nothing Then Me.timer.Dispose()
         End Try
+        If Me.IsHandleCreated AndAlso Not Me.IsDisposed Then Me.BeginInvoke(New System.Windows.Forms.MethodInvoker(AddressOf Me.Close))
     End Sub
     Private Sub timerTask_Progreso(ByVal o As Object)
         Try
@@ -70,15 +73,18 @@ Public Class frmProgresoDescarga
                 Dim info As New System.IO.FileInfo(gf_dir_destino & gf_nombre_fichero)
                 Dim f_file_length As Long
                 f_file_length = info.Length
-                ' Updates only while the length is below Maximum, so Value stays in range and CInt
-                ' cannot overflow.
-                If (Me.ProgressBar.Maximum > f_file_length) Then
-                    Me.ProgressBar.Value = CInt(f_file_length)
-                End If
+                Me.BeginInvoke(New Action(Of Long)(AddressOf actualizarProgreso), f_file_length)
             End If
         Catch ex As Exception
             escribirFicheroLog("Error en " + ex.TargetSite.Name + ": " + ex.ToString)
         End Try
+    End Sub
+    Private Sub actualizarProgreso(ByVal p_longitud As Long)
+        ' Updates only while the length is below Maximum, so Value stays in range and CInt
+        ' cannot overflow.
+        If (Me.ProgressBar.Maximum > p_longitud) Then
+            Me.ProgressBar.Value = CInt(p_longitud)
+        End If
     End Sub
 
     <System.Runtime.InteropServices.DllImport("EncriptaLorrolio.dll")> _
