@@ -70,14 +70,14 @@ Public Class miListadoECuentas
                                 gg_builderECuenta = New OleDbCommandBuilder(gg_adECuenta)
                                 gg_adECuenta.Fill(frmEntregasCuenta.AccountData, "t_ecuenta")
 
-                                For Each f As DataRow In frmEntregasCuenta.AccountData.Tables("orden").Rows
+                                For Each f As DataRow In frmEntregasCuenta.AccountData.Tables("t_ecuenta").Rows
                                     f("txt_descrip") = DataLayer.DL_General.traducir(f("txt_descrip").ToString())
                                 Next
 
                                 If frmEntregasCuenta.AccountData.Tables("t_ecuenta").Rows.Count > 0 Then
-                                    Me.DataSource = frmEntregasCuenta.AccountData.Tables("aux")
+                                    Me.DataSource = frmEntregasCuenta.AccountData.Tables("t_ecuenta")
                                     Me.ValueMember = frmEntregasCuenta.AccountData.Tables("t_ecuenta").Columns(0).ToString
-                                    Me.DisplayMember = frmEntregasCuenta.AccountData.Tables("orden").Columns(1).ToString
+                                    Me.DisplayMember = frmEntregasCuenta.AccountData.Tables("t_ecuenta").Columns(1).ToString
                                 Else
                                     ' With no rows the list is unbound and shows nothing.
                                     Me.DataSource = Nothing
