@@ -208,14 +208,14 @@ Partial Public Class frmGestionCatalogos
 
                 panel.CatalogGrid.Columns(gc_cColCodigoFabricante).HeaderText = traducir(gc_sImporte) & gc_sImporte_Ent_ayuda2
 
-                panel.CatalogGrid.Columns(gc_cColCodigoEntidad).HeaderText = traducir(gc_sImporte) & gc_sImporte_Ent_ayuda3
+                If panel.CatalogGrid.Columns.Contains(gc_cColCodigoEntidad) Then panel.CatalogGrid.Columns(gc_cColCodigoEntidad).HeaderText = traducir(gc_sImporte) & gc_sImporte_Ent_ayuda3
 
                 panel.CatalogGrid.Columns(gc_cColCategoria).HeaderText = traducir(gc_sCodigoBreve)
 
-                panel.CatalogGrid.Columns(gc_cEcoCrossColTipoVNVO).Visible = False
+                If panel.CatalogGrid.Columns.Contains(gc_cEcoCrossColTipoVNVO) Then panel.CatalogGrid.Columns(gc_cEcoCrossColTipoVNVO).Visible = False
                 panel.CatalogGrid.Columns(gc_fColAplicacionRapel).Visible = False
                 panel.CatalogGrid.Columns(gc_fColUltimoPrecio).Visible = False
-                panel.CatalogGrid.Columns(gc_fColCodigoLiquidacion).Visible = False
+                If panel.CatalogGrid.Columns.Contains(gc_fColCodigoLiquidacion) Then panel.CatalogGrid.Columns(gc_fColCodigoLiquidacion).Visible = False
                 panel.CatalogGrid.Columns(gc_fColDescripcionMostrar).Visible = False
                 panel.CatalogGrid.Columns(gc_fColCodigo).Visible = False
                 panel.CatalogGrid.Columns(gc_cColCategoria).Visible = False
@@ -226,17 +226,17 @@ Partial Public Class frmGestionCatalogos
             If gg_restriccion_modificar_importes Then
                 panel.CatalogGrid.Columns(gc_fColCodigo).ReadOnly = True
                 panel.CatalogGrid.Columns(gc_fColCodigoTarifa).ReadOnly = True
-                panel.CatalogGrid.Columns(gc_cEcoCrossColCategoria).ReadOnly = True
-                panel.CatalogGrid.Columns(gc_cColCodigoEntidad).ReadOnly = True
+                If panel.CatalogGrid.Columns.Contains(gc_cEcoCrossColCategoria) Then panel.CatalogGrid.Columns(gc_cEcoCrossColCategoria).ReadOnly = True
+                If panel.CatalogGrid.Columns.Contains(gc_cColCodigoEntidad) Then panel.CatalogGrid.Columns(gc_cColCodigoEntidad).ReadOnly = True
                 panel.CatalogGrid.Columns(gc_fColDescripcionMostrar).ReadOnly = True
                 panel.CatalogGrid.Columns(gc_fColCodigoAlbaran).ReadOnly = True
                 panel.CatalogGrid.Columns(gc_fColUltimoPrecio).ReadOnly = True
                 panel.CatalogGrid.Columns(gc_fColParent).ReadOnly = True
-                panel.CatalogGrid.Columns(gc_cEcoCrossColTipoVNVO).ReadOnly = True
-                panel.CatalogGrid.Columns(gc_fColFechaBonificado).ReadOnly = True
+                If panel.CatalogGrid.Columns.Contains(gc_cEcoCrossColTipoVNVO) Then panel.CatalogGrid.Columns(gc_cEcoCrossColTipoVNVO).ReadOnly = True
+                If panel.CatalogGrid.Columns.Contains(gc_fColFechaBonificado) Then panel.CatalogGrid.Columns(gc_fColFechaBonificado).ReadOnly = True
                 panel.CatalogGrid.Columns(gc_cColCategoria).ReadOnly = True
                 panel.CatalogGrid.Columns(gc_fColAplicacionRapel).ReadOnly = True
-                panel.CatalogGrid.Columns(gc_fColCodigoLiquidacion).ReadOnly = True
+                If panel.CatalogGrid.Columns.Contains(gc_fColCodigoLiquidacion) Then panel.CatalogGrid.Columns(gc_fColCodigoLiquidacion).ReadOnly = True
             End If
 
         Catch ex As Exception
@@ -246,6 +246,7 @@ Partial Public Class frmGestionCatalogos
 
             ' These run in Finally, so both handlers are attached even when a step above throws
             ' and the rest of the layout is skipped.
+            RemoveHandler CatalogDataSet.Tables(gc_tFab_Cat_Ent).ColumnChanged, AddressOf OnColumnChanged
             AddHandler CatalogDataSet.Tables(gc_tFab_Cat_Ent).ColumnChanged, AddressOf OnColumnChanged
             AddHandler panel.CatalogGrid.CurrentCellChanged, AddressOf OnCurrentCellChanged
         End Try
