@@ -120,7 +120,7 @@ Partial Public Class frmGestionCatalogos
                     drwRegl_Catalogos(sUltim_Usar) = dwr_Fila_Actual(gCOL_Num_OJN1)
                     dtw_dtCatalogo.Rows.Add(drwRegl_Catalogos)
                 Else
-                    drFila(0)(sColumna_Coste) = dwr_Fila_Actual(gCOL_CV_Ord_Linea)
+                    drFila(0)(sColumna_Coste) = dwr_Fila_Actual(gCOL_ll_CosUni)
                     drFila(0)(sUltim_Usar) = dwr_Fila_Actual(gCOL_Num_OJN1)
                 End If
             End While
@@ -129,8 +129,11 @@ Partial Public Class frmGestionCatalogos
             If Not CatalogDataSet.Tables(gTAB_CATAE) Is Nothing Then
                 ' The table already bound to the grid keeps its columns. ImportRow copies only
                 ' values whose columns exist there, so tariff columns added since the first load
-                ' are dropped.
+                ' are added to it first.
                 CatalogDataSet.Tables(gTAB_CATAE).Clear()
+                For Each dcColumna As DataColumn In dtw_dtCatalogo.Columns
+                    If Not CatalogDataSet.Tables(gTAB_CATAE).Columns.Contains(dcColumna.ColumnName) Then CatalogDataSet.Tables(gTAB_CATAE).Columns.Add(dcColumna.ColumnName, dcColumna.DataType)
+                Next
                 enumerator_Ficheros = dtw_dtCatalogo.Rows.GetEnumerator()
                 While enumerator_Ficheros.MoveNext()
                     Dim dwr_Fila_Fichero As DataRow = CType(enumerator_Ficheros.Current, DataRow)
