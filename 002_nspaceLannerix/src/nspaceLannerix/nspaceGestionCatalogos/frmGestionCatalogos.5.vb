@@ -68,11 +68,11 @@ Partial Public Class frmGestionCatalogos
             panel.get_EntityGrid().Columns("Año").Width = 50
             panel.get_EntityGrid().Columns("Mrg. Comercial CON I.V.A.").Width = 50
             panel.get_EntityGrid().Columns("Precio tarifa (%) (*)").Width = 50
-            panel.get_EntityGrid().Columns("Gastos Envio Fijo").Width = 50
+            panel.get_EntityGrid().Columns("Gastos Envío Fijo").Width = 50
             panel.get_EntityGrid().Columns("Dto Fábrica (%)").Width = 50
             panel.get_EntityGrid().Columns("Dto Extra (%) (*)").Width = 50
             panel.get_EntityGrid().Columns("Precio tarifa (%) (*)").Width = 50
-            panel.get_EntityGrid().Columns("Gastos Envio Fijo").Width = 50
+            panel.get_EntityGrid().Columns("Gastos Envío Fijo").Width = 50
             panel.get_EntityGrid().Columns("V.N.I. (*)").Width = 50
             panel.get_EntityGrid().Columns("PVR Entidad SIN I.V.A.").Width = 50
             panel.get_EntityGrid().Columns("PVP Entidad CON I.V.A.").Width = 50
@@ -166,7 +166,7 @@ Partial Public Class frmGestionCatalogos
                 panel.get_EntityGrid().Columns("Mrg. Rec.").Visible = False
                 panel.get_EntityGrid().Columns("Mrg. Gastos Envio (*)").Visible = False
                 panel.get_EntityGrid().Columns("Tipo IVA").Visible = False
-                panel.get_EntityGrid().Columns("Gastos Envio Fijo").Visible = False
+                panel.get_EntityGrid().Columns("Gastos Envío Fijo").Visible = False
                 panel.get_EntityGrid().Columns("Mrg. Comercial (*)").Visible = False
                 panel.get_EntityGrid().Columns("Mrg. Dto Extra (%) (*)").Visible = False
             End If
@@ -181,10 +181,10 @@ Partial Public Class frmGestionCatalogos
                 panel.get_EntityGrid().Columns("Mrg. Recargo Financiero (*)").ReadOnly = True
                 panel.get_EntityGrid().Columns("PV Fábrica").ReadOnly = True
                 panel.get_EntityGrid().Columns("Gastos Envío Fijo").ReadOnly = True
-                panel.get_EntityGrid().Columns("Precio tarifa con IVA").ReadOnly = True
+                If panel.get_EntityGrid().Columns.Contains("Precio tarifa con IVA") Then panel.get_EntityGrid().Columns("Precio tarifa con IVA").ReadOnly = True
                 panel.get_EntityGrid().Columns("Gastos Envío Porcentual (*)").ReadOnly = True
                 panel.get_EntityGrid().Columns("Dto Extra (%) (*)").ReadOnly = True
-                panel.get_EntityGrid().Columns("V.N.I. (*)").ReadOnly = True
+                If panel.get_EntityGrid().Columns.Contains("V.N.I. (*)") Then panel.get_EntityGrid().Columns("V.N.I. (*)").ReadOnly = True
                 panel.get_EntityGrid().Columns("Gastos Envío Fijo").ReadOnly = True
                 panel.get_EntityGrid().Columns("Precio tarifa (%) (*)").ReadOnly = True
             End If
@@ -195,6 +195,7 @@ Partial Public Class frmGestionCatalogos
             ' CatalogDataSet must hold "tbl_Catalogos_Entidades" here: if it does not, this block
             ' throws, and the Catch does not cover it.
             AddHandler panel.get_EntityGrid().CurrentCellChanged, AddressOf OnEntityCurrentCellChanged
+            RemoveHandler CatalogDataSet.Tables("tbl_Catalogos_Entidades").ColumnChanged, AddressOf OnColumnChanged
             AddHandler CatalogDataSet.Tables("tbl_Catalogos_Entidades").ColumnChanged, AddressOf OnColumnChanged
         End Try
 
@@ -276,13 +277,13 @@ Partial Public Class frmGestionCatalogos
             If SharedState.gg_cnLanneRix.State = ConnectionState.Closed Then SharedState.gg_cnLanneRix.Open()
             SharedState.CurrentCommand = SharedState.gg_cnLanneRix.CreateCommand
             SharedState.CurrentCommand.CommandText = "Select * From tbl_Tarifas_Precios_Cabecera Where fk_Presupuesto=" & budgetId
-            Dim reader As OleDb.OleDbDataReader = SharedState.CurrentCommand.ExecuteReader(CommandBehavior.SingleResult)
+            Using reader As OleDb.OleDbDataReader = SharedState.CurrentCommand.ExecuteReader(CommandBehavior.SingleResult)
             While reader.Read()
                 ' Spaces become underscores, so "TARIFA A 1" is stored as "TARIFA_A_1". A null
                 ' code fails CStr, which sends control to the Catch.
                 _catalogItems.Add(CStr(reader("Codigo_Tarifa")).Replace(" ", "_"))
             End While
-            reader.Close()
+            End Using
         Catch ex As Exception
             escribirFicheroLog("frmGestionCatalogos->" & ex.TargetSite.Name & "    " & ex.ToString())
             ' On any failure the list ends up empty instead of half filled.
