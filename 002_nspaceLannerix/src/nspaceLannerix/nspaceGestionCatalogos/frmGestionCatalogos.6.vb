@@ -16,6 +16,7 @@ Partial Public Class frmGestionCatalogos
         Dim lc_caracteres_permitidos As String = cte_caracteres_decimales
         hay_Cambios = False
         Dim l_fabricante As Integer
+        Dim ls_valorAnterior As Object = Nothing
         Try
 
             ls_tablaDB = CType(sender, DataTable).TableName
@@ -36,7 +37,7 @@ Partial Public Class frmGestionCatalogos
                 Case tablaDBfabricantes
 
                     CurrentCommand = New OleDbCommand(sqlSELECTtar_nombre & l_ColumnaId & sqlAND & cte_primaryKey & " = " & estr_RowId, gg_cnLanneRix)
-                Case tablaDBentidades
+                Case tablaDBentidades, tablaDBFabricante_has_Catalogo
 
                     ls_Entidad = CStr(e.Row.Item(cte_ColumnaEntidad, DataRowVersion.Current))
                     l_fabricante = e.Row.Item("Fabricante", DataRowVersion.Current)
@@ -47,7 +48,8 @@ Partial Public Class frmGestionCatalogos
 
 
             End Select
-            Dim ls_valorAnterior As Object = CStr(CurrentCommand.ExecuteScalar)
+            ls_valorAnterior = CurrentCommand.ExecuteScalar
+            If Not IsDBNull(ls_valorAnterior) Then ls_valorAnterior = CStr(ls_valorAnterior)
 
             If e.ProposedValue Is DBNull.Value Then
                 e.Row(e.Column) = ls_valorAnterior
@@ -169,7 +171,7 @@ Partial Public Class frmGestionCatalogos
                         sqlActualizacionPrincipal = cte_sql_update_catalogos & CStr(DL_General.cambioSeparadorDec(CStr(ls_ValorActualizar))) & "'"
                     Else
                         e.Row(e.Column) = CStr(ls_ValorActualizar)
-                        sqlActualizacionPrincipal = cte_sql_update_catalogos & CStr(ls_ValorActualizar) & cte_concatenador
+                        sqlActualizacionPrincipal = cte_sql_update_catalogos & CStr(ls_ValorActualizar).Replace("'", "''") & cte_concatenador
                     End If
                     CurrentCommand = New OleDbCommand(cte_sqlUpdateCatalogos & sqlActualizacionPrincipal & sqlWHERE & cte_primaryKey & " = " & estr_RowId & sqlAND & cte_ColumnaId & " = " & l_ColumnaId, gg_cnLanneRix)
                     CurrentCommand.ExecuteNonQuery()
@@ -177,7 +179,7 @@ Partial Public Class frmGestionCatalogos
                     If IsNumeric(ls_ValorActualizar) Then
                         sqlActualizacionPrincipal = cte_sql_update_catalogos_historico & CStr(DL_General.cambioSeparadorDec(CStr(ls_ValorActualizar))) & cte_sql_update_coma_end
                     Else
-                        sqlActualizacionPrincipal = cte_sql_update_catalogos_historico & CStr(ls_ValorActualizar) & cte_sql_update_esc_comillas
+                        sqlActualizacionPrincipal = cte_sql_update_catalogos_historico & CStr(ls_ValorActualizar).Replace("'", "''") & cte_sql_update_esc_comillas
                     End If
                     CurrentCommand = New OleDbCommand(cte_sqlUpdateHistoricoCatalogos & sqlActualizacionPrincipal & sqlWHERE & cte_ColumnaId & " = " & l_ColumnaId & sqlAND & cte_primaryKey & " = " & estr_RowId & cte_sqlFinHistorico, gg_cnLanneRix)
 
@@ -241,14 +243,14 @@ Partial Public Class frmGestionCatalogos
                         Else
 
                             e.Row(e.Column) = cte_sufijo_fabricante & CStr(valorActual)
-                            sqlActualizacionPrincipal = cte_sql_update_catalogos_historico & CStr(valorActual) & cte_sql_update_coma_end
+                            sqlActualizacionPrincipal = cte_sql_update_catalogos_historico & CStr(valorActual).Replace("'", "''") & cte_sql_update_coma_end
                         End If
 
                         If CStr(ls_ValorActualizar).IndexOf(cte_fabricante_email) = -1 Then
                             If IsNumeric(valorActual) Then
                                 sqlUpdateHsitoricoCambioNombre = cte_email_historico & CStr(DL_General.cambioSeparadorDec(CStr(ls_ValorActualizar))) & cte_sql_update_esc_comillas
                             Else
-                                sqlUpdateHsitoricoCambioNombre = cte_sqlHistoricoNombre & CStr(ls_ValorActualizar) & cte_sqlwhereHistoricofabricante
+                                sqlUpdateHsitoricoCambioNombre = cte_sqlHistoricoNombre & CStr(ls_ValorActualizar).Replace("'", "''") & cte_sqlwhereHistoricofabricante
                             End If
                         Else
                             sqlUpdateHsitoricoCambioNombre = sqlActualizacionPrincipal
@@ -260,14 +262,14 @@ Partial Public Class frmGestionCatalogos
                             sqlActualizacionPrincipal = cte_email & CStr(DL_General.cambioSeparadorDec(CStr(ls_ValorActualizar))) & cte_sql_fin_comillas
                         Else
                             e.Row(e.Column) = CStr(ls_ValorActualizar)
-                            sqlActualizacionPrincipal = cte_sql_update_fabricantes & CStr(ls_ValorActualizar) & cte_sql_update_coma_end
+                            sqlActualizacionPrincipal = cte_sql_update_fabricantes & CStr(ls_ValorActualizar).Replace("'", "''") & cte_sql_update_coma_end
                         End If
 
                         If CStr(ls_ValorActualizar).IndexOf(cte_fabricante_email) = -1 Then
                             If IsNumeric(ls_ValorActualizar) Then
                                 sqlUpdateHsitoricoCambioNombre = cte_email_historico & CStr(DL_General.cambioSeparadorDec(CStr(ls_ValorActualizar))) & cte_sql_update_esc_comillas
                             Else
-                                sqlUpdateHsitoricoCambioNombre = cte_sqlHistoricoTexto & CStr(ls_ValorActualizar) & cte_sqlFinHistoricoTexto
+                                sqlUpdateHsitoricoCambioNombre = cte_sqlHistoricoTexto & CStr(ls_ValorActualizar).Replace("'", "''") & cte_sqlFinHistoricoTexto
                             End If
                         Else
                             sqlUpdateHsitoricoCambioNombre = sqlActualizacionPrincipal
@@ -340,10 +342,10 @@ Partial Public Class frmGestionCatalogos
                             End If
                         ElseIf CStr(valorActual).IndexOf(cte_criterioInferior) = -1 Then
                             e.Row(e.Column) = cte_prefijo_texto & CStr(valorActual)
-                            sqlActualizacionPrincipal = cte_sqlSetTexto & CStr(valorActual) & cte_concatenador
+                            sqlActualizacionPrincipal = cte_sqlSetTexto & CStr(valorActual).Replace("'", "''") & cte_concatenador
                         Else
                             e.Row(e.Column) = CStr(valorActual)
-                            sqlActualizacionPrincipal = cte_sqlSetValor & CStr(valorActual) & cte_sql_update_esc_comillas
+                            sqlActualizacionPrincipal = cte_sqlSetValor & CStr(valorActual).Replace("'", "''") & cte_sql_update_esc_comillas
 
                         End If
                     Else
@@ -354,7 +356,7 @@ Partial Public Class frmGestionCatalogos
                             sqlActualizacionPrincipal = cte_sql_update_catalogos & CStr(DL_General.cambioSeparadorDec(CStr(ls_ValorActualizar))) & "'"
                         Else
                             e.Row(e.Column) = CStr(ls_ValorActualizar)
-                            sqlActualizacionPrincipal = cte_sql_update_catalogos & CStr(ls_ValorActualizar) & cte_concatenador
+                            sqlActualizacionPrincipal = cte_sql_update_catalogos & CStr(ls_ValorActualizar).Replace("'", "''") & cte_concatenador
                         End If
                     End If
                     CurrentCommand = New OleDbCommand(cte_sqlUpdateHistoricoEntidades & sqlActualizacionPrincipal & sqlWHERE & cte_ColumnaCatalogoId & " = " & ls_Catalogo & sqlAND & cte_ColumnaEntidadId & " = " & ls_Entidad & sqlAND & cte_ColumnaFabricanteId & " = " & l_fabricante & sqlAND & cte_ColumnaId & " = " & l_ColumnaId, gg_cnLanneRix)
@@ -398,6 +400,8 @@ Partial Public Class frmGestionCatalogos
 
         Catch ex As Exception
             DL_General.escribirFicheroLog(msgErrorFuncion1 & ex.TargetSite.Name & msgErrorFuncion2 & ex.ToString)
+            If ls_valorAnterior IsNot Nothing Then e.Row(e.Column) = ls_valorAnterior
+            DL_General.Msg(ex.Message, tituloRetroalimentacionConfiguracion, DL_General.botones.OKOnly, DL_General.iconos.Informacion, DL_General.tipoMsg.msgGeneral, cte_TextoVacio, 0, True)
 
         Finally
             AddHandler CatalogDataSet.Tables(ls_tablaDB).ColumnChanged, AddressOf OnColumnChanged
