@@ -216,6 +216,19 @@ Public Class QuotesTests
     End Sub
 
     <Fact>
+    Public Sub ChoosingAConceptAfterAnotherUserDeletedOneShowsTheChosenConcept()
+        Run("INSERT INTO entrgsacuenta VALUES (1, 'Señal');" & vbLf & "INSERT INTO entrgsacuenta VALUES (2, 'Transferencia');" & vbLf & "INSERT INTO entrgsacuenta VALUES (3, 'Cheque');")
+        Using frm As New frmEntregasCuenta
+            frm.Show()
+            Dim list = Find(Of ListBox)(frm, "ltbECuenta")
+            Run("DELETE FROM entrgsacuenta WHERE id = 1;") ' another user's delete
+            list.SelectedIndex = 1
+            Assert.Equal("Transferencia", Find(Of TextBox)(frm, "txtECuenta").Text)
+            Assert.Equal(2L, CLng(list.SelectedValue))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub OrdersListShowsAllSentOrClosedOrdersByTheChosenOption()
         Run("INSERT INTO PEDIDOS (id_pedido, IDpres, Num_Pre, Nom_pre, enviado) VALUES (1, 10, 'P-10', 'Salón', 1);" & vbLf &
             "INSERT INTO PEDIDOS (id_pedido, IDpres, Num_Pre, enviado) VALUES (2, 11, 'P-11', 0);" & vbLf &
