@@ -9,8 +9,8 @@ Public Class frmTiposUsuarios
     Dim sAccion As String = txtDesbloquearRegistros.Text
     Friend Shared CurrentTypeName As String = New String(CType(literal_tipos.Text, Char()))
     ''' <summary>
-    ''' Shared, and never set back to False here, so once a change is made it stays set for later
-    ''' instances of the form.
+    ''' Shared, and set back to False each time the form loads, so every instance starts with no
+    ''' changes.
     ''' </summary>
     Friend Shared HasPendingChanges As Boolean = False
 
@@ -47,6 +47,7 @@ Public Class frmTiposUsuarios
         Try
             'traducir de ser necesario
             traducir(Me)
+            HasPendingChanges = False
 
             _cargarListadoTiposUsuario()
 
@@ -224,7 +225,7 @@ Public Class frmTiposUsuarios
                 Dim arrSource() As DataColumn
                 ' The duplicate check runs before RemoveHandler, so this early exit has nothing to
                 ' restore.
-                sTemp = UserTypesDataSet.Tables(txtRestText.Text).Select(txtFiltroNombreTipo.Text & txtTipoUsuario.Text.Trim & txtFiltroFin.Text)
+                sTemp = UserTypesDataSet.Tables(txtRestText.Text).Select(txtFiltroNombreTipo.Text & txtTipoUsuario.Text.Trim.Replace("'", "''") & txtFiltroFin.Text)
                 If sTemp.Length > 0 Then
                     Msg(txtTipoUsuarioExistente.Text, txtTipoUsuarioDuplicado.Text, botones.OKOnly, iconos.Exclamacion, tipoMsg.msgGeneral, txtModoEditarTiTuTUForm.Text, 0, True)
                     txtTipoUsuario.Focus()
@@ -233,9 +234,9 @@ Public Class frmTiposUsuarios
 
                 RemoveHandler ltbTiposUsuarios.SelectedIndexChanged, AddressOf _buscarIndiceTipoUsuario
 
-                ' CurrentTypeName decides the mode: equal to txtConsultarLC.Text means the text is
-                ' a new type to insert, anything else means the selected type is renamed.
-                If CurrentTypeName <> txtConsultarLC.Text Then
+                ' CurrentTypeName decides the mode: equal to txtConsultarLC.Text, or with no type
+                ' selected, the text is a new type to insert; otherwise the selected type is renamed.
+                If CurrentTypeName <> txtConsultarLC.Text AndAlso ltbTiposUsuarios.SelectedItem IsNot Nothing Then
                     'si el registro existe
                     iIDTipo = CType(CType(ltbTiposUsuarios.SelectedItem, DataRowView).Row.Item(0), Integer)
                     ' The handler was removed above, so this exit must add it back or the list
@@ -277,9 +278,9 @@ Public Class frmTiposUsuarios
                     ltbTiposUsuarios.ValueMember = UserTypesDataSet.Tables(cadena_tablaTiposUsuarios).Columns.Item(0).ToString    'campo oculto
                     ltbTiposUsuarios.DisplayMember = UserTypesDataSet.Tables(cadena_tablaTiposUsuariosCopy3).Columns.Item(1).ToString    'campo visible
 
-                    arrSource = New DataColumn() {UserTypesDataSet.Tables(cadena_tablaTiposUsuariosCopy3).Columns(txtRestText.Text)}
-                    ' From here until _cargarListadoTiposUsuario runs again, the table's key is
-                    ' the name column, not the ID, so Rows.Find on this table matches by name.
+                    arrSource = New DataColumn() {UserTypesDataSet.Tables(cadena_tablaTiposUsuariosCopy3).Columns(txtIDUsuario.Text)}
+                    ' The table's key stays the ID column, so Rows.Find on this table still
+                    ' matches by ID.
                     UserTypesDataSet.Tables(txtTiposusTabla.Text).PrimaryKey = arrSource
 
                     posicionFind = ltbTiposUsuarios.FindStringExact(txtTipoUsuario.Text)
