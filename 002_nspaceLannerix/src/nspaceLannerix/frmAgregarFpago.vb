@@ -332,7 +332,7 @@ Partial Public Class frmAgregarFpago
                     drFpago(c2) = Me.txtFPago.Text
 
                     'antes de anadir valido que la FF que quiero crear no existe ya
-                    Dim existente As DataRow() = _paymentData.Tables(tFPago).Select(c2Val & Me.txtFPago.Text & "'")
+                    Dim existente As DataRow() = _paymentData.Tables(tFPago).Select(c2Val & Me.txtFPago.Text.Replace("'", "''") & "'")
 
                     If existente.Length > 0 Then
                         Msg("La forma de pago que está intentando crear ya existe. No se puede crear una clase duplicada. ",
@@ -469,7 +469,7 @@ Partial Public Class frmAgregarFpago
                     Dim drClase As DataRow
 
                     'COMPRUEBO QUE NO EXISTEN FORMAS DE PAGO CON EL MISMO NOMBRE
-                    Dim newFpagoArray As DataRow() = _paymentData.Tables(tFPago).Select(c2Val & Me.txtFPago.Text.Trim & "'")
+                    Dim newFpagoArray As DataRow() = _paymentData.Tables(tFPago).Select(c2Val & Me.txtFPago.Text.Trim.Replace("'", "''") & "'")
 
                     If newFpagoArray.Length > 0 Then
                         Msg("La forma de pago que está intentando crear ya existe. No se puede crear una clase duplicada. ",
