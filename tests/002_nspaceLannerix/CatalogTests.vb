@@ -69,6 +69,50 @@ Public Class CatalogTests
     End Function
 
     <Fact>
+    Public Sub ManufacturerDataShowsTheProvinceTownAndPostcodeOfTheManufacturer()
+        OpenMainDatabase()
+        Run("INSERT INTO PROVINCIAS (id, res) VALUES (1, 'Madrid');" & vbLf &
+            "INSERT INTO LOCALIDADES (id, res, id_provincia) VALUES (7, 'Getafe', 1);" & vbLf &
+            "UPDATE FABRICANTES SET Provincia = 1, Localidad = 7, CP = '28901' WHERE id_fabricante = 1;")
+        Using f = Screen("frmDatosFabricantes")
+            f.Show()
+            Assert.Equal("Madrid", Find(Of ComboBox)(f, "cmbPro").Text)
+            Assert.Equal("Getafe", Find(Of ComboBox)(f, "cmbLoc").Text)
+            Assert.Equal("28901", Find(Of TextBox)(f, "txtCP").Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClosingAReadOnlyManufacturerDataWindowKeepsAnotherUsersChange()
+        OpenMainDatabase()
+        Run("INSERT INTO PROVINCIAS (id, res) VALUES (1, 'Madrid');" & vbLf &
+            "INSERT INTO LOCALIDADES (id, res, id_provincia) VALUES (7, 'Getafe', 1);" & vbLf &
+            "UPDATE FABRICANTES SET Provincia = 1, Localidad = 7 WHERE id_fabricante = 1;")
+        Using f = Screen("frmDatosFabricantes", True) ' read-only, as for a record another user holds
+            f.Show()
+            Run("UPDATE FABRICANTES SET Nombre = 'Otro usuario' WHERE id_fabricante = 1;")
+            f.Close()
+        End Using
+        Assert.Equal("Otro usuario", Scalar("SELECT Nombre FROM FABRICANTES WHERE id_fabricante = 1"))
+    End Sub
+
+    <Fact>
+    Public Sub DoubleClickingAManufacturerClosesEveryOpenQuoteListAndOpensItsOwn()
+        OpenMainDatabase()
+        Dim lists = Function() Application.OpenForms.OfType(Of frmListadoPresupuestos)().ToList()
+        Using f As New frmListadoFabricantes
+            ClosingMessages(Sub()
+                                f.Show()
+                                Call New frmListadoPresupuestos().Show()
+                                Call New frmListadoPresupuestos().Show()
+                                Raise(Member(Of ListView)(f, "ManufacturerList"), "OnDoubleClick", EventArgs.Empty)
+                            End Sub)
+            Assert.Single(lists())
+            lists()(0).Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TariffKeyScreenKeepsAcceptOffForAWrongKey()
         Using f = Screen("frmClaveTarifasPrograma", "PRUEBA", "Deco-Act")
             f.Show()
