@@ -102,7 +102,9 @@ Partial Public Class frmCatalogos
             Me._infoPanelWidth = 250
             If Me.ListPanel.Visible Then
                 Me.ListPanel.Visible = False
-                Me.GetCatalogFlowPanel().Controls.Clear()
+                Do While Me.GetCatalogFlowPanel().Controls.Count > 0
+                    Me.GetCatalogFlowPanel().Controls(0).Dispose()
+                Loop
             End If
 
             ' Selecting the root resets the view to the "Secciones" listing at index 1, and any
