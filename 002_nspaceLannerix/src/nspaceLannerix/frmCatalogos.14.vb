@@ -222,10 +222,10 @@ Partial Public Class frmCatalogos
                         cmd.CommandText = "SELECT CT_IMG.i_0 " & _
                                 "FROM CT_IMG INNER JOIN CR_ENT ON CT_IMG.id_img = CR_ENT.id_img WHERE CR_ENT.id_ent=" & CType(panelAcabado, PanelAcabadoSel).m_ide_enidad
                         Dim datos As Byte()
-                        ' With no matching row the result is Nothing, so the image is cleared. If
+                        ' With no matching row, or a null image, the image is cleared. If
                         ' the data cannot be decompressed, the raw bytes are used as the image.
                         Dim resultado As Object = cmd.ExecuteScalar
-                        If Not resultado Is Nothing Then
+                        If Not resultado Is Nothing AndAlso Not resultado Is DBNull.Value Then
                             datos = descomprimir(resultado)
                             If datos Is Nothing Then datos = resultado
                             Dim stream As New IO.MemoryStream(datos)
