@@ -136,13 +136,13 @@ Partial Public Class frmCatalogos
                     If summary.Trim.Length = 0 Then
                         MessageBox.Show(AppStrings.SqlTexts.GetString(741581743), AppGlobals.ErrorTexts.GetString(741581429), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         If TypeOf CType(source, TextBox).Parent.Parent Is ucPanelInfoGrupo Then
-                            groupPanel.TxtCodigo.Focus()
+                            groupPanel.TxtResumen.Focus()
                         ElseIf TypeOf CType(source, TextBox).Parent.Parent Is ucPanelInfoElemento Then
-                            elementPanel.GetTxtCodigo().Focus()
+                            elementPanel.GetTxtResumen().Focus()
                         ElseIf TypeOf CType(source, TextBox).Parent.Parent.Parent Is ucPanelInfoGrupo Then
-                            groupPanel.TxtCodigo.Focus()
+                            groupPanel.TxtResumen.Focus()
                         ElseIf TypeOf CType(source, TextBox).Parent.Parent.Parent Is ucPanelInfoElemento Then
-                            elementPanel.GetTxtCodigo().Focus()
+                            elementPanel.GetTxtResumen().Focus()
                         End If
                         Exit Sub
                     Else
@@ -170,13 +170,13 @@ Partial Public Class frmCatalogos
                     If price.Length = 0 Then
                         MessageBox.Show(AppStrings.ConfigTexts.GetString(741581379), AppGlobals.MessageTexts.GetString(741581755), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         If TypeOf CType(source, TextBox).Parent.Parent Is ucPanelInfoGrupo Then
-                            groupPanel.TxtCodigo.Focus()
+                            groupPanel.TxtPuntos.Focus()
                         ElseIf TypeOf CType(source, TextBox).Parent.Parent Is ucPanelInfoElemento Then
-                            elementPanel.GetTxtCodigo().Focus()
+                            elementPanel.GetTxtPuntos().Focus()
                         ElseIf TypeOf CType(source, TextBox).Parent.Parent.Parent Is ucPanelInfoGrupo Then
-                            groupPanel.TxtCodigo.Focus()
+                            groupPanel.TxtPuntos.Focus()
                         ElseIf TypeOf CType(source, TextBox).Parent.Parent.Parent Is ucPanelInfoElemento Then
-                            elementPanel.GetTxtCodigo().Focus()
+                            elementPanel.GetTxtPuntos().Focus()
                         End If
                         Exit Sub
                     Else
@@ -310,8 +310,8 @@ Partial Public Class frmCatalogos
                         SearchBox.Focus()
                         Exit Sub
                     End If
-                ElseIf ch = AppGlobals.AppData.gg_separadorDecimal And SearchBox.Text.IndexOf(AppGlobals.AppData.gg_separadorDecimal) > 0 Then
-                ElseIf (ch >= "0"c And ch <= "9"c) Or ch = ControlChars.Back Or ch = AppGlobals.AppData.gg_separadorDecimal Then
+                ElseIf ch = AppGlobals.AppData.gg_separadorDecimal And SearchBox.Text.IndexOf(AppGlobals.AppData.gg_separadorDecimal) = SearchBox.Text.LastIndexOf(AppGlobals.AppData.gg_separadorDecimal) Then
+                ElseIf (ch >= "0"c And ch <= "9"c) Or ch = ControlChars.Back Then
                 Else
                     MessageBox.Show(AppGlobals.TitleTexts.GetString(741581698), AppGlobals.LabelTexts.GetString(741581387),
                                     MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
