@@ -254,7 +254,9 @@ Partial Public Class frmElementoGrupoCatalogo
                     Dim l_PanelAcabadoSel As PanelAcabadoSel
 
                     'recorremos todos los elementos item de los muebles
-                    l_ucGrupo.flPanelMueble.Controls.Clear()
+                    Do While l_ucGrupo.flPanelMueble.Controls.Count > 0
+                        l_ucGrupo.flPanelMueble.Controls(0).Dispose()
+                    Loop
                     l_ucGrupo.flPanelMueble.Refresh()
 
                     For Each itemMueble In l_ucGrupo.LstPiezas.Items
@@ -390,7 +392,9 @@ Partial Public Class frmElementoGrupoCatalogo
                     AppGlobals.AppData.gg_ldGrupos.importe_especial = 0
                     AppGlobals.AppData.gg_ldGrupos.incremento_especial_moneda = 0
 
-                    l_ucGrupo.FlowLayoutPanel1.Controls.Clear()
+                    Do While l_ucGrupo.FlowLayoutPanel1.Controls.Count > 0
+                        l_ucGrupo.FlowLayoutPanel1.Controls(0).Dispose()
+                    Loop
 
                     ' The header shows the new price and any incomplete components.
                     l_ucGrupo.FlowLayoutPanel1.Controls.Add(BuildPriceHeaderPanel(l_dbl_precio, l_drcComponentesCatalogoIncompletos))
@@ -527,7 +531,9 @@ Partial Public Class frmElementoGrupoCatalogo
                     AppGlobals.AppData.gg_ldGrupos.importe_especial = 0
                     AppGlobals.AppData.gg_ldGrupos.incremento_especial_moneda = 0
 
-                    l_ucGrupo.FlowLayoutPanel1.Controls.Clear()
+                    Do While l_ucGrupo.FlowLayoutPanel1.Controls.Count > 0
+                        l_ucGrupo.FlowLayoutPanel1.Controls(0).Dispose()
+                    Loop
 
                     l_ucGrupo.FlowLayoutPanel1.Controls.Add(BuildPriceHeaderPanel(l_dbl_precio, l_drcComponentesCatalogoIncompletos))
 
