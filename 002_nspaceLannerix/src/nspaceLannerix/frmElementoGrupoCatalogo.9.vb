@@ -592,9 +592,8 @@ Partial Public Class frmElementoGrupoCatalogo
                         sufijoGrupo = SymbolTable.GetText(741581449)
                     End If
 
-                    ' The suffix is applied only when bMarca4 or bMarca6 is set. A suffix chosen
-                    ' from bMarca5 alone does not reach the row.
-                    If bMarca4 Or bMarca6 Then
+                    ' The suffix is applied only when bMarca4, bMarca5 or bMarca6 is set.
+                    If bMarca4 Or bMarca5 Or bMarca6 Then
                         filaGrupo(SymbolTable.GetText(741581154)) &= sufijoGrupo
                         filaGrupo(LookupTables2.GetText(741581310)) = sufijoGrupo
                     End If
@@ -751,8 +750,8 @@ Partial Public Class frmElementoGrupoCatalogo
                 conAcabados = CInt(filaFinal(Lookup.DelimiterTable.GetText(741581087)))
                 campo22 = CBool(filaFinal(Lookup.Delimiters.GetText(741581213)))
                 campo23 = CBool(IIf(filaFinal(Lookup.LookupTables.GetString(741581436)) Is DBNull.Value, False, filaFinal(LookupTables.GetText(741581249))))
-                campo23 = CBool(IIf(filaFinal(TextTables.GetText(741581082)) Is DBNull.Value, False, filaFinal(LookupTables3.GetText(741581259))))
-                campo23 = CBool(IIf(filaFinal(LookupTables2.GetText(741581062)) Is DBNull.Value, False, filaFinal(Lexicon.GetText(741581272))))
+                campo24 = CBool(IIf(filaFinal(TextTables.GetText(741581082)) Is DBNull.Value, False, filaFinal(LookupTables3.GetText(741581259))))
+                campo25 = CBool(IIf(filaFinal(LookupTables2.GetText(741581062)) Is DBNull.Value, False, filaFinal(Lexicon.GetText(741581272))))
                 campo26 = CBool(IIf(filaFinal(Lookup.DelimiterTable.GetText(741581079)) Is DBNull.Value, False, filaFinal(Tables.GetText(741581223))))
                 campo27 = CBool(IIf(filaFinal(SymbolTable.GetText(741581227)) Is DBNull.Value, False, filaFinal(Lookup.Delimiters.GetText(741581377))))
                 campo28 = CBool(IIf(filaFinal(Lookup.LookupTables.GetString(741581402)) Is DBNull.Value, False, filaFinal(LookupTables.GetText(741581289))))
