@@ -69,6 +69,22 @@ Public Class CatalogTests
     End Function
 
     <Fact>
+    Public Sub ElementWindowOpensItsOwnCatalogueBesideOneWhoseCodeStartsTheSame()
+        OpenMainDatabase()
+        MakeCatalogue("PRUEBA_X_01.mdb")
+        MakeCatalogue("PRUEBA_X2_01.mdb") ' catalogue code "X2" also starts with "X"
+        AppData.gg_ldElementos = New LineaDetalleElementos With {.id = "7", .codigo_fabricante = "PRUEBA", .codigo_catalogo = "X", .ref = "M001", .res = "Mesa"}
+        AppData.gg_dsLineasDetalle = New DataSet
+        AppData.gg_dsLineasDetalle.Tables.Add("lineas_detalle").Columns.AddRange({New DataColumn("ide_elemento_grupo", GetType(Integer)), New DataColumn("imagen", GetType(Byte())), New DataColumn("imagen_comp", GetType(Byte()))})
+        AppData.gg_dsLineasDetalle.Tables(0).Rows.Add(7)
+        Using f As New frmElementoGrupoCatalogo With {.g_codigo_fabricante = "PRUEBA", .g_codigo_catalogo = "X", .g_ref = "M001", .g_tipo = "2"}
+            f.Show()
+            Assert.Single(Member(Of FlowLayoutPanel)(f, "FlowLayoutPanel1").Controls.OfType(Of ucPanelInfoElemento))
+            Assert.Equal("PRUEBA_X_01.mdb", f.g_catalogoDLS)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ManufacturerDataShowsTheProvinceTownAndPostcodeOfTheManufacturer()
         OpenMainDatabase()
         Run("INSERT INTO PROVINCIAS (id, res) VALUES (1, 'Madrid');" & vbLf &
