@@ -81,7 +81,7 @@ Partial Public Class frmCatalogosSimple
                     'Comrpobamos que el codigo escrito es el adecuado
                     If DescriptionTextBox.Text.Trim.Length = 0 Then
                         MessageBox.Show(LookupTables2.GetString(741581405), Lexicon.GetString(741581323), MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                        ValueTextBox.Focus()
+                        DescriptionTextBox.Focus()
                         Exit Sub
                     End If
                     kind = _currentEntity.Kind()
@@ -261,6 +261,7 @@ Partial Public Class frmCatalogosSimple
 
             Catch ex As Exception
                 escribirFicheroLog(Lexicon.GetString(741581143) & ex.TargetSite.Name & Lookup.LookupTables.GetString(741581287) & ex.ToString)
+                MessageBox.Show(ex.ToString, LookupTables2.GetString(741581110), MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
     End Sub
     Private Sub DeleteImage(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -331,7 +332,7 @@ Partial Public Class frmCatalogosSimple
                         Exit For
                     End If
                 Else
-                    If inputText(index) = gg_separadorDecimal And SearchTextBox.Text.IndexOf(gg_separadorDecimal) > 0 Then
+                    If inputText(index) = gg_separadorDecimal And inputText.IndexOf(gg_separadorDecimal) <> index Then
                         Exit Sub
                     Else
                         If (inputText(index) >= "0"c And inputText(index) <= "9"c) Or inputText(index) = Microsoft.VisualBasic.ChrW(8) Or inputText(index) = gg_separadorDecimal Then
