@@ -391,7 +391,8 @@ Partial Public Class frmCatalogos
     End Function
     ''' <summary>
     ''' No transaction wraps these statements. If one throws, the deletes before it stay applied and
-    ''' the error is only logged. The link rows go first, then the rows specific to the kind.
+    ''' the error is logged and handed to the caller. The link rows go first, then the rows
+    ''' specific to the kind.
     ''' </summary>
     Public Sub borrado(ByVal tipo As Integer, ByVal ide As Integer)
         Dim da As OleDb.OleDbDataAdapter
@@ -475,6 +476,7 @@ Partial Public Class frmCatalogos
             End If
         Catch ex As Exception
             escribirFicheroLog(Lang.Catalogos.frmCatalogos.borrar_Error & ex.TargetSite.Name & Lang.Catalogos.Catalogos.treeCatalogos_MouseDown_error & ex.ToString)
+            Throw
         End Try
     End Sub
 
