@@ -744,7 +744,7 @@ Partial Public Class frmOpcionesImpresion
                 If arBytesLogo IsNot Nothing Then
                     Dim imgLogo As Image
                     Using streamImagen As New MemoryStream(arBytesLogo)
-                        imgLogo = Image.FromStream(streamImagen)
+                        imgLogo = New Bitmap(Image.FromStream(streamImagen))
                     End Using
                     imgLogo = DataLayer.DL_General.redimensionarImagenContenedor(imgLogo, 250, 135, CInt(Me.CreateGraphics().DpiX))
                     Dim bmp As New Bitmap(imgLogo, imgLogo.Size)
@@ -888,7 +888,7 @@ Partial Public Class frmOpcionesImpresion
                         graphics = Me.CreateGraphics()
                         Dim imagenOriginalVarios As Image
                         Using stream As New MemoryStream(arrayBytesVariosNe)
-                            imagenOriginalVarios = Image.FromStream(stream)
+                            imagenOriginalVarios = New Bitmap(Image.FromStream(stream))
                         End Using
                         Dim int_alto As Integer
                         Dim int_ancho As Integer
@@ -909,6 +909,7 @@ Partial Public Class frmOpcionesImpresion
                         Else
                             rowVaNe(SqlTexts.GetString(741581459)) = DataLayer.DL_General.AddTop(CType(rowVaNe(QueryTexts.GetString(741582086)), Byte()), int_alto)
                         End If
+                        graphics.Dispose()
                     End If
                 Next
             End If
@@ -1446,6 +1447,8 @@ Partial Public Class frmOpcionesImpresion
             ' ShowDialog blocks until the preview is closed, and memory is released only after
             ' that.
             frm_imprimir.ShowDialog()
+            frm_imprimir.Dispose()
+            rePresupuesto.Dispose()
             DataLayer.DL_General.liberaMemoria()
 
         Catch ex As Exception
