@@ -562,7 +562,7 @@ Namespace nspaceLannerix
                             Dim dibujo As Graphics = Me.CreateGraphics()
                             Dim imagen As Image
                             Using memImagen As New MemoryStream(arrEmp)
-                                imagen = Image.FromStream(memImagen)
+                                imagen = New Bitmap(Image.FromStream(memImagen))
                             End Using
                             ' Worked example at 96 DPI: width 8.26771653543307 × 96 = 793.70,
                             ' which CInt rounds to 794. That becomes 572 (× 0.72) with the header
@@ -588,6 +588,7 @@ Namespace nspaceLannerix
                             Else
                                 drEmp.Item(TextTables.GetString(741582280)) = DataLayer.DL_General.AddTop(drEmp.Item(Lookup.Delimiters.GetString(741582298)), int_alto)
                             End If
+                            dibujo.Dispose()
 
 
                         End If
@@ -619,7 +620,7 @@ Namespace nspaceLannerix
                     Dim imagenFondo() As Byte = CType(ds_informe.Tables(Lookup.LookupTables.GetString(741580953)).Rows(0).Item(Lookup.Delimiters.GetString(741582222)), Byte())
                     Dim image1 As Image
                     Using streamFondo As New MemoryStream(imagenFondo)
-                        image1 = Image.FromStream(streamFondo)
+                        image1 = New Bitmap(Image.FromStream(streamFondo))
                     End Using
                     image1 = DataLayer.DL_General.redimensionarImagenContenedor(image1, 250, 135, CInt(Me.CreateGraphics().DpiX))
                     Dim bmp As New Bitmap(image1, image1.Size)
