@@ -114,7 +114,7 @@ Partial Public Class frmOpcionesImpresion
                 If Not bytesLogo Is Nothing Then
                     Dim imagen As Image
                     Using ms As New System.IO.MemoryStream(bytesLogo)
-                        imagen = System.Drawing.Image.FromStream(ms)
+                        imagen = New Bitmap(System.Drawing.Image.FromStream(ms))
                     End Using
 
                     imagen = DataLayer.DL_General.redimensionarImagenContenedor(imagen, 250, 135, Me.CreateGraphics().DpiX)
@@ -417,6 +417,8 @@ Partial Public Class frmOpcionesImpresion
             ' ShowDialog blocks until the preview closes. The second liberaMemoria call runs only
             ' after that.
             frm_imprimir.ShowDialog()
+            frm_imprimir.Dispose()
+            r_listado.Dispose()
 
             '*************** LIBERO MEMORIA DE INFORME Y DE DATASET **************
             DataLayer.DL_General.liberaMemoria()
