@@ -424,7 +424,9 @@ Partial Public Class Lannerix
             Select Case guardaPlanos
                 Case 0 : Exit Do
                 Case 1
-                    guardarPlanos(_decoFileName, g_id_presupuesto, Me.CreateGraphics)
+                    Using grPlanos As System.Drawing.Graphics = Me.CreateGraphics
+                        guardarPlanos(_decoFileName, g_id_presupuesto, grPlanos)
+                    End Using
                     If gg_cargandoPlanos Then
                         guardaPlanos = 0
                     Else
