@@ -220,7 +220,7 @@ Partial Public Class frmListadoPresupuestos
                 Try
                     'Comprobar si hay algun lannerix abierto 
                     If g_cerrar_lannerix Then
-                        For Each frmOpen As Form In Application.OpenForms
+                        For Each frmOpen As Form In Application.OpenForms.Cast(Of Form)().ToList()
                             If Trim(frmOpen.Name) = Trim(Lookup.LookupTables.GetText(741582152)) Then
                                 frmOpen.Close()
 
