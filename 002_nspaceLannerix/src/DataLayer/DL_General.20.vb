@@ -488,5 +488,13 @@ Partial Public Class DL_General
     End Enum
 #End Region
 
+    ''' <summary>
+    ''' Keeps the catalogue files named exactly <paramref name="nombre"/> or <paramref name="nombre"/>
+    ''' followed by "_": for "12_7", "12_7.mdb" and "12_7_01.mdb" stay and "12_70.mdb" goes.
+    ''' </summary>
+    Public Shared Function FicherosDelCatalogo(ByVal ficheros As FileInfo(), ByVal nombre As String) As FileInfo()
+        Return Array.FindAll(ficheros, Function(f) Path.GetFileNameWithoutExtension(f.Name).Equals(nombre, StringComparison.OrdinalIgnoreCase) OrElse Path.GetFileNameWithoutExtension(f.Name).StartsWith(nombre & "_", StringComparison.OrdinalIgnoreCase))
+    End Function
+
 End Class
 End Namespace

@@ -113,7 +113,7 @@ Partial Public Class frmElementoGrupoCatalogo
                 ' Exactly one catalogue file must match the maker and catalogue codes. No match,
                 ' or more than one, gives no panel.
                 m_files = m_path.GetFiles(gg_ldElementos.codigo_fabricante & "_" & gg_ldElementos.codigo_catalogo & "*.mdb")
-                m_files = Array.FindAll(m_files, Function(f) Path.GetFileNameWithoutExtension(f.Name).Equals(gg_ldElementos.codigo_fabricante & "_" & gg_ldElementos.codigo_catalogo, StringComparison.OrdinalIgnoreCase) OrElse Path.GetFileNameWithoutExtension(f.Name).StartsWith(gg_ldElementos.codigo_fabricante & "_" & gg_ldElementos.codigo_catalogo & "_", StringComparison.OrdinalIgnoreCase))
+                m_files = FicherosDelCatalogo(m_files, gg_ldElementos.codigo_fabricante & "_" & gg_ldElementos.codigo_catalogo)
 
                 'Si no existe el catalogo activo
                 If m_files.Length = 0 Then
@@ -376,7 +376,7 @@ Partial Public Class frmElementoGrupoCatalogo
 
             m_path = New DirectoryInfo(gg_rutaCatalogosLanneRix)
             m_files = m_path.GetFiles(m_catalogo.Trim.ToLower & "*.mdb")
-            m_files = Array.FindAll(m_files, Function(f) Path.GetFileNameWithoutExtension(f.Name).Equals(m_catalogo.Trim, StringComparison.OrdinalIgnoreCase) OrElse Path.GetFileNameWithoutExtension(f.Name).StartsWith(m_catalogo.Trim & "_", StringComparison.OrdinalIgnoreCase))
+            m_files = FicherosDelCatalogo(m_files, m_catalogo.Trim)
 
             m_aText = Nothing
             m_catalogo_activo = "NODEF"

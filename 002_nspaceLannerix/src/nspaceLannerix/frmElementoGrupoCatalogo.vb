@@ -296,7 +296,7 @@ Partial Public Class frmElementoGrupoCatalogo
             ' and "7" match both "12_7.mdb" and "12_70.mdb"; only "12_7" and names starting
             ' "12_7_" are kept.
             vfi_catalogos = vd_directorio.GetFiles(vc_fabricante_catalogo & "_" & vc_catalogo & "*.mdb")
-            vfi_catalogos = Array.FindAll(vfi_catalogos, Function(f) IO.Path.GetFileNameWithoutExtension(f.Name).Equals(vc_fabricante_catalogo & "_" & vc_catalogo, StringComparison.OrdinalIgnoreCase) OrElse IO.Path.GetFileNameWithoutExtension(f.Name).StartsWith(vc_fabricante_catalogo & "_" & vc_catalogo & "_", StringComparison.OrdinalIgnoreCase))
+            vfi_catalogos = DataLayer.DL_General.FicherosDelCatalogo(vfi_catalogos, vc_fabricante_catalogo & "_" & vc_catalogo)
 
             '' Si no hubiera catalogo, debemos avisarle. 
             If vfi_catalogos.Length = 0 Then

@@ -51,7 +51,7 @@ Partial Public Class Lannerix
 
             Dim diInfo As New System.IO.DirectoryInfo(gg_rutaCatalogosLanneRix)
             Dim tipo As System.IO.FileInfo() = diInfo.GetFiles(nombre_catalogo.Trim.ToLower & "*.mdb")
-            If nombre_catalogo.Trim.Length > 0 Then tipo = Array.FindAll(tipo, Function(f) System.IO.Path.GetFileNameWithoutExtension(f.Name).Equals(nombre_catalogo.Trim, StringComparison.OrdinalIgnoreCase) OrElse System.IO.Path.GetFileNameWithoutExtension(f.Name).StartsWith(nombre_catalogo.Trim & "_", StringComparison.OrdinalIgnoreCase))
+            If nombre_catalogo.Trim.Length > 0 Then tipo = FicherosDelCatalogo(tipo, nombre_catalogo.Trim)
             Dim ficheroSeparado As String() = Nothing
             Dim rutaCatalogoSeparado As String = "mvp"
 
