@@ -385,7 +385,7 @@ Partial Public Class frmCatalogos
     ''' Doubles every single quote so the value can sit inside a quoted SQL literal, e.g. O'Neil
     ''' becomes O''Neil. Nothing is returned unchanged.
     ''' </summary>
-    Private Shared Function QuoteLiteral(ByVal value As String) As String
+    Friend Shared Function QuoteLiteral(ByVal value As String) As String
         If value Is Nothing Then Return value
         Return value.Replace("'", "''")
     End Function

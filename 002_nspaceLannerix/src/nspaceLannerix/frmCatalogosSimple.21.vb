@@ -26,10 +26,6 @@ Namespace nspaceLannerix
             End If
         End Sub
 
-        Private Shared Function EscapeSqlText(ByVal valor As String) As String
-            Return valor.Replace("'", "''")
-        End Function
-
         Private Function SaveCatalogEntry() As Boolean
 
             Dim v_codigoPartes(), v_nombrePartes() As String
@@ -76,7 +72,7 @@ Namespace nspaceLannerix
 
                 If _currentMode = AppStrings.ConfigTexts.GetString(741581332) Then
 
-                    v_comando.CommandText = AppGlobals.QueryTexts.GetString(741581515) & EscapeSqlText(v_nombre) & AppGlobals.MessageTexts.GetString(741581430)
+                    v_comando.CommandText = AppGlobals.QueryTexts.GetString(741581515) & frmCatalogos.QuoteLiteral(v_nombre) & AppGlobals.MessageTexts.GetString(741581430)
                     v_registros = v_comando.ExecuteScalar()
 
                     If v_registros = 0 Then
@@ -98,7 +94,7 @@ Namespace nspaceLannerix
                 If Trim(_editingDescription) = v_nombre Then
                     v_validado_nodo_padre_ppal = True
                 Else
-                    v_comando.CommandText = AppGlobals.QueryTexts.GetString(741581515) & EscapeSqlText(v_nombre) & AppGlobals.MessageTexts.GetString(741581435)
+                    v_comando.CommandText = AppGlobals.QueryTexts.GetString(741581515) & frmCatalogos.QuoteLiteral(v_nombre) & AppGlobals.MessageTexts.GetString(741581435)
                     v_registros_nombre = v_comando.ExecuteScalar()
                     If v_registros_nombre = 0 Then
                         v_validado_nodo_padre_ppal = True
@@ -156,7 +152,7 @@ Namespace nspaceLannerix
 
                     v_existeCodigo = 0
                     If _editingKey.ToUpper <> v_codigo.ToUpper() Then
-                        v_comando.CommandText = AppGlobals.CaptionTexts.GetString(741581428) & EscapeSqlText(v_codigo) & AppStrings.MiscTexts.GetString(741581323)
+                        v_comando.CommandText = AppGlobals.CaptionTexts.GetString(741581428) & frmCatalogos.QuoteLiteral(v_codigo) & AppStrings.MiscTexts.GetString(741581323)
                         v_existeCodigo = v_comando.ExecuteScalar()
                     End If
 
@@ -166,14 +162,14 @@ Namespace nspaceLannerix
                         CategoryTree.SelectedNode.Text = v_nombre
                         CategoryTree.SelectedNode.Tag = v_codigo
 
-                        v_comando.CommandText = AppGlobals.LabelTexts.GetString(741581340) & EscapeSqlText(v_codigo) &
-                            AppGlobals.ErrorTexts.GetString(741581512) & EscapeSqlText(v_nombre) &
-                            AppStrings.SqlTexts.GetString(741581417) & EscapeSqlText(_editingKey) &
+                        v_comando.CommandText = AppGlobals.LabelTexts.GetString(741581340) & frmCatalogos.QuoteLiteral(v_codigo) &
+                            AppGlobals.ErrorTexts.GetString(741581512) & frmCatalogos.QuoteLiteral(v_nombre) &
+                            AppStrings.SqlTexts.GetString(741581417) & frmCatalogos.QuoteLiteral(_editingKey) &
                             AppStrings.ConfigTexts.GetString(741581331)
                         v_comando.ExecuteNonQuery()
 
-                        v_comando.CommandText = AppGlobals.TitleTexts.GetString(741581423) & EscapeSqlText(v_codigo) &
-                            AppStrings.SqlTexts.GetString(741581414) & EscapeSqlText(v_nombre) & AppGlobals.ErrorTexts.GetString(741581064)
+                        v_comando.CommandText = AppGlobals.TitleTexts.GetString(741581423) & frmCatalogos.QuoteLiteral(v_codigo) &
+                            AppStrings.SqlTexts.GetString(741581414) & frmCatalogos.QuoteLiteral(v_nombre) & AppGlobals.ErrorTexts.GetString(741581064)
 
                         v_codigo_imagen_simple_padre = v_comando.ExecuteScalar()
 
@@ -190,7 +186,7 @@ Namespace nspaceLannerix
                             v_comando.ExecuteNonQuery()
                         Else
 
-                            v_comando.CommandText = AppGlobals.PromptTexts.GetString(741581349) & EscapeSqlText(v_tag) & AppStrings.SqlTexts.GetString(741581145)
+                            v_comando.CommandText = AppGlobals.PromptTexts.GetString(741581349) & frmCatalogos.QuoteLiteral(v_tag) & AppStrings.SqlTexts.GetString(741581145)
                             v_existe_nombre_imagen_simple = v_comando.ExecuteScalar()
 
                             If v_existe_nombre_imagen_simple = 0 Then
@@ -240,8 +236,8 @@ Namespace nspaceLannerix
                     Else
                         CategoryTree.SelectedNode.Text = PriceTextBox.Text.Trim
                         CategoryTree.SelectedNode.Tag = v_codigo
-                        v_comando.CommandText = AppStrings.ConfigTexts.GetString(741581358) & EscapeSqlText(v_nombre) &
-                            AppGlobals.MessageTexts.GetString(741581426) & EscapeSqlText(v_codigo) &
+                        v_comando.CommandText = AppStrings.ConfigTexts.GetString(741581358) & frmCatalogos.QuoteLiteral(v_nombre) &
+                            AppGlobals.MessageTexts.GetString(741581426) & frmCatalogos.QuoteLiteral(v_codigo) &
                             AppStrings.MiscTexts.GetString(741581321)
                         v_comando.ExecuteNonQuery()
 
@@ -251,7 +247,7 @@ Namespace nspaceLannerix
 
                 End If
 
-                v_comando.CommandText = AppGlobals.QueryTexts.GetString(741581428) & EscapeSqlText(v_codigo) & AppGlobals.PromptTexts.GetString(741581397)
+                v_comando.CommandText = AppGlobals.QueryTexts.GetString(741581428) & frmCatalogos.QuoteLiteral(v_codigo) & AppGlobals.PromptTexts.GetString(741581397)
 
                 v_codigo_imagen = v_comando.ExecuteScalar()
 
@@ -268,7 +264,7 @@ Namespace nspaceLannerix
                     v_comando.ExecuteNonQuery()
                 Else
 
-                    v_comando.CommandText = AppStrings.MiscTexts.GetString(741581382) & EscapeSqlText(v_tag) & AppGlobals.ErrorTexts.GetString(741581064)
+                    v_comando.CommandText = AppStrings.MiscTexts.GetString(741581382) & frmCatalogos.QuoteLiteral(v_tag) & AppGlobals.ErrorTexts.GetString(741581064)
 
                     v_existe_nombre_imagen = v_comando.ExecuteScalar()
 
