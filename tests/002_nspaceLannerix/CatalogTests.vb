@@ -113,6 +113,19 @@ Public Class CatalogTests
     End Sub
 
     <Fact>
+    Public Sub ClosingCatalogueManagementAfterAnotherTariffIsChosenLetsAnotherUserIn()
+        OpenMainDatabase()
+        AppData.gg_usuario_lannerix = "ana"
+        Using f As New nspaceLannerix.nspaceGestionCatalogos.frmGestionCatalogos
+            ClosingMessages(Sub() f.Show())
+            AppData.gg_tarifa = If(AppData.gg_tarifa = 2, 3, 2) ' as choosing another tariff in the window sets it
+            f.Close()
+        End Using
+        AppData.gg_usuario_lannerix = "luis"
+        Assert.Equal("", DataLayer.DL_General.registroBloqueado(1, "GESTION_CATALOGOS"))
+    End Sub
+
+    <Fact>
     Public Sub DoubleClickingAManufacturerClosesEveryOpenQuoteListAndOpensItsOwn()
         OpenMainDatabase()
         Dim lists = Function() Application.OpenForms.OfType(Of frmListadoPresupuestos)().ToList()

@@ -35,12 +35,11 @@ Partial Public Class frmGestionCatalogos
 
             End If
 
-            ' Shares the Try with the delete, so an exception while clearing the cache means this
-            ' unlock does not run.
-            desbloquearRegistro("GESTION_CATALOGOS")
-
         Catch ex As Exception
             escribirFicheroLog("ERROR -> " + ex.TargetSite.Name + " | " + ex.ToString)
+        Finally
+            ' In Finally, so an exception while clearing the cache does not stop this unlock.
+            desbloquearRegistro("GESTION_CATALOGOS")
         End Try
 
     End Sub
