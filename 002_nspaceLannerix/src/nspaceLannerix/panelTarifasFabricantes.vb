@@ -3,6 +3,12 @@ Public Class panelTarifasFabricantes
     Dim enterPulsado As Boolean = False
     Private Sub dgFabricantes_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles dgFabricantes.EditingControlShowing
 
+        Dim Editor As TextBox = TryCast(e.Control, TextBox)
+        If Editor IsNot Nothing Then
+            RemoveHandler Editor.KeyDown, AddressOf ComprobarForma
+            RemoveHandler Editor.KeyPress, AddressOf SoloForma
+        End If
+
         If dgFabricantes.CurrentCell.ColumnIndex = 3 And e.Control IsNot Nothing Then
 
             ' The cast throws unless column 3 edits with a TextBox.
