@@ -18,6 +18,7 @@ Public Class frmProgreso
 
     Private hilo As Thread
     Private time_transcurrido As System.Threading.Timer
+    Private descarga_finalizada As Boolean
 
 #End Region
 
@@ -63,7 +64,7 @@ Public Class frmProgreso
     Private Sub frmProgreso_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
             If gg_fichero_descargado = False Then
-                If hilo.IsAlive Then e.Cancel = True
+                If hilo.IsAlive AndAlso Not descarga_finalizada Then e.Cancel = True
             End If
         Catch ex As Exception
 
@@ -98,13 +99,16 @@ Public Class frmProgreso
                 contador = contador + 1
             Loop Until contador = 3 Or gg_fichero_descargado = True
 
-            Me.hilo.Abort()
+            descarga_finalizada = True
+            Me.BeginInvoke(New Action(AddressOf Me.Close))
 
         Catch ex As ThreadAbortException
             Me.Close()
         Catch ex As Exception
             'ESCRIBIMOS EN EL FICHERO LOG DE LA APLICACION
             escribirFicheroLog("frmProgreso.Load.thread() --> " & ex.ToString)
+        Finally
+            If Me.time_transcurrido IsNot Nothing Then Me.time_transcurrido.Dispose()
         End Try
     End Sub
 #End Region
@@ -117,13 +121,17 @@ Public Class frmProgreso
                 Dim fi As New IO.FileInfo(gv_dir_destino & gv_fichero)
                 Dim sz As Long = fi.Length
 
-                If Me.ProgressBar.Maximum > sz Then Me.ProgressBar.Value = sz
+                If Me.IsHandleCreated AndAlso Not Me.IsDisposed Then Me.BeginInvoke(New Action(Of Long)(AddressOf actualizarProgreso), sz)
             End If
 
         Catch ex As Exception
             'ESCRIBIMOS EN EL FICHERO LOG DE LA APLICACION
             escribirFicheroLog("frmProgreso.Timer1_Timer() --> " & ex.ToString)
         End Try
+    End Sub
+
+    Private Sub actualizarProgreso(ByVal sz As Long)
+        If Me.ProgressBar.Maximum > sz Then Me.ProgressBar.Value = sz
     End Sub
 
 #End Region
