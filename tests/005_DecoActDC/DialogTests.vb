@@ -24,4 +24,21 @@ Public Class DialogTests
             Assert.False(dialog.Visible)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub ACaptionWithAnApostropheIsTranslated()
+        Dim idiomas As New DataSet
+        Dim textos As DataTable = idiomas.Tables.Add("Resources")
+        textos.Columns.Add("Codigo")
+        textos.Columns.Add("Texto")
+        textos.Rows.Add("Don't", "No")
+        SetGlobal("gg_dsIdiomas", idiomas)
+        Using form As New Form With {.Text = "Don't"}
+            form.Controls.Add(New Label With {.Text = "Don't"})
+            traducir(form)
+            Assert.Equal("No", form.Text)
+            Assert.Equal("No", form.Controls(0).Text)
+        End Using
+        SetGlobal("gg_dsIdiomas", New DataSet)
+    End Sub
 End Class

@@ -1142,7 +1142,7 @@ Public Class Actualizar
             '*********************************************************************************************
             '-- buscamos el texto a traducir con la bbdd de idiomas en función del código de idioma y su traducción
             '*********************************************************************************************
-            tabla = gg_dsIdiomas.Tables(Resources.SIN_TRADUCCION_resources).Select(Resources.SIN_TRADUCCION_selectWhere & evaluar & Resources.SIN_TRADUCCION_comillaSimple)
+            tabla = gg_dsIdiomas.Tables(Resources.SIN_TRADUCCION_resources).Select(Resources.SIN_TRADUCCION_selectWhere & escaparComillas(evaluar) & Resources.SIN_TRADUCCION_comillaSimple)
 
             If tabla.Length > 0 Then
                 If tabla(0)(1) IsNot DBNull.Value Then
@@ -1183,7 +1183,7 @@ Public Class Actualizar
 
             If Not (control.Text.Trim.Length > 0) Then Exit Sub
 
-            tabla = gg_dsIdiomas.Tables(Resources.SIN_TRADUCCION_resources).Select(Resources.SIN_TRADUCCION_selectWhere & control.Text & Resources.SIN_TRADUCCION_comillaSimple)
+            tabla = gg_dsIdiomas.Tables(Resources.SIN_TRADUCCION_resources).Select(Resources.SIN_TRADUCCION_selectWhere & escaparComillas(control.Text) & Resources.SIN_TRADUCCION_comillaSimple)
 
             'evaluamos que esté en el array
             If tabla.Length > 0 Then
@@ -1220,7 +1220,7 @@ Public Class Actualizar
                 For i As Integer = 0 To CType(tb_control, Windows.Forms.ListView).Columns.Count - 1
                     Dim texto As String = CType(tb_control, Windows.Forms.ListView).Columns(i).Text
 
-                    idioma = gg_dsIdiomas.Tables(Resources.SIN_TRADUCCION_resources).Select(Resources.SIN_TRADUCCION_selectWhere & texto & Resources.SIN_TRADUCCION_comillaSimple)
+                    idioma = gg_dsIdiomas.Tables(Resources.SIN_TRADUCCION_resources).Select(Resources.SIN_TRADUCCION_selectWhere & escaparComillas(texto) & Resources.SIN_TRADUCCION_comillaSimple)
 
                     If idioma.Length > 0 Then
                         If idioma(0)(1) IsNot DBNull.Value Then
@@ -1230,7 +1230,7 @@ Public Class Actualizar
                 Next
             End If
 
-            idioma = gg_dsIdiomas.Tables(Resources.SIN_TRADUCCION_resources).Select(Resources.SIN_TRADUCCION_selectWhere & tb_control.Text & Resources.SIN_TRADUCCION_comillaSimple)
+            idioma = gg_dsIdiomas.Tables(Resources.SIN_TRADUCCION_resources).Select(Resources.SIN_TRADUCCION_selectWhere & escaparComillas(tb_control.Text) & Resources.SIN_TRADUCCION_comillaSimple)
 
             'evaluamos que esté en el array
             If idioma.Length > 0 Then
@@ -1418,7 +1418,9 @@ Public Class Actualizar
             If tam_libre > tamTotalDlsActualizacion Then
                 Return True
             Else
-                Return True
+                ' A free space of -1 or 0 (drive not found or not read) can't be compared, so the
+                ' update goes ahead, as frmExportarCatalogos does.
+                Return tam_libre <= 0
             End If
         Catch ex As Exception
             escribirFicheroLog(Resources.SIN_TRADUCCION_calcularTamanoDispo & ex.ToString)
@@ -1567,7 +1569,7 @@ procesar_local:
                                 'AÑADIMOS EL CATALOGO AL FABRICANTE
                                 gg_catalogos.Add(catalogo(1).Trim.ToUpper, fabricante(1).Trim.ToUpper)
                                 'SUSTITUIMOS EN LA HASHTABLE ORIGINAL LA HASHTABLE DE CATALOGOS
-                                gg_fabricantes_catalogos(catalogo(0)) = gg_catalogos
+                                gg_fabricantes_catalogos(catalogo(0).Trim.ToUpper) = gg_catalogos
                             End If
                         End If
                         '*********************************************************************************
