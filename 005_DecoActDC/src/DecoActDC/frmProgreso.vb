@@ -102,8 +102,6 @@ Public Class frmProgreso
             descarga_finalizada = True
             Me.BeginInvoke(New Action(AddressOf Me.Close))
 
-        Catch ex As ThreadAbortException
-            Me.Close()
         Catch ex As Exception
             'ESCRIBIMOS EN EL FICHERO LOG DE LA APLICACION
             escribirFicheroLog("frmProgreso.Load.thread() --> " & ex.ToString)
