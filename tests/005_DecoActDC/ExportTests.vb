@@ -68,8 +68,10 @@ Public Class ExportTests
                                         Next
                                     End Sub
             closer.Start()
+            ' The export window's Load first shows the update window, which closes itself; the timer may
+            ' see it before then.
             frmDecoActDC.Main(New String() {})
-            Assert.Equal({"frmExportarCatalogos"}, seen)
+            Assert.Contains("frmExportarCatalogos", seen)
             seen.Clear()
             ' The update window runs its routes in Load, finds nothing to update and closes itself.
             frmDecoActDC.Main(New String() {"update"})
