@@ -123,7 +123,7 @@ Friend Module CatalogoParametros
     End Sub
 End Module
 
-''' <summary>The translation look-up of frmCatalogos.16: hidden text, read from its own empty table.</summary>
+''' <summary>The translation look-up of frmCatalogos.ApplyPanelSelection.vb: hidden text, read from its own empty table.</summary>
 Friend NotInheritable Class LBox
     Friend NotInheritable Class Traduccion
         Private Shared ReadOnly Tabla As New Dictionary(Of String, String)

@@ -1,4 +1,4 @@
-' The catalogue editor's language resource (frmCatalogos.21: deleting families, groups and
+' The catalogue editor's language resource (frmCatalogos.borrarEntidad.vb: deleting families, groups and
 ' elements, element data): its texts and statements come from the program's language files,
 ' which are not here, so every entry is empty and the editor's own Try/Catch handles the rest.
 ' UC_Info_File_Open_Filter is the image file filter its name gives.

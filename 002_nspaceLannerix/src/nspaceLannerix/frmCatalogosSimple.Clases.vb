@@ -1,6 +1,6 @@
 Namespace nspaceLannerix
 ''' <summary>
-''' The setters the window's code calls on its finish, entity and item classes (frmCatalogosSimple.22),
+''' The setters the window's code calls on its finish, entity and item classes (frmCatalogosSimple.Acabados.vb),
 ''' each storing into the field that the same value fills where the code sets it as a property.
 ''' </summary>
 Partial Public Class frmCatalogosSimple
