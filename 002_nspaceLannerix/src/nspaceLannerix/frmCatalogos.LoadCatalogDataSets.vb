@@ -298,15 +298,15 @@ Partial Public Class frmCatalogos
         escribirFicheroLog("X-> " & ex.TargetSite.Name & vbCrLf & ex.ToString)
     End Try
     End Sub
-    Private Function IsValidCatalogFile(ByVal ByVal_cat As System.IO.FileInfo) As Boolean
+    Private Function IsValidCatalogFile(ByVal catalogFile As System.IO.FileInfo) As Boolean
     Try
-        If File.Exists(ByVal_cat.FullName) = False Then
+        If File.Exists(catalogFile.FullName) = False Then
             _catalogFileValid = False
             Return False
         End If
         ' This replaces the shared gg_cnCatalogo with a connection to the file being checked, so
         ' code run after this uses that catalogue's connection.
-        gg_cnCatalogo = DL_General.Conexion(ByVal_cat.Name, False)
+        gg_cnCatalogo = DL_General.Conexion(catalogFile.Name, False)
 
         If comprobarColumnasBBDD(gg_cnCatalogo, "Comentarios_objeto_desarrollo_0", "Comentarios_objeto_desarrollo_1") = False Then
             _catalogFileValid = False
