@@ -63,7 +63,6 @@ Namespace nspaceLannerix
                 newId = DataLayer.DL_General.getMaxID(AppStrings.MiscTexts.GetString(741581136), AppGlobals.PromptTexts.GetString(741581141), AppGlobals.AppData.gg_cnLanneRix)
                 If sourceRow Is Nothing Then
                     budgetId = _budgetId
-                    newId = newId
                     code = AppStrings.MiscTexts.GetString(741581125)
                     manufacturerCatalog = AppGlobals.ErrorTexts.GetString(741581146)
                     lineType = 0
