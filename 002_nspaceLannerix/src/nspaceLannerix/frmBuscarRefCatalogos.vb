@@ -28,13 +28,10 @@ Public Class frmBuscarRefCatalogos
     ' [Subrutina]: Ejecuta <certas acciones> al generarse el evento <> sobre
     ' la ventana
     ' Hereda: (nada)
-    ' ev#0005 Uso de traducir() en varios lugares
     Private Sub frmBuscarRefCatalogos_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Control.CheckForIllegalCrossThreadCalls = False
 
-        'Control de cambios  ev#0005 inicio
         DataLayer.DL_General.traducir(Me)
-        'Control de cambios ev#0005 final
 
         HintToolTip.SetToolTip(FilterTextBox, DataLayer.DL_General.traducir("Filtro"))
         FilterTextBox.Focus()
