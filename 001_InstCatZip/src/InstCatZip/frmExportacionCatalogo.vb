@@ -1138,7 +1138,6 @@ Public Class frmExportacionCatalogo
     ''' </summary>
     Private Function ComprimirCatalogos() As Long
         Dim contador As Long = 0
-        Dim rowsCounts As Long
 
         Try
             If g_cnCatalogo.State = ConnectionState.Closed Then g_cnCatalogo.Open()
@@ -1163,14 +1162,11 @@ Public Class frmExportacionCatalogo
             _command = g_cnCatalogo.CreateCommand()
             _command.CommandText = "1644473053"
             contador += _command.ExecuteScalar
-
-            rowsCounts = contador
         Catch ex As Exception
             msg(g_mostrarError, "ComprimirCatalogos()", "1644473058", ex)
-            rowsCounts = contador
         End Try
 
-        Return rowsCounts
+        Return contador
     End Function
 
     ''' <summary>
