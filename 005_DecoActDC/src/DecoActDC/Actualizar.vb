@@ -956,8 +956,7 @@ Public Class Actualizar
         Try
             gg_cm = gg_cnDecoActDC.CreateCommand
             gg_cm.CommandText = Resources.SIN_TRADUCCION_selectVAalor & escaparComillas(p_nombre) & Resources.SIN_TRADUCCION_comillaSimple
-            Dim result As Object = gg_cm.ExecuteScalar
-            Return result
+            Return gg_cm.ExecuteScalar
         Catch ex As Exception
             escribirFicheroLog(Resources.SIN_TRADUCCION_errorInterno & ex.TargetSite.Name & Resources.SIN_TRADUCCION_puntosCRLF & ex.ToString)
             Return Nothing
@@ -1435,8 +1434,7 @@ Public Class Actualizar
             Dim discos_info As System.Management.ManagementObjectCollection = discos.GetInstances()
             For Each disco In discos_info
                 If CType(disco(Resources.SIN_TRADUCCION_name), String) = unidad Then
-                    Dim espacio_libre As Long = CType(disco(Resources.SIN_TRADUCCION_freespace), ULong)
-                    Return espacio_libre
+                    Return CType(disco(Resources.SIN_TRADUCCION_freespace), ULong)
                 End If
             Next
 
