@@ -8,7 +8,7 @@ namespace Microsoft.Office.Interop.Word
     /// Must match the COM interface GUID; the runtime casts the underlying COM object by this
     /// identity, so changing it breaks every QueryInterface.
     /// </summary>
-    [TypeLibType(4288)]
+    [TypeLibType(TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDual)]
     [Guid("000209AB-0000-0000-C000-000000000046")]
     [ComImport]
     [DefaultMember("Name")]

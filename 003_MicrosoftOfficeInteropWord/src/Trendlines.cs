@@ -12,7 +12,7 @@ namespace Microsoft.Office.Interop.Word
     /// library exactly.
     /// </summary>
     [Guid("54b7061a-d56c-40e5-b85b-58146446c782")]
-    [TypeLibType(4288)]
+    [TypeLibType(TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDual)]
     [ComImport()]
     public interface Trendlines : System.Collections.IEnumerable
     {
@@ -60,7 +60,7 @@ namespace Microsoft.Office.Interop.Word
         /// DispId -4 is the standard COM enumeration slot; the custom marshaler wraps the returned
         /// IEnumVARIANT so foreach works over the collection.
         /// </summary>
-        [TypeLibFunc(1024)]
+        [TypeLibFunc(TypeLibFuncFlags.FNonBrowsable)]
         [return: MarshalAs(UnmanagedType.CustomMarshaler, MarshalType="System.Runtime.InteropServices.CustomMarshalers.EnumeratorToEnumVariantMarshaler, CustomMarshalers, Version=2.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a")]
         [DispId(-4)]
         [MethodImpl(MethodImplOptions.InternalCall)]
@@ -87,7 +87,7 @@ namespace Microsoft.Office.Interop.Word
         /// Hidden duplicate of the indexer under its own DispId; it takes the same Index.
         /// </summary>
         [DispId(1610743815)]
-        [TypeLibFunc(1024)]
+        [TypeLibFunc(TypeLibFuncFlags.FNonBrowsable)]
         [return: MarshalAs(UnmanagedType.Interface)]
         [MethodImpl(MethodImplOptions.InternalCall)]
         Trendline _Default([In, Optional, MarshalAs(UnmanagedType.Struct)] object Index);

@@ -10,7 +10,7 @@ namespace Microsoft.Office.Interop.Word
     /// not change, or connection points will not match this sink. Because the interface is
     /// dispatch-only, calls arrive through IDispatch by DispId, not by vtable slot.
     /// </summary>
-    [ComImport, Guid("000209FE-0000-0000-C000-000000000046"), InterfaceType(ComInterfaceType.InterfaceIsIDispatch), TypeLibType((short) 0x1010)]
+    [ComImport, Guid("000209FE-0000-0000-C000-000000000046"), InterfaceType(ComInterfaceType.InterfaceIsIDispatch), TypeLibType(TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FHidden)]
     public interface ApplicationEvents2
     {
         /// <summary>
@@ -49,7 +49,7 @@ namespace Microsoft.Office.Interop.Word
     /// Later event interface with its own Guid. DispIds 1 to 14 repeat those of ApplicationEvents2
     /// unchanged, so a sink written for this interface also receives the older events.
     /// </summary>
-    [TypeLibType((short) 0x1010), ComImport, Guid("00020A00-0000-0000-C000-000000000046"), InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
+    [TypeLibType(TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FHidden), ComImport, Guid("00020A00-0000-0000-C000-000000000046"), InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
     public interface ApplicationEvents3
     {
         [TypeLibFunc(TypeLibFuncFlags.FRestricted | TypeLibFuncFlags.FHidden), MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(1)]
