@@ -31,7 +31,7 @@ namespace Microsoft.Office.Interop.Word
 			global::System.Runtime.InteropServices.ComTypes.IConnectionPoint aConnectionPoint = null;
 			// Identifies the outgoing event interface whose connection point the container is
 			// asked for.
-			System.Guid aEventGuid = new System.Guid(new byte[] { 254, 9, 2, 0, 0, 0, 0, 0, 192, 0, 0, 0, 0, 0, 0, 70 });
+			System.Guid aEventGuid = typeof(ApplicationEvents2).GUID;
 			this.m_ConnectionPointContainer.FindConnectionPoint(ref aEventGuid, out aConnectionPoint);
 			this.m_ConnectionPoint = aConnectionPoint;
 			this.m_aEventSinkHelpers = new System.Collections.ArrayList();

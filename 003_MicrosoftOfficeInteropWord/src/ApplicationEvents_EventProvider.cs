@@ -25,7 +25,7 @@ namespace Microsoft.Office.Interop.Word
         private void Init()
         {
             IConnectionPoint tempConnectionPoint = null;
-            Guid tempGuid = new Guid(0x000209F7, 0, 0, 192, 0, 0, 0, 0, 0, 0, 70);
+            Guid tempGuid = typeof(ApplicationEvents).GUID;
             m_ConnectionPointContainer.FindConnectionPoint(ref tempGuid, out tempConnectionPoint);
             m_ConnectionPoint = tempConnectionPoint;
             m_aEventSinkHelpers = new ArrayList();

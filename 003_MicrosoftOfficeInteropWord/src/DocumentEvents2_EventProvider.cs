@@ -17,9 +17,7 @@ namespace Microsoft.Office.Interop.Word
         {
             IConnectionPoint pcp = null;
             // The interface ID of the event interface being subscribed to.
-            Guid guid = new Guid(new byte[] {
-				0x02,0x0a,0x02,0x00,0x00,0x00,0x00,0x00,
-				0xc0,0x00,0x00,0x00,0x00,0x00,0x00,0x46});
+            Guid guid = typeof(DocumentEvents2).GUID;
 
             // If the source has no connection point for this interface, this throws. The fields
             // then keep their earlier values, and the next add tries again.

@@ -166,7 +166,7 @@ namespace Microsoft.Office.Interop.Word
             IConnectionPoint connectionPoint = null;
             // Interface ID of the outgoing event interface that FindConnectionPoint looks up on
             // the container.
-            Guid eventGuid = new System.Guid(new byte[] { 246, 9, 2, 0, 0, 0, 0, 0, 192, 0, 0, 0, 0, 0, 0, 70 });
+            Guid eventGuid = typeof(DocumentEvents).GUID;
             m_ConnectionPointContainer.FindConnectionPoint(ref eventGuid, out connectionPoint);
             m_ConnectionPoint = connectionPoint;
             // The sink list is created only here, so an add always finds a list after the Init

@@ -4,7 +4,7 @@ namespace Microsoft.Office.Interop.Word
 
     /// <summary>
     /// Event interfaces that the sink helpers implement. Each Guid is the interface ID that its
-    /// provider's Init asks the source's connection point for, so the two must stay the same.
+    /// provider's Init asks the source's connection point for.
     /// </summary>
     [ComImport, Guid("000209F7-0000-0000-C000-000000000046"), InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
     public interface ApplicationEvents

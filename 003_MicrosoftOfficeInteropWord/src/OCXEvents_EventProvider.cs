@@ -30,7 +30,7 @@ namespace Microsoft.Office.Interop.Word
         private void Init()
         {
             IConnectionPoint tempConnectionPoint = null;
-            Guid tempGuid = new Guid(0x000209F3, 0, 0, 192, 0, 0, 0, 0, 0, 0, 70);
+            Guid tempGuid = typeof(OCXEvents).GUID;
             m_ConnectionPointContainer.FindConnectionPoint(ref tempGuid, out tempConnectionPoint);
             m_ConnectionPoint = tempConnectionPoint;
             m_aEventSinkHelpers = new ArrayList();
