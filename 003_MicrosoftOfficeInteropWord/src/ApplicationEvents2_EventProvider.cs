@@ -37,7 +37,7 @@ namespace Microsoft.Office.Interop.Word
 			this.m_aEventSinkHelpers = new System.Collections.ArrayList();
 		}
 
-		public new void add_Startup(ApplicationEvents2_StartupEventHandler handler)
+		public void add_Startup(ApplicationEvents2_StartupEventHandler handler)
 		{
 			lock (this)
 			{
@@ -62,7 +62,7 @@ namespace Microsoft.Office.Interop.Word
 			}
 		}
 		
-		public new void remove_Startup(ApplicationEvents2_StartupEventHandler handler)
+		public void remove_Startup(ApplicationEvents2_StartupEventHandler handler)
 		{
 			lock (this)
 			{
@@ -122,7 +122,7 @@ namespace Microsoft.Office.Interop.Word
 		/// <summary>
 		/// Same scheme as add_Startup, with the handler kept in the Quit slot.
 		/// </summary>
-		public new void add_Quit(ApplicationEvents2_QuitEventHandler handler)
+		public void add_Quit(ApplicationEvents2_QuitEventHandler handler)
 		{
 			lock (this)
 			{
@@ -143,7 +143,7 @@ namespace Microsoft.Office.Interop.Word
 		/// <summary>
 		/// Same as remove_Startup, matching only sinks whose Quit slot is set.
 		/// </summary>
-		public new void remove_Quit(ApplicationEvents2_QuitEventHandler handler)
+		public void remove_Quit(ApplicationEvents2_QuitEventHandler handler)
 		{
 			lock (this)
 			{
@@ -182,7 +182,7 @@ namespace Microsoft.Office.Interop.Word
 		/// <summary>
 		/// Same scheme as add_Startup, with its own sink and cookie.
 		/// </summary>
-		public new void add_DocumentChange(ApplicationEvents2_DocumentChangeEventHandler handler)
+		public void add_DocumentChange(ApplicationEvents2_DocumentChangeEventHandler handler)
 		{
 			lock (this)
 			{
@@ -203,7 +203,7 @@ namespace Microsoft.Office.Interop.Word
 		/// <summary>
 		/// Same as remove_Startup. Release waits until no sink for any event remains.
 		/// </summary>
-		public new void remove_DocumentChange(ApplicationEvents2_DocumentChangeEventHandler handler)
+		public void remove_DocumentChange(ApplicationEvents2_DocumentChangeEventHandler handler)
 		{
 			lock (this)
 			{
@@ -242,7 +242,7 @@ namespace Microsoft.Office.Interop.Word
 		/// <summary>
 		/// Same scheme as add_Startup.
 		/// </summary>
-		public new void add_DocumentOpen(ApplicationEvents2_DocumentOpenEventHandler handler)
+		public void add_DocumentOpen(ApplicationEvents2_DocumentOpenEventHandler handler)
 		{
 			lock (this)
 			{
@@ -263,7 +263,7 @@ namespace Microsoft.Office.Interop.Word
 		/// <summary>
 		/// Same as remove_Startup, matching on the DocumentOpen slot.
 		/// </summary>
-		public new void remove_DocumentOpen(ApplicationEvents2_DocumentOpenEventHandler handler)
+		public void remove_DocumentOpen(ApplicationEvents2_DocumentOpenEventHandler handler)
 		{
 			lock (this)
 			{
@@ -302,7 +302,7 @@ namespace Microsoft.Office.Interop.Word
 		/// <summary>
 		/// Same scheme as add_Startup.
 		/// </summary>
-		public new void add_DocumentBeforeClose(ApplicationEvents2_DocumentBeforeCloseEventHandler handler)
+		public void add_DocumentBeforeClose(ApplicationEvents2_DocumentBeforeCloseEventHandler handler)
 		{
 			lock (this)
 			{
@@ -323,7 +323,7 @@ namespace Microsoft.Office.Interop.Word
 		/// <summary>
 		/// Same as remove_Startup, matching on the DocumentBeforeClose slot.
 		/// </summary>
-		public new void remove_DocumentBeforeClose(ApplicationEvents2_DocumentBeforeCloseEventHandler handler)
+		public void remove_DocumentBeforeClose(ApplicationEvents2_DocumentBeforeCloseEventHandler handler)
 		{
 			lock (this)
 			{
@@ -362,7 +362,7 @@ namespace Microsoft.Office.Interop.Word
 		/// <summary>
 		/// Same scheme as add_Startup.
 		/// </summary>
-		public new void add_DocumentBeforePrint(ApplicationEvents2_DocumentBeforePrintEventHandler handler)
+		public void add_DocumentBeforePrint(ApplicationEvents2_DocumentBeforePrintEventHandler handler)
 		{
 			lock (this)
 			{
@@ -383,7 +383,7 @@ namespace Microsoft.Office.Interop.Word
 		/// <summary>
 		/// Same as remove_Startup, matching on the DocumentBeforePrint slot.
 		/// </summary>
-		public new void remove_DocumentBeforePrint(ApplicationEvents2_DocumentBeforePrintEventHandler handler)
+		public void remove_DocumentBeforePrint(ApplicationEvents2_DocumentBeforePrintEventHandler handler)
 		{
 			lock (this)
 			{
@@ -422,7 +422,7 @@ namespace Microsoft.Office.Interop.Word
 		/// <summary>
 		/// Same scheme as add_Startup.
 		/// </summary>
-		public new void add_DocumentBeforeSave(ApplicationEvents2_DocumentBeforeSaveEventHandler handler)
+		public void add_DocumentBeforeSave(ApplicationEvents2_DocumentBeforeSaveEventHandler handler)
 		{
 			lock (this)
 			{
@@ -443,7 +443,7 @@ namespace Microsoft.Office.Interop.Word
 		/// <summary>
 		/// Same as remove_Startup, matching on the DocumentBeforeSave slot.
 		/// </summary>
-		public new void remove_DocumentBeforeSave(ApplicationEvents2_DocumentBeforeSaveEventHandler handler)
+		public void remove_DocumentBeforeSave(ApplicationEvents2_DocumentBeforeSaveEventHandler handler)
 		{
 			lock (this)
 			{
@@ -482,7 +482,7 @@ namespace Microsoft.Office.Interop.Word
 		/// <summary>
 		/// Same scheme as add_Startup.
 		/// </summary>
-		public new void add_NewDocument(ApplicationEvents2_NewDocumentEventHandler handler)
+		public void add_NewDocument(ApplicationEvents2_NewDocumentEventHandler handler)
 		{
 			lock (this)
 			{
@@ -503,7 +503,7 @@ namespace Microsoft.Office.Interop.Word
 		/// <summary>
 		/// Same as remove_Startup, matching on the NewDocument slot.
 		/// </summary>
-		public new void remove_NewDocument(ApplicationEvents2_NewDocumentEventHandler handler)
+		public void remove_NewDocument(ApplicationEvents2_NewDocumentEventHandler handler)
 		{
 			lock (this)
 			{
@@ -542,7 +542,7 @@ namespace Microsoft.Office.Interop.Word
 		/// <summary>
 		/// Same scheme as add_Startup.
 		/// </summary>
-		public new void add_WindowActivate(ApplicationEvents2_WindowActivateEventHandler handler)
+		public void add_WindowActivate(ApplicationEvents2_WindowActivateEventHandler handler)
 		{
 			lock (this)
 			{
@@ -563,7 +563,7 @@ namespace Microsoft.Office.Interop.Word
 		/// <summary>
 		/// Same as remove_Startup, matching on the WindowActivate slot.
 		/// </summary>
-		public new void remove_WindowActivate(ApplicationEvents2_WindowActivateEventHandler handler)
+		public void remove_WindowActivate(ApplicationEvents2_WindowActivateEventHandler handler)
 		{
 			lock (this)
 			{
@@ -602,7 +602,7 @@ namespace Microsoft.Office.Interop.Word
 		/// <summary>
 		/// Same scheme as add_Startup.
 		/// </summary>
-		public new void add_WindowDeactivate(ApplicationEvents2_WindowDeactivateEventHandler handler)
+		public void add_WindowDeactivate(ApplicationEvents2_WindowDeactivateEventHandler handler)
 		{
 			lock (this)
 			{
@@ -623,7 +623,7 @@ namespace Microsoft.Office.Interop.Word
 		/// <summary>
 		/// Same as remove_Startup, matching on the WindowDeactivate slot.
 		/// </summary>
-		public new void remove_WindowDeactivate(ApplicationEvents2_WindowDeactivateEventHandler handler)
+		public void remove_WindowDeactivate(ApplicationEvents2_WindowDeactivateEventHandler handler)
 		{
 			lock (this)
 			{
@@ -662,7 +662,7 @@ namespace Microsoft.Office.Interop.Word
 		/// <summary>
 		/// Same scheme as add_Startup.
 		/// </summary>
-		public new void add_WindowSelectionChange(ApplicationEvents2_WindowSelectionChangeEventHandler handler)
+		public void add_WindowSelectionChange(ApplicationEvents2_WindowSelectionChangeEventHandler handler)
 		{
 			lock (this)
 			{
@@ -683,7 +683,7 @@ namespace Microsoft.Office.Interop.Word
 		/// <summary>
 		/// Same as remove_Startup, matching on the WindowSelectionChange slot.
 		/// </summary>
-		public new void remove_WindowSelectionChange(ApplicationEvents2_WindowSelectionChangeEventHandler handler)
+		public void remove_WindowSelectionChange(ApplicationEvents2_WindowSelectionChangeEventHandler handler)
 		{
 			lock (this)
 			{
@@ -722,7 +722,7 @@ namespace Microsoft.Office.Interop.Word
 		/// <summary>
 		/// Same scheme as add_Startup.
 		/// </summary>
-		public new void add_WindowBeforeRightClick(ApplicationEvents2_WindowBeforeRightClickEventHandler handler)
+		public void add_WindowBeforeRightClick(ApplicationEvents2_WindowBeforeRightClickEventHandler handler)
 		{
 			lock (this)
 			{
@@ -743,7 +743,7 @@ namespace Microsoft.Office.Interop.Word
 		/// <summary>
 		/// Same as remove_Startup, matching on the WindowBeforeRightClick slot.
 		/// </summary>
-		public new void remove_WindowBeforeRightClick(ApplicationEvents2_WindowBeforeRightClickEventHandler handler)
+		public void remove_WindowBeforeRightClick(ApplicationEvents2_WindowBeforeRightClickEventHandler handler)
 		{
 			lock (this)
 			{
@@ -782,7 +782,7 @@ namespace Microsoft.Office.Interop.Word
 		/// <summary>
 		/// Same scheme as add_Startup.
 		/// </summary>
-		public new void add_WindowBeforeDoubleClick(ApplicationEvents2_WindowBeforeDoubleClickEventHandler handler)
+		public void add_WindowBeforeDoubleClick(ApplicationEvents2_WindowBeforeDoubleClickEventHandler handler)
 		{
 			lock (this)
 			{
@@ -803,7 +803,7 @@ namespace Microsoft.Office.Interop.Word
 		/// <summary>
 		/// Same as remove_Startup, matching on the WindowBeforeDoubleClick slot.
 		/// </summary>
-		public new void remove_WindowBeforeDoubleClick(ApplicationEvents2_WindowBeforeDoubleClickEventHandler handler)
+		public void remove_WindowBeforeDoubleClick(ApplicationEvents2_WindowBeforeDoubleClickEventHandler handler)
 		{
 			lock (this)
 			{
