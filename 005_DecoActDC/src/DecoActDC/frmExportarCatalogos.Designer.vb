@@ -81,7 +81,7 @@ Partial Class frmExportarCatalogos
         '
         BtnConfig.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         BtnConfig.Cursor = System.Windows.Forms.Cursors.Hand
-        BtnConfig.Image = My.Resources.Resources.LoadBitmapThree
+        BtnConfig.Image = My.Resources.Resources.Check
         BtnConfig.ImeMode = System.Windows.Forms.ImeMode.NoControl
         BtnConfig.Location = New System.Drawing.Point(601, 10)
         BtnConfig.Name = "btnConfiguracion"

@@ -22,7 +22,7 @@ Namespace My.Resources
         '''  Devuelve la instancia de ResourceManager almacenada en caché utilizada por esta clase.
         '''</summary>
         <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
-        Friend ReadOnly Property ResourceManagerInstance() As Global.System.Resources.ResourceManager
+        Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
             Get
                 If Object.ReferenceEquals(resourceMan, Nothing) Then
                     Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("DecoActDC.Resources", GetType(Resources).Assembly)
@@ -49,9 +49,9 @@ Namespace My.Resources
         '''<summary>
         '''  Busca un recurso localizado de tipo System.Drawing.Bitmap.
         '''</summary>
-        Friend ReadOnly Property LoadBitmapOne() As System.Drawing.Bitmap
+        Friend ReadOnly Property Database_Add_16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = ResourceManagerInstance.GetObject("Database_Add_16", resourceCulture)
+                Dim obj As Object = ResourceManager.GetObject("Database_Add_16", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -59,9 +59,9 @@ Namespace My.Resources
         '''<summary>
         '''  Busca un recurso localizado de tipo System.Drawing.Bitmap.
         '''</summary>
-        Friend ReadOnly Property LoadBitmapTwo() As System.Drawing.Bitmap
+        Friend ReadOnly Property Database_Accept_16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = ResourceManagerInstance.GetObject("Database_Accept_16", resourceCulture)
+                Dim obj As Object = ResourceManager.GetObject("Database_Accept_16", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -69,9 +69,9 @@ Namespace My.Resources
         '''<summary>
         '''  Busca un recurso localizado de tipo System.Drawing.Bitmap.
         '''</summary>
-        Friend ReadOnly Property LoadBitmapThree() As System.Drawing.Bitmap
+        Friend ReadOnly Property Check() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = ResourceManagerInstance.GetObject("Check", resourceCulture)
+                Dim obj As Object = ResourceManager.GetObject("Check", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
