@@ -27,7 +27,7 @@ Namespace My
 #End If
 #End Region
         
-        Public Shared ReadOnly Property GetInstance() As MySettings
+        Public Shared ReadOnly Property [Default]() As MySettings
             Get
                 
 #If _MyType = "WindowsForms" Then

@@ -1,14 +1,14 @@
-Namespace Launcher.Support
+Namespace My
 ''' <summary>
-''' HideModuleName lets callers write Settings without the SettingsProvider prefix.
+''' HideModuleName lets callers write My.Settings without the MySettingsProperty prefix.
 ''' </summary>
 <Global.System.Diagnostics.DebuggerNonUserCode(), Global.Microsoft.VisualBasic.HideModuleName()> _
-Friend Module SettingsProvider
+Friend Module MySettingsProperty
 
     <Global.System.ComponentModel.Design.HelpKeyword("My.Settings")> _
     Friend ReadOnly Property Settings() As My.MySettings
         Get
-            Return My.MySettings.GetInstance()
+            Return My.MySettings.Default
         End Get
     End Property
 
