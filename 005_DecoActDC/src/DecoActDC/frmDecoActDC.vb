@@ -886,17 +886,17 @@ Public Class frmDecoActDC
                                     version_servidor = CInt(datos_catalogo_servidor(2).Substring(0, datos_catalogo_servidor(2).IndexOf(".")))
 
                                     If version_servidor = 1 Then
-                                        tam_catalogo_inicial = CLng(GetLength(ruta_ftp, fichero_servidor).ToString())
+                                        tam_catalogo_inicial = CLng(GetLength(ruta_ftp, fichero_servidor))
                                     End If
 
                                     If version = 0 Then
                                         If version_pc < version_servidor AndAlso version_pc + 1 = version_servidor Then
                                             version = version_servidor
-                                            tam_catalogos = tam_catalogos + CLng(GetLength(ruta_ftp, fichero_servidor).ToString())
+                                            tam_catalogos = tam_catalogos + CLng(GetLength(ruta_ftp, fichero_servidor))
                                         End If
                                     ElseIf version_pc < version_servidor And version = version_servidor - 1 Then
                                         version = version_servidor
-                                        tam_catalogos = tam_catalogos + CLng(GetLength(ruta_ftp, fichero_servidor).ToString())
+                                        tam_catalogos = tam_catalogos + CLng(GetLength(ruta_ftp, fichero_servidor))
                                     End If
 
                                 End If
