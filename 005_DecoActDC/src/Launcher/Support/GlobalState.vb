@@ -89,13 +89,13 @@ Friend Module GlobalState
     Public gg_fichero_ftp_decoact_des As String = StringDecryptor.DecryptString(39049425)
     Public gg_fichero_ftp_catalogos_des As String = StringDecryptor.DecryptString(39049422)
 
-    '09/05/12- 16507- Actualizar catalogo
+    '09/05/12-Actualizar catalogo
     Public gg_fichero_ejecutable As String = StringDecryptor.DecryptString(39049423)
 
-    '30/06/13-17777- Añadir en actu.txt la ruta para escribir el código de error.
+    '30/06/13-Añadir en actu.txt la ruta para escribir el código de error.
     Public gg_ficheroLog As String = StringDecryptor.DecryptString(39049420)
 
-    '06/11/13-17875 - Traducir el nombre de la actualizacion en las descargas
+    '06/11/13-Traducir el nombre de la actualizacion en las descargas
     Public gg_nombreDecoAct As String = StringDecryptor.DecryptString(39049333)
     Public gg_nombreDeco As String = StringDecryptor.DecryptString(39049421)
 
