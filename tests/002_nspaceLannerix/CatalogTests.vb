@@ -319,7 +319,7 @@ Public Class CatalogTests
         AppData.gg_dsLineasDetalle = New DataSet
         AppData.gg_dsLineasDetalle.Tables.Add("lineas_detalle").Columns.AddRange({New DataColumn("ide_elemento_grupo", GetType(Integer)), New DataColumn("imagen", GetType(Byte())), New DataColumn("imagen_comp", GetType(Byte()))})
         AppData.gg_dsLineasDetalle.Tables(0).Rows.Add(7)
-        ' As the quote window opens it for the selected element line (Lannerix.40).
+        ' As the quote window opens it for the selected element line (Lannerix.ResizeDetailControls).
         Using f As New frmElementoGrupoCatalogo With {.g_codigo_fabricante = "PRUEBA", .g_codigo_catalogo = "X", .g_ref = "M001", .g_tipo = "2"}
             f.Show()
             Dim panel = Assert.Single(Member(Of FlowLayoutPanel)(f, "FlowLayoutPanel1").Controls.OfType(Of ucPanelInfoElemento))

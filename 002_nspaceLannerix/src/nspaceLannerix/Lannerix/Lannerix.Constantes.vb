@@ -95,7 +95,7 @@ Partial Public Class Lannerix
     Private Const CadenaPuntoDosPuntos As String = ": "
     Private Const gc_CONTROL_CAMBIO_CONTENIDO As String = "OnFieldChanged"
 
-    ' Customers and salespeople (Lannerix.20).
+    ' Customers and salespeople (Lannerix.KeyPress).
     Private Const cs_cadenaVacia As String = ""
     Private Const cs_tablaclientes As String = "clientes"
     Private Const cs_tablacomerciales As String = "comerciales"
@@ -133,7 +133,7 @@ Partial Public Class Lannerix
     Private Const cs_updateIvas_2 As String = ", importe_bruto = "
     Private Const cs_updateIvas_4 As String = " WHERE ID = "
 
-    ' A new quote (Lannerix.8).
+    ' A new quote (Lannerix.CreateNewBudget).
     Private Const cEstrCliente As String = "@CODIGO"
     Private Const cEstrElemento As String = "0"
     Private Const cEstrNoProcesado As String = "0"
@@ -161,7 +161,7 @@ Partial Public Class Lannerix
     Private Const g_m_0_str As String = "0"
     Private Const g_SQL_BD_cero As String = "0"
 
-    ' Quote lines (Lannerix.38, .40, .46).
+    ' Quote lines (Lannerix.MoveSelectedDetailRow, .ResizeDetailControls, .DtoItem).
     Private Const NOMBRE_TABLA_LINEAS_DETALLE_PRESUPUESTO As String = "DECLPARTIDAS"
     Private Const NOMBRE_TABLA_LINEAS_DETALLE_GRUPOS As String = "DECLGRUPOS"
     Private Const NOMBRE_TABLA_LINEAS_DETALLE_ELEMENTOS As String = "DECLELEMENTOS"
@@ -205,7 +205,7 @@ Partial Public Class Lannerix
     Private Const c_Presupuesto As String = "lineas_detalle"
     Private Const c_precioUnitario As String = "precio"
 
-    ' Payments on account (Lannerix.34), on the tables of db/quotes.sql.
+    ' Payments on account (Lannerix.CargarEntregaCuenta), on the tables of db/quotes.sql.
     Private Const L_ENTREGACUENTA As String = "entregas_cuenta"
     Private Const L_ENTREGACUENTA_SELECTBYIDPRESUPUESTO As String = "SELECT * FROM entregas_cuenta WHERE id_presupuesto = "
     Private Const L_GENERICO_FIELD_ID As String = "id"

@@ -122,7 +122,7 @@ Namespace nspaceLannerix.nspaceGestionCatalogos
     End Class
 End Class
 
-' The "text".traducir form that frmGestionCatalogos.2.Designer.vb uses: DL_General.traducir on a String. A module
+' The "text".traducir form that frmGestionCatalogos.GridFabricantes.Designer.vb uses: DL_General.traducir on a String. A module
 ' here hides DL_General's traducir from this namespace, so the form's traducir(Me) is handed on as well.
 Friend Module TraducirExtension
     <System.Runtime.CompilerServices.Extension()>
