@@ -44,8 +44,6 @@ Partial Public Class Lannerix
 
         Try
 
-            Dim v_codigo As String = p_codigo
-
             Select Case p_accion
 
                 Case "Modificacion"
@@ -57,7 +55,7 @@ Partial Public Class Lannerix
 
                     SharedState.gg_ad = New OleDbDataAdapter("Select * From PRESUPUESTOS Where ID = ? AND Id_USUARIO = " & SharedState.gg_id_usuario, SharedState.gg_cnLanneRix)
                     ' Bound as Integer, so p_codigo must convert to a whole number.
-                    SharedState.gg_ad.SelectCommand.Parameters.Add("?", OleDbType.Integer).Value = v_codigo
+                    SharedState.gg_ad.SelectCommand.Parameters.Add("?", OleDbType.Integer).Value = p_codigo
                     SharedState.gg_ad.Fill(ds, "PRESUPUESTOS")
 
                     If ds.Tables("PRESUPUESTOS").Rows.Count = 0 Then
@@ -410,7 +408,7 @@ Partial Public Class Lannerix
                     ' OLE DB binds "?" markers by position, not by name. These Adds must stay in
                     ' the same order as the column list in the INSERT.
                     SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("@ID", OleDbType.Integer)).Value = g_id_presupuesto
-                    SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("@CODIGO", OleDbType.VarChar)).Value = v_codigo
+                    SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("@CODIGO", OleDbType.VarChar)).Value = p_codigo
                     SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("@CONTADOR_PRESUPUESTO", OleDbType.VarChar)).Value = v_contador_presupuesto
                     SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("@TITULO", OleDbType.VarChar)).Value = v_titulo
                     SharedState.CurrentCommand.Parameters.Add(New OleDbParameter("@POBLACION", OleDbType.VarChar)).Value = v_poblacion

@@ -380,18 +380,17 @@ Partial Public Class Lannerix
             gg_usuario_bloqueo = registroBloqueado(CInt(tmp), "Presupuesto")
             If (gg_usuario_bloqueo.Trim().Length > 0) Then
             End If
-            Dim valor As String = cod
             'comprobar que no hay otro presupuesto con la misma nueva referencia
             CurrentCommand = gg_cnLanneRix.CreateCommand()
             ' The code entered for this quotation is looked up against the stored references. If
             ' it is found, the user chooses in frmPresupuestoDuplicado how to continue.
             CurrentCommand.CommandText = "SELECT Count(*) FROM Presupuestos WHERE NPresupuesto=? and Id <>" & g_id_presupuesto
-            CurrentCommand.Parameters.Add(New OleDbParameter("NPresupuesto", OleDbType.VarChar)).Value = valor
+            CurrentCommand.Parameters.Add(New OleDbParameter("NPresupuesto", OleDbType.VarChar)).Value = cod
             If gg_cnLanneRix.State = ConnectionState.Closed Then gg_cnLanneRix.Open()
             resp = CurrentCommand.ExecuteScalar()
             If resp > 0 Then
-                Dim frmDup As New frmPresupuestoDuplicado(valor, gg_usuario_bloqueo)
-                frmDup.codigo = valor
+                Dim frmDup As New frmPresupuestoDuplicado(cod, gg_usuario_bloqueo)
+                frmDup.codigo = cod
                 frmDup.ShowDialog()
                 ' Only these three answers show the progress panel. Any other answer skips the
                 ' panel and saves nothing.
@@ -427,7 +426,7 @@ Partial Public Class Lannerix
                 Me.ContentPanel.BringToFront()
                 Me.Refresh()
 
-                crearNuevoPresupuestoBBDD(valor, cMsgActualizarPresupuesto, False)
+                crearNuevoPresupuestoBBDD(cod, cMsgActualizarPresupuesto, False)
                 ' The panel is hidden only on this path. On the duplicate paths it stays visible
                 ' after saving.
                 Me.ContentPanel.Visible = False

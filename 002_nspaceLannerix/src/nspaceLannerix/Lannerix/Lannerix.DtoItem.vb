@@ -86,11 +86,10 @@ Partial Public Class Lannerix
 
     Private Shared Function ParseLastInt(texto As String) As Integer
 
-        Dim valor As String = texto
         ' Only the text after the last single space is parsed, so "Linea 12" gives 12. A trailing
         ' space leaves an empty last piece, and that, or non-numeric text, makes Integer.Parse
         ' throw.
-        Return Integer.Parse(valor.Split(" "c).Last())
+        Return Integer.Parse(texto.Split(" "c).Last())
 
     End Function
 
