@@ -291,9 +291,9 @@ Partial Public Class Lannerix
 
             'Crear líneas
             Me.LoadDetailLines(App.Text.SharedState.gg_usuario_bloqueo, vatIncluded, owner, showLines)
-            ' Columns are reset only after the lines exist, so the reset applies to the rows just
-            ' created.
-            OnResetColumnsClicked(New Object(), New System.EventArgs())
+            ' The lines are laid out again only after they exist, so the layout applies to the rows
+            ' just created.
+            OnFormResize(New Object(), New System.EventArgs())
 
             'Mostrar contenedor
             LayoutGrid.Visible = True

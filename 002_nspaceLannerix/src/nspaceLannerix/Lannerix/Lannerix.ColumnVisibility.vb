@@ -345,10 +345,9 @@ Partial Public Class Lannerix
 
     End Sub
     ''' <summary>
-    ''' Handles Me.Resize, so it runs on every form resize, including minimize and restore, and not
-    ''' only from a menu click.
+    ''' Handles Me.Resize, so it runs on every form resize, including minimize and restore.
     ''' </summary>
-    Private Sub OnResetColumnsClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub OnFormResize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' Lays out the detail lines again to fit the form's new size.
         ResizeDetailControls(AppStrings.ConfigTexts.GetString(741580902))
     End Sub

@@ -407,7 +407,7 @@ Partial Public Class Lannerix
     End Sub
 
     ''' <summary>Moves the marked row one place up: the row above it moves down.</summary>
-    Private Sub SelectMarkedDetailRow()
+    Private Sub MoveMarkedRowUp()
         g_indice_fila_marcada -= 1
         MoveSelectedDetailRow()
     End Sub

@@ -7,7 +7,7 @@ Partial Public Class Lannerix
     Inherits Form
 
 
-    Private Sub HandleLoadError(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Closed
+    Private Sub HandleClosed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Closed
         Try
 
         Catch ex As Exception
@@ -246,7 +246,7 @@ Partial Public Class Lannerix
     ''' Deletes every checked line, including checked children inside unchecked compositions, then
     ''' clears the edit fields, reloads the budget and checks the VAT field again.
     ''' </summary>
-    Private Sub RefreshDetailLines(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DeleteCheckedLines(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim lineasBorradas As ArrayList
         Dim i As Integer
         Dim totalControles As Integer

@@ -263,19 +263,19 @@ Partial Public Class Lannerix
 
     End Sub
 
-    Private Sub ProcessMarkedRowIndex(ByVal sender As Object, ByVal e As EventArgs) Handles moveLineUpButton.Click
+    Private Sub OnMoveLineUpClick(ByVal sender As Object, ByVal e As EventArgs) Handles moveLineUpButton.Click
 
         Try
             ' Zero or below means no detail row is marked.
             If g_indice_fila_marcada > 0 Then
-                SelectMarkedDetailRow()
+                MoveMarkedRowUp()
             End If
         Catch excepcion As Exception
             MsgBox(excepcion.ToString())
         End Try
     End Sub
 
-    Private Sub ProcessMarkedRowId(ByVal sender As Object, ByVal e As EventArgs) Handles moveLineDownButton.Click
+    Private Sub OnMoveLineDownClick(ByVal sender As Object, ByVal e As EventArgs) Handles moveLineDownButton.Click
 
         Try
 
