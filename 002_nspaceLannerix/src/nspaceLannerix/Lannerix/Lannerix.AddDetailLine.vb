@@ -426,14 +426,14 @@ Partial Public Class Lannerix
             ' A 3-pixel bottom margin spaces this line from the next one.
             gg_ldElementos.Margin = New Padding(0, 0, 0, 3)
 
-            ' OnTextBoxKeyDown is attached to KeyUp and only on these six boxes. The amount, net
+            ' OnTextBoxKeyUp is attached to KeyUp and only on these six boxes. The amount, net
             ' amount and points-amount boxes get no key handler.
-            AddHandler gg_ldElementos.TxtLineaRef.KeyUp, AddressOf OnTextBoxKeyDown
-            AddHandler gg_ldElementos.TxtLineaRes.KeyUp, AddressOf OnTextBoxKeyDown
-            AddHandler gg_ldElementos.TxtLineaCantidad.KeyUp, AddressOf OnTextBoxKeyDown
-            AddHandler gg_ldElementos.TxtLineaDto.KeyUp, AddressOf OnTextBoxKeyDown
-            AddHandler gg_ldElementos.TxtLineaIncrementoEspecialMoneda.KeyUp, AddressOf OnTextBoxKeyDown
-            AddHandler gg_ldElementos.TxtLineaPrecio.KeyUp, AddressOf OnTextBoxKeyDown
+            AddHandler gg_ldElementos.TxtLineaRef.KeyUp, AddressOf OnTextBoxKeyUp
+            AddHandler gg_ldElementos.TxtLineaRes.KeyUp, AddressOf OnTextBoxKeyUp
+            AddHandler gg_ldElementos.TxtLineaCantidad.KeyUp, AddressOf OnTextBoxKeyUp
+            AddHandler gg_ldElementos.TxtLineaDto.KeyUp, AddressOf OnTextBoxKeyUp
+            AddHandler gg_ldElementos.TxtLineaIncrementoEspecialMoneda.KeyUp, AddressOf OnTextBoxKeyUp
+            AddHandler gg_ldElementos.TxtLineaPrecio.KeyUp, AddressOf OnTextBoxKeyUp
 
             ' Enter is wired on read-only boxes too, so focusing any field of the line highlights
             ' it.

@@ -616,12 +616,12 @@ Partial Public Class Lannerix
                             ' as standalone rows. Nested lines get no KeyUp handler on the
                             ' point-amount and special-increment boxes; standalone ones do.
                             If columna.Item(LookupTables3.GetString(741581111)).ToString().Length > 0 Then
-                                AddHandler SharedState.gg_ldElementos.TxtLineaRes.KeyUp, AddressOf OnTextBoxKeyDown
-                                AddHandler SharedState.gg_ldElementos.TxtLineaResParam.KeyUp, AddressOf OnTextBoxKeyDown
-                                AddHandler SharedState.gg_ldElementos.TxtLineaResEspecial.KeyUp, AddressOf OnTextBoxKeyDown
-                                AddHandler SharedState.gg_ldElementos.TxtLineaCantidad.KeyUp, AddressOf OnTextBoxKeyDown
-                                AddHandler SharedState.gg_ldElementos.TxtLineaDto.KeyUp, AddressOf OnTextBoxKeyDown
-                                AddHandler SharedState.gg_ldElementos.TxtLineaPrecio.KeyUp, AddressOf OnTextBoxKeyDown
+                                AddHandler SharedState.gg_ldElementos.TxtLineaRes.KeyUp, AddressOf OnTextBoxKeyUp
+                                AddHandler SharedState.gg_ldElementos.TxtLineaResParam.KeyUp, AddressOf OnTextBoxKeyUp
+                                AddHandler SharedState.gg_ldElementos.TxtLineaResEspecial.KeyUp, AddressOf OnTextBoxKeyUp
+                                AddHandler SharedState.gg_ldElementos.TxtLineaCantidad.KeyUp, AddressOf OnTextBoxKeyUp
+                                AddHandler SharedState.gg_ldElementos.TxtLineaDto.KeyUp, AddressOf OnTextBoxKeyUp
+                                AddHandler SharedState.gg_ldElementos.TxtLineaPrecio.KeyUp, AddressOf OnTextBoxKeyUp
                                 AddHandler SharedState.gg_ldElementos.TxtLineaRes.Enter, AddressOf HighlightSelectedRow
                                 AddHandler SharedState.gg_ldElementos.TxtLineaResParam.Enter, AddressOf HighlightSelectedRow
                                 AddHandler SharedState.gg_ldElementos.TxtLineaResEspecial.Enter, AddressOf HighlightSelectedRow
@@ -649,15 +649,15 @@ Partial Public Class Lannerix
                                 SharedState.gg_ldElementos.BackColor = Color.Silver
                                 SharedState.gg_ldCompo.TableLayoutPanel22.Controls.Add(SharedState.gg_ldElementos, 0, numElemGrupo)
                             Else
-                                AddHandler SharedState.gg_ldElementos.TxtLineaRes.KeyUp, AddressOf OnTextBoxKeyDown
-                                AddHandler SharedState.gg_ldElementos.TxtLineaResParam.KeyUp, AddressOf OnTextBoxKeyDown
-                                AddHandler SharedState.gg_ldElementos.TxtLineaResEspecial.KeyUp, AddressOf OnTextBoxKeyDown
-                                AddHandler SharedState.gg_ldElementos.TxtLineaCantidad.KeyUp, AddressOf OnTextBoxKeyDown
-                                AddHandler SharedState.gg_ldElementos.TxtLineaDto.KeyUp, AddressOf OnTextBoxKeyDown
-                                AddHandler SharedState.gg_ldElementos.TxtLineaPrecio.KeyUp, AddressOf OnTextBoxKeyDown
-                                AddHandler SharedState.gg_ldElementos.TxtLineaImportePunto.KeyUp, AddressOf OnTextBoxKeyDown
-                                AddHandler SharedState.gg_ldElementos.TxtLineaIncrementoEspecial.KeyUp, AddressOf OnTextBoxKeyDown
-                                AddHandler SharedState.gg_ldElementos.TxtLineaIncrementoEspecialMoneda.KeyUp, AddressOf OnTextBoxKeyDown
+                                AddHandler SharedState.gg_ldElementos.TxtLineaRes.KeyUp, AddressOf OnTextBoxKeyUp
+                                AddHandler SharedState.gg_ldElementos.TxtLineaResParam.KeyUp, AddressOf OnTextBoxKeyUp
+                                AddHandler SharedState.gg_ldElementos.TxtLineaResEspecial.KeyUp, AddressOf OnTextBoxKeyUp
+                                AddHandler SharedState.gg_ldElementos.TxtLineaCantidad.KeyUp, AddressOf OnTextBoxKeyUp
+                                AddHandler SharedState.gg_ldElementos.TxtLineaDto.KeyUp, AddressOf OnTextBoxKeyUp
+                                AddHandler SharedState.gg_ldElementos.TxtLineaPrecio.KeyUp, AddressOf OnTextBoxKeyUp
+                                AddHandler SharedState.gg_ldElementos.TxtLineaImportePunto.KeyUp, AddressOf OnTextBoxKeyUp
+                                AddHandler SharedState.gg_ldElementos.TxtLineaIncrementoEspecial.KeyUp, AddressOf OnTextBoxKeyUp
+                                AddHandler SharedState.gg_ldElementos.TxtLineaIncrementoEspecialMoneda.KeyUp, AddressOf OnTextBoxKeyUp
 
                                 AddHandler SharedState.gg_ldElementos.TxtLineaRes.Enter, AddressOf HighlightSelectedRow
                                 AddHandler SharedState.gg_ldElementos.TxtLineaResParam.Enter, AddressOf HighlightSelectedRow
@@ -807,16 +807,16 @@ Partial Public Class Lannerix
                             ' panel and the others are queued standalone. Both branches wire the
                             ' same handlers.
                             If columna(TextTables.GetString(741581278)).ToString().Length > 0 Then
-                                AddHandler SharedState.gg_ldGrupos.GetLineaResTextBox.KeyUp, AddressOf OnTextBoxKeyDown
-                                AddHandler SharedState.gg_ldGrupos.GetLineaResParamTextBox.KeyUp, AddressOf OnTextBoxKeyDown
-                                AddHandler SharedState.gg_ldGrupos.GetLineaResEspecialTextBox.KeyUp, AddressOf OnTextBoxKeyDown
+                                AddHandler SharedState.gg_ldGrupos.GetLineaResTextBox.KeyUp, AddressOf OnTextBoxKeyUp
+                                AddHandler SharedState.gg_ldGrupos.GetLineaResParamTextBox.KeyUp, AddressOf OnTextBoxKeyUp
+                                AddHandler SharedState.gg_ldGrupos.GetLineaResEspecialTextBox.KeyUp, AddressOf OnTextBoxKeyUp
 
-                                AddHandler SharedState.gg_ldGrupos.GetLineaCantidadTextBox.KeyUp, AddressOf OnTextBoxKeyDown
-                                AddHandler SharedState.gg_ldGrupos.GetLineaDtoTextBox.KeyUp, AddressOf OnTextBoxKeyDown
-                                AddHandler SharedState.gg_ldGrupos.GetLineaPrecioTextBox.KeyUp, AddressOf OnTextBoxKeyDown
-                                AddHandler SharedState.gg_ldGrupos.GetLineaImportePuntoTextBox.KeyUp, AddressOf OnTextBoxKeyDown
-                                AddHandler SharedState.gg_ldGrupos.GetLineaIncrementoEspecialTextBox.KeyUp, AddressOf OnTextBoxKeyDown
-                                AddHandler SharedState.gg_ldGrupos.GetLineaIncrementoEspecialMonedaTextBox.KeyUp, AddressOf OnTextBoxKeyDown
+                                AddHandler SharedState.gg_ldGrupos.GetLineaCantidadTextBox.KeyUp, AddressOf OnTextBoxKeyUp
+                                AddHandler SharedState.gg_ldGrupos.GetLineaDtoTextBox.KeyUp, AddressOf OnTextBoxKeyUp
+                                AddHandler SharedState.gg_ldGrupos.GetLineaPrecioTextBox.KeyUp, AddressOf OnTextBoxKeyUp
+                                AddHandler SharedState.gg_ldGrupos.GetLineaImportePuntoTextBox.KeyUp, AddressOf OnTextBoxKeyUp
+                                AddHandler SharedState.gg_ldGrupos.GetLineaIncrementoEspecialTextBox.KeyUp, AddressOf OnTextBoxKeyUp
+                                AddHandler SharedState.gg_ldGrupos.GetLineaIncrementoEspecialMonedaTextBox.KeyUp, AddressOf OnTextBoxKeyUp
 
                                 AddHandler SharedState.gg_ldGrupos.GetPictureBox1.Click, AddressOf HighlightSelectedRow
                                 AddHandler SharedState.gg_ldGrupos.GetLineaResTextBox.Enter, AddressOf HighlightSelectedRow
@@ -842,17 +842,17 @@ Partial Public Class Lannerix
                                 SharedState.gg_ldGrupos.BackColor = Color.Silver
                                 SharedState.gg_ldCompo.TableLayoutPanel22.Controls.Add(SharedState.gg_ldGrupos, 0, numElemGrupo)
                             Else
-                                AddHandler SharedState.gg_ldGrupos.GetLineaResTextBox.KeyUp, AddressOf OnTextBoxKeyDown
-                                AddHandler SharedState.gg_ldGrupos.GetLineaResParamTextBox.KeyUp, AddressOf OnTextBoxKeyDown
-                                AddHandler SharedState.gg_ldGrupos.GetLineaResEspecialTextBox.KeyUp, AddressOf OnTextBoxKeyDown
+                                AddHandler SharedState.gg_ldGrupos.GetLineaResTextBox.KeyUp, AddressOf OnTextBoxKeyUp
+                                AddHandler SharedState.gg_ldGrupos.GetLineaResParamTextBox.KeyUp, AddressOf OnTextBoxKeyUp
+                                AddHandler SharedState.gg_ldGrupos.GetLineaResEspecialTextBox.KeyUp, AddressOf OnTextBoxKeyUp
 
-                                AddHandler SharedState.gg_ldGrupos.GetLineaCantidadTextBox.KeyUp, AddressOf OnTextBoxKeyDown
-                                AddHandler SharedState.gg_ldGrupos.GetLineaDtoTextBox.KeyUp, AddressOf OnTextBoxKeyDown
-                                AddHandler SharedState.gg_ldGrupos.GetLineaPrecioTextBox.KeyUp, AddressOf OnTextBoxKeyDown
-                                AddHandler SharedState.gg_ldGrupos.GetLineaImportePuntoTextBox.KeyUp, AddressOf OnTextBoxKeyDown
+                                AddHandler SharedState.gg_ldGrupos.GetLineaCantidadTextBox.KeyUp, AddressOf OnTextBoxKeyUp
+                                AddHandler SharedState.gg_ldGrupos.GetLineaDtoTextBox.KeyUp, AddressOf OnTextBoxKeyUp
+                                AddHandler SharedState.gg_ldGrupos.GetLineaPrecioTextBox.KeyUp, AddressOf OnTextBoxKeyUp
+                                AddHandler SharedState.gg_ldGrupos.GetLineaImportePuntoTextBox.KeyUp, AddressOf OnTextBoxKeyUp
 
-                                AddHandler SharedState.gg_ldGrupos.GetLineaIncrementoEspecialTextBox.KeyUp, AddressOf OnTextBoxKeyDown
-                                AddHandler SharedState.gg_ldGrupos.GetLineaIncrementoEspecialMonedaTextBox.KeyUp, AddressOf OnTextBoxKeyDown
+                                AddHandler SharedState.gg_ldGrupos.GetLineaIncrementoEspecialTextBox.KeyUp, AddressOf OnTextBoxKeyUp
+                                AddHandler SharedState.gg_ldGrupos.GetLineaIncrementoEspecialMonedaTextBox.KeyUp, AddressOf OnTextBoxKeyUp
 
                                 AddHandler SharedState.gg_ldGrupos.GetPictureBox1.Click, AddressOf HighlightSelectedRow
                                 AddHandler SharedState.gg_ldGrupos.GetLineaResTextBox.Enter, AddressOf HighlightSelectedRow
@@ -1004,7 +1004,7 @@ Partial Public Class Lannerix
                                 AddHandler SharedState.gg_ldElemGrupos.GetSpecialIncrementCurrencyBox.Enter, AddressOf HighlightSelectedRow
                                 AddHandler SharedState.gg_ldElemGrupos.GetLineDiscountBox.Enter, AddressOf HighlightSelectedRow
 
-                                AddHandler SharedState.gg_ldElemGrupos.GetLineResBox.KeyUp, AddressOf OnTextBoxKeyDown
+                                AddHandler SharedState.gg_ldElemGrupos.GetLineResBox.KeyUp, AddressOf OnTextBoxKeyUp
                                 AddHandler SharedState.gg_ldElemGrupos.GetLineResBox.Enter, AddressOf HighlightSelectedRow
                             Else
                                 AddHandler SharedState.gg_ldElemGrupos.GetLineRefBox.Enter, AddressOf HighlightSelectedRow
@@ -1019,7 +1019,7 @@ Partial Public Class Lannerix
                                 AddHandler SharedState.gg_ldElemGrupos.GetSpecialIncrementCurrencyBox.Enter, AddressOf HighlightSelectedRow
                                 AddHandler SharedState.gg_ldElemGrupos.GetLineDiscountBox.Enter, AddressOf HighlightSelectedRow
 
-                                AddHandler SharedState.gg_ldElemGrupos.GetLineResBox.KeyUp, AddressOf OnTextBoxKeyDown
+                                AddHandler SharedState.gg_ldElemGrupos.GetLineResBox.KeyUp, AddressOf OnTextBoxKeyUp
 
                                 AddHandler SharedState.gg_ldElemGrupos.GetLineResBox.Enter, AddressOf HighlightSelectedRow
                             End If
@@ -1135,15 +1135,15 @@ Partial Public Class Lannerix
                             SharedState.gg_ldElementos.TxtLineaImporte.Text = soloEnteros(importe)
                             SharedState.gg_ldElementos.TxtLineaImporteNeto.Text = soloEnteros(importe_neto)
 
-                            AddHandler SharedState.gg_ldElementos.TxtLineaRes.KeyUp, AddressOf OnTextBoxKeyDown
-                            AddHandler SharedState.gg_ldElementos.TxtLineaRef.KeyUp, AddressOf OnTextBoxKeyDown
-                            AddHandler SharedState.gg_ldElementos.TxtLineaResParam.KeyUp, AddressOf OnTextBoxKeyDown
-                            AddHandler SharedState.gg_ldElementos.TxtLineaResEspecial.KeyUp, AddressOf OnTextBoxKeyDown
+                            AddHandler SharedState.gg_ldElementos.TxtLineaRes.KeyUp, AddressOf OnTextBoxKeyUp
+                            AddHandler SharedState.gg_ldElementos.TxtLineaRef.KeyUp, AddressOf OnTextBoxKeyUp
+                            AddHandler SharedState.gg_ldElementos.TxtLineaResParam.KeyUp, AddressOf OnTextBoxKeyUp
+                            AddHandler SharedState.gg_ldElementos.TxtLineaResEspecial.KeyUp, AddressOf OnTextBoxKeyUp
 
-                            AddHandler SharedState.gg_ldElementos.TxtLineaCantidad.KeyUp, AddressOf OnTextBoxKeyDown
-                            AddHandler SharedState.gg_ldElementos.TxtLineaDto.KeyUp, AddressOf OnTextBoxKeyDown
-                            AddHandler SharedState.gg_ldElementos.TxtLineaPrecio.KeyUp, AddressOf OnTextBoxKeyDown
-                            AddHandler SharedState.gg_ldElementos.TxtLineaIncrementoEspecialMoneda.KeyUp, AddressOf OnTextBoxKeyDown
+                            AddHandler SharedState.gg_ldElementos.TxtLineaCantidad.KeyUp, AddressOf OnTextBoxKeyUp
+                            AddHandler SharedState.gg_ldElementos.TxtLineaDto.KeyUp, AddressOf OnTextBoxKeyUp
+                            AddHandler SharedState.gg_ldElementos.TxtLineaPrecio.KeyUp, AddressOf OnTextBoxKeyUp
+                            AddHandler SharedState.gg_ldElementos.TxtLineaIncrementoEspecialMoneda.KeyUp, AddressOf OnTextBoxKeyUp
                             AddHandler SharedState.gg_ldElementos.TxtLineaRes.Enter, AddressOf HighlightSelectedRow
                             AddHandler SharedState.gg_ldElementos.TxtLineaResParam.Enter, AddressOf HighlightSelectedRow
                             AddHandler SharedState.gg_ldElementos.TxtLineaResEspecial.Enter, AddressOf HighlightSelectedRow

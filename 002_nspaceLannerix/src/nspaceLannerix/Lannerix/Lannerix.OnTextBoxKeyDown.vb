@@ -22,7 +22,7 @@ Partial Public Class Lannerix
     ''' SaveLineChanges with flags that depend on which field changed. Each branch returns on its
     ''' own, so no two branches run for one key.
     ''' </summary>
-    Friend Sub OnTextBoxKeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Friend Sub OnTextBoxKeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         Try
             ' Tab and the decimal separator keys return before any recalculation, so moving focus
             ' or starting the decimal part does not save the line.
