@@ -10,9 +10,6 @@ Public Class panelTarifasCatalogos
             Return dgCatalogos
         End Get
     End Property
-    Friend Function GetCatalogGrid() As DataGridView
-        Return dgCatalogos
-    End Function
     Friend ReadOnly Property CaptionLabel() As Label
         Get
             Return Label1

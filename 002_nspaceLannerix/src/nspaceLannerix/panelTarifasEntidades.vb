@@ -8,9 +8,6 @@ Public Class panelTarifasEntidades
     Friend Function EntityGrid() As DataGridView
         Return dgEntidades
     End Function
-    Friend Function get_EntityGrid() As DataGridView
-        Return dgEntidades
-    End Function
     Friend ReadOnly Property CaptionLabel() As Label
         Get
             Return Label1

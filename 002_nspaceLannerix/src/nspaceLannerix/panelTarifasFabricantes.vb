@@ -40,9 +40,6 @@ Public Class panelTarifasFabricantes
     Friend Function ManufacturerGrid() As DataGridView
         Return dgFabricantes
     End Function
-    Friend Function get_ManufacturerGrid() As DataGridView
-        Return dgFabricantes
-    End Function
     Friend ReadOnly Property CaptionLabel() As Label
         Get
             Return Label1

@@ -26,103 +26,103 @@ Partial Public Class frmGestionCatalogos
             ' The handler is detached while the grid is rebound and reshaped, so selection syncing
             ' does not run on half-built rows. Removing it first also keeps repeated calls from
             ' subscribing it twice when the Finally adds it back.
-            RemoveHandler panel.get_EntityGrid().CurrentCellChanged, AddressOf OnEntityCurrentCellChanged
-            panel.get_EntityGrid().DataSource = CatalogDataSet.Tables("tbl_Catalogos_Entidades")
-            panel.get_EntityGrid().Font = New Font("Verdana", 8, FontStyle.Regular, GraphicsUnit.Point)
-            panel.get_EntityGrid().Columns("ID").Visible = False
-            panel.get_EntityGrid().Columns("Num. Prod. Faltantes").Visible = False
-            panel.get_EntityGrid().Columns("Cod_Entidad_ICS").Visible = False
-            panel.get_EntityGrid().Columns("Gastos Envío Fijo").Visible = False
-            panel.get_EntityGrid().Columns("Gastos Envio (%)").Visible = False
-            panel.get_EntityGrid().Columns("Tipo Tarifa").Visible = False
-            panel.get_EntityGrid().Columns("TAC_Catalogo_Entidad").Visible = False
-            panel.get_EntityGrid().Columns("PVD Manual").Visible = False
-            panel.get_EntityGrid().Columns("PVD Automático").Visible = False
-            panel.get_EntityGrid().Columns("Decomiso").Visible = False
-            panel.get_EntityGrid().Columns("PVR Catálogo").Visible = False
-            panel.get_EntityGrid().Columns("ID_Pais").Visible = False
-            panel.get_EntityGrid().Columns("Tipo IVA").Visible = False
-            panel.get_EntityGrid().Columns("Nom. Fabricante").Visible = False
-            panel.get_EntityGrid().Columns("Dto Fábrica (%)").Visible = False
-            panel.get_EntityGrid().Columns("Cod_Catalogo").Visible = False
-            panel.get_EntityGrid().Columns("PV Fábrica").Visible = True
-            panel.get_EntityGrid().Columns("Gastos Envío Fijo").Visible = True
-            panel.get_EntityGrid().Columns("Precio tarifa con IVA").Visible = True
-            panel.get_EntityGrid().Columns("Nom. Catalogos").DisplayIndex = 0
-            panel.get_EntityGrid().Columns("Nom. Fabricante").DisplayIndex = 1
-            panel.get_EntityGrid().Columns("Año").DisplayIndex = 2
-            panel.get_EntityGrid().Columns("PV Fábrica").DisplayIndex = 3
-            panel.get_EntityGrid().Columns("Mrg. Comercial CON I.V.A.").DisplayIndex = 4
-            panel.get_EntityGrid().Columns("Impr. alter. PVR catalogo (*)").DisplayIndex = 5
-            panel.get_EntityGrid().Columns("V.N.I. (*)").DisplayIndex = 6
-            panel.get_EntityGrid().Columns("Dto Extra (%) (*)").DisplayIndex = 7
-            panel.get_EntityGrid().Columns("Precio tarifa (%) (*)").DisplayIndex = 8
-            panel.get_EntityGrid().Columns("Gastos Envío Fijo").DisplayIndex = 9
-            panel.get_EntityGrid().Columns("Gastos Envío Porcentual (*)").DisplayIndex = 10
-            panel.get_EntityGrid().Columns("Tipo IVA").DisplayIndex = 11
-            panel.get_EntityGrid().Columns("Gastos Envío Porcentual (*)").DisplayIndex = 12
-            panel.get_EntityGrid().Columns("Precio tarifa con IVA").DisplayIndex = 13
-            panel.get_EntityGrid().Columns("Dto Fábrica (%)").Width = 120
-            panel.get_EntityGrid().Columns("Impr. alter. PVR catalogo (*)").Width = 175
-            panel.get_EntityGrid().Columns("V.N.I. (*)").Width = 50
-            panel.get_EntityGrid().Columns("Año").Width = 50
-            panel.get_EntityGrid().Columns("Mrg. Comercial CON I.V.A.").Width = 50
-            panel.get_EntityGrid().Columns("Precio tarifa (%) (*)").Width = 50
-            panel.get_EntityGrid().Columns("Gastos Envío Fijo").Width = 50
-            panel.get_EntityGrid().Columns("Dto Fábrica (%)").Width = 50
-            panel.get_EntityGrid().Columns("Dto Extra (%) (*)").Width = 50
-            panel.get_EntityGrid().Columns("Precio tarifa (%) (*)").Width = 50
-            panel.get_EntityGrid().Columns("Gastos Envío Fijo").Width = 50
-            panel.get_EntityGrid().Columns("V.N.I. (*)").Width = 50
-            panel.get_EntityGrid().Columns("PVR Entidad SIN I.V.A.").Width = 50
-            panel.get_EntityGrid().Columns("PVP Entidad CON I.V.A.").Width = 50
-            panel.get_EntityGrid().Columns("Nom. Catalogos").HeaderText = traducir("Nom. Catálogo")
-            panel.get_EntityGrid().Columns("Nom. Fabricante").HeaderText = traducir("Fabricante")
-            panel.get_EntityGrid().Columns("Dto Entidad (%) (*)").HeaderText = "Dto. Entidad (%)"
-            panel.get_EntityGrid().Columns("PVP Entidad").HeaderText = "PVR Ent. sin IVA"
-            panel.get_EntityGrid().Columns("Precio tarifa (%) (*)").HeaderText = "PVR Ent. con IVA"
-            panel.get_EntityGrid().Columns("PVR Entidad CON I.V.A.").HeaderText = traducir("PVR Ent. con IVA")
-            panel.get_EntityGrid().Columns("Dto Extra (%) (*)").HeaderText = traducir("Dto. Extra (%)")
-            panel.get_EntityGrid().Columns("Dto Fábrica (%)").HeaderText = traducir("Dto. Fabrica (%)")
-            panel.get_EntityGrid().Columns("V.N.I. (*)").HeaderText = traducir("Vta CON I.V.A. (%)")
-            panel.get_EntityGrid().Columns("Impr. alter. PVR catalogo (*)").HeaderText = traducir("Impr. alter. PVR cat. (*)")
-            panel.get_EntityGrid().Columns("Gastos Envío Porcentual (*)").HeaderText = traducir("Gastos Envio (%)")
-            panel.get_EntityGrid().Columns("Tipo IVA").HeaderText = traducir("I.V.A.")
-            panel.get_EntityGrid().Columns("Gastos Envío Fijo").HeaderText = traducir("Gastos Envio Fijo")
-            panel.get_EntityGrid().Columns("PVD Manual").HeaderText = traducir("P.V.D. Manual")
-            panel.get_EntityGrid().Columns("PVD Manual").ToolTipText = traducir("PVD inidicado manualmente")
-            panel.get_EntityGrid().Columns("PV Fábrica").ToolTipText = traducir("PVD inidicado manualmente")
-            panel.get_EntityGrid().Columns("Tipo Precio PVD").ToolTipText = traducir("PVD inidicado manualmente")
-            panel.get_EntityGrid().Columns("PVR Entidad CON I.V.A.").ToolTipText = traducir("Descuento aplicado según la tarifa definida, una vez aplicado, resta el descuento manual")
-            panel.get_EntityGrid().Columns("Dto Extra (%) (*)").ToolTipText = traducir("Descuento aplicado según la tarifa definida, una vez aplicado, resta el descuento manual")
-            panel.get_EntityGrid().Columns("Dto Fábrica (%)").ToolTipText = traducir("Descuento aplicado según la tarifa definida, una vez aplicado, resta el descuento manual")
-            panel.get_EntityGrid().Columns("V.N.I. (*)").ToolTipText = traducir("I.V.A. que acompaña al P.V.R. ")
-            panel.get_EntityGrid().Columns("Cod_Entidad_ICS").ReadOnly = True
-            panel.get_EntityGrid().Columns("Nom. Catalogos").ReadOnly = True
-            panel.get_EntityGrid().Columns("Nom. Catalogos").ReadOnly = True
-            panel.get_EntityGrid().Columns.Remove("Tipo Precio PVD")
-            panel.get_EntityGrid().Columns.Remove("PVR Entidad CON I.V.A.")
-            panel.get_EntityGrid().Columns.Remove("V.N.I. (*)")
-            panel.get_EntityGrid().Columns.Remove("Precio tarifa con IVA")
-            panel.get_EntityGrid().Columns.Remove("Decomiso")
+            RemoveHandler panel.EntityGrid().CurrentCellChanged, AddressOf OnEntityCurrentCellChanged
+            panel.EntityGrid().DataSource = CatalogDataSet.Tables("tbl_Catalogos_Entidades")
+            panel.EntityGrid().Font = New Font("Verdana", 8, FontStyle.Regular, GraphicsUnit.Point)
+            panel.EntityGrid().Columns("ID").Visible = False
+            panel.EntityGrid().Columns("Num. Prod. Faltantes").Visible = False
+            panel.EntityGrid().Columns("Cod_Entidad_ICS").Visible = False
+            panel.EntityGrid().Columns("Gastos Envío Fijo").Visible = False
+            panel.EntityGrid().Columns("Gastos Envio (%)").Visible = False
+            panel.EntityGrid().Columns("Tipo Tarifa").Visible = False
+            panel.EntityGrid().Columns("TAC_Catalogo_Entidad").Visible = False
+            panel.EntityGrid().Columns("PVD Manual").Visible = False
+            panel.EntityGrid().Columns("PVD Automático").Visible = False
+            panel.EntityGrid().Columns("Decomiso").Visible = False
+            panel.EntityGrid().Columns("PVR Catálogo").Visible = False
+            panel.EntityGrid().Columns("ID_Pais").Visible = False
+            panel.EntityGrid().Columns("Tipo IVA").Visible = False
+            panel.EntityGrid().Columns("Nom. Fabricante").Visible = False
+            panel.EntityGrid().Columns("Dto Fábrica (%)").Visible = False
+            panel.EntityGrid().Columns("Cod_Catalogo").Visible = False
+            panel.EntityGrid().Columns("PV Fábrica").Visible = True
+            panel.EntityGrid().Columns("Gastos Envío Fijo").Visible = True
+            panel.EntityGrid().Columns("Precio tarifa con IVA").Visible = True
+            panel.EntityGrid().Columns("Nom. Catalogos").DisplayIndex = 0
+            panel.EntityGrid().Columns("Nom. Fabricante").DisplayIndex = 1
+            panel.EntityGrid().Columns("Año").DisplayIndex = 2
+            panel.EntityGrid().Columns("PV Fábrica").DisplayIndex = 3
+            panel.EntityGrid().Columns("Mrg. Comercial CON I.V.A.").DisplayIndex = 4
+            panel.EntityGrid().Columns("Impr. alter. PVR catalogo (*)").DisplayIndex = 5
+            panel.EntityGrid().Columns("V.N.I. (*)").DisplayIndex = 6
+            panel.EntityGrid().Columns("Dto Extra (%) (*)").DisplayIndex = 7
+            panel.EntityGrid().Columns("Precio tarifa (%) (*)").DisplayIndex = 8
+            panel.EntityGrid().Columns("Gastos Envío Fijo").DisplayIndex = 9
+            panel.EntityGrid().Columns("Gastos Envío Porcentual (*)").DisplayIndex = 10
+            panel.EntityGrid().Columns("Tipo IVA").DisplayIndex = 11
+            panel.EntityGrid().Columns("Gastos Envío Porcentual (*)").DisplayIndex = 12
+            panel.EntityGrid().Columns("Precio tarifa con IVA").DisplayIndex = 13
+            panel.EntityGrid().Columns("Dto Fábrica (%)").Width = 120
+            panel.EntityGrid().Columns("Impr. alter. PVR catalogo (*)").Width = 175
+            panel.EntityGrid().Columns("V.N.I. (*)").Width = 50
+            panel.EntityGrid().Columns("Año").Width = 50
+            panel.EntityGrid().Columns("Mrg. Comercial CON I.V.A.").Width = 50
+            panel.EntityGrid().Columns("Precio tarifa (%) (*)").Width = 50
+            panel.EntityGrid().Columns("Gastos Envío Fijo").Width = 50
+            panel.EntityGrid().Columns("Dto Fábrica (%)").Width = 50
+            panel.EntityGrid().Columns("Dto Extra (%) (*)").Width = 50
+            panel.EntityGrid().Columns("Precio tarifa (%) (*)").Width = 50
+            panel.EntityGrid().Columns("Gastos Envío Fijo").Width = 50
+            panel.EntityGrid().Columns("V.N.I. (*)").Width = 50
+            panel.EntityGrid().Columns("PVR Entidad SIN I.V.A.").Width = 50
+            panel.EntityGrid().Columns("PVP Entidad CON I.V.A.").Width = 50
+            panel.EntityGrid().Columns("Nom. Catalogos").HeaderText = traducir("Nom. Catálogo")
+            panel.EntityGrid().Columns("Nom. Fabricante").HeaderText = traducir("Fabricante")
+            panel.EntityGrid().Columns("Dto Entidad (%) (*)").HeaderText = "Dto. Entidad (%)"
+            panel.EntityGrid().Columns("PVP Entidad").HeaderText = "PVR Ent. sin IVA"
+            panel.EntityGrid().Columns("Precio tarifa (%) (*)").HeaderText = "PVR Ent. con IVA"
+            panel.EntityGrid().Columns("PVR Entidad CON I.V.A.").HeaderText = traducir("PVR Ent. con IVA")
+            panel.EntityGrid().Columns("Dto Extra (%) (*)").HeaderText = traducir("Dto. Extra (%)")
+            panel.EntityGrid().Columns("Dto Fábrica (%)").HeaderText = traducir("Dto. Fabrica (%)")
+            panel.EntityGrid().Columns("V.N.I. (*)").HeaderText = traducir("Vta CON I.V.A. (%)")
+            panel.EntityGrid().Columns("Impr. alter. PVR catalogo (*)").HeaderText = traducir("Impr. alter. PVR cat. (*)")
+            panel.EntityGrid().Columns("Gastos Envío Porcentual (*)").HeaderText = traducir("Gastos Envio (%)")
+            panel.EntityGrid().Columns("Tipo IVA").HeaderText = traducir("I.V.A.")
+            panel.EntityGrid().Columns("Gastos Envío Fijo").HeaderText = traducir("Gastos Envio Fijo")
+            panel.EntityGrid().Columns("PVD Manual").HeaderText = traducir("P.V.D. Manual")
+            panel.EntityGrid().Columns("PVD Manual").ToolTipText = traducir("PVD inidicado manualmente")
+            panel.EntityGrid().Columns("PV Fábrica").ToolTipText = traducir("PVD inidicado manualmente")
+            panel.EntityGrid().Columns("Tipo Precio PVD").ToolTipText = traducir("PVD inidicado manualmente")
+            panel.EntityGrid().Columns("PVR Entidad CON I.V.A.").ToolTipText = traducir("Descuento aplicado según la tarifa definida, una vez aplicado, resta el descuento manual")
+            panel.EntityGrid().Columns("Dto Extra (%) (*)").ToolTipText = traducir("Descuento aplicado según la tarifa definida, una vez aplicado, resta el descuento manual")
+            panel.EntityGrid().Columns("Dto Fábrica (%)").ToolTipText = traducir("Descuento aplicado según la tarifa definida, una vez aplicado, resta el descuento manual")
+            panel.EntityGrid().Columns("V.N.I. (*)").ToolTipText = traducir("I.V.A. que acompaña al P.V.R. ")
+            panel.EntityGrid().Columns("Cod_Entidad_ICS").ReadOnly = True
+            panel.EntityGrid().Columns("Nom. Catalogos").ReadOnly = True
+            panel.EntityGrid().Columns("Nom. Catalogos").ReadOnly = True
+            panel.EntityGrid().Columns.Remove("Tipo Precio PVD")
+            panel.EntityGrid().Columns.Remove("PVR Entidad CON I.V.A.")
+            panel.EntityGrid().Columns.Remove("V.N.I. (*)")
+            panel.EntityGrid().Columns.Remove("Precio tarifa con IVA")
+            panel.EntityGrid().Columns.Remove("Decomiso")
             productCountColumn = CreateComboColumn("Num. Prod. Faltantes")
             productCountColumn.Items.AddRange(New Object() {"ICS", "Color", "Propio", "Manual"})
             productCountColumn.HeaderText = traducir("Num. Catálogo")
             productCountColumn.ToolTipText = traducir("Columna meramente informativa")
             productCountColumn.DisplayIndex = 22
-            panel.get_EntityGrid().Columns.Add(productCountColumn)
+            panel.EntityGrid().Columns.Add(productCountColumn)
             catalogNameColumn = CreateComboColumn("Nom. Catalogos")
             catalogNameColumn.Items.AddRange(New Object() {"Nom. Fabricante", "Dto Fábrica (%)", "PV Fábrica", "Gastos Envío Fijo"})
             catalogNameColumn.HeaderText = traducir("Gastos Envio (%)")
             catalogNameColumn.ToolTipText = traducir("Descuento aplicado según la tarifa definida, una vez aplicado, resta el descuento manual")
             catalogNameColumn.DisplayIndex = 23
-            panel.get_EntityGrid().Columns.Add(catalogNameColumn)
+            panel.EntityGrid().Columns.Add(catalogNameColumn)
             priceColumn = CreateComboColumn("Num. Prod. Faltantes")
             priceColumn.Items.AddRange(New Object() {"ICS", "Color", "Propio", "Manual"})
             priceColumn.HeaderText = traducir("Precio tarifa")
             priceColumn.ToolTipText = traducir("VIRTUAL. Recalcula el Precio Tarifa con IVA")
             priceColumn.DisplayIndex = 24
-            panel.get_EntityGrid().Columns.Add(priceColumn)
+            panel.EntityGrid().Columns.Add(priceColumn)
             vatColumn = CreateComboColumn("PVR Entidad SIN I.V.A.")
             ' A cell value that no row's "ID" matches cannot be shown by the combo, and the grid
             ' raises its DataError event for it.
@@ -132,7 +132,7 @@ Partial Public Class frmGestionCatalogos
             vatColumn.HeaderText = traducir("Tipo IVA")
             vatColumn.ToolTipText = traducir("Tipo IVA")
             vatColumn.DisplayIndex = 25
-            panel.get_EntityGrid().Columns.Add(vatColumn)
+            panel.EntityGrid().Columns.Add(vatColumn)
             tariffTypeColumn = CreateComboColumn("Tipo Tarifa")
             tariffTypeColumn.DataSource = CategoryLookupTable
             tariffTypeColumn.DisplayMember = "Nom_Tipo_Tarifa"
@@ -149,44 +149,44 @@ Partial Public Class frmGestionCatalogos
                 tariffTypeColumn.Width = 50
             End If
             tariffTypeColumn.DisplayIndex = 8
-            panel.get_EntityGrid().Columns.Add(tariffTypeColumn)
+            panel.EntityGrid().Columns.Add(tariffTypeColumn)
             ' With this mode, editing starts as soon as a cell gets focus, so a combo opens on the
             ' first click instead of the second.
-            panel.get_EntityGrid().EditMode = DataGridViewEditMode.EditOnEnter
+            panel.EntityGrid().EditMode = DataGridViewEditMode.EditOnEnter
             If ShowExtendedColumns Then
-                panel.get_EntityGrid().Columns("Mrg.").Width = 80
-                panel.get_EntityGrid().Columns("Mrg. Com.").Width = 80
-                panel.get_EntityGrid().Columns("Mrg. Rec.").Width = 80
-                panel.get_EntityGrid().Columns("Catalogo").Width = 100
-                panel.get_EntityGrid().Columns("Dto Entidad (%) (*)").HeaderText = traducir("Mrg. Dto.") & " %"
-                panel.get_EntityGrid().Columns("Mrg. PVP Imp. Entidad (*)").HeaderText = traducir("Mrg. Dto.") & " Importe"
-                panel.get_EntityGrid().Columns("Mrg. Comercial CON I.V.A.").HeaderText = traducir("Mrg. Dto.") & " (*)"
-                panel.get_EntityGrid().Columns("Mrg. Comercial Manual(*)").HeaderText = traducir("Mrg. Comercial Manual")
-                panel.get_EntityGrid().Columns("Mrg. Com.").Visible = False
-                panel.get_EntityGrid().Columns("Mrg. Rec.").Visible = False
-                panel.get_EntityGrid().Columns("Mrg. Gastos Envio (*)").Visible = False
-                panel.get_EntityGrid().Columns("Tipo IVA").Visible = False
-                panel.get_EntityGrid().Columns("Gastos Envío Fijo").Visible = False
-                panel.get_EntityGrid().Columns("Mrg. Comercial (*)").Visible = False
-                panel.get_EntityGrid().Columns("Mrg. Dto Extra (%) (*)").Visible = False
+                panel.EntityGrid().Columns("Mrg.").Width = 80
+                panel.EntityGrid().Columns("Mrg. Com.").Width = 80
+                panel.EntityGrid().Columns("Mrg. Rec.").Width = 80
+                panel.EntityGrid().Columns("Catalogo").Width = 100
+                panel.EntityGrid().Columns("Dto Entidad (%) (*)").HeaderText = traducir("Mrg. Dto.") & " %"
+                panel.EntityGrid().Columns("Mrg. PVP Imp. Entidad (*)").HeaderText = traducir("Mrg. Dto.") & " Importe"
+                panel.EntityGrid().Columns("Mrg. Comercial CON I.V.A.").HeaderText = traducir("Mrg. Dto.") & " (*)"
+                panel.EntityGrid().Columns("Mrg. Comercial Manual(*)").HeaderText = traducir("Mrg. Comercial Manual")
+                panel.EntityGrid().Columns("Mrg. Com.").Visible = False
+                panel.EntityGrid().Columns("Mrg. Rec.").Visible = False
+                panel.EntityGrid().Columns("Mrg. Gastos Envio (*)").Visible = False
+                panel.EntityGrid().Columns("Tipo IVA").Visible = False
+                panel.EntityGrid().Columns("Gastos Envío Fijo").Visible = False
+                panel.EntityGrid().Columns("Mrg. Comercial (*)").Visible = False
+                panel.EntityGrid().Columns("Mrg. Dto Extra (%) (*)").Visible = False
             End If
             ' Users with this restriction can still see the amount and margin columns but cannot
             ' edit them.
             If SharedState.gg_restriccion_modificar_importes Then
-                panel.get_EntityGrid().Columns("PVP Entidad").ReadOnly = True
-                panel.get_EntityGrid().Columns("PVP Entidad CON I.V.A.").ReadOnly = True
-                panel.get_EntityGrid().Columns("PVD Manual").ReadOnly = True
-                panel.get_EntityGrid().Columns("Mrg. PVP Imp. Entidad (*)").ReadOnly = True
-                panel.get_EntityGrid().Columns("Mrg. Comercial CON I.V.A.").ReadOnly = True
-                panel.get_EntityGrid().Columns("Mrg. Recargo Financiero (*)").ReadOnly = True
-                panel.get_EntityGrid().Columns("PV Fábrica").ReadOnly = True
-                panel.get_EntityGrid().Columns("Gastos Envío Fijo").ReadOnly = True
-                If panel.get_EntityGrid().Columns.Contains("Precio tarifa con IVA") Then panel.get_EntityGrid().Columns("Precio tarifa con IVA").ReadOnly = True
-                panel.get_EntityGrid().Columns("Gastos Envío Porcentual (*)").ReadOnly = True
-                panel.get_EntityGrid().Columns("Dto Extra (%) (*)").ReadOnly = True
-                If panel.get_EntityGrid().Columns.Contains("V.N.I. (*)") Then panel.get_EntityGrid().Columns("V.N.I. (*)").ReadOnly = True
-                panel.get_EntityGrid().Columns("Gastos Envío Fijo").ReadOnly = True
-                panel.get_EntityGrid().Columns("Precio tarifa (%) (*)").ReadOnly = True
+                panel.EntityGrid().Columns("PVP Entidad").ReadOnly = True
+                panel.EntityGrid().Columns("PVP Entidad CON I.V.A.").ReadOnly = True
+                panel.EntityGrid().Columns("PVD Manual").ReadOnly = True
+                panel.EntityGrid().Columns("Mrg. PVP Imp. Entidad (*)").ReadOnly = True
+                panel.EntityGrid().Columns("Mrg. Comercial CON I.V.A.").ReadOnly = True
+                panel.EntityGrid().Columns("Mrg. Recargo Financiero (*)").ReadOnly = True
+                panel.EntityGrid().Columns("PV Fábrica").ReadOnly = True
+                panel.EntityGrid().Columns("Gastos Envío Fijo").ReadOnly = True
+                If panel.EntityGrid().Columns.Contains("Precio tarifa con IVA") Then panel.EntityGrid().Columns("Precio tarifa con IVA").ReadOnly = True
+                panel.EntityGrid().Columns("Gastos Envío Porcentual (*)").ReadOnly = True
+                panel.EntityGrid().Columns("Dto Extra (%) (*)").ReadOnly = True
+                If panel.EntityGrid().Columns.Contains("V.N.I. (*)") Then panel.EntityGrid().Columns("V.N.I. (*)").ReadOnly = True
+                panel.EntityGrid().Columns("Gastos Envío Fijo").ReadOnly = True
+                panel.EntityGrid().Columns("Precio tarifa (%) (*)").ReadOnly = True
             End If
         Catch ex As Exception
             escribirFicheroLog("frmGestionCatalogos->" & ex.TargetSite.Name & vbTab & ex.ToString())
@@ -194,7 +194,7 @@ Partial Public Class frmGestionCatalogos
             ' This runs even when setup fails, so row syncing is restored whatever happened above.
             ' CatalogDataSet must hold "tbl_Catalogos_Entidades" here: if it does not, this block
             ' throws, and the Catch does not cover it.
-            AddHandler panel.get_EntityGrid().CurrentCellChanged, AddressOf OnEntityCurrentCellChanged
+            AddHandler panel.EntityGrid().CurrentCellChanged, AddressOf OnEntityCurrentCellChanged
             RemoveHandler CatalogDataSet.Tables("tbl_Catalogos_Entidades").ColumnChanged, AddressOf OnColumnChanged
             AddHandler CatalogDataSet.Tables("tbl_Catalogos_Entidades").ColumnChanged, AddressOf OnColumnChanged
         End Try
@@ -224,7 +224,7 @@ Partial Public Class frmGestionCatalogos
             ' This assumes the third control in the layout is the entity panel. If it is not, the
             ' cast throws. A row index past the entity grid's last row also throws, and both
             ' failures are logged.
-            Dim entityGrid As DataGridView = DirectCast(GetTableLayoutPanel1().Controls(2), panelTarifasEntidades).get_EntityGrid()
+            Dim entityGrid As DataGridView = DirectCast(GetTableLayoutPanel1().Controls(2), panelTarifasEntidades).EntityGrid()
             entityGrid.Rows(DirectCast(sender, DataGridView).CurrentRow.Index).Selected = True
         Catch ex As Exception
             escribirFicheroLog("frmGestionCatalogos->" & ex.TargetSite.Name & vbTab & ex.ToString())

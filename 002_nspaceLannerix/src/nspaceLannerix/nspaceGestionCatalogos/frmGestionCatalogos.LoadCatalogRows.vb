@@ -42,17 +42,17 @@ Partial Public Class frmGestionCatalogos
 
             If HasLoadedData() Then
                 'entonces hay que seleccionar la fila que toque.
-                CType(GetTableLayoutPanel1().Controls(0), panelTarifasFabricantes).get_ManufacturerGrid().Rows(CType(sender, DataGridView).CurrentRow.Index).Selected = True
+                CType(GetTableLayoutPanel1().Controls(0), panelTarifasFabricantes).ManufacturerGrid().Rows(CType(sender, DataGridView).CurrentRow.Index).Selected = True
             End If
 
             'seleccionar el primer catalogo ( si existe ) en el DGV_Catalogos y raisearle el CurrentChangedEvent
             If HasCatalogData() Then
                 ' Controls(0) of the layout panel must be the manufacturer panel and Controls(1)
                 ' the catalogue panel, because the casts depend on that order.
-                CType(GetTableLayoutPanel1().Controls(1), panelTarifasCatalogos).GetCatalogGrid().Rows(0).Selected = True
+                CType(GetTableLayoutPanel1().Controls(1), panelTarifasCatalogos).CatalogGrid.Rows(0).Selected = True
                 ' Setting Selected does not change the current cell, so the handler is called
                 ' directly to show the first catalogue.
-                OnCurrentCellChanged(CType(GetTableLayoutPanel1().Controls(1), panelTarifasCatalogos).GetCatalogGrid(), New EventArgs())
+                OnCurrentCellChanged(CType(GetTableLayoutPanel1().Controls(1), panelTarifasCatalogos).CatalogGrid, New EventArgs())
             End If
         Catch excp As Exception
             ' Errors here are only written to the log, and the user sees no message.
@@ -70,13 +70,13 @@ Partial Public Class frmGestionCatalogos
             ' The handlers are detached first because unchecking the other two boxes below would
             ' otherwise re-enter this method for each of them. The Finally block reattaches them
             ' even after an error.
-            RemoveHandler CType(CType(GetTableLayoutPanel1().Controls(0), panelTarifasFabricantes).get_ManufacturerGrid().Controls(constantes.Tarifa1), CheckBox).CheckedChanged, AddressOf OnTariffCheckedChanged
-            RemoveHandler CType(CType(GetTableLayoutPanel1().Controls(0), panelTarifasFabricantes).get_ManufacturerGrid().Controls(constantes.Tarifa2), CheckBox).CheckedChanged, AddressOf OnTariffCheckedChanged
-            RemoveHandler CType(CType(GetTableLayoutPanel1().Controls(0), panelTarifasFabricantes).get_ManufacturerGrid().Controls(constantes.Tarifa3), CheckBox).CheckedChanged, AddressOf OnTariffCheckedChanged
+            RemoveHandler CType(CType(GetTableLayoutPanel1().Controls(0), panelTarifasFabricantes).ManufacturerGrid().Controls(constantes.Tarifa1), CheckBox).CheckedChanged, AddressOf OnTariffCheckedChanged
+            RemoveHandler CType(CType(GetTableLayoutPanel1().Controls(0), panelTarifasFabricantes).ManufacturerGrid().Controls(constantes.Tarifa2), CheckBox).CheckedChanged, AddressOf OnTariffCheckedChanged
+            RemoveHandler CType(CType(GetTableLayoutPanel1().Controls(0), panelTarifasFabricantes).ManufacturerGrid().Controls(constantes.Tarifa3), CheckBox).CheckedChanged, AddressOf OnTariffCheckedChanged
             Select Case (CType(sender, CheckBox).Name)
                 Case constantes.Tarifa1
-                    CType(CType(GetTableLayoutPanel1().Controls(0), panelTarifasFabricantes).get_ManufacturerGrid().Controls(constantes.Tarifa2), CheckBox).Checked = False
-                    CType(CType(GetTableLayoutPanel1().Controls(0), panelTarifasFabricantes).get_ManufacturerGrid().Controls(constantes.Tarifa3), CheckBox).Checked = False
+                    CType(CType(GetTableLayoutPanel1().Controls(0), panelTarifasFabricantes).ManufacturerGrid().Controls(constantes.Tarifa2), CheckBox).Checked = False
+                    CType(CType(GetTableLayoutPanel1().Controls(0), panelTarifasFabricantes).ManufacturerGrid().Controls(constantes.Tarifa3), CheckBox).Checked = False
 
                     ' The PREFERENCIAS record is deleted before the new one is inserted, so the
                     ' new choice replaces the previous one rather than adding to it.
@@ -85,16 +85,16 @@ Partial Public Class frmGestionCatalogos
                     gg_tarifa = 1
 
                 Case constantes.Tarifa2
-                    CType(CType(GetTableLayoutPanel1().Controls(0), panelTarifasFabricantes).get_ManufacturerGrid().Controls(constantes.Tarifa1), CheckBox).Checked = False
-                    CType(CType(GetTableLayoutPanel1().Controls(0), panelTarifasFabricantes).get_ManufacturerGrid().Controls(constantes.Tarifa3), CheckBox).Checked = False
+                    CType(CType(GetTableLayoutPanel1().Controls(0), panelTarifasFabricantes).ManufacturerGrid().Controls(constantes.Tarifa1), CheckBox).Checked = False
+                    CType(CType(GetTableLayoutPanel1().Controls(0), panelTarifasFabricantes).ManufacturerGrid().Controls(constantes.Tarifa3), CheckBox).Checked = False
                     'borro los datos de la tabla de preferencias
                     DL_General.borrarRegistroTablaPreferencias(constantes.PREFERENCIAS)
                     DL_General.insertarRegistroTablaPreferencias(constantes.PREFERENCIAS, constantes.PREFERENCIAS_TARIFA2)
                     gg_tarifa = 2
 
                 Case constantes.Tarifa3
-                    CType(CType(GetTableLayoutPanel1().Controls(0), panelTarifasFabricantes).get_ManufacturerGrid().Controls(constantes.Tarifa1), CheckBox).Checked = False
-                    CType(CType(GetTableLayoutPanel1().Controls(0), panelTarifasFabricantes).get_ManufacturerGrid().Controls(constantes.Tarifa2), CheckBox).Checked = False
+                    CType(CType(GetTableLayoutPanel1().Controls(0), panelTarifasFabricantes).ManufacturerGrid().Controls(constantes.Tarifa1), CheckBox).Checked = False
+                    CType(CType(GetTableLayoutPanel1().Controls(0), panelTarifasFabricantes).ManufacturerGrid().Controls(constantes.Tarifa2), CheckBox).Checked = False
                     'borro los datos de la tabla de preferencias
                     DL_General.borrarRegistroTablaPreferencias(constantes.PREFERENCIAS)
                     DL_General.insertarRegistroTablaPreferencias(constantes.PREFERENCIAS, constantes.PREFERENCIAS_TARIFA3)
@@ -109,9 +109,9 @@ Partial Public Class frmGestionCatalogos
         Catch excp As Exception
             MessageBox.Show(excp.ToString, constantes.ERROR, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            AddHandler CType(CType(GetTableLayoutPanel1().Controls(0), panelTarifasFabricantes).get_ManufacturerGrid().Controls(constantes.Tarifa1), CheckBox).CheckedChanged, AddressOf OnTariffCheckedChanged
-            AddHandler CType(CType(GetTableLayoutPanel1().Controls(0), panelTarifasFabricantes).get_ManufacturerGrid().Controls(constantes.Tarifa2), CheckBox).CheckedChanged, AddressOf OnTariffCheckedChanged
-            AddHandler CType(CType(GetTableLayoutPanel1().Controls(0), panelTarifasFabricantes).get_ManufacturerGrid().Controls(constantes.Tarifa3), CheckBox).CheckedChanged, AddressOf OnTariffCheckedChanged
+            AddHandler CType(CType(GetTableLayoutPanel1().Controls(0), panelTarifasFabricantes).ManufacturerGrid().Controls(constantes.Tarifa1), CheckBox).CheckedChanged, AddressOf OnTariffCheckedChanged
+            AddHandler CType(CType(GetTableLayoutPanel1().Controls(0), panelTarifasFabricantes).ManufacturerGrid().Controls(constantes.Tarifa2), CheckBox).CheckedChanged, AddressOf OnTariffCheckedChanged
+            AddHandler CType(CType(GetTableLayoutPanel1().Controls(0), panelTarifasFabricantes).ManufacturerGrid().Controls(constantes.Tarifa3), CheckBox).CheckedChanged, AddressOf OnTariffCheckedChanged
         End Try
     End Sub
 
@@ -143,7 +143,7 @@ Partial Public Class frmGestionCatalogos
                 Exit Sub
             End If
             'desconecto el evento de cambio de celda para que  no lance en cada linea el currentcellchangedevent
-            RemoveHandler objDGVCat.GetCatalogGrid().CurrentCellChanged, AddressOf OnCurrentCellChanged
+            RemoveHandler objDGVCat.CatalogGrid.CurrentCellChanged, AddressOf OnCurrentCellChanged
 
             Dim files As FileInfo() = carpetaCatalogos.GetFiles(constantes.ACATALOGO & constantes.ARTICULOS & constantes.FILE_XLS_EXT)
             Dim nombrecatalogo As String
@@ -283,7 +283,7 @@ Partial Public Class frmGestionCatalogos
             DL_General.escribirFicheroLog(constantes.NOMBRESUBRUTINA & excp.TargetSite.Name & constantes.ERROR_SEPARADOR_DOS_PUNTOS & excp.ToString)
         Finally
             ' The handler is reattached on every exit path, including errors.
-            AddHandler objDGVCat.GetCatalogGrid().CurrentCellChanged, AddressOf OnCurrentCellChanged
+            AddHandler objDGVCat.CatalogGrid.CurrentCellChanged, AddressOf OnCurrentCellChanged
         End Try
     End Sub
 

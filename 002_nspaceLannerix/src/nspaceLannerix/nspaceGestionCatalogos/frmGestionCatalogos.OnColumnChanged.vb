@@ -327,7 +327,7 @@ Partial Public Class frmGestionCatalogos
                     If hay_Cambios Then
                         Dim DgvCatalogo As System.Windows.Forms.DataGridView
                         Dim valorActual As Object
-                        DgvCatalogo = CType(GetTableLayoutPanel1().Controls(1), panelTarifasCatalogos).GetCatalogGrid()
+                        DgvCatalogo = CType(GetTableLayoutPanel1().Controls(1), panelTarifasCatalogos).CatalogGrid
                         valorActual = DgvCatalogo.Item(e.Column.ColumnName, DgvCatalogo.CurrentRow.Index).Value
 
 
