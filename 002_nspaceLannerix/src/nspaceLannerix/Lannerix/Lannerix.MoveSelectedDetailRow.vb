@@ -19,7 +19,7 @@ Partial Public Class Lannerix
             ' The dispatch compares runtime type names as strings, and there is no Case Else. A
             ' row of any other type, or a renamed control class, moves nothing, but the button
             ' update and the reload in Finally still run.
-            Select Case DirectCast(Me.LayoutGrid.Controls(g_indice_fila_marcada), Object).GetType.Name
+            Select Case Me.LayoutGrid.Controls(g_indice_fila_marcada).GetType.Name
                 Case "LineaDetalleElementos"
                     Dim numero_hijos As Integer = 0
                     Dim existe_hijo As Boolean = False
@@ -45,7 +45,7 @@ Partial Public Class Lannerix
                     ' the grid swap has already happened, and the Catch only logs.
                     Dim miComando As OleDbCommand = gg_cnLanneRix.CreateCommand
 
-                    Select Case DirectCast(LayoutGrid.Controls(g_indice_fila_marcada + 1), Object).GetType.Name
+                    Select Case LayoutGrid.Controls(g_indice_fila_marcada + 1).GetType.Name
                         Case "LineaDetalleElementos"
                             Dim linea_hijo As LineaDetalleElementos = CType(Me.LayoutGrid.Controls.Item(g_indice_fila_marcada + 1), LineaDetalleElementos)
 
@@ -168,7 +168,7 @@ Partial Public Class Lannerix
 
                     Dim miComando As OleDbCommand = gg_cnLanneRix.CreateCommand
 
-                    Select Case DirectCast(LayoutGrid.Controls(g_indice_fila_marcada + 1), Object).GetType.Name
+                    Select Case LayoutGrid.Controls(g_indice_fila_marcada + 1).GetType.Name
                         Case "LineaDetalleElementos"
 
                             Dim linea_hijo As LineaDetalleElementos = CType(Me.LayoutGrid.Controls.Item(g_indice_fila_marcada + 1), LineaDetalleElementos)
@@ -311,7 +311,7 @@ Partial Public Class Lannerix
 
                     Dim miComando As OleDbCommand = gg_cnLanneRix.CreateCommand
 
-                    Select Case DirectCast(LayoutGrid.Controls(g_indice_fila_marcada + 1), Object).GetType.Name
+                    Select Case LayoutGrid.Controls(g_indice_fila_marcada + 1).GetType.Name
                         Case "LineaDetalleElementos"
                             Dim linea_hijo As LineaDetalleElementos = CType(Me.LayoutGrid.Controls.Item(g_indice_fila_marcada + 1), LineaDetalleElementos)
 
