@@ -225,8 +225,7 @@ Partial Public Class DL_General
 
         Catch ex As Exception
             ' Any failure returns the untranslated description rather than throwing.
-            Dim resultado As String = p_des
-            Return resultado
+            Return p_des
         End Try
     End Function
 

@@ -237,7 +237,6 @@ Partial Public Class DL_General
     ''' dimensions, parent link and style.
     ''' </summary>
     Public Shared Function numeroFilasLineasDetalle(ByVal id_presupuesto As Integer, ByVal catalogo As String, ByVal refDBF As String, ByVal res As String, ByVal alto As String, ByVal largo As String, ByVal fondo As String, ByVal id_padre As Integer, ByVal style As String) As Integer
-        Dim resultado As Integer = 0
         Try
             CurrentCommand = gg_cnLanneRix.CreateCommand()
 
@@ -257,8 +256,7 @@ Partial Public Class DL_General
             CurrentCommand.CommandText = "SELECT count(*) FROM presupuestosdeta WHERE catalogo=@catalogo AND refdbf=@refdbf AND res=@res AND alto=@alto AND ancho=@ancho AND fondo=@fondo AND id_vinculo_padre=@vinculo AND id_forma=@forma AND id_cabecera=@id_presupuesto"
             If gg_cnLanneRix.State = ConnectionState.Closed Then gg_cnLanneRix.Open()
             ' On error the exception is logged and passed on to the caller.
-            resultado = CInt(CurrentCommand.ExecuteScalar())
-            Return resultado
+            Return CInt(CurrentCommand.ExecuteScalar())
         Catch ex As Exception
             escribirFicheroLog("getnumeroFilasLineasDetalle:" & ex.TargetSite.Name & "> " & ex.ToString)
             Throw

@@ -306,7 +306,7 @@ Partial Public Class DL_General
                     ' Percentages are summed and applied once: width 10% and height 5% on a price
                     ' of 100 add 15, and p_importeEspecial then holds 15 in currency.
                     If (p_especialAncho Or p_especialAlto Or p_especialFondo) AndAlso totalEspecial <> 0 Then
-                        importe_especial = CType(p_precio, Double) * CType(totalEspecial, Decimal) / 100
+                        importe_especial = p_precio * totalEspecial / 100
                         p_precio = p_precio + importe_especial
                         p_importeEspecial = importe_especial
                         p_importeNeto = p_importeNeto + p_importeNeto * totalEspecial / 100

@@ -394,8 +394,7 @@ Partial Public Class DL_General
             If gg_cnLanneRix.State = ConnectionState.Closed Then gg_cnLanneRix.Open()
             gg_cm = gg_cnLanneRix.CreateCommand
             gg_cm.CommandText = CStr(1046) & p_nombre & CStr(1047)
-            Dim valor As Object = gg_cm.ExecuteScalar
-            Return valor
+            Return gg_cm.ExecuteScalar
 
         Catch ex As Exception
 
