@@ -5,7 +5,7 @@ Imports App.Text
 Namespace DataLayer
 Partial Public Class DL_ComprobarBBDD_pre
 
-    Private Shared Sub EnsureDatabaseSchema2(ByVal cn As OleDb.OleDbConnection)
+    Private Shared Sub MigrateSegmentTables(ByVal cn As OleDb.OleDbConnection)
 
         Dim ds As DataSet = Nothing
 

@@ -190,7 +190,7 @@ Namespace DataLayer
         ''' <summary>
         ''' Creates AcumuladoOrdenPago when it does not exist. An existing table is left unchanged.
         ''' </summary>
-        Private Shared Sub EnsureTableExists2(ByVal cn As OleDbConnection)
+        Private Shared Sub EnsureAcumuladoOrdenPago(ByVal cn As OleDbConnection)
 
             Dim sSQL As String = ""
 
