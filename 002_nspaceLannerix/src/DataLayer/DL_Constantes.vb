@@ -81,7 +81,6 @@ Partial Public Class DL_General
     Public Const SELECT_DBF As String = "SELECT * FROM "
     Public Const SELECT_0 As String = ""
     Public Const xLUGNA As String = "XLUGNA"
-    Public Const Cleng As String = xLUGNA
     Public Const LUGNA As String = "LUGNA"
 #End Region
 

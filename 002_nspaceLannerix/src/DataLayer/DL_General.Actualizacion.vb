@@ -132,7 +132,7 @@ Partial Public Class DL_General
             For Each dr As DataRow In ds.Tables(0).Rows
                 ' The row edits below are accepted at once, so every row comes back Unchanged and
                 ' an adapter Update would see nothing to write.
-                If CType(dr(Cleng), String).Trim.Substring((CType(dr(xLUGNA), String).Length - 1), 1) <> Barra Then
+                If CType(dr(xLUGNA), String).Trim.Substring((CType(dr(xLUGNA), String).Length - 1), 1) <> Barra Then
                     dr(xLUGNA) = CType(dr(xLUGNA), String).Trim & Barra
                 End If
                 dr.BeginEdit()
