@@ -13,7 +13,7 @@ CREATE TABLE IF NOT EXISTS Categorias (cod_cat INTEGER PRIMARY KEY, categoria TE
 CREATE TABLE IF NOT EXISTS Estados (id_cmp INTEGER PRIMARY KEY, est TEXT);
 -- The clients' shipping method (frmAgregarFenvio's check before a delete).
 CREATE TABLE IF NOT EXISTS Cliente (id INTEGER PRIMARY KEY, EnvioCom INTEGER);
--- Client export (frmAgregarCliente.10).
+-- Client export (frmAgregarCliente.ExportToExcel).
 CREATE TABLE IF NOT EXISTS CliPresClientes (cli_cod TEXT, cli_dna TEXT, cli_dir TEXT, cli_telf TEXT, cli_cpo TEXT, cli_nif TEXT,
   cli_poblacion TEXT, cli_provincia INTEGER, cli_pais INTEGER, cli_falta DATETIME, cli_fbaja DATETIME);
 CREATE TABLE IF NOT EXISTS CliPresFincas (cli_cod TEXT, cli_dna TEXT);
