@@ -15,7 +15,7 @@ Namespace DataLayer
                 Dim nomTabla = "FormaPagoGastos"
                 If Not (DL_UtilBBDD.comprobarTablasBBDD(cn, nomTabla)) Then
 
-                    crearFicheroBBDDActualizada(My.Resources.act_BBDD_f_tabla.ToString)
+                    crearFicheroBBDDActualizada(My.Resources.act_BBDD_f_tabla)
                     sSQL = My.Resources.act_BBDD_s_tabla & " " & nomTabla & My.Resources.act_BBDD_f_camposTabla
                     AppGlobals.SharedState.CurrentCommand = cn.CreateCommand()
                     AppGlobals.SharedState.CurrentCommand.CommandText = sSQL
@@ -68,7 +68,7 @@ Namespace DataLayer
                 Dim nomTabla = "ApuntesOrdenPago"
                 If Not (DL_UtilBBDD.comprobarTablasBBDD(cn, nomTabla)) Then
 
-                    crearFicheroBBDDActualizada(My.Resources.act_BBDD_a_tabla.ToString)
+                    crearFicheroBBDDActualizada(My.Resources.act_BBDD_a_tabla)
                     sSQL = My.Resources.act_BBDD_s_tabla & " " & nomTabla &
                         " (ejercicio number" &
                         ", orden number" &
@@ -199,7 +199,7 @@ Namespace DataLayer
                 Dim nomTabla = "AcumuladoOrdenPago"
                 If Not (DL_UtilBBDD.comprobarTablasBBDD(cn, nomTabla)) Then
 
-                    crearFicheroBBDDActualizada(My.Resources.act_BBDD_s_tabla.ToString)
+                    crearFicheroBBDDActualizada(My.Resources.act_BBDD_s_tabla)
                     sSQL = My.Resources.act_BBDD_s_tabla & " " & nomTabla & " (ejercicio number, " &
                     "idOrdenPago number," &
                     "mes number," &
