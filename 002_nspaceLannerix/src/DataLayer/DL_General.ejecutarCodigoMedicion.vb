@@ -330,7 +330,7 @@ Partial Public Class DL_General
         Try
             If p_para.Trim.Length > 0 And p_para.IndexOf(";") <> -1 And p_para <> "PUNTOS" Then
                 ' Carriage returns act as separators, like ";".
-                Dim rep_parametros As String = p_para.Replace(Chr(13), ";")
+                Dim rep_parametros As String = p_para.Replace(vbCr, ";")
 
                 'Obtener los parámetros. Dentro de parámetros los delimitaré por coma.
                 filas = rep_parametros.Split(";")
