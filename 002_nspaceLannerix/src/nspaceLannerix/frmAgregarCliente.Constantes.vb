@@ -1,8 +1,8 @@
 Namespace nspaceLannerix
 ''' <summary>
 ''' Names frmAgregarCliente's files use and no file declares: the preference table's queries and
-''' the log texts of frmAgregarCliente.5, and the column names and look-ups of the client loader in
-''' FrmAgregarCliente.9 (another version's; its numbered texts are hidden and stay empty).
+''' the log texts of frmAgregarCliente.OnFormLoad, and the column names and look-ups of the client loader in
+''' frmAgregarCliente.LoadClientDetails (another version's; its numbered texts are hidden and stay empty).
 ''' </summary>
 Partial Public Class frmAgregarCliente
     Private Const strNombreTabla As String = "Clientes"

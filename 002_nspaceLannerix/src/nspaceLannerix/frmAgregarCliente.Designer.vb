@@ -1194,7 +1194,7 @@ Partial Public Class frmAgregarCliente
 
     End Sub
 
-    ' Controls this designer creates that frmagregarcliente.vb (the other version) does not declare.
+    ' Controls this designer creates that frmAgregarCliente.vb (the other version) does not declare.
     Friend WithEvents CityLabel, ClientNameLabel, FaxLabel, HintLabel, IdLabel, NameLabel2, NotesLabel2, PhoneLabel2, PostalLabel, ReferenceLabel, RegionLabel, RemarksLabel, StatusLabel, StatusLabel2, TaxLabel, TitleLabel, ZipLabel As System.Windows.Forms.Label
     Friend WithEvents CancelButton2, ClearButton, ClearButton2, CloseButton, PrintButton, SaveButton, SaveButton2 As System.Windows.Forms.Button
     Friend Shadows WithEvents CancelButton, HelpButton As System.Windows.Forms.Button
