@@ -17,11 +17,11 @@ Partial Public Class frmAgregarCliente
     Private Const _104 As String = ""
 
     ''' <summary>Prefixes of the preference names, one a control type.</summary>
-    Private Class Name_control
+    Private Class PrefijoControl
         Public Const CheckBox As String = "chk"
     End Class
 
-    Private Class c
+    Private Class CamposCliente
         Public Const entidadClientes As String = "Clientes", vcliente As String = "vcliente", gg_codigo_cliente As String = "cod_cli"
         Public Const id_cliente As String = "id_cliente", CodigoCliente As String = "CodigoCliente", Cliente As String = "Cliente"
         Public Const aliascliente As String = "aliascliente", Fecha As String = "Fecha", Empresa As String = "Empresa", Opcion As String = "Opcion"

@@ -42,7 +42,7 @@ Partial Public Class frmAgregarCliente
 
             ' A non-empty result means the record is held elsewhere. The panel is then disabled
             ' and the returned text is shown uppercased after "El usuario".
-            mensajeRegistroBloqueo = DataLayer.DL_General.registroBloqueado(gg_id_cliente, c.entidadClientes)
+            mensajeRegistroBloqueo = DataLayer.DL_General.registroBloqueado(gg_id_cliente, CamposCliente.entidadClientes)
             If mensajeRegistroBloqueo.Trim.Length > 0 Then
                 Me.ControlsPanel.Enabled = False
                 Me.LockUserLabel.Text = "El usuario " + mensajeRegistroBloqueo.ToUpper
@@ -50,35 +50,35 @@ Partial Public Class frmAgregarCliente
 
             i = Me.ClientList.SelectedItems(0).Index
 
-            gg_ad = New System.Data.OleDb.OleDbDataAdapter("select " + nombreTabla + ".*," + c.vcliente + ".campo7 " + _
+            gg_ad = New System.Data.OleDb.OleDbDataAdapter("select " + nombreTabla + ".*," + CamposCliente.vcliente + ".campo7 " + _
                     "from " + nombreTabla + " " + _
-                    "inner join " + c.vcliente + " " + _
-                    "on " + nombreTabla + "." + c.gg_codigo_cliente + "=" + c.vcliente + ".CodigoCliente " + n, gg_cnLanneRix)
-            gg_ad.Fill(ds, c.vcliente)
+                    "inner join " + CamposCliente.vcliente + " " + _
+                    "on " + nombreTabla + "." + CamposCliente.gg_codigo_cliente + "=" + CamposCliente.vcliente + ".CodigoCliente " + n, gg_cnLanneRix)
+            gg_ad.Fill(ds, CamposCliente.vcliente)
 
-            If ds.Tables(c.vcliente).Rows.Count > 0 Then
+            If ds.Tables(CamposCliente.vcliente).Rows.Count > 0 Then
                 ' The fields are filled only when exactly one row matches the id. With no match a
                 ' message is shown and rows are added to the list. With more than one match
                 ' nothing is filled.
-                vClientesRows = ds.Tables(c.vcliente).Select(c.id_cliente + "= " + CStr(gg_id_cliente))
+                vClientesRows = ds.Tables(CamposCliente.vcliente).Select(CamposCliente.id_cliente + "= " + CStr(gg_id_cliente))
                 If vClientesRows.Length = 0 Then
                     Msg(t._108, m._025, botones.OKOnly, iconos.Exclamacion, tipoMsg.msgGeneral, "", 0, True)
-                    For Each vClientesRow In ds.Tables(c.vcliente).Rows
+                    For Each vClientesRow In ds.Tables(CamposCliente.vcliente).Rows
                         lvi = New ListViewItem()
-                        lvi.Text = vClientesRow(c.CodigoCliente)
-                        lvi.SubItems.Add(vClientesRow(c.Cliente))
-                        lvi.SubItems.Add(vClientesRow(c.aliascliente))
+                        lvi.Text = vClientesRow(CamposCliente.CodigoCliente)
+                        lvi.SubItems.Add(vClientesRow(CamposCliente.Cliente))
+                        lvi.SubItems.Add(vClientesRow(CamposCliente.aliascliente))
                         Me.ClientList.Items.Add(lvi)
                     Next
                 ElseIf vClientesRows.Length = 1 Then
                     ' Missing columns in the row throw here, and the exception goes to the log
                     ' through the Catch.
-                    Me.CodeTextBox.Text = vClientesRows(0)(c.Fecha).ToString
-                    Me.SearchInput.Text = vClientesRows(0)(c.Cliente).ToString
-                    Me.CommentInput.Text = vClientesRows(0)(c.CodigoCliente).ToString
-                    Me.EmailTextBox.Text = vClientesRows(0)(c.Empresa).ToString
-                    Me.PhoneTextBox.Text = vClientesRows(0)(c.Opcion).ToString
-                    Me.NotesInput.Text = vClientesRows(0)(c.Contacto).ToString
+                    Me.CodeTextBox.Text = vClientesRows(0)(CamposCliente.Fecha).ToString
+                    Me.SearchInput.Text = vClientesRows(0)(CamposCliente.Cliente).ToString
+                    Me.CommentInput.Text = vClientesRows(0)(CamposCliente.CodigoCliente).ToString
+                    Me.EmailTextBox.Text = vClientesRows(0)(CamposCliente.Empresa).ToString
+                    Me.PhoneTextBox.Text = vClientesRows(0)(CamposCliente.Opcion).ToString
+                    Me.NotesInput.Text = vClientesRows(0)(CamposCliente.Contacto).ToString
                     Me.AddressTextBox.Text = vClientesRows(0)("campo7").ToString
                     Me.RemarksTextBox.Text = vClientesRows(0)("").ToString
                     Me.CodeInput.Text = vClientesRows(0)("").ToString
@@ -98,10 +98,10 @@ Partial Public Class frmAgregarCliente
                     AddHandler Me.CityCombo.SelectedIndexChanged, AddressOf Me.RefreshDependentComboBoxes
 
                     ' Invoicing period: a stored type of "Dia" only rebuilds the dependants. Any
-                    ' other type takes the stored values. A null falls back to c.vpMes.
-                    If Not IsNothing(vClientesRows(0)(c.PeriodoFactura)) Then
+                    ' other type takes the stored values. A null falls back to CamposCliente.vpMes.
+                    If Not IsNothing(vClientesRows(0)(CamposCliente.PeriodoFactura)) Then
                         If Not IsDBNull(vClientesRows(0)("")) Then
-                            If vClientesRows(0)(c.TipoPeriodoFactura).ToString = "Dia" Then
+                            If vClientesRows(0)(CamposCliente.TipoPeriodoFactura).ToString = "Dia" Then
                                 ' The refresh is called directly so the dependent combo is rebuilt
                                 ' even when StateCombo's selection did not change and no
                                 ' SelectedIndexChanged fired. CountryCombo is set only after this
@@ -119,28 +119,28 @@ Partial Public Class frmAgregarCliente
                                         Me.CountryCombo.SelectedValue = u._005
                                     End If
                                 Else
-                                    Me.CountryCombo.SelectedValue = c.vpDia
+                                    Me.CountryCombo.SelectedValue = CamposCliente.vpDia
                                 End If
                             End If
                         Else
-                            Me.StateCombo.SelectedValue = c.vpMes
+                            Me.StateCombo.SelectedValue = CamposCliente.vpMes
                             ' The value is set first and the refresh is then called explicitly,
                             ' because assigning the same value again raises no event.
                             RefreshDependentComboBoxes(Me.StateCombo, New System.EventArgs)
                             Me.CountryCombo.SelectedValue = u._004
                         End If
                     Else
-                        Me.StateCombo.SelectedValue = c.vpAño
+                        Me.StateCombo.SelectedValue = CamposCliente.vpAño
                         RefreshDependentComboBoxes(Me.StateCombo, New System.EventArgs)
                         Me.CountryCombo.SelectedValue = u._005
                     End If
 
                     ' Recurring period: a stored type of "Dia" only rebuilds the dependants. Any
                     ' other type takes the stored period and start day. A null type falls back to
-                    ' c.vpDia.
-                    If Not IsNothing(vClientesRows(0)(c.PeriodoPeriodico)) Then
-                        If Not IsDBNull(vClientesRows(0)(c.TipoPeriodoPeriodico)) Then
-                            If vClientesRows(0)(c.TipoPeriodoPeriodico).ToString = "Dia" Then
+                    ' CamposCliente.vpDia.
+                    If Not IsNothing(vClientesRows(0)(CamposCliente.PeriodoPeriodico)) Then
+                        If Not IsDBNull(vClientesRows(0)(CamposCliente.TipoPeriodoPeriodico)) Then
+                            If vClientesRows(0)(CamposCliente.TipoPeriodoPeriodico).ToString = "Dia" Then
                                 ' Same order as the invoicing period: refresh CityCombo's
                                 ' dependants first, then set SalesRepCombo so its value is applied
                                 ' last.
@@ -159,7 +159,7 @@ Partial Public Class frmAgregarCliente
                                 End If
                             End If
                         Else
-                            Me.CityCombo.SelectedValue = c.vpDia
+                            Me.CityCombo.SelectedValue = CamposCliente.vpDia
                             RefreshDependentComboBoxes(Me.CityCombo, New System.EventArgs)
                             Me.SalesRepCombo.SelectedValue = u._005
                         End If
@@ -177,7 +177,7 @@ Partial Public Class frmAgregarCliente
                             Me.TypeCombo.SelectedValue = u._004
                         End If
                     Else
-                        Me.TypeCombo.SelectedValue = c.vpAño
+                        Me.TypeCombo.SelectedValue = CamposCliente.vpAño
                     End If
 
                     If Not IsNothing(vClientesRows(0)("diainiciocliente")) Then

@@ -94,7 +94,7 @@ Partial Public Class frmAgregarCliente
             If valor > 0 Then
                 For Each ctr As Control In OptionsGroup.Controls
                     If TypeOf ctr Is CheckBox Then
-                        valor_registro = getRegistroTablaPreferencias(Name_control.CheckBox & ctr.Name)
+                        valor_registro = getRegistroTablaPreferencias(PrefijoControl.CheckBox & ctr.Name)
                         ' A missing or null value leaves that checkbox unchanged.
                         If IsNothing(valor_registro) = False Then
                             If valor_registro Is DBNull.Value = False Then
@@ -121,7 +121,7 @@ Partial Public Class frmAgregarCliente
             CurrentCommand.ExecuteNonQuery()
 
             For Each ctr As Control In OptionsGroup.Controls
-                If TypeOf ctr Is CheckBox Then insertarRegistroTablaPreferencias(Name_control.CheckBox & ctr.Name, CStr(DirectCast(ctr, CheckBox).Checked))
+                If TypeOf ctr Is CheckBox Then insertarRegistroTablaPreferencias(PrefijoControl.CheckBox & ctr.Name, CStr(DirectCast(ctr, CheckBox).Checked))
             Next
 
         Catch ex As Exception
