@@ -413,45 +413,45 @@ Partial Public Class frmAgregarCliente
             escribirFicheroLog("" + exc.TargetSite.Name + t._109 + exc.ToString)
         End Try
     End Sub
-    Private Sub OnFieldOneChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnSearchCodeChanged(ByVal sender As Object, ByVal e As EventArgs)
         ' Each filter handler stores the text of its own field, resets FilterMode and reloads the
         ' list. The other stored filters keep their last values.
         Me._firstFilter = Me.SearchCodeTextBox.Text
         Me.FilterMode = ""
         Me.LoadCustomers(True, "")
     End Sub
-    Private Sub OnFieldTwoChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnSearchNameChanged(ByVal sender As Object, ByVal e As EventArgs)
         Me._secondFilter = Me.SearchNameTextBox.Text
         Me.FilterMode = ""
         Me.LoadCustomers(True, "")
     End Sub
-    Private Sub OnFieldThreeChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnSearchPhoneChanged(ByVal sender As Object, ByVal e As EventArgs)
         Me._thirdFilter = Me.SearchPhoneTextBox.Text
         Me.FilterMode = ""
         Me.LoadCustomers(True, "")
     End Sub
-    Private Sub OnFieldFourChanged(ByVal sender As Object, ByVal e As EventArgs)
-        Me._savedText4 = Me.SearchPostalCodeTextBox.Text
+    Private Sub OnSearchPostalCodeChanged(ByVal sender As Object, ByVal e As EventArgs)
+        Me._savedPostalCodeText = Me.SearchPostalCodeTextBox.Text
         Me.FilterMode = ""
         Me.LoadCustomers(True, "")
     End Sub
-    Private Sub OnFieldFiveChanged(ByVal sender As Object, ByVal e As EventArgs)
-        Me._savedText5 = Me.StartDatePicker.Text
+    Private Sub OnStartDateChanged(ByVal sender As Object, ByVal e As EventArgs)
+        Me._savedStartDateText = Me.StartDatePicker.Text
         Me.FilterMode = ""
         Me.LoadCustomers(True, "")
     End Sub
-    Private Sub OnFieldSixChanged(ByVal sender As Object, ByVal e As EventArgs)
-        Me._savedText6 = Me.ExpiryDatePicker.Text
+    Private Sub OnExpiryDateChanged(ByVal sender As Object, ByVal e As EventArgs)
+        Me._savedExpiryDateText = Me.ExpiryDatePicker.Text
         Me.FilterMode = ""
         Me.LoadCustomers(True, "")
     End Sub
-    Private Sub OnFieldSevenChanged(ByVal sender As Object, ByVal e As EventArgs)
-        Me._savedText7 = Me.EndDatePicker.Text
+    Private Sub OnEndDateChanged(ByVal sender As Object, ByVal e As EventArgs)
+        Me._savedEndDateText = Me.EndDatePicker.Text
         Me.FilterMode = ""
         Me.LoadCustomers(True, "")
     End Sub
-    Private Sub OnFieldEightChanged(ByVal sender As Object, ByVal e As EventArgs)
-        Me._savedText8 = Me.BirthDatePicker.Text
+    Private Sub OnBirthDateChanged(ByVal sender As Object, ByVal e As EventArgs)
+        Me._savedBirthDateText = Me.BirthDatePicker.Text
         Me.FilterMode = ""
         Me.LoadCustomers(True, "")
     End Sub

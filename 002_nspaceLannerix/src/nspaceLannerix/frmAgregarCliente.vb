@@ -44,11 +44,11 @@ Partial Public Class frmAgregarCliente
     ''' <summary>
     ''' Like the filters, these saved texts start as Nothing until first stored.
     ''' </summary>
-    Private _savedText4 As String
-    Private _savedText5 As String
-    Private _savedText6 As String
-    Private _savedText7 As String
-    Private _savedText8 As String
+    Private _savedPostalCodeText As String
+    Private _savedStartDateText As String
+    Private _savedExpiryDateText As String
+    Private _savedEndDateText As String
+    Private _savedBirthDateText As String
     Private FilterMode As String = ""
     Friend WithEvents FifthColumnHeader As System.Windows.Forms.ColumnHeader
     Friend WithEvents SearchPostalCodeTextBox As System.Windows.Forms.TextBox
