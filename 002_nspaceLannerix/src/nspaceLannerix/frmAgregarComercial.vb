@@ -490,7 +490,7 @@ Public Class frmAgregarComercial
         End Try
     End Sub
 
-    Private Sub frmSede_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub frmAgregarComercial_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Try
             ' Save(True) only prompts when there are changes; a False result keeps the form open.
             If cambiosRealizados Then
