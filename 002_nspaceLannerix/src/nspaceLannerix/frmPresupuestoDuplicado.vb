@@ -72,7 +72,7 @@ Public Class frmPresupuestoDuplicado
         Dim existe As Integer
         Dim existe_ped As Integer
         Try
-            DataLayer.DL_General.traducir(CType(Me, System.Windows.Forms.Control))
+            DataLayer.DL_General.traducir(Me)
             ' Assigning Text raises NewCodeTextBox_TextChanged here, which replaces
             ' _cod_presupuesto with the trimmed codigo when it is not blank. The queries and
             ' message below then use that code, not the one passed to the constructor.
