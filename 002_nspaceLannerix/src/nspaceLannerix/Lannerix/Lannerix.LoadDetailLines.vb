@@ -91,8 +91,8 @@ Partial Public Class Lannerix
         ' tabla_nombre_catalogo starts True and is only ever set to False in this method. Once one
         ' catalog clears it, every later line of this call is built with False.
         Dim tabla_nombre_catalogo As Boolean = True
-        ' directorio_padre_grupo survives across compositions and lines because it is declared
-        ' outside both loops.
+        ' directorio_padre_grupo is declared outside both loops; each composition and line puts it
+        ' back to this value before looking for its own catalog's file.
         Dim directorio_padre_grupo As String = LookupTables.GetString(741581147)
         ' controles always ends with one free slot. Each new line fills the last slot, and ReDim
         ' Preserve then adds a fresh one. The final composition is placed without growing the
@@ -249,6 +249,7 @@ Partial Public Class Lannerix
                                 Dim bdfiles() As String = Nothing
                                 Dim nombre_catalogo_padre As String = String.Empty
                                 Dim nombre_bbdd_padre_grupo_hijo As String = String.Empty
+                                directorio_padre_grupo = LookupTables.GetString(741581147)
                                 For Each file As System.IO.FileInfo In files
                                     bdfiles = file.Name.Split("_"c)
                                     If bdfiles.Length = 3 Then
@@ -259,9 +260,9 @@ Partial Public Class Lannerix
                                 Next
                                 ' The catalog database is opened only when the path differs from
                                 ' this sentinel value. Otherwise res falls back to the composition
-                                ' code and no image is set. directorio_padre_grupo is never reset,
-                                ' so when no file name above had three parts, the path found for
-                                ' an earlier composition or line is used again.
+                                ' code and no image is set. directorio_padre_grupo is reset above,
+                                ' so when no file name had three parts it keeps its initial value,
+                                ' as for the first composition.
                                 If directorio_padre_grupo <> ResourceStrings.Delimiters.GetString(741581135) Then
                                     ' Replaces the shared gg_cnCatalogo connection. Later code
                                     ' reading gg_cnCatalogo sees this catalog until another one is
@@ -429,10 +430,11 @@ Partial Public Class Lannerix
                                 'localizamos los ficheros de conexión del catalogo general del grupo que esta insertado
                                 Dim dirCatalogos As New IO.DirectoryInfo(SharedState.gg_rutaCatalogosLanneRix)
                                 ' Same file rule as for compositions: only three-part names build
-                                ' a path. A catalog with no such file reuses whatever
-                                ' directorio_padre_grupo already holds.
+                                ' a path. A catalog with no such file keeps the initial
+                                ' directorio_padre_grupo, so Conexion gets no earlier catalog's path.
                                 Dim files As System.IO.FileInfo() = dirCatalogos.GetFiles(id.Trim().ToLower() & LookupTables.GetString(741581275))
                                 Dim bdfiles() As String = Nothing
+                                directorio_padre_grupo = LookupTables.GetString(741581147)
                                 For Each fich As System.IO.FileInfo In files
                                     bdfiles = fich.Name.Split("_"c)
 
