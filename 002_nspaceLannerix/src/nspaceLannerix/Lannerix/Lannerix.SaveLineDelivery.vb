@@ -156,15 +156,14 @@ Partial Public Class Lannerix
                 ' The value is saved first because assigning a new DataSource resets the
                 ' selection.
                 valorSeleccionado = CStr(objcm.GetAccountCombo().SelectedValue)
-                ' The handler is detached while the data source is replaced so that rebinding does
-                ' not write to the database; it is attached again before the saved value is
-                ' restored, so restoring the value can fire it.
+                ' The handler is detached while the data source is replaced and the saved value is
+                ' restored, so that neither writes to the database; it is attached again after.
                 RemoveHandler objcm.GetAccountCombo().SelectedIndexChanged, AddressOf cmbECuenta_SelectedIndexChanged
                 objcm.GetAccountCombo().DataSource = dsEntregas.Tables(Lookup.DelimiterTable.GetString(741580893))
                 objcm.GetAccountCombo().DisplayMember = App.Text.Lexicon.GetString(741581086)
                 objcm.GetAccountCombo().ValueMember = App.Text.LookupTables3.GetString(741581085)
-                AddHandler objcm.GetAccountCombo().SelectedIndexChanged, AddressOf cmbECuenta_SelectedIndexChanged
                 objcm.GetAccountCombo().SelectedValue = valorSeleccionado
+                AddHandler objcm.GetAccountCombo().SelectedIndexChanged, AddressOf cmbECuenta_SelectedIndexChanged
             Next
 
         Catch excepcion As Exception
