@@ -263,4 +263,30 @@ Public Class QuotesTests
             Assert.Equal({"Señal"}, list.Items.Cast(Of Object).Select(Function(i) list.GetItemText(i)))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub ChoosingAFinishOptionStoresItsNameImageIdAndPositionsInTheEntityLine()
+        Run("INSERT INTO LINEAS_DETALLE (id) VALUES (1);")
+        AppData.gg_cnCatalogo = AppData.gg_cnLanneRix
+        AppData.gg_ldElementos = New LineaDetalleElementos
+        Dim entity As New panelAcabadoEntidad With {.m_id_linea_detalle_acabado = 1, .m_indice = 0}
+        Dim finish As New PanelAcabado With {.Name = "opcion|0", .m_ide_opcion = 7, .m_posicion = 2, .m_posicion_opcion = 3}
+        Find(Of Label)(finish, "lblTextoAcabado").Text = "Roble"
+        Dim picture = Find(Of PictureBox)(finish, "PictureBox1")
+        picture.Image = New Drawing.Bitmap(2, 2)
+        ' The quote window's designer cannot run here (README): the window is taken unbuilt and
+        ' given the two finish panels its designer makes, the entity's and the options'.
+        Dim window = Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(nspaceLannerix.Lannerix.Lannerix))
+        Dim entities As New FlowLayoutPanel, options As New FlowLayoutPanel With {.Tag = entity}
+        entities.Controls.Add(entity)
+        options.Controls.Add(finish)
+        Dim flags = BindingFlags.NonPublic Or BindingFlags.Instance
+        window.GetType().GetProperty("EntityFinishesPanel", flags).SetValue(window, entities)
+        window.GetType().GetProperty("FinishesPanel", flags).SetValue(window, options)
+        ' A click on the option's picture, the handler LoadOptionPanels joins to it.
+        window.GetType().GetMethod("OnFinishPanelClick", flags).Invoke(window, {picture, EventArgs.Empty})
+        AppData.gg_ldElementos = Nothing
+        Assert.Equal({"Roble", "7", "2", "3"}, {"acabados", "ide_acabado", "es_default", "orden"}.Select(Function(c) CStr(Scalar("SELECT " & c & " FROM LINEAS_DETALLE WHERE id=1"))))
+        Assert.IsType(Of Byte())(Scalar("SELECT thumb FROM LINEAS_DETALLE WHERE id=1"))
+    End Sub
 End Class

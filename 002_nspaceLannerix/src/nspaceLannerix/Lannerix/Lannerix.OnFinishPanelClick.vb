@@ -246,7 +246,7 @@ Namespace nspaceLannerix.Lannerix
                     updateCommand.Parameters.Add(New OleDbParameter("es_default", OleDbType.Integer)).Value = finishPanel.m_posicion 'Posicion
                     updateCommand.Parameters.Add(New OleDbParameter("orden", OleDbType.Integer)).Value = finishPanel.m_posicion_opcion  'Posicion opcion
 
-                    updateCommand.CommandText = "UPDATE lineas_detalle set thumb=?,ide_acabado=?,es_default=?,orden=? WHERE id=" & entityPanel.m_id_linea_detalle_acabado
+                    updateCommand.CommandText = "UPDATE lineas_detalle set acabados=?,thumb=?,ide_acabado=?,es_default=?,orden=? WHERE id=" & entityPanel.m_id_linea_detalle_acabado
                     updateCommand.ExecuteNonQuery()
 
                     updateCommand = gg_cnLanneRix.CreateCommand
