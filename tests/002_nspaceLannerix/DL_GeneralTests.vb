@@ -134,4 +134,43 @@ Public Class DL_GeneralTests
         AppGlobals.AppData.gg_cnLanneRix.Close()
     End Sub
 
+    Private Shared Function NewDatabase(ByVal name As String, ParamArray sql() As String) As Object
+        ' The program's own (stand-in) OleDbConnection over an empty SQLite file.
+        Dim file = Path.Combine(_dir, name)
+        IO.File.WriteAllBytes(file, {})
+        Dim cn = Activator.CreateInstance(GetType(AppGlobals.AppData).Assembly.GetType("System.Data.OleDb.OleDbConnection"), "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & file)
+        cn.Open()
+        For Each statement In sql
+            Dim command = cn.CreateCommand()
+            command.CommandText = statement
+            command.ExecuteNonQuery()
+        Next
+        Return cn
+    End Function
+
+    <Fact>
+    Public Sub TheStartUpgradeAddsAMissingDecoderColumnOnce()
+        ' The upgrade writes its steps and failures to its own file in the temporary folder.
+        Dim tmp = Directory.CreateDirectory(Path.Combine(_dir, "upgrade")).FullName
+        AppGlobals.AppData.gg_rutaTmpLanneRix = tmp
+        AppGlobals.AppData.gg_bbbdd_actualizada = "bbdd.log"
+        AppGlobals.AppData.gg_ficheroLog = Path.Combine(tmp, "LanneRix.log")
+        Dim cn = NewDatabase("upgrade.mdb",
+                             "CREATE TABLE DECODORES (""IDEC-REF"" TEXT, ""IM-SERIE"" TEXT)",
+                             "CREATE TABLE GRUPO_QUITAR_ESPACIO (id INTEGER)",
+                             "CREATE TABLE TLF_TIEMPO (id INTEGER)")
+        AppGlobals.AppData.gg_cnLanneRix = cn
+        Dim upgrade = Function() WithMessagesClosed(Function() DataLayer.DL_ComprobarBBDD_pre.comprobarBBDDlannerix(cn))
+
+        upgrade()
+        Assert.True(DataLayer.DL_UtilBBDD.comprobarColumnasBBDD(cn, "DECODORES", "TX_COM_SAT"))
+
+        ' A later upgrade (its file gone) finds the column there and does not add it again.
+        File.Delete(Path.Combine(tmp, "bbdd.log"))
+        upgrade()
+        Dim steps = File.ReadAllText(Path.Combine(tmp, "bbdd.log"))
+        Assert.DoesNotContain("DECODORES.TX_COM_SAT", steps)
+        cn.Close()
+    End Sub
+
 End Class

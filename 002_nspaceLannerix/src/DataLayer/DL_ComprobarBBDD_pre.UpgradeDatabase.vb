@@ -125,7 +125,7 @@ Partial Public Class DL_ComprobarBBDD_pre
         End Try
 
         Try
-            If DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "DECODORES", "TX_COM_SAT") = True Then
+            If DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "DECODORES", "TX_COM_SAT") = False Then
                 Dim falloProg As String = ""
                 DL_ComprobarBBDD_pre.crearFicheroBBDDActualizada(falloProg)
                 ' control de fallos
