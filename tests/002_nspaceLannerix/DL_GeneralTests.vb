@@ -149,7 +149,7 @@ Public Class DL_GeneralTests
     End Function
 
     <Fact>
-    Public Sub TheStartUpgradeAddsAMissingDecoderColumnOnce()
+    Public Sub TheStartUpgradeAddsMissingColumnsOnceAndLeavesThemQuietAfter()
         ' The upgrade writes its steps and failures to its own file in the temporary folder.
         Dim tmp = Directory.CreateDirectory(Path.Combine(_dir, "upgrade")).FullName
         AppGlobals.AppData.gg_rutaTmpLanneRix = tmp
@@ -164,12 +164,14 @@ Public Class DL_GeneralTests
 
         upgrade()
         Assert.True(DataLayer.DL_UtilBBDD.comprobarColumnasBBDD(cn, "DECODORES", "TX_COM_SAT"))
+        Assert.True(DataLayer.DL_UtilBBDD.comprobarColumnasBBDD(cn, "TLF_TIEMPO", "NUM_TLF_FILT_CHAR"))
 
-        ' A later upgrade (its file gone) finds the column there and does not add it again.
+        ' A later upgrade (its file gone) finds both columns there and adds neither again.
         File.Delete(Path.Combine(tmp, "bbdd.log"))
         upgrade()
         Dim steps = File.ReadAllText(Path.Combine(tmp, "bbdd.log"))
         Assert.DoesNotContain("DECODORES.TX_COM_SAT", steps)
+        Assert.DoesNotContain("IDECREF", steps) ' the TLF_TIEMPO step logs its failures under this name
         cn.Close()
     End Sub
 

@@ -380,7 +380,7 @@ Partial Public Class DL_ComprobarBBDD_pre
         ' stops all the rows after it. Updates that already ran stay in place, because no
         ' transaction wraps them.
         Try
-            If DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "TLF_TIEMPO", "NUM_TLF.FILT_CHAR") = False Then
+            If DL_UtilBBDD.comprobarColumnasBBDD(cnLanneRix, "TLF_TIEMPO", "NUM_TLF_FILT_CHAR") = False Then
                 Dim falloProg As String = ""
                 DL_ComprobarBBDD_pre.crearFicheroBBDDActualizada(falloProg)
                 ' control de fallos
