@@ -175,4 +175,24 @@ Public Class DL_GeneralTests
         cn.Close()
     End Sub
 
+    <Fact>
+    Public Sub AManufacturerIsComparedWithItsOwnCatalogueDate()
+        AppGlobals.AppData.gg_ficheroLog = Path.Combine(_dir, "fabricante.log")
+        File.Delete(AppGlobals.AppData.gg_ficheroLog)
+        AppGlobals.AppData.gg_cnLanneRix = NewDatabase("fabricante.mdb",
+                                                       "CREATE TABLE Prog_Odb_Catalogos (Cod_Programa TEXT, Fecha_Act TEXT)",
+                                                       "INSERT INTO Prog_Odb_Catalogos VALUES ('PRUEBA', '2025-06-01')")
+        ' The catalogue also lists another manufacturer, first and newer; it holds no text tables.
+        AppGlobals.AppData.gg_cnCatalogo = NewDatabase("fabricante_cat.mdb",
+                                                       "CREATE TABLE Fabricantes (Rut TEXT, Nombre_Carp TEXT, Fecha_Insertado TEXT)",
+                                                       "INSERT INTO Fabricantes VALUES ('OTRO', 'otro', '2030-01-01')",
+                                                       "INSERT INTO Fabricantes VALUES ('PRUEBA', 'prueba', '2024-01-01')")
+
+        ' PRUEBA's catalogue is older than its last update: nothing is read or written, no error.
+        DataLayer.DL_General.actualizarDatosFabricante("PRUEBA_1_2024", "PRUEBA")
+        Assert.False(File.Exists(AppGlobals.AppData.gg_ficheroLog))
+        AppGlobals.AppData.gg_cnCatalogo.Close()
+        AppGlobals.AppData.gg_cnLanneRix.Close()
+    End Sub
+
 End Class

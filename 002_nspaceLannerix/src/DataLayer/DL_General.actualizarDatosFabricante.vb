@@ -46,7 +46,8 @@ Partial Public Class DL_General
             l_dt = gg_cm.ExecuteScalar
 
             gg_cm = gg_cnCatalogo.CreateCommand
-            gg_cm.CommandText = "Select Nombre_Carp From Fabricantes"
+            gg_cm.CommandText = "Select Fecha_Insertado From Fabricantes Where Rut =?"
+            gg_cm.Parameters.AddWithValue("Rut", p_codigo_fabricante)
             l_dt_cat = gg_cm.ExecuteScalar
             ' DBNull (the row exists but has no value), Nothing (no row) and a blank string all
             ' count as "no date".
