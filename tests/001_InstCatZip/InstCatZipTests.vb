@@ -91,6 +91,51 @@ Public Class InstCatZipTests
         Assert.True(f.IsDisposed)
     End Sub
 
+    ' Runs accion on a thread of its own: an Application.Exit of an earlier test leaves its quit pending on the
+    ' test thread, which would end this test's first message boxes at once.
+    Private Shared Sub EnHiloPropio(accion As Action)
+        Dim fallo As Exception = Nothing
+        Dim hilo As New Thread(Sub()
+                                   Try
+                                       accion()
+                                   Catch ex As Exception
+                                       fallo = ex
+                                   End Try
+                               End Sub)
+        hilo.SetApartmentState(ApartmentState.STA)
+        hilo.Start() : hilo.Join()
+        If fallo IsNot Nothing Then Throw New Exception(fallo.Message, fallo)
+    End Sub
+
+    <Fact>
+    Public Sub Reintentar_UnFicheroDelCdSinDosGuionesBajos_NoEsCatalogo_YSeTerminaSinError()
+        EnHiloPropio(AddressOf ReintentarConUnFicheroSinDosGuionesBajos)
+    End Sub
+
+    Private Shared Sub ReintentarConUnFicheroSinDosGuionesBajos()
+        Registro(False)
+        Dim f As New frmExportacionCatalogo()
+        Avisos(Sub() f.Show())
+        ' The CD folder lies beside the program's folder, here the test host's: one file under the code's own
+        ' (hidden) pattern, whose name has no underscore, so it names no catalogue.
+        Dim cd = Path.Combine(Directory.GetParent(Application.StartupPath).FullName, G("g_carpetaDlsCd"))
+        Dim habia = Directory.Exists(cd)
+        Directory.CreateDirectory(cd)
+        File.WriteAllText(Path.Combine(cd, "1644473035"), "")
+        Try
+            ' No DLS folder: the free-space check (no WMI under Mono) fails into its own Catch and lets the copy go on.
+            Globales.GetField("g_rutaCatalogosDls").SetValue(Nothing, "")
+            Globales.GetField("g_mostrarError").SetValue(Nothing, True)
+            Dim vistos = Avisos(Sub() CType(Ctl(f, "btnReintentar"), Button).PerformClick())
+            ' The free-space check's own error (MsgBox), then the end message: the copy phase shows no error.
+            Assert.Equal({"InstCatZip", "Exportación finalizada"}, vistos)
+        Finally
+            Globales.GetField("g_mostrarError").SetValue(Nothing, False)
+            File.Delete(Path.Combine(cd, "1644473035"))
+            If Not habia Then Directory.Delete(cd)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub Temporizador_AvanzaLaBarra_SinPasarDelMaximo()
         Registro(False)

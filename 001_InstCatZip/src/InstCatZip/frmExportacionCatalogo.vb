@@ -118,6 +118,9 @@ Public Class frmExportacionCatalogo
                     cves_compactar.Add(split(1))
                 End If
             Next
+            ' The file list keeps only those recorded names, so the same index refers to one catalog
+            ' in all three lists.
+            carpetasDls_catalogo = Array.FindAll(carpetasDls_catalogo, Function(nombre) nombre.Split("_"c).Length > 2)
 
             espacioOptimo = verificarEspacio(memoriaTotal, memoriaAsignada, espacio_unidad)
             ' This is the same sum that verificarEspacio compared against the free space.
