@@ -183,6 +183,7 @@ Public Class frmExportacionCatalogo
         Try
             Dim catalogosComprimir As ArrayList = New ArrayList()
             Dim catalogosCves As ArrayList = New ArrayList()
+            Dim catalogosArchivos As ArrayList = New ArrayList()
 
             ' Assigning Nothing to a Long sets it to 0. From here on, the variable holds a file
             ' count rather than bytes.
@@ -196,6 +197,7 @@ Public Class frmExportacionCatalogo
                 If Conexion(carpetasDls_catalogo(i)) IsNot Nothing Then
                     catalogosComprimir.Add(cat)
                     catalogosCves.Add(cve)
+                    catalogosArchivos.Add(carpetasDls_catalogo(i))
                     memoriaAsignada += ComprimirCatalogos()
                 End If
             Next
@@ -216,7 +218,7 @@ Public Class frmExportacionCatalogo
 
                 ' If Conexion returns Nothing at this point, the form is closed and the remaining
                 ' catalogs are left unprocessed.
-                If Conexion(carpetasDls_catalogo(i)) Is Nothing Then
+                If Conexion(catalogosArchivos(i)) Is Nothing Then
                     Me.Close()
                     Exit Sub
                 Else
