@@ -134,6 +134,33 @@ Public Class QuotesTests
         Assert.True(accepted(ChrW(8)))
     End Sub
 
+    ''' <summary>A click on a row's expand icon (named PictureBox1 on every row), as the user gives it.</summary>
+    Private Shared Sub ClickIcon(row As Control)
+        Raise(row.Controls("PictureBox1"), "OnClick", EventArgs.Empty)
+    End Sub
+
+    ''' <summary>A composition row holding one group in its sub-line table, as the quote and order windows lay them out.</summary>
+    Private Shared Function CompositionWithGroup(Of TRow As {Control, New})(group As Control) As TRow
+        Dim row As New TRow
+        CType(row.Controls("Panel1").Controls("TableLayoutPanel2"), TableLayoutPanel).Controls.Add(group, 0, 0)
+        Return row
+    End Function
+
+    <Fact>
+    Public Sub CompositionRowExpandsAndCollapsesOnItsIconAndLeavesItsGroupReadyToExpand()
+        Dim group As New LineaDetalleGrupos With {.compo = "C1", .numElem = 2}
+        Dim row = CompositionWithGroup(Of LineaDetalleComposicion)(group)
+        ClickIcon(row)
+        Assert.Equal(54, row.Height) ' 27 plus one row per sub-line
+        ClickIcon(row)
+        Assert.Equal(27, row.Height)
+        ClickIcon(row)
+        ClickIcon(group)
+        Assert.Equal(27 + 24 * 2, group.Height)
+        Assert.Equal(54 + 24 * 2, row.Height)
+    End Sub
+
+
     <Fact>
     Public Sub DuplicateCodeOfAQuoteWithAnOpenOrderCannotBeUpdatedOverAFreeCodeCan()
         AppData.gg_id_usuario = 1

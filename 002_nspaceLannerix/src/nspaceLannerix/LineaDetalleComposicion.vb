@@ -19,12 +19,12 @@ Public Class LineaDetalleComposicion
             Dim expandido As Boolean = False
             ' The row height is multiplied by the number of sub-lines, so a 27-pixel row with 3
             ' sub-lines becomes 27 + 27*3 = 108 pixels.
-            If PictureBox12.Tag = "CONTRAER" Then
+            If PictureBox12.Tag = "EXPANDIR" Then
                 'EXPAND
                 Me.Height = Me.Height + (Me.Height * (Me.TableLayoutPanel22.Controls.Count))
 
                 PictureBox12.Image = ImageList12.Images(1)
-                PictureBox12.Tag = "EXPANDIR"
+                PictureBox12.Tag = "CONTRAER"
                 expandido = True
 
             Else
@@ -40,7 +40,7 @@ Public Class LineaDetalleComposicion
 
                             ' Each sub-line drops back to the same 27-pixel height as this row.
                             CType(item, LineaDetalleGrupos).Height = 27
-                            CType(item, LineaDetalleGrupos).GetPictureBox1.Tag = "CONTRAER"
+                            CType(item, LineaDetalleGrupos).GetPictureBox1.Tag = "none"
                             CType(item, LineaDetalleGrupos).GetPictureBox1.Image = ImageList12.Images(0)
 
 
