@@ -160,6 +160,19 @@ Public Class QuotesTests
         Assert.Equal(54 + 24 * 2, row.Height)
     End Sub
 
+    <Fact>
+    Public Sub OrderCompositionRowLeavesItsGroupReadyToExpandAfterCollapsing()
+        Dim group As New LineaDetalleGruposPedidos With {.compo = "C1", .numElem = 2}
+        Dim row = CompositionWithGroup(Of LineaDetalleComposicionPedidos)(group)
+        ClickIcon(row)
+        ClickIcon(row)
+        ClickIcon(row)
+        Assert.Equal(54, row.Height)
+        ClickIcon(group)
+        Assert.Equal(27 + 26 * 2, group.Height)
+        Assert.Equal(54 + 26 * 2, row.Height)
+    End Sub
+
 
     <Fact>
     Public Sub DuplicateCodeOfAQuoteWithAnOpenOrderCannotBeUpdatedOverAFreeCodeCan()

@@ -30,7 +30,7 @@ Public Class LineaDetalleComposicionPedidos
                 ' 27 is the designer height of one row, so only the main line stays visible.
                 Me.Height = 27
 
-                ' Nested rows are folded too, resetting their toggles to "min" so they reopen
+                ' Nested rows are folded too, resetting their toggles to "up" so they reopen
                 ' collapsed.
                 For Each ctrl As Control In TableLayoutPanel2.Controls
                     Select Case ctrl.[GetType]().Name
@@ -38,7 +38,7 @@ Public Class LineaDetalleComposicionPedidos
                             ld = DirectCast(ctrl, LineaDetalleGruposPedidos)
                             ld.Height = 27
 
-                            ld.ToggleImage.Tag = "min"
+                            ld.ToggleImage.Tag = "up"
                             ld.ToggleImage.Image = ImageList1.Images.Item(0)
                     End Select
                 Next
