@@ -173,6 +173,16 @@ Public Class QuotesTests
         Assert.Equal(54 + 26 * 2, row.Height)
     End Sub
 
+    <Fact>
+    Public Sub OrderGroupWithoutCompositionExpandsAndCollapsesOnItsIcon()
+        Dim group As New LineaDetalleGruposPedidos With {.numElem = 2}
+        ClickIcon(group)
+        Assert.Equal(27 + 26 * 2, group.Height)
+        ClickIcon(group)
+        Assert.Equal(27, group.Height)
+        ClickIcon(group)
+        Assert.Equal(27 + 26 * 2, group.Height)
+    End Sub
 
     <Fact>
     Public Sub DuplicateCodeOfAQuoteWithAnOpenOrderCannotBeUpdatedOverAFreeCodeCan()

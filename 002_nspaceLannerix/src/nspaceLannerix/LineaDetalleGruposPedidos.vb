@@ -106,7 +106,7 @@ Public Class LineaDetalleGruposPedidos
             If ToggleImage.Tag = "up" Then
                 Me.Height += (26 * Me.numElem)
                 ToggleImage.Image = IconImages.Images.Item(1)
-                ToggleImage.Tag = "up"
+                ToggleImage.Tag = "down"
             Else
                 Me.Height = 27
                 ToggleImage.Image = IconImages.Images.Item(0)
