@@ -182,6 +182,7 @@ Partial Public Class DL_General
             If Not gg_dr.HasRows Then
                 Dim msgError As String = App.Text.LookupTables.GetString(741581029) & ref & LookupTables3.GetString(741581028) & ref & Lexicon.GetString(741581038) & codGrupElem & Lexicon.GetString(741581039)
                 datos_dls = New DatosDLS(0, Tables.GetString(741581146), 0, 0, Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), 0, Delimiters.GetString(741581135), SymbolTable.GetString(741581141), Delimiters.GetString(741581167), SymbolTable.GetString(741581141), especialAlto, especialLargo, especialFondo, b_ignora_incremento, esSolrilio, TextTables.GetString(741581123), LookupTables3.GetString(741581135), True, msgError, d_incremento_especial)
+                gg_dr.Close()
                 Return datos_dls
             End If
             ' Only the first row is used.
@@ -300,6 +301,7 @@ Partial Public Class DL_General
                                 If Not gg_dr.HasRows Then
                                     Dim msgError As String = LookupTables2.GetString(741580955) & ref & DelimiterTable.GetString(741580954) & array_signos(i_signo) & Lookup.LookupTables.GetText(741580948) & array_formulas(1, i_signo) & Lexicon.GetString(741581039)
                                     datos_dls = New DatosDLS(0, Tables.GetString(741581146), 0, 0, Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581147), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581133), Lookup.LookupTables.GetText(741581125), App.Text.LookupTables.GetString(741581133), Lookup.LookupTables.GetText(741581142), App.Text.LookupTables.GetString(741581133), especialAlto, especialLargo, especialFondo, b_ignora_incremento, esSolrilio, Lexicon.GetString(741581126), LookupTables2.GetString(741581151), True, msgError, d_incremento_especial)
+                                    gg_dr.Close()
                                     Return datos_dls
                                 End If
                                 If gg_dr.Read Then
