@@ -203,6 +203,17 @@ Public Class QuotesTests
     End Sub
 
     <Fact>
+    Public Sub ACodeWhoseQuoteHasNoOrderIsOfferedForTheQuoteAndNotRefused()
+        AppData.gg_id_usuario = 1
+        Run("INSERT INTO presupuestos_cab VALUES ('P-3', 1, 'C3');")
+        Using frm As New frmPresupuestoDuplicado("P-3", "") With {.codigo = "P-3"}
+            frm.Show()
+            Assert.Equal(1, ClosingMessages(Sub() Find(Of Button)(frm, "btnNuevo").PerformClick(), yes:=True))
+            Assert.Equal(frmPresupuestoDuplicado.DuplicadoResp.ActualizarPre_Ped, frm.accion)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ANewCompositionReferenceFollowsTheHighestStoredNumber()
         Run("CREATE TABLE presupuestosdeta (id INTEGER PRIMARY KEY, id_cabecera INTEGER, campoc20 TEXT);" & vbLf &
             "INSERT INTO presupuestosdeta (id_cabecera, campoc20) VALUES (4, 'SOFA_3'), (4, 'SOFA_1');")

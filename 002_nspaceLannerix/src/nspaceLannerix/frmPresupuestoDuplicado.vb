@@ -20,8 +20,8 @@ Public Class frmPresupuestoDuplicado
     ''' </summary>
     Dim _mostrar_pre_mismo_pedido As Boolean = False
     ''' <summary>
-    ''' Only ever set to True. Once a check finds a quote with the code, comprobarExistePresupuesto
-    ''' refuses every existing code for the rest of the dialog's life.
+    ''' Set by each check of a code that has a quote: True when that quote has an open order, which
+    ''' makes comprobarExistePresupuesto refuse the code; False when it has none.
     ''' </summary>
     Dim _tiene_pedido As Boolean = False
 
@@ -97,9 +97,8 @@ Public Class frmPresupuestoDuplicado
                 Msg = "Este código está duplicado." & vbCrLf & vbCrLf & _cod_presupuesto & ", ¿Que acción desea realizar?"
             End If
 
-            ' Both branches below set _tiene_pedido and disable UpdateButton, and only the message
-            ' differs. So any existing quote with this code for the current user blocks the update
-            ' button.
+            ' Both branches below disable UpdateButton and differ in the message and in _tiene_pedido.
+            ' So any existing quote with this code for the current user blocks the update button.
             If existe > 0 Then
                 CurrentCommand = gg_cnLanneRix.CreateCommand
                 CurrentCommand.CommandText = "select count(cod_pedido) from pedidos_cab where cod_presupuesto=? and cod_usuario=" & gg_id_usuario & " and cancelado = 0"
@@ -123,7 +122,7 @@ Public Class frmPresupuestoDuplicado
                     Else
                         Msg = "Este presupuesto está asociado al presupuesto [" & _cod_presupuesto & "]" & ", ¿Que deséa hacer?"
                     End If
-                    _tiene_pedido = True
+                    _tiene_pedido = False
                     UpdateButton.Enabled = False
                 End If
             Else
@@ -244,7 +243,7 @@ Public Class frmPresupuestoDuplicado
                     Else
                         Msg = "Este presupuesto está asociado al presupuesto [" & _cod_presupuesto & "]"
                     End If
-                        _tiene_pedido = True
+                        _tiene_pedido = False
                     UpdateButton.Enabled = False
                 End If
             Else
