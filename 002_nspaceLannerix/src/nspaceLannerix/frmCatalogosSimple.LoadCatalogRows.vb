@@ -190,6 +190,7 @@ Namespace nspaceLannerix
                                 imagen = CType(lector(0)(Delimiters.GetString(741581438)), Byte())
                             End If
                         End If
+                        lector.Close()
                         unidad = DelimiterTable.GetString(741581400)
                         textoAux = LookupTables3.GetString(741581135)
                         puntosMinimo = TextTables.GetString(741581166)
@@ -527,6 +528,7 @@ Namespace nspaceLannerix
                                     imagen = CType(lectorDetalle(0)(DelimiterTable.GetString(741581797)), Byte())
                                 End If
                             End If
+                            lectorDetalle.Close()
                             unidad = Lexicon.GetString(741581598)
                             textoAux = Lookup.LookupTables.GetString(741581125)
                             puntosMinimo = App.Text.LookupTables.GetString(741581133)
