@@ -17,6 +17,7 @@ Namespace nspaceLannerix
 		Private Function SaveCatalogEntry(ByVal panelType As Integer) As Boolean
 			Dim parentId As Integer
 			Dim newId As Integer
+			Dim transaction As OleDbTransaction
 			Try
 				Dim catalogCode As String = AppStrings.ConfigTexts.GetString(741581135)
 				Dim catalogName As String = AppGlobals.ErrorTexts.GetString(741581146)
@@ -63,6 +64,8 @@ Namespace nspaceLannerix
 				' Inserts only when the lookup for this code and panel type yields 0. Otherwise it
 				' falls through to the duplicate warning below.
 				If existing = 0 Then
+					transaction = AppGlobals.AppData.gg_cnCatalogo.BeginTransaction()
+					command.Transaction = transaction
 					'comprobando integridad campos requeridos
 					'Insertando registro en datasource padre.
 					command.CommandText = AppStrings.MiscTexts.GetText(741581431) & catalogCode.Replace("'", "''") & AppGlobals.CaptionTexts.GetString(741581438) & catalogName.Replace("'", "''") & AppGlobals.QueryTexts.GetString(741581368) & panelType & AppGlobals.TitleTexts.GetString(741580867) & simpleFlag & AppGlobals.TitleTexts.GetString(741581079)
@@ -125,11 +128,13 @@ Namespace nspaceLannerix
 										parentId = command.ExecuteScalar
 								End Select
 							Else
-								' Returning here does not undo the catalogue, child and template
-								' rows already written above.
+								' The catalogue, child and template rows written above are rolled
+								' back, so the entry can be saved again.
+								transaction.Rollback()
 								Return False
 							End If
 						Else
+							transaction.Rollback()
 							Return False
 						End If
 					ElseIf parentKind = AppGlobals.CaptionTexts.GetString(741580891) Then
@@ -146,6 +151,8 @@ Namespace nspaceLannerix
 					End If
 					command.CommandText = AppGlobals.CaptionTexts.GetString(741581434) & parentId & AppStrings.ConfigTexts.GetString(741581266) & newId & AppGlobals.LabelTexts.GetString(741581400) & lineNumber & AppStrings.MiscTexts.GetText(741581074)
 					command.ExecuteNonQuery()
+					transaction.Commit()
+					transaction = Nothing
 
 					'Actualizamos imagen del producto
 					'Creamos el stream de datos y le pasamos la imagen
@@ -292,8 +299,9 @@ Namespace nspaceLannerix
 				CodeTextBox.Focus()
 				Return False
 			Catch ex As Exception
-				' Any failure is only logged and the method returns False, so the caller shows
-				' nothing to the user.
+				' Any failure rolls back rows not yet committed, is only logged and the method
+				' returns False, so the caller shows nothing to the user.
+				If transaction IsNot Nothing Then transaction.Rollback()
 				escribirFicheroLog(AppGlobals.MessageTexts.GetString(741581121) & ex.TargetSite.Name & AppGlobals.LabelTexts.GetString(741581142) & ex.ToString())
 			End Try
 			Return False
