@@ -136,9 +136,9 @@ Partial Public Class frmCatalogos
 
             _listDataSet = New DataSet()
             _catalogAdapter = New OleDb.OleDbDataAdapter("mostrarCatalogos", gg_cnLanneRix)
-            _catalogAdapter.Fill(_listDataSet, "catalogosOr")
+            _catalogAdapter.Fill(_listDataSet, "catalogo")
             _catalogAdapter = New OleDb.OleDbDataAdapter("mostrarCatalogos2", gg_cnLanneRix)
-            _catalogAdapter.Fill(_listDataSet, "catalogosTr")
+            _catalogAdapter.Fill(_listDataSet, "entidad")
 
             ItemList.Items.Clear()
             For Each fila As DataRow In _listDataSet.Tables("catalogo").Rows
