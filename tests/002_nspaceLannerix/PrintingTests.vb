@@ -159,6 +159,35 @@ CREATE TABLE catalogo_filtros (nivel INTEGER, orden_visualizacion INTEGER, filtr
         Assert.Contains("remite = Muebles Sur Salones", shown)
     End Sub
 
+    <Fact>
+    Public Sub ListingWithHiddenFinishesHidesOnlyTheFinishesMarkedSo()
+        ' Finish 10 has one image (hidden), finish 20 two (shown); the hidden one comes first.
+        AppData.gg_cnCatalogo = AppData.gg_cnLanneRix
+        Run("CREATE TABLE pieza_extr (g_pieza INTEGER, g_tabla INTEGER, g_pieza_dep INTEGER, ref_acabado INTEGER, no_mostrar INTEGER);
+CREATE TABLE piezas_extr_esp (g_pieza INTEGER, ref TEXT, parte TEXT, g_acabado TEXT, no_mostrar INTEGER);
+INSERT INTO pieza_extr VALUES (1, 5, 1, 10, 0);
+INSERT INTO pieza_extr VALUES (2, 5, 2, 20, 0);
+INSERT INTO piezas_extr_esp VALUES (1, 'R1', 'A', 'roble', 0);
+INSERT INTO piezas_extr_esp VALUES (2, 'R1', 'B', 'haya', 1);")
+        Dim images As New DataTable("elemento_acabado_img")
+        images.Columns.Add("ref_acabado", GetType(Integer))
+        For Each refAcabado In {10, 20, 20}
+            images.Rows.Add(refAcabado)
+        Next
+        Dim element As New DataTable
+        element.Columns.Add("ref")
+        element.Columns.Add("g_tabla")
+        element.Rows.Add("R1", "5")
+        Using listing As New frmImprimirCatalogo With {.g_campo_no_muestra = True, .DlsData = New DataSet}
+            listing.DlsData.Tables.Add(images)
+            ' As the listing's technique rows do: a fresh list, then the element's finishes.
+            Dim field = GetType(frmImprimirCatalogo).GetField("ar_parte", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            field.SetValue(listing, New ArrayList)
+            listing.recuperarAcabadosElemento(Nothing, element.Rows(0))
+            Assert.Equal({"A True", "B False"}, CType(field.GetValue(listing), ArrayList).Cast(Of frmImprimirCatalogo.g_strucElemento).Select(Function(a) a.parte & " " & a.no_muestra))
+        End Using
+    End Sub
+
     ''' <summary>Runs print, which starts the listing's own thread; that thread shows the report viewer.
     ''' The viewer's text is read, and the viewer closed, on the viewer's own thread when its loop is idle:
     ''' Mono's forms are not safe to touch from a second thread. Gives the text.</summary>

@@ -622,7 +622,7 @@ Public Class frmImprimirCatalogo
                 v_acabado.indice = indice
                 v_acabado.posicion = 0
                 If g_campo_no_muestra Then
-                    If drr("no_mostrar") Then v_acabado.no_muestra = True
+                    v_acabado.no_muestra = drr("no_mostrar")
                 End If
 
                 ar_parte.Add(v_acabado)
