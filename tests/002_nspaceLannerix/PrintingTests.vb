@@ -265,6 +265,23 @@ INSERT INTO tbl_log_email_pedido (ref_pedido, fecha, email, ricambio) VALUES (8,
     End Sub
 
     <Fact>
+    Public Sub SpecialOptionsAddTheWidthHeightAndPersonalIncrementsWhenThePlusOperationIsChosen()
+        Run("INSERT INTO cl_generico (codigo, ex_ancho, ex_alto) VALUES ('CAT1', '10', '3');")
+        AppData.gg_ldElementos = New LineaDetalleElementos With {.id_catalogo = "CAT1", .precio = 100, .cantidad = "1", .dto = "0", .precio_minimo = "0", .precio_maximo = "0"}
+        Using special As New frmOpcionesEspecial
+            special.Show()
+            For Each name In {"CboOperacionAncho", "CboOperacionAlto", "CboOperacionPersonal"}
+                CType(special.Controls.Find(name, True)(0), ComboBox).SelectedItem = "+"
+            Next
+            special.Controls.Find("TxtIncEspPersonal", True)(0).Text = "25"
+            For Each name In {"ChkEspecialAncho", "ChkEspecialAlto", "ChkEspecialPersonal"}
+                CType(special.Controls.Find(name, True)(0), CheckBox).Checked = True
+            Next
+            Assert.Equal("138", special.Controls.Find("LblIncTotal", True)(0).Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ALinesIncrementTextSkipsAQuotedValueAndKeepsTheGroupsAfterIt()
         Assert.Equal("INCREMENTOS_ANCHO + 200 -", DataLayer.DL_General.sacarParametricos("$MODELO=""Roble""$ANCHO=2", False, True, True))
     End Sub

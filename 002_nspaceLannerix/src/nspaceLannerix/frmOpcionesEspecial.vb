@@ -473,7 +473,7 @@ Public Class frmOpcionesEspecial
                 ' always taken from g_precio_origen, not from the running total. Example: origin
                 ' 100, ancho literal 2 multiplied gives 200; alto at 10 % then adds 10 (of 100),
                 ' giving 210.
-                If p_operacionEspecialAncho = ", " Then
+                If p_operacionEspecialAncho = "+" Then
                     precio = g_precio_origen + anchoValor
                 Else
                     precio = g_precio_origen * anchoValor
@@ -482,7 +482,7 @@ Public Class frmOpcionesEspecial
                 precio = g_precio_origen + incAncho
             End If
             If altoValor > 0 Then
-                If p_operacionEspecialAlto = "." Then
+                If p_operacionEspecialAlto = "+" Then
                     precio = precio + altoValor
                 Else
                     precio = precio * altoValor
@@ -502,7 +502,7 @@ Public Class frmOpcionesEspecial
                 precio = precio + incFondo
             End If
             If incTotal > 0 Then
-                If p_operacionEspecialPersonal = "/" Then
+                If p_operacionEspecialPersonal = "+" Then
                     precio = precio + incTotal
                 Else
                     precio = precio * incTotal
