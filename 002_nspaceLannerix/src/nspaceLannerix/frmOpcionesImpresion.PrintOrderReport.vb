@@ -258,6 +258,7 @@ Namespace nspaceLannerix
                     End If
 
 
+                    costeManoObra = LookupTables.GetString(741581147)
                     If Not drLinea.Item(Lookup.LookupTables.GetString(741581179)) Is DBNull.Value Then
 
                         ' The labour text is lower-cased and trimmed before the optional prefix.
