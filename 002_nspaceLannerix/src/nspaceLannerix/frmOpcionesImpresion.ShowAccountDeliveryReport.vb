@@ -90,7 +90,7 @@ Partial Public Class frmOpcionesImpresion
                 ds.AcceptChanges()
             Next
 
-            Dim dataView1 = New DataView(ds.Tables("Datos"))
+            Dim dataView1 = New DataView(ds.Tables("Todos"))
             ' ToTable copies the rows in the view's sort order, so OrdensAux decides the row order
             ' the report receives.
             dataView1.Sort = "OrdensAux"
