@@ -1070,10 +1070,12 @@ Partial Public Class frmOpcionesImpresion
             ' and their order decides the label. And evaluates every operand, so every CDbl runs.
             ' When nothing matches, the parameter is an empty string.
             Dim ImporteMostrar As String = String.Empty
-            If CDbl(porcentajeDto) = 0 And ShowTotalWithTaxCheck.CheckState = CheckState.Checked Then
+            ' A blank or marker discount (the stored-amount case above) counts as 0 here.
+            Dim porcentajeDtoNum As Double = If(IsNumeric(porcentajeDto), CDbl(porcentajeDto), 0)
+            If porcentajeDtoNum = 0 And ShowTotalWithTaxCheck.CheckState = CheckState.Checked Then
                 ImporteMostrar = ErrorTexts.GetString(741581923)
             End If
-            If CDbl(porcentajeDto) > 0 And ShowTotalWithTaxCheck.CheckState = CheckState.Checked Then
+            If porcentajeDtoNum > 0 And ShowTotalWithTaxCheck.CheckState = CheckState.Checked Then
                 If SecondaryCheckBox.CheckState = CheckState.Checked Then
                     ImporteMostrar = LabelTexts.GetString(741582258)
                 Else
@@ -1083,14 +1085,14 @@ Partial Public Class frmOpcionesImpresion
             If CDbl(porcentajeIva) > 0 And ShowTotalCheck.CheckState = CheckState.Checked And SecondaryCheckBox.CheckState = CheckState.Checked Then
                 ImporteMostrar = QueryTexts.GetString(741581945)
             End If
-            If CDbl(porcentajeIva) = 0 And CDbl(porcentajeDto) = 0 And ShowTotalCheck.CheckState = CheckState.Checked Then
+            If CDbl(porcentajeIva) = 0 And porcentajeDtoNum = 0 And ShowTotalCheck.CheckState = CheckState.Checked Then
                 If SecondaryCheckBox.CheckState = CheckState.Checked Then
                     ImporteMostrar = CaptionTexts.GetString(741582320)
                 Else
                     ImporteMostrar = LabelTexts.GetString(741582259)
                 End If
             End If
-            If CDbl(porcentajeIva) = 0 And CDbl(porcentajeDto) > 0 And ShowTotalCheck.CheckState = CheckState.Checked Then
+            If CDbl(porcentajeIva) = 0 And porcentajeDtoNum > 0 And ShowTotalCheck.CheckState = CheckState.Checked Then
                 If SecondaryCheckBox.CheckState = CheckState.Checked Then
                     ImporteMostrar = TitleTexts.GetString(741582283)
                 Else
