@@ -337,6 +337,7 @@ Partial Public Class frmListadoPresupuestos
 
                     'guardamos los cambios
                     transaccion.Commit()
+                    transaccion = Nothing
 
                     dgListadoPresupuestos2.Rows.Remove(selectedRow)
                 Next selectedRow
@@ -363,6 +364,7 @@ Partial Public Class frmListadoPresupuestos
 
         Catch ex As Exception
             DL_General.escribirFicheroLog(Lookup.DelimiterTable.GetString(741581150) & ex.TargetSite.Name & LookupTables3.GetString(741581278) & ex.ToString)
+            If transaccion IsNot Nothing Then transaccion.Rollback()
         End Try
     End Sub
 
