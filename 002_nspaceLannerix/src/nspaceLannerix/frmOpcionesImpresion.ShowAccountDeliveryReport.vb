@@ -109,7 +109,7 @@ Partial Public Class frmOpcionesImpresion
                 ' The logo is decoded, shrunk to fit a 250 x 135 box at the screen's horizontal
                 ' DPI, and saved again as BMP bytes. Those bytes replace the original value in the
                 ' first "Empresa" row.
-                Dim bytesLogo() As Byte = CType(ds.Tables("logotipo").Rows(0)("imagen"), Byte())
+                Dim bytesLogo() As Byte = CType(ds.Tables("Empresa").Rows(0)("imagen"), Byte())
 
                 If Not bytesLogo Is Nothing Then
                     Dim imagen As Image
