@@ -356,8 +356,8 @@ Partial Public Class DL_General
                 ' Copiar duplicar la base de datos
                 Dim clsid As New System.Guid("{d2d139de-b29c-11d0-a49f-00aa003e172e}")
                 Dim jetEngine As JetEngine = CType(Activator.CreateInstance(Type.GetTypeFromCLSID(clsid)), JetEngine)
-                conexionDestino = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(gg_rutaDatosLannerix, "LANNERIX_duplicar.dls") & ";Jet OLEDB:Database Password=" & gg_rutaDatosLannerix & ";Jet OLEDB:Compact Database 4.0=Yes"
-                conexionOrigen = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & ficheroOrigen.FullName & ";Jet OLEDB:Database Password=" & gg_rutaDatosLannerix & ";"
+                conexionDestino = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(gg_rutaDatosLannerix, "LANNERIX_duplicar.dls") & ";Jet OLEDB:Database Password=" & gg_passwordMDBDatosLannerix & ";Jet OLEDB:Compact Database 4.0=Yes"
+                conexionOrigen = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & ficheroOrigen.FullName & ";Jet OLEDB:Database Password=" & gg_passwordMDBDatosLannerix & ";"
                 jetEngine.CompactDatabase(conexionOrigen, conexionDestino)
                 ' From here the original file is gone. Until the copy below ends, the only other
                 ' copy is the backup made above, and that exists only when the temp path is set.

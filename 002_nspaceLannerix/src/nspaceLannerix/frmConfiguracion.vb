@@ -429,8 +429,8 @@ Public Class frmConfiguracion
                 ' The JRO JetEngine is created from its COM class id through Activator.
                 Dim myTypeName As New Guid(gc_jetProviderCLSID)
                 Dim myJetEngine As JRO.JetEngine = Activator.CreateInstance(Type.GetTypeFromCLSID(myTypeName))
-                strDatosLannerix = gc_queryProvider_1 & Path.Combine(gg_rutaLannerix, gc_NombreTemplateMdb) & gc_queryProvider_2 & gg_rutaDatosLannerix & gc_queryProvider_4
-                strTmpLannerix = gc_queryProvider_3 & Path.Combine(gg_rutaLannerix, gc_NombreBBDD) & gc_queryProvider_5 & gg_rutaDatosLannerix & gc_queryProvider_4
+                strDatosLannerix = gc_queryProvider_1 & Path.Combine(gg_rutaLannerix, gc_NombreTemplateMdb) & gc_queryProvider_2 & gg_passwordMDBDatosLannerix & gc_queryProvider_4
+                strTmpLannerix = gc_queryProvider_3 & Path.Combine(gg_rutaLannerix, gc_NombreBBDD) & gc_queryProvider_5 & gg_passwordMDBDatosLannerix & gc_queryProvider_4
                 ' The first argument is the source and the second the destination. The destination
                 ' file must not exist yet, and the source must not be open elsewhere.
                 myJetEngine.CompactDatabase(strTmpLannerix, strDatosLannerix)
