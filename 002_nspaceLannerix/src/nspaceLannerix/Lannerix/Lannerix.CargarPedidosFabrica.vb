@@ -409,19 +409,19 @@ Partial Public Class Lannerix
             'BOTON AÑADIR CONCEPTO
             SearchButton.Enabled = True
             deshRestriccionImportes = opcion
-            ' The amount-editing restriction overrides opcion. ValueBox and CodeBox, already set
-            ' from opcion above, are overwritten here. Quantity, price and discount in every line
-            ' follow only gg_restriccion_modificar_importes.
+            ' The amount-editing restriction locks the discount, value and code boxes and the
+            ' lines' quantity, price and discount whatever opcion is. Without it they follow
+            ' opcion, so a locked quote keeps them locked.
             If gg_restriccion_modificar_importes = True Then
                 Me.DiscountAmountTextBox.ReadOnly = True
                 Me.ValueBox.ReadOnly = True
                 Me.CodeBox.ReadOnly = True
                 deshRestriccionImportes = True
             Else
-                Me.DiscountAmountTextBox.ReadOnly = False
-                Me.ValueBox.ReadOnly = False
-                Me.CodeBox.ReadOnly = False
-                deshRestriccionImportes = False
+                Me.DiscountAmountTextBox.ReadOnly = opcion
+                Me.ValueBox.ReadOnly = opcion
+                Me.CodeBox.ReadOnly = opcion
+                deshRestriccionImportes = opcion
             End If
 
             For y As Integer = 0 To LayoutGrid.Controls.Count - 1
