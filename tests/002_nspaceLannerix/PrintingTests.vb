@@ -319,4 +319,23 @@ INSERT INTO tbl_log_email_pedido (ref_pedido, fecha, email, ricambio) VALUES (8,
         Run("UPDATE EMPRESA SET EmailEmpresa = NULL")
         Assert.False(SendQuoteFromViewer("cliente@casa.test"))
     End Sub
+
+    <Fact>
+    Public Sub AGroupSummaryKeepsTheNamedGroupsWhenAnotherGroupHasABlankDescription()
+        AppData.gg_cnCatalogo = AppData.gg_cnLanneRix
+        Run("CREATE TABLE Grupo (CodGrupo TEXT, DescGrupo TEXT);
+INSERT INTO Grupo VALUES ('G1', 'Puertas');
+INSERT INTO Grupo VALUES ('G2', '');")
+        Dim table As New DataTable
+        table.Columns.Add("Cls")
+        table.Columns.Add("CodCat")
+        table.Columns.Add("DesCate")
+        table.Rows.Add("G1", "C1", "Roble")
+        table.Rows.Add("G2", "C2", "Haya")
+        Using options As New frmOpcionesImpresion
+            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            GetType(frmOpcionesImpresion).GetField("_groupedEntries", flags).SetValue(options, New Hashtable)
+            Assert.Equal("Puertas, ( Roble", GetType(frmOpcionesImpresion).GetMethod("BuildGroupSummary", flags).Invoke(options, {table, "Otros"}))
+        End Using
+    End Sub
 End Class

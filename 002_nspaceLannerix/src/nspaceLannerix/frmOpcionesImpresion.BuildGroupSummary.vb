@@ -44,10 +44,13 @@ Partial Public Class frmOpcionesImpresion
                             prt &= " + " & descGrupo & ", ( " & sd("DesCate")
                         End If
                     Else
+                        ' A blank description opened no group above, so it may have no list yet.
                         Dim entradasGrupo As New ArrayList
-                        For Each entradaPrevia As String In _groupedEntries.Item(descGrupo)
-                            entradasGrupo.Add(entradaPrevia)
-                        Next
+                        If _groupedEntries.ContainsKey(descGrupo) Then
+                            For Each entradaPrevia As String In _groupedEntries.Item(descGrupo)
+                                entradasGrupo.Add(entradaPrevia)
+                            Next
+                        End If
                         entradasGrupo.Add(sd("CodCat") & "|" & sd("Cls"))
                         _groupedEntries.Item(descGrupo) = entradasGrupo
                     End If
