@@ -221,8 +221,8 @@ Partial Public Class frmGestionCatalogos
                     If registrovieo(constantes.ID_TIPO_TARIFA) <> tipoTarifaAnterior Then
                         tablaCatalogo.Columns.Add(New DataColumn(CType(registrovieo(constantes.TIPO_TARIFA), String), Type.GetType(constantes.SystemDateTime)))
                         tablaCatalogo.Columns.Add(New DataColumn(CType(constantes.FU & registrovieo(constantes.TIPO_TARIFA), String), Type.GetType(constantes.SystemDouble)))
-                        columnaPrecioOrdenCompra = registrovieo(constantes.A_PRECIO)
-                        columnaCambioOrdenCompra = constantes.FU & registrovieo(constantes.A_PRECIO)
+                        columnaPrecioOrdenCompra = registrovieo(constantes.TIPO_TARIFA)
+                        columnaCambioOrdenCompra = constantes.FU & registrovieo(constantes.TIPO_TARIFA)
                         tipoTarifaAnterior = CInt(registrovieo(constantes.ID_TIPO_TARIFA))
                     End If
 
