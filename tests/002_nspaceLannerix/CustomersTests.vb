@@ -189,6 +189,18 @@ Public Class CustomersTests
     End Sub
 
     <Fact>
+    Public Sub AProvinceTypedAsTheFormOpensIsAddedNotPutInTheFirstOnesPlace()
+        Run("INSERT INTO tblProvincias VALUES (1, 'Teruel');")
+        Using frm As New frmAgregarProvincia
+            frm.Show()
+            Find(Of TextBox)(frm, "txtProvincia").Text = "Soria"
+            [Call](frm, "botonOK")
+            Assert.Equal(2L, Scalar("SELECT COUNT(*) FROM tblProvincias"))
+            Assert.Equal("Teruel", Scalar("SELECT provinciaNombre FROM tblProvincias WHERE ProvinciaID = 1"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ATownIsRenamedWithNoInsertBeforeIt()
         Run("INSERT INTO tblProvincias VALUES (1, 'Teruel');" & vbLf & "INSERT INTO tblPoblaciones VALUES (5, 'Alcañiz', 1);")
         Using frm As New frmAgregarLocalidad

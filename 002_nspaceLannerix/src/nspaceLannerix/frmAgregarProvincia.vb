@@ -100,10 +100,10 @@ Public Class frmAgregarProvincia
 
             txtProvincia.Focus()
             ' Setting the text to a blank raises TextChanged, which sets CurrentName to "Nueva
-            ' provincia". The next line then overwrites it with " ".
+            ' provincia". The next line sets it again, so a name typed first is added.
             txtProvincia.Text = " "
 
-            CurrentName = " "
+            CurrentName = "Nueva provincia"
             ' -1 means nothing was picked. Only a double-click on the list sets a real position.
             AppGlobals.AppData.gg_provSelecc = -1
             Accion = "cancel"
