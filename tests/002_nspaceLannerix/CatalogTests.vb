@@ -312,6 +312,22 @@ Public Class CatalogTests
     End Sub
 
     <Fact>
+    Public Sub ImagePreviewShowsAnImageStoredCompressedInFicheroAsTheFormAddsIt()
+        OpenMainDatabase()
+        AppData.gg_rutaTmpLanneRix = _dir
+        Dim png = Convert.FromBase64String("iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mNk+M9QDwADhgGAWjR9awAAAABJRU5ErkJggg==") ' a 1x1 PNG
+        Dim command = AppData.gg_cnLanneRix.CreateCommand()
+        command.CommandText = "INSERT INTO T_FICHEROS (ID, PRESUPUESTO, NOMBRE, LISTADO, IMPRIMIR, FICHERO) VALUES (1, 5, 'plano.png', 'Plano', 1, @fichero)"
+        command.Parameters.AddWithValue("@fichero", DataLayer.DL_General.comprimir(png)) ' as btnSeleccionarImagen stores it
+        command.ExecuteNonQuery()
+        nspaceLannerix.Lannerix.Lannerix.g_id_presupuesto = 5
+        Using f As New frmPrevImagenes
+            f.Show()
+            Assert.Equal(1, Member(Of PictureBox)(Assert.Single(f.FlowLayoutPanel1.Controls.OfType(Of panelPrevImagenes)), "pboxImagen").Image.Width)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ElementWindowShowsTheQuoteLineElementFromItsCatalogue()
         OpenMainDatabase()
         MakeCatalogue("PRUEBA_X_01.mdb")

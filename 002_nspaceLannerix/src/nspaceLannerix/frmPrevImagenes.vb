@@ -89,15 +89,15 @@ Public Class frmPrevImagenes
 
     End Sub
     ''' <summary>
-    ''' Builds a thumbnail panel from a t_ficheros row. The bytes come decompressed from IMAGEN, or
-    ''' from FICHERO when descomprimir returns Nothing.
+    ''' Builds a thumbnail panel from a t_ficheros row. The bytes come decompressed from IMAGEN, or,
+    ''' when IMAGEN is null, decompressed from FICHERO.
     ''' </summary>
     Public Function nuevoPanel(ByVal fila As DataRow, ByVal p_contIndices As Integer) As panelPrevImagenes
         Try
             Dim myImage As Image
-            Dim fich() As Byte = DataLayer.DL_General.descomprimir(fila("IMAGEN"))
+            Dim fich() As Byte = DataLayer.DL_General.descomprimir(If(fila("IMAGEN") Is DBNull.Value, Nothing, fila("IMAGEN")))
             If fich Is Nothing Then
-                fich = fila("FICHERO")
+                fich = DataLayer.DL_General.descomprimir(fila("FICHERO"))
             End If
             Dim mstream As New MemoryStream(fich)
             Dim myBitmap As New Bitmap(mstream)
