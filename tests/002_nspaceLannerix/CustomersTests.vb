@@ -201,6 +201,19 @@ Public Class CustomersTests
     End Sub
 
     <Fact>
+    Public Sub AProvinceTypedAfterADeleteIsAddedNotPutInTheNextOnesPlace()
+        Run("INSERT INTO tblProvincias VALUES (1, 'Huesca');" & vbLf & "INSERT INTO tblProvincias VALUES (2, 'Teruel');")
+        Using frm As New frmAgregarProvincia
+            frm.Show()
+            Find(Of ListBox)(frm, "ltbProvincias").SelectedIndex = 1
+            Answering(True, Sub() [Call](frm, "botonBorrar"))
+            Find(Of TextBox)(frm, "txtProvincia").Text = "Soria"
+            [Call](frm, "botonOK")
+            Assert.Equal("Huesca,Soria", Scalar("SELECT group_concat(provinciaNombre) FROM (SELECT provinciaNombre FROM tblProvincias ORDER BY 1)"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ATownIsRenamedWithNoInsertBeforeIt()
         Run("INSERT INTO tblProvincias VALUES (1, 'Teruel');" & vbLf & "INSERT INTO tblPoblaciones VALUES (5, 'Alcañiz', 1);")
         Using frm As New frmAgregarLocalidad

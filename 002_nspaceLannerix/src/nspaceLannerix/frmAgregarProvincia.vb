@@ -453,7 +453,7 @@ Public Class frmAgregarProvincia
                             ltbProvincias.SelectedIndex = SelIndex - 1
                             txtProvincia.Text = "Nueva provincia"
                             ltbProvincias.Text = gs_SELECCIONAITEM
-                            CurrentName = gs_SELECCIONAITEM
+                            CurrentName = "Nueva provincia"
                             'Poner el foco en txtProvincia
                             txtProvincia.Focus()
 
@@ -461,7 +461,7 @@ Public Class frmAgregarProvincia
                             'Mostrar control
                             txtProvincia.Text = gs_SELECCIONAITEM
                             ltbProvincias.Text = gs_SELECCIONEUNREGISTRO
-                            CurrentName = gs_SELECCIONEUNREGISTRO
+                            CurrentName = "Nueva provincia"
                             'Poner el foco en txtProvincia
                             txtProvincia.Focus()
                         End If
