@@ -214,6 +214,21 @@ Public Class CustomersTests
     End Sub
 
     <Fact>
+    Public Sub AProvinceKeptForItsTownsStaysListedAndIsNotAddedTwice()
+        Run("INSERT INTO tblProvincias VALUES (1, 'Teruel');" & vbLf & "INSERT INTO tblPoblaciones VALUES (5, 'Alcañiz', 1);")
+        Using frm As New frmAgregarProvincia
+            frm.Show()
+            Find(Of ListBox)(frm, "ltbProvincias").SelectedIndex = 0
+            Answering(True, Sub() [Call](frm, "botonBorrar"))
+            Assert.Equal(1, Find(Of ListBox)(frm, "ltbProvincias").Items.Count)
+            [Call](frm, "ClearProvinceInput")
+            Find(Of TextBox)(frm, "txtProvincia").Text = "Teruel"
+            Answering(True, Sub() [Call](frm, "botonOK"))
+            Assert.Equal(1L, Scalar("SELECT COUNT(*) FROM tblProvincias"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ATownIsRenamedWithNoInsertBeforeIt()
         Run("INSERT INTO tblProvincias VALUES (1, 'Teruel');" & vbLf & "INSERT INTO tblPoblaciones VALUES (5, 'Alcañiz', 1);")
         Using frm As New frmAgregarLocalidad

@@ -426,7 +426,7 @@ Public Class frmAgregarProvincia
 
                     'Crear instancia a mensaje
                     DataLayer.DL_General.Msg(gs_OPERACIONNOVALIDA, gs_TITULO_AVISO, DataLayer.DL_General.botones.OKOnly, DataLayer.DL_General.iconos.Exclamacion, DataLayer.DL_General.tipoMsg.msgGeneral, "cancel", 0, True)
-                    Dataset.Tables("Provincias").Clear()
+                    DatosProvincias.Tables("Provincias").Clear()
                 Else
 
                     'Pedir confirmación
