@@ -353,4 +353,23 @@ Public Class CatalogTests
         Assert.False(CBool(GetType(nspaceLannerix.Lannerix.DatosDLS).GetField("p_error", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(datos)))
         Assert.Equal("M001", GetType(nspaceLannerix.Lannerix.DatosDLS).GetField("p_referencia", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(datos))
     End Sub
+
+    <Fact>
+    Public Sub SimpleCatalogueTreeAddsANodeForTheRowItsQueryReads()
+        MakeCatalogue("PRUEBA_X_01.mdb")
+        DataLayer.DL_General.Conexion("PRUEBA_X_01.mdb")
+        Dim command = AppData.gg_cnCatalogo.CreateCommand()
+        command.CommandText = "CREATE TABLE NOMBRESEQUIPOS (ID INTEGER, Nombre TEXT, Nivel INTEGER, tipo INTEGER, imagen INTEGER, IDPertenencia INTEGER)"
+        command.ExecuteNonQuery()
+        command.CommandText = "INSERT INTO NOMBRESEQUIPOS VALUES (5, 'Mesas', 1, 1, 2, NULL)"
+        command.ExecuteNonQuery()
+        Using f As New frmCatalogosSimple With {.g_hash_entidades = New Hashtable}
+            For Each list In {Member(Of ListView)(f, "ItemsListView"), Member(Of ListView)(f, "DetailListView")}
+                list.Handle.ToString() ' Mono's ListView reports a selection only once it has a handle
+                list.Items.Add("PRUEBA").Selected = True
+            Next
+            f.crearArbol("NOMBRESEQUIPOS", 1)
+            Assert.Equal({"Mesas"}, Member(Of TreeView)(f, "CategoryTree").Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+        End Using
+    End Sub
 End Class

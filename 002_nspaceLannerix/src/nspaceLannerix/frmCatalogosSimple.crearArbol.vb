@@ -18,7 +18,7 @@ Partial Public Class frmCatalogosSimple
             cbTabla.QuoteSuffix = "]"
             Dim da As OleDb.OleDbDataAdapter = New OleDb.OleDbDataAdapter("select * from " & cbTabla.QuoteIdentifier(codigo) & " where tipo = " & tipo, gg_cnCatalogo)
             Dim ds = New DataSet
-            da.Fill(ds, "tabla")
+            da.Fill(ds, "datos")
             Dim i As Integer
             Dim ultimoNivel As String
             Dim ultimoNodo As Integer
@@ -49,8 +49,8 @@ Partial Public Class frmCatalogosSimple
             While i < ds.Tables("DATOS").Rows.Count
                 ' The last row goes to the Else branch, so the Rows(i + 1) lookup below never
                 ' reads past the end.
-                If i + 1 <> ds.Tables("trad").Rows.Count Then
-                    If ds.Tables("trad").Rows(i).Item(2) IsNot System.DBNull.Value Then
+                If i + 1 <> ds.Tables("datos").Rows.Count Then
+                    If ds.Tables("datos").Rows(i).Item(2) IsNot System.DBNull.Value Then
                         If ds.Tables("datos").Rows(i).Item("Nivel") = "Nivel_System_1_(&A)" Then
                             saltarse = True
                         End If
@@ -65,7 +65,7 @@ Partial Public Class frmCatalogosSimple
                         If Not saltarse Then
                             nodo_hijo = New TreeNode
                             Dim cadTRAD As String
-                            cadTRAD = traducir("sistemas", ds.Tables("trad").Rows(i).Item(0), ds.Tables("datos").Rows(i).Item("Nombre"), gg_cnCatalogo, gg_idiomaBBDDPreferencias)
+                            cadTRAD = traducir("sistemas", ds.Tables("datos").Rows(i).Item(0), ds.Tables("datos").Rows(i).Item("Nombre"), gg_cnCatalogo, gg_idiomaBBDDPreferencias)
                             ' Level 1 shows only the translated name. Deeper levels get the
                             ' SiglaNivel prefix, as in "S2 - " followed by the name.
                             If ds.Tables("datos").Rows(i).Item("Nivel") = 1 Then
@@ -82,13 +82,13 @@ Partial Public Class frmCatalogosSimple
                             ' Hashtable.Add throws on a duplicate key. Once the table has entries,
                             ' a key check runs first.
                             If g_hash_entidades.Count > 0 Then
-                                If Not g_hash_entidades.ContainsKey(ds.Tables("trad").Rows(i).Item(1) & "_" & ds.Tables("trad").Rows(i).Item(2) & " [HISTO]" & ds.Tables("datos").Rows(i).Item("Nivel")) Then
-                                    g_hash_entidades.Add(ds.Tables("trad").Rows(i).Item(1) & "_" & ds.Tables("trad").Rows(i).Item(2) & " [HISTO]" & ds.Tables("datos").Rows(i).Item("Nivel"), Nothing)
+                                If Not g_hash_entidades.ContainsKey(ds.Tables("datos").Rows(i).Item(1) & "_" & ds.Tables("datos").Rows(i).Item(2) & " [HISTO]" & ds.Tables("datos").Rows(i).Item("Nivel")) Then
+                                    g_hash_entidades.Add(ds.Tables("datos").Rows(i).Item(1) & "_" & ds.Tables("datos").Rows(i).Item(2) & " [HISTO]" & ds.Tables("datos").Rows(i).Item("Nivel"), Nothing)
                                 End If
                             Else
-                                g_hash_entidades.Add(ds.Tables("trad").Rows(i).Item(1) & "_" & ds.Tables("trad").Rows(i).Item(2) & " [HISTO]" & ds.Tables("datos").Rows(i).Item("Nivel"), Nothing)
+                                g_hash_entidades.Add(ds.Tables("datos").Rows(i).Item(1) & "_" & ds.Tables("datos").Rows(i).Item(2) & " [HISTO]" & ds.Tables("datos").Rows(i).Item("Nivel"), Nothing)
                             End If
-                            If ds.Tables("trad").Rows(i).Item(4) = 1 Then
+                            If ds.Tables("datos").Rows(i).Item(4) = 1 Then
                                 ' Save the current selection, point it at the new child so the
                                 ' recursive call adds its nodes beneath it, then restore it for
                                 ' the siblings. The recursive call catches and logs its own
@@ -96,7 +96,7 @@ Partial Public Class frmCatalogosSimple
                                 Dim hno = New TreeNode
                                 hno = CategoryTree.SelectedNode
                                 CategoryTree.SelectedNode = nodo_hijo
-                                crearArbol(ds.Tables("Trad").Rows(i).Item("ID"), 1)
+                                crearArbol(ds.Tables("datos").Rows(i).Item("ID"), 1)
                                 CategoryTree.SelectedNode = hno
                             End If
                         End If
@@ -110,7 +110,7 @@ Partial Public Class frmCatalogosSimple
 
                     If ds.Tables("DATOS").Rows(i).Item("IDPertenencia") IsNot System.DBNull.Value Then
 
-                        If ds.Tables("trad").Rows(i).Item("Parcial") = "Activo" Then
+                        If ds.Tables("datos").Rows(i).Item("Parcial") = "Activo" Then
                             saltarse = True
                         ElseIf ds.Tables("datos").Rows(i).Item("Tipo_Servicio") = "Instalación" Then
                             ultimoNivel = ds.Tables("datos").Rows(i).Item("Nivel")
@@ -125,9 +125,9 @@ Partial Public Class frmCatalogosSimple
                                     If nifectado = 1 Then
                                         nifectado = nifectado + 1
                                     Else
-                                        Dim drow As DataRow = ds.Tables("tblEquipos").NewRow
+                                        Dim drow As DataRow = ds.Tables("datos").NewRow
                                         Try
-                                            drow("IDEquipo") = ds.Tables("tblEquipos").Rows(i).Item("Equipo") + nifectado
+                                            drow("IDEquipo") = ds.Tables("datos").Rows(i).Item("Equipo") + nifectado
                                             drow("IDActivoPadre") = ds.Tables("datos").Rows(i).Item("ID")
                                             ' Codigo is the text before the first space. A segment
                                             ' with no space makes Substring throw, the Catch below
@@ -137,15 +137,15 @@ Partial Public Class frmCatalogosSimple
                                             drow("Id_Sistema") = ds.Tables("datos").Rows(i).Item("Nombre")
                                             drow("ID_EquiposDescripcion") = ds.Tables("datos").Rows(i).Item("Tipo_Servicio")
                                             drow("NombreSubsistema") = ds.Tables("DATOS").Rows(i).Item("IDPertenencia")
-                                            drow("Subsistema") = ds.Tables("trad").Rows(i).Item("Nombre")
+                                            drow("Subsistema") = ds.Tables("datos").Rows(i).Item("Nombre")
                                             drow("Nivel") = ds.Tables("datos").Rows(i).Item("Nivel")
 
-                                            drow("ID_ClasesEquipo") = ds.Tables("trad").Rows(i).Item("Clase_de_Equipo")
+                                            drow("ID_ClasesEquipo") = ds.Tables("datos").Rows(i).Item("Clase_de_Equipo")
                                             drow("ID_SubSistema") = ds.Tables("datos").Rows(i).Item("NivelID")
 
                                             drow("ClaseEquipo") = "historico"
                                             drow("Tabla") = "historico"
-                                            ds.Tables("tblEquipos").Rows.Add(drow)
+                                            ds.Tables("datos").Rows.Add(drow)
                                             nifectado = nifectado + 1
                                         Catch ex As Exception
                                             Dim err_msg As String = "Error insertando un nuevo Equipo de tipo: "
@@ -163,27 +163,27 @@ Partial Public Class frmCatalogosSimple
 
                     If Not saltarse Then
                         Dim nodo_hijo_otro = New TreeNode
-                        nodo_hijo_otro.Name = ds.Tables("datos").Rows(i).Item(1) & " [HISTO] " & ds.Tables("trad").Rows(i).Item(0)
-                        Dim cadTrad As String = traducir("sistemas", ds.Tables("trad").Rows(i).Item(2), ds.Tables("trad").Rows(i).Item(1), gg_cnCatalogo, gg_idiomaBBDDPreferencias)
+                        nodo_hijo_otro.Name = ds.Tables("datos").Rows(i).Item(1) & " [HISTO] " & ds.Tables("datos").Rows(i).Item(0)
+                        Dim cadTrad As String = traducir("sistemas", ds.Tables("datos").Rows(i).Item(2), ds.Tables("datos").Rows(i).Item(1), gg_cnCatalogo, gg_idiomaBBDDPreferencias)
 
-                        nodo_hijo_otro.Text = ds.Tables("trad").Rows(i).Item(1) & " - " & cadTrad
+                        nodo_hijo_otro.Text = ds.Tables("datos").Rows(i).Item(1) & " - " & cadTrad
                         ' Level 1 shows only the translation. Other levels put column 1 of the
                         ' datos row before it.
-                        If ds.Tables("trad").Rows(i).Item(2) = 1 Then
+                        If ds.Tables("datos").Rows(i).Item(2) = 1 Then
                             nodo_hijo_otro.Text = cadTrad
                         Else
                             nodo_hijo_otro.Text = ds.Tables("datos").Rows(i).Item(1) & " " & cadTrad
                         End If
                         nodo_hijo_otro.Tag = ds.Tables("datos").Rows(i).Item("IDPertenencia")
-                        nodo_hijo_otro.ImageIndex = CInt(ds.Tables("trad").Rows(i).Item(4))
+                        nodo_hijo_otro.ImageIndex = CInt(ds.Tables("datos").Rows(i).Item(4))
                         CategoryTree.SelectedNode.Nodes.Add(nodo_hijo_otro)
                         If g_hash_entidades.Count > 0 Then
-                            If Not g_hash_entidades.ContainsKey(ds.Tables("trad").Rows(i).Item(1) & "_" & ds.Tables("trad").Rows(i).Item(2) & " - " & ds.Tables("Datos").Rows(i).Item("Tipo_Servicio")) Then
-                                g_hash_entidades.Add(ds.Tables("trad").Rows(i).Item(1) & "_" & ds.Tables("trad").Rows(i).Item(2) & " - " & ds.Tables("Datos").Rows(i).Item("Tipo_Servicio"), Nothing)
+                            If Not g_hash_entidades.ContainsKey(ds.Tables("datos").Rows(i).Item(1) & "_" & ds.Tables("datos").Rows(i).Item(2) & " - " & ds.Tables("Datos").Rows(i).Item("Tipo_Servicio")) Then
+                                g_hash_entidades.Add(ds.Tables("datos").Rows(i).Item(1) & "_" & ds.Tables("datos").Rows(i).Item(2) & " - " & ds.Tables("Datos").Rows(i).Item("Tipo_Servicio"), Nothing)
                             End If
 
                         Else
-                            g_hash_entidades.Add(ds.Tables("trad").Rows(i).Item(1) & "_" & ds.Tables("trad").Rows(i).Item(2) & "_" & ds.Tables("DATOS").Rows(i).Item(1), Nothing)
+                            g_hash_entidades.Add(ds.Tables("datos").Rows(i).Item(1) & "_" & ds.Tables("datos").Rows(i).Item(2) & "_" & ds.Tables("DATOS").Rows(i).Item(1), Nothing)
 
                         End If
                         If ds.Tables("DATOS").Rows(i).Item(4) = 1 Then
