@@ -372,4 +372,30 @@ Public Class CatalogTests
             Assert.Equal({"Mesas"}, Member(Of TreeView)(f, "CategoryTree").Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
         End Using
     End Sub
+    <Fact>
+    Public Sub OpeningASimpleChapterReadsItsOwnMaintenanceFlag()
+        MakeCatalogue("PRUEBA_X_01.mdb")
+        DataLayer.DL_General.Conexion("PRUEBA_X_01.mdb")
+        Dim command = AppData.gg_cnCatalogo.CreateCommand()
+        For Each statement In {"CREATE TABLE BDTCAPITULO (Idcapitulo INTEGER, Codigo TEXT, Unidad TEXT, Resumen TEXT, Texto TEXT, Precio DOUBLE, Tipo INTEGER)",
+                         "CREATE TABLE capitulos (idcapitulo INTEGER, mantenimiento INTEGER)",
+                         "CREATE TABLE precios_sub (padre INTEGER, precio INTEGER)",
+                         "CREATE TABLE certificados (padre INTEGER, certificado INTEGER)",
+                         "CREATE TABLE imagenes (padre INTEGER, idcapitulo INTEGER, imagen BLOB, tiene_imagen TEXT)",
+                         "INSERT INTO BDTCAPITULO VALUES (2, 'C2', 'ud', 'Capitulo dos', 'Texto', 0, 3)",
+                         "INSERT INTO capitulos VALUES (1, 1)", "INSERT INTO capitulos VALUES (2, 0)"}
+            command.CommandText = statement
+            command.ExecuteNonQuery()
+        Next
+        command.CommandText = "INSERT INTO imagenes VALUES (2, 2, @imagen, 'True')"
+        command.Parameters.AddWithValue("@imagen", Convert.FromBase64String("iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mNk+M9QDwADhgGAWjR9awAAAABJRU5ErkJggg=="))
+        command.ExecuteNonQuery()
+        Using f As New frmCatalogosSimple
+            f.crearPanelInfo("C2", "3")
+            Dim field = Function(o As Object, name As String) o.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(o)
+            Dim entity = field(f, "_currentEntity") ' the chapter the panel shows
+            Assert.Equal("C2", field(entity, "_code"))
+            Assert.False(CBool(field(entity, "_cumulative"))) ' its own flag, not the first chapter's
+        End Using
+    End Sub
 End Class

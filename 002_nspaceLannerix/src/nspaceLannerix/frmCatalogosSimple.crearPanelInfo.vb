@@ -82,7 +82,8 @@ Partial Public Class frmCatalogosSimple
                             End If
                             SharedState.CurrentCommand = SharedState.gg_cnCatalogo.CreateCommand()
                             SharedState.CurrentCommand.CommandText = "SELECT " & csCOL_MANTENIMIENTO & _
-                                                " FROM " & csTBL_SIMPLE_CAPITULOS
+                                                " FROM " & csTBL_SIMPLE_CAPITULOS & " WHERE " & csCOL_IDCAPITULO & " = ?"
+                            SharedState.CurrentCommand.Parameters.AddWithValue("@idcapitulo", l_idcapitulo)
 
                             Dim l_resultado As Object = SharedState.CurrentCommand.ExecuteScalar
                             If l_resultado IsNot DBNull.Value AndAlso l_resultado IsNot Nothing Then
