@@ -424,8 +424,8 @@ Partial Public Class DL_General
                                 If dr_medida.Read Then
                                     planchabase = dr_medida(Lookup.LookupTables.GetText(741581252))
                                     s_tipo_material_corte = dr_medida(LookupTables3.GetString(741580945)).ToString.ToLower
-                                    dr_medida.Close()
                                 End If
+                                dr_medida.Close()
                                 ' Comparing a String with Nothing in VB is also True for "". An
                                 ' empty value is therefore normalised to "0" as well.
                                 If planchabase = Nothing Then
@@ -552,8 +552,8 @@ Partial Public Class DL_General
                                                 planchabase = dr_familia(DelimiterTable.GetString(741581108))
                                                 s_cod_simbolo = CStr(dr_familia(Delimiters.GetString(741581116))).ToUpper
                                                 s_tipo_material_corte = dr_familia(App.Text.LookupTables.GetString(741581658)).ToString.ToLower
-                                                dr_familia.Close()
                                             End If
+                                            dr_familia.Close()
                                             If planchabase = Nothing Then
                                                 planchabase = 0
                                             End If
@@ -599,8 +599,8 @@ Partial Public Class DL_General
                                                 planchabase = dr_familia2(App.Text.LookupTables.GetString(741581247))
                                                 s_cod_simbolo = CStr(dr_familia2(TextTables.GetString(741580931))).ToUpper
                                                 s_tipo_material_corte = dr_familia2(LookupTables2.GetString(741580910)).ToString.ToLower
-                                                dr_familia2.Close()
                                             End If
+                                            dr_familia2.Close()
                                             If planchabase = Nothing Then
                                                 planchabase = 0
                                             End If
@@ -650,7 +650,6 @@ Partial Public Class DL_General
                             planchabase = dr(TextTables.GetString(741581239))
                             s_cod_simbolo = CStr(dr(Lexicon.GetString(741580934))).ToUpper
                             s_tipo_material = dr(Tables.GetString(741580914)).ToString.ToLower
-                            dr.Close()
                         End If
                         If planchabase = Nothing Then
                             planchabase = 0
@@ -670,6 +669,7 @@ Partial Public Class DL_General
                         End If
                         num_signos += 1
                     End If
+                    dr.Close()
 
                     ' This uses the same changed/unchanged rule as the cut branch. Eight keys map
                     ' to eight conditions.
@@ -719,7 +719,6 @@ Partial Public Class DL_General
                             s_cod_simbolo = App.Text.LookupTables.GetString(741581147)
                             s_tipo_material = DelimiterTable.GetString(741581131)
                         End If
-                        dr.Close()
                         If planchabase = Nothing Then
                             planchabase = 0
                         End If
@@ -738,6 +737,7 @@ Partial Public Class DL_General
                         End If
                         num_signos += 1
                     End If
+                    dr.Close()
 
                     If p_cortes_familias_acabados.Trim.Length > 0 And Not (p_cortes_familias_acabados.Trim = Delimiters.GetString(741581167)) Then
                         array_familias3 = p_cortes_familias_acabados.Split(";"c)
@@ -760,8 +760,8 @@ Partial Public Class DL_General
                                     planchabase = dr(Delimiters.GetString(741581219))
                                     s_cod_simbolo = CStr(dr(Lookup.LookupTables.GetText(741580959))).ToUpper
                                     s_tipo_material = dr(TextTables.GetString(741581664)).ToString.ToLower
-                                    dr.Close()
                                 End If
+                                dr.Close()
                                 If planchabase = Nothing Then
                                     planchabase = 0
                                 End If
@@ -804,8 +804,8 @@ Partial Public Class DL_General
                                     planchabase = dr(Delimiters.GetString(741581219))
                                     s_cod_simbolo = CStr(dr(Lookup.LookupTables.GetText(741580959))).ToUpper
                                     s_tipo_material = dr(TextTables.GetString(741581664)).ToString.ToLower
-                                    dr.Close()
                                 End If
+                                dr.Close()
                                 If planchabase = Nothing Then
                                     planchabase = 0
                                 End If
