@@ -544,6 +544,7 @@ Partial Public Class DL_General
                                             CurrentCommand = New OleDbCommand(App.Text.LookupTables.GetString(741581661) & s_codigo & Lookup.LookupTables.GetText(741581659) & Replace(s_familia, "'", "''") & App.Text.LookupTables.GetString(741581101), gg_cnCatalogo)
                                             dr_familia = CurrentCommand.ExecuteReader
                                             If Not dr_familia.HasRows Then
+                                                dr_familia.Close()
                                                 s_familia = datos_familia(1).Trim.ToUpper
                                                 CurrentCommand = New OleDbCommand(Delimiters.GetString(741581651) & s_codigo & SymbolTable.GetString(741581632) & Replace(s_familia, "'", "''") & Delimiters.GetString(741581155), gg_cnCatalogo)
                                                 dr_familia = CurrentCommand.ExecuteReader
@@ -591,6 +592,7 @@ Partial Public Class DL_General
                                             CurrentCommand = New OleDbCommand(LookupTables2.GetString(741581676) & s_codigo & Lexicon.GetString(741581659) & Replace(s_familia2, "'", "''") & LookupTables2.GetString(741581257), gg_cnCatalogo)
                                             dr_familia2 = CurrentCommand.ExecuteReader
                                             If Not dr_familia2.HasRows Then
+                                                dr_familia2.Close()
                                                 s_familia2 = datos_familia2(2).Trim.ToUpper
                                                 CurrentCommand = New OleDbCommand(TextTables.GetString(741581675) & s_codigo & LookupTables3.GetString(741581671) & Replace(s_familia2, "'", "''") & TextTables.GetString(741581089), gg_cnCatalogo)
                                                 dr_familia2 = CurrentCommand.ExecuteReader
@@ -752,6 +754,7 @@ Partial Public Class DL_General
                                 CurrentCommand = New OleDbCommand(Tables.GetString(741581613) & Replace(s_familia3, "'", "''") & TextTables.GetString(741581089), gg_cnCatalogo)
                                 dr = CurrentCommand.ExecuteReader
                                 If Not dr.HasRows Then
+                                    dr.Close()
                                     s_familia3 = datos_familia3(1).Trim.ToUpper
                                     CurrentCommand = New OleDbCommand(SymbolTable.GetString(741581674) & Replace(s_familia3, "'", "''") & Lexicon.GetString(741581101), gg_cnCatalogo)
                                     dr = CurrentCommand.ExecuteReader
@@ -796,6 +799,7 @@ Partial Public Class DL_General
                                 CurrentCommand = New OleDbCommand(Tables.GetString(741581631) & Replace(s_familia4, "'", "''") & TextTables.GetString(741581089), gg_cnCatalogo)
                                 dr = CurrentCommand.ExecuteReader
                                 If Not dr.HasRows Then
+                                    dr.Close()
                                     s_familia4 = datos_familia4(2).Trim.ToUpper
                                     CurrentCommand = New OleDbCommand(SymbolTable.GetString(741581670) & Replace(s_familia4, "'", "''") & Lexicon.GetString(741581101), gg_cnCatalogo)
                                     dr = CurrentCommand.ExecuteReader
