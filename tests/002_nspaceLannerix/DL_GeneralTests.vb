@@ -195,4 +195,24 @@ Public Class DL_GeneralTests
         AppGlobals.AppData.gg_cnLanneRix.Close()
     End Sub
 
+    <Fact>
+    Public Sub ADesignFileIsReadThroughACopyInTheProgramsTemporaryFolder()
+        ' A design table made through the dBase stand-in, holding one folder path without its closing backslash.
+        Dim folder = Directory.CreateDirectory(Path.Combine(_dir, "diseno")).FullName
+        Dim cn = Activator.CreateInstance(GetType(AppGlobals.AppData).Assembly.GetType("System.Data.OleDb.OleDbConnection"), "Provider=Microsoft.Jet.OLEDB.4.0;Extended Properties=dBASE IV;Data Source=" & folder)
+        cn.Open()
+        For Each statement In {"CREATE TABLE plano (XLUGNA VARCHAR(60), LUGNA VARCHAR(60))", "INSERT INTO plano (XLUGNA) VALUES ('c:\obra')"}
+            Dim command = cn.CreateCommand()
+            command.CommandText = statement
+            command.ExecuteNonQuery()
+        Next
+        cn.Close()
+        AppGlobals.AppData.gg_ficheroLog = Path.Combine(_dir, "dbf.log")
+        AppGlobals.AppData.gg_archivoDBF = Path.Combine(folder, "plano.dbf")
+
+        Dim ds = CType(GetType(DataLayer.DL_General).GetMethod("LoadDbfDataSet", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing), DataSet)
+        Assert.NotNull(ds)
+        Assert.Equal("C:\OBRA\", ds.Tables(0).Rows(0)("LUGNA"))
+    End Sub
+
 End Class

@@ -97,7 +97,7 @@ Partial Public Class DL_General
             End If
 
             File.Copy(gg_archivoDBF, carpeta.FullName & path)
-            sc = New OleDbConnection(DBF & carpeta.FullName.Substring(0, carpeta.FullName.Length - 1))
+            sc = New OleDbConnection(DBF & carpeta.FullName)
             gg_ad = New OleDbDataAdapter(SELECT_DBF & path & SELECT_0, sc)
             vds = New DataSet
 
