@@ -931,14 +931,12 @@ Partial Public Class Lannerix
                             gg_ldGrupos = CType(sender, TextBox).Parent
 
                             ' Only a TextBox with an empty Name feeds these values, and blank or
-                            ' non-numeric text yields 0. IsNumeric and CInt read the text with the
-                            ' current culture. CInt rounds halves to even, so 2.5 gives 2 and 3.5
-                            ' gives 4. A value outside the Int32 range throws OverflowException,
-                            ' which skips the rest of the handler.
+                            ' non-numeric text yields 0. IsNumeric and CDbl read the text with the
+                            ' current culture and keep its fraction, so 2.5 stays 2.5.
                             If CType(sender, TextBox).Name = "" Then
                                 If CType(sender, TextBox).Text.Trim.Length > 0 Then
                                     If IsNumeric(CType(sender, TextBox).Text) Then
-                                        _lastGroupQuantity = CInt(CType(sender, TextBox).Text)
+                                        _lastGroupQuantity = CDbl(CType(sender, TextBox).Text)
                                     Else
                                         _lastGroupQuantity = 0
                                     End If
@@ -947,8 +945,7 @@ Partial Public Class Lannerix
                                 End If
                             End If
 
-                            ' CDbl keeps the fraction. The same text read as 2.5 stores 2.5 here
-                            ' but 2 in the two integer fields.
+                            ' The price is read by the same rules.
                             If CType(sender, TextBox).Name = "" Then
                                 If CType(sender, TextBox).Text.Trim.Length > 0 Then
                                     If IsNumeric(CType(sender, TextBox).Text) Then
@@ -966,7 +963,7 @@ Partial Public Class Lannerix
                             If CType(sender, TextBox).Name = "" Then
                                 If CType(sender, TextBox).Text.Trim.Length > 0 Then
                                     If IsNumeric(CType(sender, TextBox).Text) Then
-                                        _lastGroupDiscount = CInt(CType(sender, TextBox).Text)
+                                        _lastGroupDiscount = CDbl(CType(sender, TextBox).Text)
                                     Else
                                         _lastGroupDiscount = 0
                                     End If
@@ -992,11 +989,11 @@ Partial Public Class Lannerix
 
                                 ' Mirrors the group TextBox parsing for a TextBox placed in a
                                 ' Panel of a group row. The rules for empty Name, blank text and
-                                ' rounding are the same.
+                                ' fractions are the same.
                                 If CType(sender, TextBox).Name = "" Then
                                     If CType(sender, TextBox).Text.Trim.Length > 0 Then
                                         If IsNumeric(CType(sender, TextBox).Text) Then
-                                            _lastGroupQuantity = CInt(CType(sender, TextBox).Text)
+                                            _lastGroupQuantity = CDbl(CType(sender, TextBox).Text)
                                         Else
                                             _lastGroupQuantity = 0
                                         End If
@@ -1020,7 +1017,7 @@ Partial Public Class Lannerix
                                 If CType(sender, TextBox).Name = "" Then
                                     If CType(sender, TextBox).Text.Trim.Length > 0 Then
                                         If IsNumeric(CType(sender, TextBox).Text) Then
-                                            _lastGroupDiscount = CInt(CType(sender, TextBox).Text)
+                                            _lastGroupDiscount = CDbl(CType(sender, TextBox).Text)
                                         Else
                                             _lastGroupDiscount = 0
                                         End If

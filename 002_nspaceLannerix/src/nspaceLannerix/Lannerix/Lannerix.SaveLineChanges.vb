@@ -518,12 +518,11 @@ Namespace nspaceLannerix.Lannerix
                             ' Records the quantity just cascaded. The next save compares against
                             ' it, which makes repeating a save with the same quantity a no-op for
                             ' the elements.
-                            _lastGroupQuantity = CInt(cant)
+                            _lastGroupQuantity = CDbl(cant)
                         End If
 
-                        ' _lastGroupDiscount holds the last cascaded group discount. It is stored
-                        ' through CInt, so a fractional discount such as 12.5 is kept as 12. Every
-                        ' later save then sees 12 <> 12.5 and cascades the discount again.
+                        ' _lastGroupDiscount holds the last cascaded group discount, so a later
+                        ' save with the same discount does not cascade it again.
                         If _lastGroupDiscount <> dto Then
                             'Cuando cambia el dto del grupo ajusta el dto de los elementos
                             For Each ctrlHijo As Control In gg_ldGrupos.GetTableLayoutPanel2.Controls
@@ -564,7 +563,7 @@ Namespace nspaceLannerix.Lannerix
                                 gg_cm.ExecuteNonQuery()
                             Next
                             gg_cm.Parameters.Clear()
-                            _lastGroupDiscount = CInt(dto)
+                            _lastGroupDiscount = dto
                         End If
 
                         ' _lastGroupPrice holds the last cascaded group price. A new positive price

@@ -330,9 +330,9 @@ Partial Public Class Lannerix
     Public g_idFilaMarcada As String = String.Empty
     Dim SelectedGroupId As Integer = 0
     Dim IsNestedRowMarked As Boolean = False
-    Dim _lastGroupQuantity As Integer = 0
+    Dim _lastGroupQuantity As Double = 0
     Dim _lastGroupPrice As Double = 0
-    Dim _lastGroupDiscount As Integer = 0
+    Dim _lastGroupDiscount As Double = 0
     Dim _isChecked As Boolean = False
     ''' <summary>
     ''' These two are read from ClUtilidades.g_n and ClUtilidades.g_s once, at construction. A later
