@@ -39,6 +39,16 @@ Public Class ExportTests
     End Sub
 
     <Fact>
+    Public Sub RecipeWithoutAFileIsSkippedAndTheOthersAreWritten()
+        Make(catalogue, True, "INSERT INTO Configuracion VALUES ('FAB', 'CAT', 'Imagenes', 'Docs', x'01', x'02', x'03', x'04', x'05', x'06');" &
+             "INSERT INTO RecetasExportadas VALUES (1); INSERT INTO Recetas VALUES (1, 'R1', 'uno', 1, NULL), (2, 'R2', 'dos', 1, NULL);" &
+             "INSERT INTO RecetasFicheros VALUES (1, 1, 'f1.doc', 'r1'); INSERT INTO RecetasPasos VALUES (1, 'p1', 0);")
+        Export()
+        Assert.Contains("f1.doc;RECETA;p1;", File.ReadAllText(deco & "FAB/CAT/r1.txt"))
+        Assert.Empty(CType(GetGlobal("gg_catalogos_error_actualizacion"), ArrayList))
+    End Sub
+
+    <Fact>
     Public Sub MissingCatalogueDatabaseIsReportedAsAFailedCatalogue()
         Export()
         Assert.Equal({"ab_cd"}, CType(GetGlobal("gg_catalogos_error_actualizacion"), ArrayList).Cast(Of String))

@@ -2130,6 +2130,8 @@ Public Class frmDecoActDC
                                     Next
                                 End If
 
+                                ' A recipe logged above as having no file is skipped.
+                                If nombre_fichero = Nothing Then Continue For
                                 Dim bytes_receta() As Byte = Encoding.GetEncoding("iso-8859-1").GetBytes(texto_receta.Text)
                                 Dim fichero_receta As New FileStream(rutaExportacion(ruta, ruta & "\" & nombre_fichero), FileMode.Create)
                                 For b As Integer = 0 To bytes_receta.Length - 1
