@@ -102,6 +102,22 @@ Public Class CustomersTests
     End Sub
 
     <Fact>
+    Public Sub AShippingMethodPickedAfterAnotherUserDeletedOneAboveItIsTheOneEdited()
+        Run("INSERT INTO Fenvio (idFenvio, FEnvio) VALUES (1, 'Agencia');" & vbLf & "INSERT INTO Fenvio (idFenvio, FEnvio) VALUES (2, 'Correo');" & vbLf & "INSERT INTO Fenvio (idFenvio, FEnvio) VALUES (3, 'Mensajero');")
+        Using frm As New frmAgregarFenvio
+            frm.Show()
+            Run("DELETE FROM Fenvio WHERE idFenvio = 1;")
+            Dim list = Find(Of ListBox)(frm, "ltbFEnvio")
+            list.SelectedIndex = 2
+            Dim box = Find(Of TextBox)(frm, "txtFEnvio")
+            Assert.Equal("Mensajero", box.Text)
+            box.Text = "Urgente"
+            [Call](frm, "guardar")
+            Assert.Equal("Correo,Urgente", Scalar("SELECT group_concat(FEnvio) FROM (SELECT FEnvio FROM Fenvio ORDER BY idFenvio)"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PaymentMethodsAreAddedRefusedTwiceAndKeptWhileAClientHasThem()
         Using frm As New frmAgregarFpago
             frm.Show()

@@ -201,9 +201,8 @@ Public Class frmAgregarFenvio
             txtFEnvio.Enabled = True
             lblUsuarioBloqueo.Text = ""
 
-            ' vl_nregistro is the position in the list, and it is reused below as a row index into
-            ' the freshly loaded table. This relies on the reload returning the rows in the same
-            ' order.
+            ' vl_nregistro is the position in the list. The freshly loaded table is searched by id
+            ' below, so a row another user removed above it does not shift the one shown.
             vl_nregistro = ltbFEnvio.SelectedIndex 'Se guarda la longitud de la selección realizada Lisbox antigua
             mdv_id = ltbFEnvio.SelectedValue 'Se obtien el valor seleccionado en Listbox
 
@@ -267,14 +266,14 @@ Public Class frmAgregarFenvio
 
                     ' _editMode keeps the untranslated name of the row being edited, while the
                     ' text box shows the translated nombreF.
-                    txtFEnvio.Text = _dataSet.Tables("Fenvio").Rows(vl_nregistro)("nombreF").ToString 'Rellenar controles con los datos actualizados
-                    _editMode = _dataSet.Tables("Fenvio").Rows(vl_nregistro)("FEnvio").ToString 'Actualizar variabe de descripcion
+                    txtFEnvio.Text = resultados(0)("nombreF").ToString 'Rellenar controles con los datos actualizados
+                    _editMode = resultados(0)("FEnvio").ToString 'Actualizar variabe de descripcion
                     'Volver a llenar el combo con los datos actualizados
                     ltbFEnvio.DataSource = _dataSet.Tables("Fenvio")
                     ltbFEnvio.ValueMember = _dataSet.Tables("Fenvio").Columns(0).ToString
                     ltbFEnvio.DisplayMember = _dataSet.Tables("Fenvio").Columns(1).ToString
                     'fijar registro seleccionado
-                    ltbFEnvio.SelectedIndex = vl_nregistro
+                    ltbFEnvio.SelectedIndex = _dataSet.Tables("Fenvio").Rows.IndexOf(resultados(0))
                 End If
             Else
                 ltbFEnvio.DataSource = Nothing
