@@ -308,6 +308,23 @@ Public Class CustomersTests
     End Sub
 
     <Fact>
+    Public Sub CustomersExportPutsEachChosenFieldUnderItsHeading()
+        Run("INSERT INTO CliPresClientes (cli_cod, cli_dna, cli_dir) VALUES ('C1', 'Ana', 'Mayor 1');")
+        Dim csv = Path.Combine(Path.GetTempPath(), "Criterios.csv")
+        Using frm As New frmAgregarCliente
+            frm.Show()
+            Dim boxes = Find(Of GroupBox)(frm, "OptionsGroup").Controls
+            boxes(0).Tag = "CliPresClientes.Cli_dna as colNombre"
+            boxes(1).Tag = "CliPresClientes.Cli_dir as colDireccion"
+            CType(boxes(0), CheckBox).Checked = True
+            CType(boxes(1), CheckBox).Checked = True
+            [Call](frm, "ExportToExcel")
+            Assert.StartsWith("Ana,Mayor 1,", File.ReadAllLines(csv)(4))
+        End Using
+        File.Delete(csv)
+    End Sub
+
+    <Fact>
     Public Sub ConfigurationListsTheLanguagesAndTurnsFtpOnAndOff()
         Dim languages = Path.Combine(_dir, "Idiomas.mdb")
         File.WriteAllBytes(languages, {})

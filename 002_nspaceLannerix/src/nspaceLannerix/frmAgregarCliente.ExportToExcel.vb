@@ -234,10 +234,11 @@ Partial Public Class frmAgregarCliente
 
                 CantidadLineas = 4
                 For Fil = 0 To FilMaxima - 1
-                    ' Values are read by column position, so their order follows the select list.
+                    ' Values are read by column position, so their order follows the select list;
+                    ' its first column is the customer code it always begins with, so they start at 1.
                     For Col = 0 To lsCriterioBusquedaNombres.Count - 1
                         ai(CantidadLineas, Col) = _
-                        Dt.Tables("Clientes").Rows(Fil).Item(Col).ToString
+                        Dt.Tables("Clientes").Rows(Fil).Item(Col + 1).ToString
                     Next Col
                     CantidadLineas = CantidadLineas + 1
                 Next Fil
