@@ -470,6 +470,20 @@ Public Class CustomersTests
     End Sub
 
     <Fact>
+    Public Sub CompanyDataIsWrittenOnCloseOnlyWhenEdited()
+        Run("INSERT INTO Empresa (Id, Nombre) VALUES (1, 'Acme');")
+        Dim frm As New frmDatosEmpresa(True)
+        frm.Show()
+        frm.Close()
+        Assert.Equal(DBNull.Value, Scalar("SELECT CIF FROM Empresa"))
+        frm = New frmDatosEmpresa
+        frm.Show()
+        Find(Of TextBox)(frm, "NameTextBox").Text = "Acme Hogar"
+        frm.Close()
+        Assert.Equal("Acme Hogar", Scalar("SELECT Nombre FROM Empresa"))
+    End Sub
+
+    <Fact>
     Public Sub UsersAreAddedRefusedTwiceAndRetired()
         Run("INSERT INTO TIPOS_USUARIOS (ID, DESCRIPCION) VALUES (1, 'ADMINISTRADOR');" & vbLf & "INSERT INTO USUARIOS (ID, DESCRIPCION, CLAVE, ID_TIPO_USUARIO) VALUES (1, 'admin', 'admin', 1);")
         Using frm As New frmUsuarios

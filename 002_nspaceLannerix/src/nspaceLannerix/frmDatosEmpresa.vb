@@ -79,6 +79,7 @@ Namespace nspaceLannerix
                 ' value in this list.
                 consultar_provincia()
                 cargar_registro()
+                mf_cambios = False
 
                 gg_locSelecc = 0
                 gg_provSelecc = 0
@@ -172,8 +173,8 @@ Namespace nspaceLannerix
                 For Each g_fila In g_tablaEmpresa.Tables("Empresa").Rows
                     g_Id = IIf(g_fila("Id") Is DBNull.Value, 0, g_fila("Id"))
 
-                    ' Assigning these boxes raises TextChanged. A load that changes any text
-                    ' therefore leaves mf_cambios True, and FormClosed will save the record.
+                    ' Assigning these boxes raises TextChanged; Load clears mf_cambios after
+                    ' this, so only the user's own edits are saved by FormClosed.
                     NameTextBox.Text = IIf(g_fila("Nombre") Is DBNull.Value, "Sin datos", g_fila("Nombre"))
                     TaxIdTextBox.Text = IIf(g_fila("CIF") Is DBNull.Value, "Sin datos", g_fila("CIF"))
                     AddressTextBox.Text = IIf(g_fila("Localidad") Is DBNull.Value, "Sin datos", g_fila("Localidad"))
