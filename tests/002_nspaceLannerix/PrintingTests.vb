@@ -160,6 +160,25 @@ CREATE TABLE catalogo_filtros (nivel INTEGER, orden_visualizacion INTEGER, filtr
     End Sub
 
     <Fact>
+    Public Sub CatalogueListingThatFailsCanBePrintedAgain()
+        ' A filter table without its type column: the filter recursion fails.
+        AppData.gg_cnCatalogo = AppData.gg_cnLanneRix
+        Run("CREATE TABLE catalogo_tipos_filtros (id INTEGER, mostrar INTEGER);
+CREATE TABLE catalogo_elementos_filtros_valores (id INTEGER, visible INTEGER);
+CREATE TABLE catalogo_filtros (nivel INTEGER, orden_visualizacion INTEGER, no_mostrar INTEGER);
+INSERT INTO catalogo_tipos_filtros VALUES (1, 1);
+INSERT INTO catalogo_filtros VALUES (0, 1, 0);
+INSERT INTO catalogo_filtros VALUES (1, 1, 0);")
+        Using listing As New frmImprimirCatalogo
+            listing.Show()
+            ViewerText(listing, Sub() Click(listing, "btnImprimir"))
+            Application.DoEvents()
+            Assert.True(listing.Controls.Find("btnImprimir", True)(0).Enabled)
+            Assert.False(listing.Controls.Find("progressBarPanelMultiple", True)(0).Visible)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ListingWithHiddenFinishesHidesOnlyTheFinishesMarkedSo()
         ' Finish 10 has one image (hidden), finish 20 two (shown); the hidden one comes first.
         AppData.gg_cnCatalogo = AppData.gg_cnLanneRix

@@ -181,8 +181,12 @@ Public Class frmImprimirCatalogo
             m_conjuntoLocalizadores = New ArrayList
 
             ' recursividadFiltros returns False only when its Catch runs. In that case no report
-            ' is built.
+            ' is built, and the controls are given back for another print.
             If Not (recursividadFiltros(minNumFiltros, cbRef, "SPANISH")) Then
+                Call controlEnabled(btnImprimir, True)
+                Call controlEnabled(chkMostrarImagenes, True)
+                Call controlEnabled(chkMostrarOcultos, True)
+                Call controlVisible(Me.progressBarPanelMultiple, False)
                 Return False
             End If
 
@@ -242,9 +246,14 @@ Public Class frmImprimirCatalogo
 
         Catch ex As Exception
             ' An abort raised by FormClosing is caught by the clause above and ends the thread
-            ' without a message. All other errors are logged and shown.
+            ' without a message. All other errors are logged and shown, and the controls are
+            ' given back for another print.
             DataLayer.DL_General.escribirFicheroLog(ex.ToString)
             MessageBox.Show(ex.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Call controlEnabled(btnImprimir, True)
+            Call controlEnabled(chkMostrarImagenes, True)
+            Call controlEnabled(chkMostrarOcultos, True)
+            Call controlVisible(Me.progressBarPanelMultiple, False)
             Return False
         End Try
     End Function
