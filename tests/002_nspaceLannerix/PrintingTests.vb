@@ -340,17 +340,19 @@ INSERT INTO tbl_log_email_pedido (ref_pedido, fecha, email, ricambio) VALUES (8,
     End Sub
 
     <Fact>
-    Public Sub AGroupSummaryKeepsTheNamedGroupsWhenAnotherGroupHasABlankDescription()
+    Public Sub AGroupSummaryKeepsTheNamedGroupsWhenAnotherGroupHasABlankOrNoDescription()
         AppData.gg_cnCatalogo = AppData.gg_cnLanneRix
         Run("CREATE TABLE Grupo (CodGrupo TEXT, DescGrupo TEXT);
 INSERT INTO Grupo VALUES ('G1', 'Puertas');
-INSERT INTO Grupo VALUES ('G2', '');")
+INSERT INTO Grupo VALUES ('G2', '');
+INSERT INTO Grupo VALUES ('G3', NULL);")
         Dim table As New DataTable
         table.Columns.Add("Cls")
         table.Columns.Add("CodCat")
         table.Columns.Add("DesCate")
         table.Rows.Add("G1", "C1", "Roble")
         table.Rows.Add("G2", "C2", "Haya")
+        table.Rows.Add("G3", "C3", "Pino") ' a group with no description at all reads as a blank one
         Using options As New frmOpcionesImpresion
             Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
             GetType(frmOpcionesImpresion).GetField("_groupedEntries", flags).SetValue(options, New Hashtable)

@@ -21,7 +21,9 @@ Partial Public Class frmOpcionesImpresion
                 cmd.CommandText = "SELECT DescGrupo FROM Grupo WHERE CodGrupo=?"
                 cmd.Parameters.Clear()
                 cmd.Parameters.AddWithValue("?", sd("Cls"))
-                descGrupo = cmd.ExecuteScalar
+                ' A NULL description reads as a blank one; no Grupo row leaves Nothing.
+                Dim valorGrupo As Object = cmd.ExecuteScalar
+                descGrupo = If(IsDBNull(valorGrupo), "", valorGrupo)
                 If descGrupo IsNot Nothing Then
                     ' gruposVistos holds the descriptions already opened in this call. Each group therefore
                     ' starts once in the summary, and later rows only add "CodCat|Cls" entries.
