@@ -240,7 +240,7 @@ Partial Public Class frmGestionCatalogos
                         registroNuevo(columnaCambioOrdenCompra) = registrovieo(constantes.DEVOLVERAPRECIO)
                         tablaCatalogo.Rows.Add(registroNuevo)
                     Else
-                        filasReferencia(0)(columnaPrecioOrdenCompra) = registrovieo(constantes.TARIFA)
+                        filasReferencia(0)(columnaPrecioOrdenCompra) = registrovieo(constantes.A_PRECIO)
                         filasReferencia(0)(columnaCambioOrdenCompra) = registrovieo(constantes.DEVOLVERAPRECIO)
                     End If
                     If _catalogItems.Contains((Trim(nombre_fabricante.ToUpper) & constantes.CARACTER_RAYA_BAJO & CType(registrovieo(constantes.A_REFERENCIA), String).ToUpper)) Then
