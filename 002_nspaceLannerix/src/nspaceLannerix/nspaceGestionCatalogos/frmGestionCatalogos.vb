@@ -81,7 +81,7 @@ Namespace nspaceLannerix.nspaceGestionCatalogos
                     Dim v_sFabricante As Object = CatalogDataSet.Tables(tblFabricantesTarifas).Rows(0).Item(fabFabricante)
                     Dim v_iCodigo As Object = CatalogDataSet.Tables(tblFabricantesTarifas).Rows(0).Item(fabCodigo)
 
-                    If Not v_iCodigo Is Nothing Then
+                    If Not v_iCodigo Is System.DBNull.Value Then
                         Me.LoadCatalogRows(DirectCast(TableLayoutPanel1.Controls.Item(1), panelTarifasCatalogos), CStr(v_sFabricante), CInt(v_iCodigo))
                         Me.ConfigureGrid(DirectCast(TableLayoutPanel1.Controls.Item(1), panelTarifasCatalogos))
                         If Me.HasCatalogData() Then
