@@ -107,8 +107,8 @@ Partial Public Class frmCatalogos
         Dim lineasDependientes As DataRow()
         Dim indiceHija As Integer
 
-        ' Any exception is logged at 814 and not rethrown, so the caller cannot tell a failed
-        ' grouping from a good one. A failure after the deletes at 726 and 728 leaves the
+        ' Any exception is logged at 814 and handed on, so the caller does not go on as if the
+        ' grouping were saved. A failure after the deletes at 726 and 728 leaves the
         ' catalogue with only the rows inserted so far.
         Try
             lineasOrigen = tablaOrig.Select(AppStrings.ConfigTexts.GetText(741581752))
@@ -970,6 +970,7 @@ Partial Public Class frmCatalogos
 
         Catch ex As Exception
             DataLayer.DL_General.escribirFicheroLog(AppGlobals.TitleTexts.GetText(741581121) + ex.TargetSite.Name + AppGlobals.PromptTexts.GetText(741581151) + ex.ToString)
+            Throw
         End Try
 
 
