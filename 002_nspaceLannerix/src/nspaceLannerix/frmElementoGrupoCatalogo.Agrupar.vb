@@ -821,9 +821,10 @@ Partial Public Class frmElementoGrupoCatalogo
             Next
 
         Catch ex As Exception
-            ' Any exception is written to the log and swallowed, so the caller gets no signal that
+            ' Any exception is written to the log and handed on, so the caller learns that
             ' grouping or saving stopped.
             DataLayer.DL_General.escribirFicheroLog(Lexicon.GetText(741581143) & ex.TargetSite.Name & Lookup.LookupTables.GetString(741581133) & ex.ToString())
+            Throw
         End Try
 
     End Sub
