@@ -229,6 +229,20 @@ Public Class CatalogTests
     End Sub
 
     <Fact>
+    Public Sub AGroupingThatFailsHandsItsErrorToTheCaller()
+        ' Each catalogue window's grouping stops at its first line here (its column names are hidden
+        ' text); the caller, which saves its positions only after a good grouping, must see that.
+        Dim lines As New DataTable("lineas_detalle")
+        lines.Columns.Add("REF")
+        lines.Rows.Add("M001")
+        Using catalogue As New frmCatalogos, simple As New frmCatalogosSimple, element As New frmElementoGrupoCatalogo
+            Assert.ThrowsAny(Of Exception)(Sub() catalogue.Agrupar(lines))
+            Assert.ThrowsAny(Of Exception)(Sub() simple.Agrupar(lines))
+            Assert.ThrowsAny(Of Exception)(Sub() element.Agrupar(lines))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub RebuildingAGroupLineFillsStyleAndIdEstiloAsApplyingAPanelDoes()
         ' The selected quote line of a group copied from the catalogue ("copiar", add to order).
         AppData.gg_dsLineasDetalle = New DataSet

@@ -930,9 +930,10 @@ Partial Public Class frmCatalogosSimple
                 acabados = App.Text.TextTables.GetString(741581123)
             Next
         Catch ex As Exception
-            ' The exception is logged and not rethrown, so the caller sees a normal return either
-            ' way.
+            ' The exception is logged and handed on, so the caller does not take a failed grouping
+            ' for a saved one.
             DL_General.escribirFicheroLog(App.Text.SymbolTable.GetString(741581121) & ex.TargetSite.Name & App.Text.Lexicon.GetString(741581142) & ex.ToString)
+            Throw
         End Try
 
 
