@@ -257,14 +257,14 @@ Partial Public Class frmCatalogos
                         ' are merged, and the first row's values for those columns are kept.
                         lineasAgrupadas = tablaAgrupada.Select(AppGlobals.PromptTexts.GetText(741581400) & catalogo _
                                  & AppStrings.MiscTexts.GetText(741581736) & ref _
-                                 & AppGlobals.PromptTexts.GetText(741581401) & res _
+                                 & AppGlobals.PromptTexts.GetText(741581401) & Replace(res, "'", "''") _
                                  & AppStrings.MiscTexts.GetText(741581388) & alto _
                                  & AppGlobals.PromptTexts.GetText(741581211) & largo _
                                  & AppStrings.SqlTexts.GetText(741581731) & fondo _
                                  & AppGlobals.QueryTexts.GetText(741581435) & style _
                                  & AppGlobals.MessageTexts.GetText(741581746) & sim_x _
                                  & AppGlobals.LabelTexts.GetText(741581114) & sim_z _
-                                 & AppStrings.MiscTexts.GetText(741581386) & res_especial _
+                                 & AppStrings.MiscTexts.GetText(741581386) & Replace(res_especial, "'", "''") _
                                  & AppGlobals.ErrorTexts.GetText(741581319) & especial _
                                  & AppGlobals.QueryTexts.GetText(741581430) & especial_alto _
                                  & AppStrings.ConfigTexts.GetText(741581401) & especial_ancho _
@@ -274,14 +274,14 @@ Partial Public Class frmCatalogos
                     Else
                         lineasAgrupadas = tablaAgrupada.Select(AppStrings.ConfigTexts.GetText(741581731) & catalogo _
                                  & AppGlobals.MessageTexts.GetText(741581747) & ref _
-                                 & AppStrings.ConfigTexts.GetText(741581399) & res _
+                                 & AppStrings.ConfigTexts.GetText(741581399) & Replace(res, "'", "''") _
                                  & AppGlobals.MessageTexts.GetText(741581744) & alto _
                                  & AppStrings.ConfigTexts.GetText(741581259) & largo _
                                  & AppGlobals.TitleTexts.GetText(741581718) & fondo _
                                  & AppGlobals.PromptTexts.GetText(741581393) & style _
                                  & AppStrings.SqlTexts.GetText(741581260) & sim_x _
                                  & AppGlobals.QueryTexts.GetText(741581427) & sim_z _
-                                 & AppGlobals.MessageTexts.GetText(741581390) & res_especial _
+                                 & AppGlobals.MessageTexts.GetText(741581390) & Replace(res_especial, "'", "''") _
                                  & AppGlobals.LabelTexts.GetText(741581401) & especial _
                                  & AppGlobals.PromptTexts.GetText(741581422) & especial_alto _
                                  & AppGlobals.ErrorTexts.GetText(741581314) & especial_ancho _
@@ -592,7 +592,7 @@ Partial Public Class frmCatalogos
                     coincidencias = tablaC.Select(AppGlobals.MessageTexts.GetText(741581294) & id_padre _
                              & AppGlobals.MessageTexts.GetText(741581395) & catalogo _
                              & AppStrings.ConfigTexts.GetText(741581206) & ref _
-                             & AppGlobals.MessageTexts.GetText(741581116) & res _
+                             & AppGlobals.MessageTexts.GetText(741581116) & Replace(res, "'", "''") _
                              & AppStrings.ConfigTexts.GetText(741581434) & textoPosiciones _
                              & AppGlobals.TitleTexts.GetText(741581257))
 
