@@ -243,19 +243,19 @@ Partial Public Class frmCatalogosSimple
                     ' stay separate.
                     If parametros.Length > 0 Then
                         rowIguales = tablaAux.Select(App.Text.Lexicon.GetString(741581439) & catalogo & App.Text.LookupTables2.GetString(741581403) & ref &
-                                                     App.Text.Lexicon.GetString(741581318) & res & App.Text.LookupTables2.GetString(741581401) & alto &
+                                                     App.Text.Lexicon.GetString(741581318) & Replace(res, "'", "''") & App.Text.LookupTables2.GetString(741581401) & alto &
                                                      App.Text.Lexicon.GetString(741581319) & largo & Lookup.LookupTables.GetString(741581424) & fondo &
                                                      App.Text.Tables.GetString(741581216) & style & App.Text.TextTables.GetString(741581256) & sim_x &
-                                                     Lookup.Delimiters.GetString(741581339) & sim_z & App.Text.LookupTables2.GetString(741581398) & res_especial &
+                                                     Lookup.Delimiters.GetString(741581339) & sim_z & App.Text.LookupTables2.GetString(741581398) & Replace(res_especial, "'", "''") &
                                                      App.Text.LookupTables.GetString(741581350) & especial & App.Text.Tables.GetString(741581517) & especial_alto &
                                                      App.Text.LookupTables3.GetString(741581519) & especial_ancho & Lookup.Delimiters.GetString(741581334) & especial_fondo &
                                                      App.Text.Lexicon.GetString(741581315) & parametros & Lookup.LookupTables.GetString(741581176))
                     Else
                         rowIguales = tablaAux.Select(App.Text.LookupTables3.GetString(741581516) & catalogo & App.Text.TextTables.GetString(741581433) & ref &
-                                                     App.Text.LookupTables3.GetString(741581376) & res & App.Text.TextTables.GetString(741581431) & alto &
+                                                     App.Text.LookupTables3.GetString(741581376) & Replace(res, "'", "''") & App.Text.TextTables.GetString(741581431) & alto &
                                                      App.Text.LookupTables3.GetString(741581099) & largo & App.Text.SymbolTable.GetString(741581431) & fondo &
                                                      App.Text.Lexicon.GetString(741581108) & style & Lookup.LookupTables.GetString(741581322) & sim_x &
-                                                     App.Text.Tables.GetString(741581515) & sim_z & App.Text.TextTables.GetString(741581429) & res_especial &
+                                                     App.Text.Tables.GetString(741581515) & sim_z & App.Text.TextTables.GetString(741581429) & Replace(res_especial, "'", "''") &
                                                      Lookup.Delimiters.GetString(741581330) & especial & App.Text.Lexicon.GetString(741581341) & especial_alto &
                                                      App.Text.LookupTables.GetString(741581348) & especial_ancho & App.Text.Tables.GetString(741581513) & especial_fondo)
                     End If
@@ -551,7 +551,7 @@ Partial Public Class frmCatalogosSimple
 
 
                     rowsIgualesRef = tablaREF.Select(App.Text.TextTables.GetString(741581175) & id_padre & App.Text.TextTables.GetString(741581343) & catalogo &
-                                                     App.Text.LookupTables3.GetString(741581092) & ref & App.Text.TextTables.GetString(741581717) & res &
+                                                     App.Text.LookupTables3.GetString(741581092) & ref & App.Text.TextTables.GetString(741581717) & Replace(res, "'", "''") &
                                                      App.Text.LookupTables3.GetString(741581546) & posiciones & App.Text.SymbolTable.GetString(741581127))
                     If rowsIgualesRef.Length = 0 Then
                         sufijo = CStr(contSub).PadLeft(3, "0"c)
