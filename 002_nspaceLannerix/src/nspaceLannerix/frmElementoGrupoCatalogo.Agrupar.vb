@@ -202,19 +202,19 @@ Partial Public Class frmElementoGrupoCatalogo
                     If campo49.Length > 0 Then
                         ' The match key includes campo49 only when campo49 is not empty.
                         filasIguales = tablaAgrupada.Select(SymbolTable.GetText(741581716) & codigo & Lookup.Delimiters.GetText(741581206) & campo04 &
-                                                            SymbolTable.GetText(741581116) & campo06 & Lookup.Delimiters.GetText(741581537) & campo12 &
+                                                            SymbolTable.GetText(741581116) & Replace(campo06, "'", "''") & Lookup.Delimiters.GetText(741581537) & campo12 &
                                                             SymbolTable.GetText(741581516) & campo13 & Lexicon.GetText(741581542) & campo14 &
                                                             Lookup.LookupTables.GetString(741581506) & campo31 & Tables.GetText(741581461) & campo32 &
-                                                            TextTables.GetText(741581369) & campo33 & Lookup.Delimiters.GetText(741581567) & campo07 &
+                                                            TextTables.GetText(741581369) & campo33 & Lookup.Delimiters.GetText(741581567) & Replace(campo07, "'", "''") &
                                                             LookupTables2.GetText(741581355) & campo22 & Lookup.LookupTables.GetString(741581504) & campo23 &
                                                             Lookup.DelimiterTable.GetText(741581370) & campo24 & TextTables.GetText(741581366) & campo25 &
                                                             SymbolTable.GetText(741581515) & campo49 & Lexicon.GetText(741581101))
                     Else
                         filasIguales = tablaAgrupada.Select(Lookup.DelimiterTable.GetText(741581368) & codigo & Tables.GetText(741581259) & campo04 &
-                                                            Lookup.DelimiterTable.GetText(741581366) & campo06 & Tables.GetText(741581251) & campo12 &
+                                                            Lookup.DelimiterTable.GetText(741581366) & Replace(campo06, "'", "''") & Tables.GetText(741581251) & campo12 &
                                                             Lookup.DelimiterTable.GetText(741581367) & campo13 & LookupTables3.GetText(741581467) & campo14 &
                                                             SymbolTable.GetText(741581511) & campo31 & Lexicon.GetText(741581541) & campo32 &
-                                                            Lookup.LookupTables.GetString(741581522) & campo33 & Tables.GetText(741581459) & campo07 &
+                                                            Lookup.LookupTables.GetString(741581522) & campo33 & Tables.GetText(741581459) & Replace(campo07, "'", "''") &
                                                             TextTables.GetText(741581364) & campo22 & SymbolTable.GetText(741581509) & campo23 &
                                                             LookupTables2.GetText(741581349) & campo24 & Lookup.LookupTables.GetString(741581548) & campo25)
                     End If
@@ -465,7 +465,7 @@ Partial Public Class frmElementoGrupoCatalogo
                     ' tablaHijos holds the rows of every parent handled so far, not only the
                     ' current one.
                     filasExistentes = tablaHijos.Select(Lookup.LookupTables.GetString(741581274) & campo19 & Lookup.LookupTables.GetString(741581442) & codigo &
-                                                        LookupTables.GetText(741581730) & campo04 & Lookup.LookupTables.GetString(741581184) & campo06 &
+                                                        LookupTables.GetText(741581730) & campo04 & Lookup.LookupTables.GetString(741581184) & Replace(campo06, "'", "''") &
                                                         LookupTables.GetText(741581477) & campo59 & Lookup.DelimiterTable.GetText(741581145))
 
                     If filasExistentes.Length = 0 Then
