@@ -342,6 +342,33 @@ Public Class CatalogTests
     End Sub
 
     <Fact>
+    Public Sub ImagePreviewShowsAnImageAddedToAQuoteThatHasOneBesideIt()
+        OpenMainDatabase()
+        AppData.gg_rutaTmpLanneRix = _dir
+        Dim png = Convert.FromBase64String("iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mNk+M9QDwADhgGAWjR9awAAAABJRU5ErkJggg==") ' a 1x1 PNG
+        File.WriteAllBytes(_dir & "alzado.png", png)
+        Dim command = AppData.gg_cnLanneRix.CreateCommand()
+        command.CommandText = "INSERT INTO T_FICHEROS (ID, PRESUPUESTO, NOMBRE, LISTADO, IMPRIMIR, IMAGEN) VALUES (1, 5, 'plano.png', 'Plano', 1, @imagen)"
+        command.Parameters.AddWithValue("@imagen", png)
+        command.ExecuteNonQuery()
+        ' An Access Yes/No column is never null: a row stored without IMPRIMIR reads False.
+        Run("CREATE TRIGGER imprimir_no AFTER INSERT ON T_FICHEROS WHEN NEW.IMPRIMIR IS NULL BEGIN UPDATE T_FICHEROS SET IMPRIMIR = 0 WHERE ID = NEW.ID; END")
+        nspaceLannerix.Lannerix.Lannerix.g_id_presupuesto = 5
+        Using f As New frmPrevImagenes, t As New Timer With {.Interval = 200}
+            f.Show()
+            Member(Of OpenFileDialog)(f, "OpenFileDialog1").FileName = _dir & "alzado.png"
+            AddHandler t.Tick, Sub() ' the user opens the file the dialog offers
+                                   For Each d In Application.OpenForms.OfType(Of Form)().Where(Function(m) m IsNot f).ToList()
+                                       d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
+                                   Next
+                               End Sub
+            t.Start()
+            Find(Of Button)(f, "btnSeleccionarImagen").PerformClick()
+            Assert.Equal({"plano.png", "alzado.png"}, f.FlowLayoutPanel1.Controls.OfType(Of panelPrevImagenes).Select(Function(p) p.nombre))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ElementWindowShowsTheQuoteLineElementFromItsCatalogue()
         OpenMainDatabase()
         MakeCatalogue("PRUEBA_X_01.mdb")

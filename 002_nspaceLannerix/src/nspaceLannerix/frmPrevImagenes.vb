@@ -487,9 +487,9 @@ Public Class frmPrevImagenes
                     Exit Sub
                 End If
 
-                ' Rows(0) is the first row returned for the budget. The panel is added only if no
-                ' shown thumbnail has the same nombre.
-                Dim panel = nuevoPanel(dsResultados.Tables("DatosPresupuestos").Rows(0), FlowLayoutPanel1.Controls.Count)
+                ' The panel is built from the row just stored under the file's name, and it is added
+                ' only if no shown thumbnail has the same nombre.
+                Dim panel = nuevoPanel(dsResultados.Tables("DatosPresupuestos").Select("NOMBRE = '" & fi.Name.Replace("'", "''") & "'")(0), FlowLayoutPanel1.Controls.Count)
                 If panel IsNot Nothing Then
                     Dim existe As Boolean = False
                     For Each ctrl As Control In FlowLayoutPanel1.Controls
