@@ -351,8 +351,6 @@ Public Class CatalogTests
         command.CommandText = "INSERT INTO T_FICHEROS (ID, PRESUPUESTO, NOMBRE, LISTADO, IMPRIMIR, IMAGEN) VALUES (1, 5, 'plano.png', 'Plano', 1, @imagen)"
         command.Parameters.AddWithValue("@imagen", png)
         command.ExecuteNonQuery()
-        ' An Access Yes/No column is never null: a row stored without IMPRIMIR reads False.
-        Run("CREATE TRIGGER imprimir_no AFTER INSERT ON T_FICHEROS WHEN NEW.IMPRIMIR IS NULL BEGIN UPDATE T_FICHEROS SET IMPRIMIR = 0 WHERE ID = NEW.ID; END")
         nspaceLannerix.Lannerix.Lannerix.g_id_presupuesto = 5
         Using f As New frmPrevImagenes, t As New Timer With {.Interval = 200}
             f.Show()
