@@ -25,6 +25,18 @@ Public Class CatalogTests
         TestDatabase.OpenMainDatabase(_dir & "LanneRix.mdb")
     End Sub
 
+    ''' <summary>A 1x1 PNG.</summary>
+    Private ReadOnly png As Byte() = Convert.FromBase64String("iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mNk+M9QDwADhgGAWjR9awAAAABJRU5ErkJggg==")
+
+    ''' <summary>Stores plano.png ("Plano", to print) as quote 5's image in the given column, and makes quote 5 the one a screen shows.</summary>
+    Private Sub StoreQuoteImage(column As String, value As Byte())
+        Dim command = AppData.gg_cnLanneRix.CreateCommand()
+        command.CommandText = "INSERT INTO T_FICHEROS (ID, PRESUPUESTO, NOMBRE, LISTADO, IMPRIMIR, " & column & ") VALUES (1, 5, 'plano.png', 'Plano', 1, @valor)"
+        command.Parameters.AddWithValue("@valor", value)
+        command.ExecuteNonQuery()
+        nspaceLannerix.Lannerix.Lannerix.g_id_presupuesto = 5
+    End Sub
+
     ''' <summary>The test catalogue (db/catalogo.sql) made with sqlite3 in the catalogue folder under that name.</summary>
     Private Sub MakeCatalogue(name As String)
         AppData.gg_rutaCatalogosLanneRix = Directory.CreateDirectory(_dir & "catalogos").FullName & "/"
@@ -309,12 +321,7 @@ Public Class CatalogTests
     <Fact>
     Public Sub ImagePreviewShowsTheQuoteImagesAndEnlargesOneOnClick()
         OpenMainDatabase()
-        Dim png = Convert.FromBase64String("iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mNk+M9QDwADhgGAWjR9awAAAABJRU5ErkJggg==") ' a 1x1 PNG
-        Dim command = AppData.gg_cnLanneRix.CreateCommand()
-        command.CommandText = "INSERT INTO T_FICHEROS (ID, PRESUPUESTO, NOMBRE, LISTADO, IMPRIMIR, IMAGEN) VALUES (1, 5, 'plano.png', 'Plano', 1, @imagen)"
-        command.Parameters.AddWithValue("@imagen", png)
-        command.ExecuteNonQuery()
-        nspaceLannerix.Lannerix.Lannerix.g_id_presupuesto = 5
+        StoreQuoteImage("IMAGEN", png)
         Using f As New frmPrevImagenes
             f.Show()
             Dim panel = Assert.Single(f.FlowLayoutPanel1.Controls.OfType(Of panelPrevImagenes))
@@ -329,12 +336,7 @@ Public Class CatalogTests
     Public Sub ImagePreviewShowsAnImageStoredCompressedInFicheroAsTheFormAddsIt()
         OpenMainDatabase()
         AppData.gg_rutaTmpLanneRix = _dir
-        Dim png = Convert.FromBase64String("iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mNk+M9QDwADhgGAWjR9awAAAABJRU5ErkJggg==") ' a 1x1 PNG
-        Dim command = AppData.gg_cnLanneRix.CreateCommand()
-        command.CommandText = "INSERT INTO T_FICHEROS (ID, PRESUPUESTO, NOMBRE, LISTADO, IMPRIMIR, FICHERO) VALUES (1, 5, 'plano.png', 'Plano', 1, @fichero)"
-        command.Parameters.AddWithValue("@fichero", DataLayer.DL_General.comprimir(png)) ' as btnSeleccionarImagen stores it
-        command.ExecuteNonQuery()
-        nspaceLannerix.Lannerix.Lannerix.g_id_presupuesto = 5
+        StoreQuoteImage("FICHERO", DataLayer.DL_General.comprimir(png)) ' as btnSeleccionarImagen stores it
         Using f As New frmPrevImagenes
             f.Show()
             Assert.Equal(1, Member(Of PictureBox)(Assert.Single(f.FlowLayoutPanel1.Controls.OfType(Of panelPrevImagenes)), "pboxImagen").Image.Width)
@@ -345,13 +347,8 @@ Public Class CatalogTests
     Public Sub ImagePreviewShowsAnImageAddedToAQuoteThatHasOneBesideIt()
         OpenMainDatabase()
         AppData.gg_rutaTmpLanneRix = _dir
-        Dim png = Convert.FromBase64String("iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mNk+M9QDwADhgGAWjR9awAAAABJRU5ErkJggg==") ' a 1x1 PNG
         File.WriteAllBytes(_dir & "alzado.png", png)
-        Dim command = AppData.gg_cnLanneRix.CreateCommand()
-        command.CommandText = "INSERT INTO T_FICHEROS (ID, PRESUPUESTO, NOMBRE, LISTADO, IMPRIMIR, IMAGEN) VALUES (1, 5, 'plano.png', 'Plano', 1, @imagen)"
-        command.Parameters.AddWithValue("@imagen", png)
-        command.ExecuteNonQuery()
-        nspaceLannerix.Lannerix.Lannerix.g_id_presupuesto = 5
+        StoreQuoteImage("IMAGEN", png)
         Using f As New frmPrevImagenes, t As New Timer With {.Interval = 200}
             f.Show()
             Member(Of OpenFileDialog)(f, "OpenFileDialog1").FileName = _dir & "alzado.png"
